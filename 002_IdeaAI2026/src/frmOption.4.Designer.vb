@@ -1,0 +1,57 @@
+Partial Class frmOption
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents CheckAutoNum As System.Windows.Forms.CheckBox
+    Public WithEvents TabSP As System.Windows.Forms.TabPage
+    Public WithEvents Checkv3 As System.Windows.Forms.CheckBox
+    Public WithEvents ToolTip3 As System.Windows.Forms.ToolTip
+    Public WithEvents CommandMASKL As System.Windows.Forms.Button
+    Public WithEvents CheckMASKL As System.Windows.Forms.CheckBox
+    Public WithEvents CheckIdoSel As System.Windows.Forms.CheckBox
+    Public WithEvents CheckDGuide As System.Windows.Forms.CheckBox
+    Public WithEvents CheckMASKC As System.Windows.Forms.CheckBox
+    Public WithEvents CommandMASKC As System.Windows.Forms.Button
+    Public WithEvents CheckRNULL As System.Windows.Forms.CheckBox
+    Public WithEvents CheckBUNKATU As System.Windows.Forms.CheckBox
+    Public WithEvents CheckTNULL As System.Windows.Forms.CheckBox
+    Public WithEvents Panel2 As System.Windows.Forms.Panel
+    Public WithEvents Label9 As System.Windows.Forms.Label
+    Public WithEvents Button1 As System.Windows.Forms.Button
+    Public WithEvents Panel3 As System.Windows.Forms.Panel
+    Public WithEvents Label10 As System.Windows.Forms.Label
+    Public WithEvents Button3 As System.Windows.Forms.Button
+    Public WithEvents Button2 As System.Windows.Forms.Button
+    Public WithEvents ButtonOPTDAYS As System.Windows.Forms.Button
+    Public WithEvents CheckOPTDAYS As System.Windows.Forms.CheckBox
+    Public WithEvents CheckMoveWithXButtonWheel As System.Windows.Forms.CheckBox
+    Public WithEvents CheckTiltWheel As System.Windows.Forms.CheckBox
+    Public WithEvents CheckNoOverHiruyasumi As System.Windows.Forms.CheckBox
+    Public WithEvents CheckUseLegacyUI As System.Windows.Forms.CheckBox
+    Public WithEvents CheckLSPCNT As System.Windows.Forms.CheckBox
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Button_RemoveUIShow As System.Windows.Forms.Button
+    Friend WithEvents TabKomaOP As TabControl
+    Friend WithEvents TabKomaPage1 As TabPage
+    Friend WithEvents TabKomaPage2 As TabPage
+    Friend WithEvents ButtonOptKomaNext As System.Windows.Forms.Button
+    Public WithEvents Panel4 As System.Windows.Forms.Panel
+    Public WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents ButtonOptKomaBack As System.Windows.Forms.Button
+    Public WithEvents ButtonAfterCL_AB As System.Windows.Forms.Button
+    Public WithEvents CheckAfterCL_AB As System.Windows.Forms.CheckBox
+    Public WithEvents ButtonAfterTE_AB As System.Windows.Forms.Button
+    Public WithEvents CheckAfterTE_AB As System.Windows.Forms.CheckBox
+    Public WithEvents PanelAfterCLTE As System.Windows.Forms.Panel
+    Public WithEvents ComboL_CLTEAB As ComboBox
+    Public WithEvents DGV_CLTEAB As DBDataGridView
+    Public WithEvents ButtonShowSettingCLTEs As Button
+    Public WithEvents Label13 As Label
+    Public WithEvents Label15 As Label
+    Public WithEvents Label16 As Label
+    Friend WithEvents LabelCLorTE As Label
+    Friend WithEvents Label14 As Label
+    Friend WithEvents ColumnDelete As DataGridViewTextBoxColumn
+    Friend WithEvents ColumnDisable As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn1 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn2 As DataGridViewTextBoxColumn
+End Class

@@ -1,0 +1,393 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmTeachOPTSet
+#Region "Windows フォーム デザイナーで生成されたコード "
+	<System.Diagnostics.DebuggerNonUserCode()> Public Sub New()
+		MyBase.New()
+		'This call is required by the Windows Form Designer.
+		InitializeComponent()
+	End Sub
+	'Form overrides dispose to clean up the component list.
+	<System.Diagnostics.DebuggerNonUserCode()> Protected Overloads Overrides Sub Dispose(ByVal Disposing As Boolean)
+		If Disposing Then
+			If Not components Is Nothing Then
+				components.Dispose()
+			End If
+		End If
+		MyBase.Dispose(Disposing)
+	End Sub
+	'Required by the Windows Form Designer
+	Private components As System.ComponentModel.IContainer
+	Public ToolTip1 As System.Windows.Forms.ToolTip
+    Public WithEvents Command2 As System.Windows.Forms.Button
+    Public WithEvents Command3 As System.Windows.Forms.Button
+    Public WithEvents _txtSenPrin_0 As REMOVEcrlfTextBox
+    Public WithEvents Command6 As System.Windows.Forms.Button
+    Public WithEvents _Option4_13 As System.Windows.Forms.RadioButton
+    Public WithEvents _Option4_10 As System.Windows.Forms.RadioButton
+    Public WithEvents _Option4_7 As System.Windows.Forms.RadioButton
+    Public WithEvents Frame4 As System.Windows.Forms.GroupBox
+    Public WithEvents _comSenPrn1_5 As System.Windows.Forms.Button
+    Public WithEvents _chkSenPrn1_0 As System.Windows.Forms.CheckBox
+    Public WithEvents _comSenPrn1_0 As System.Windows.Forms.Button
+    Public WithEvents _comSenPrn1_1 As System.Windows.Forms.Button
+    Public WithEvents _comSenPrn1_2 As System.Windows.Forms.Button
+    Public WithEvents _comSenPrn1_3 As System.Windows.Forms.Button
+    Public WithEvents _comSenPrn1_4 As System.Windows.Forms.Button
+    Public WithEvents Command1 As System.Windows.Forms.Button
+    Public WithEvents Label1 As System.Windows.Forms.Label
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()>
+    Private Sub InitializeComponent()
+        Me.components = New ComponentModel.Container()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmTeachOPTSet))
+        Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
+        Me.Command2 = New System.Windows.Forms.Button()
+        Me.Command3 = New System.Windows.Forms.Button()
+        Me.Command6 = New System.Windows.Forms.Button()
+        Me._comSenPrn1_0 = New System.Windows.Forms.Button()
+        Me._comSenPrn1_1 = New System.Windows.Forms.Button()
+        Me._comSenPrn1_2 = New System.Windows.Forms.Button()
+        Me._comSenPrn1_3 = New System.Windows.Forms.Button()
+        Me._txtSenPrin_0 = New REMOVEcrlfTextBox()
+        Me.Frame4 = New System.Windows.Forms.GroupBox()
+        Me._Option4_13 = New System.Windows.Forms.RadioButton()
+        Me._Option4_10 = New System.Windows.Forms.RadioButton()
+        Me._Option4_7 = New System.Windows.Forms.RadioButton()
+        Me._comSenPrn1_5 = New System.Windows.Forms.Button()
+        Me._chkSenPrn1_0 = New System.Windows.Forms.CheckBox()
+        Me._comSenPrn1_4 = New System.Windows.Forms.Button()
+        Me.Command1 = New System.Windows.Forms.Button()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.Frame4.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'Command2
+        '
+        Me.Command2.BackColor = System.Drawing.SystemColors.Control
+        Me.Command2.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Command2.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.Command2.Font = New System.Drawing.Font("ＭＳ Ｐゴシック", 7.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Command2.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Command2.Location = New System.Drawing.Point(214, 24)
+        Me.Command2.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me.Command2.Name = "Command2"
+        Me.Command2.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Command2.Size = New System.Drawing.Size(282, 20)
+        Me.Command2.TabIndex = 16
+        Me.Command2.Text = "検 索"
+        Me.ToolTip1.SetToolTip(Me.Command2, "現在の値を適用して前のオプション設定を行います")
+        Me.Command2.UseVisualStyleBackColor = False
+        '
+        'Command3
+        '
+        Me.Command3.BackColor = System.Drawing.SystemColors.Control
+        Me.Command3.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Command3.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.Command3.Font = New System.Drawing.Font("ＭＳ Ｐゴシック", 7.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Command3.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Command3.Location = New System.Drawing.Point(214, 46)
+        Me.Command3.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me.Command3.Name = "Command3"
+        Me.Command3.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Command3.Size = New System.Drawing.Size(282, 20)
+        Me.Command3.TabIndex = 15
+        Me.Command3.Text = "検 索"
+        Me.ToolTip1.SetToolTip(Me.Command3, "現在の値を適用して次のオプション設定を行います")
+        Me.Command3.UseVisualStyleBackColor = False
+        '
+        'Command6
+        '
+        Me.Command6.BackColor = System.Drawing.SystemColors.Control
+        Me.Command6.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Command6.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.Command6.Font = New System.Drawing.Font("ＭＳ Ｐゴシック", 7.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Command6.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Command6.Location = New System.Drawing.Point(9, 32)
+        Me.Command6.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me.Command6.Name = "Command6"
+        Me.Command6.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Command6.Size = New System.Drawing.Size(72, 22)
+        Me.Command6.TabIndex = 12
+        Me.Command6.Text = "検 索"
+        Me.ToolTip1.SetToolTip(Me.Command6, "科目名称を検索し検索文字列が含まれている科目にチェックをつけます")
+        Me.Command6.UseVisualStyleBackColor = False
+        '
+        '_comSenPrn1_0
+        '
+        Me._comSenPrn1_0.BackColor = System.Drawing.SystemColors.Control
+        Me._comSenPrn1_0.Cursor = System.Windows.Forms.Cursors.Default
+        Me._comSenPrn1_0.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me._comSenPrn1_0.ForeColor = System.Drawing.SystemColors.ControlText
+        Me._comSenPrn1_0.Location = New System.Drawing.Point(9, 2)
+        Me._comSenPrn1_0.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me._comSenPrn1_0.Name = "_comSenPrn1_0"
+        Me._comSenPrn1_0.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me._comSenPrn1_0.Size = New System.Drawing.Size(72, 28)
+        Me._comSenPrn1_0.TabIndex = 5
+        Me._comSenPrn1_0.Tag = 0
+        Me._comSenPrn1_0.Text = "変 更"
+        Me.ToolTip1.SetToolTip(Me._comSenPrn1_0, "現在の内容に変更します")
+        Me._comSenPrn1_0.UseVisualStyleBackColor = False
+        '
+        '_comSenPrn1_1
+        '
+        Me._comSenPrn1_1.BackColor = System.Drawing.SystemColors.Control
+        Me._comSenPrn1_1.Cursor = System.Windows.Forms.Cursors.Default
+        Me._comSenPrn1_1.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me._comSenPrn1_1.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me._comSenPrn1_1.ForeColor = System.Drawing.SystemColors.ControlText
+        Me._comSenPrn1_1.Location = New System.Drawing.Point(89, 2)
+        Me._comSenPrn1_1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me._comSenPrn1_1.Name = "_comSenPrn1_1"
+        Me._comSenPrn1_1.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me._comSenPrn1_1.Size = New System.Drawing.Size(71, 20)
+        Me._comSenPrn1_1.TabIndex = 4
+        Me._comSenPrn1_1.Tag = 1
+        Me._comSenPrn1_1.Text = "ｷｬﾝｾﾙ"
+        Me.ToolTip1.SetToolTip(Me._comSenPrn1_1, "変更を取りやめます")
+        Me._comSenPrn1_1.UseVisualStyleBackColor = False
+        '
+        '_comSenPrn1_2
+        '
+        Me._comSenPrn1_2.BackColor = System.Drawing.SystemColors.Control
+        Me._comSenPrn1_2.Cursor = System.Windows.Forms.Cursors.Default
+        Me._comSenPrn1_2.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me._comSenPrn1_2.ForeColor = System.Drawing.SystemColors.ControlText
+        Me._comSenPrn1_2.Location = New System.Drawing.Point(169, 2)
+        Me._comSenPrn1_2.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me._comSenPrn1_2.Name = "_comSenPrn1_2"
+        Me._comSenPrn1_2.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me._comSenPrn1_2.Size = New System.Drawing.Size(63, 20)
+        Me._comSenPrn1_2.TabIndex = 3
+        Me._comSenPrn1_2.Tag = 2
+        Me._comSenPrn1_2.Text = "全選択"
+        Me.ToolTip1.SetToolTip(Me._comSenPrn1_2, "すべての科目にチェックをつけます")
+        Me._comSenPrn1_2.UseVisualStyleBackColor = False
+        '
+        '_comSenPrn1_3
+        '
+        Me._comSenPrn1_3.BackColor = System.Drawing.SystemColors.Control
+        Me._comSenPrn1_3.Cursor = System.Windows.Forms.Cursors.Default
+        Me._comSenPrn1_3.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me._comSenPrn1_3.ForeColor = System.Drawing.SystemColors.ControlText
+        Me._comSenPrn1_3.Location = New System.Drawing.Point(240, 2)
+        Me._comSenPrn1_3.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me._comSenPrn1_3.Name = "_comSenPrn1_3"
+        Me._comSenPrn1_3.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me._comSenPrn1_3.Size = New System.Drawing.Size(62, 20)
+        Me._comSenPrn1_3.TabIndex = 2
+        Me._comSenPrn1_3.Tag = 3
+        Me._comSenPrn1_3.Text = "全解除"
+        Me.ToolTip1.SetToolTip(Me._comSenPrn1_3, "全ての科目のチェックをはずします")
+        Me._comSenPrn1_3.UseVisualStyleBackColor = False
+        '
+        '_txtSenPrin_0
+        '
+        Me._txtSenPrin_0.AcceptsReturn = True
+        Me._txtSenPrin_0.BackColor = System.Drawing.SystemColors.Window
+        Me._txtSenPrin_0.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me._txtSenPrin_0.CausesValidation = False
+        Me._txtSenPrin_0.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me._txtSenPrin_0.Font = New System.Drawing.Font("ＭＳ Ｐゴシック", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me._txtSenPrin_0.ForeColor = System.Drawing.SystemColors.WindowText
+        Me._txtSenPrin_0.Location = New System.Drawing.Point(9, 112)
+        Me._txtSenPrin_0.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me._txtSenPrin_0.MaxLength = 0
+        Me._txtSenPrin_0.Name = "_txtSenPrin_0"
+        Me._txtSenPrin_0.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me._txtSenPrin_0.Size = New System.Drawing.Size(24, 19)
+        Me._txtSenPrin_0.TabIndex = 13
+        Me._txtSenPrin_0.TabStop = False
+        Me._txtSenPrin_0.Tag = 0
+        Me._txtSenPrin_0.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me._txtSenPrin_0.Visible = False
+        '
+        'Frame4
+        '
+        Me.Frame4.BackColor = System.Drawing.SystemColors.Control
+        Me.Frame4.Controls.Add(Me._Option4_13)
+        Me.Frame4.Controls.Add(Me._Option4_10)
+        Me.Frame4.Controls.Add(Me._Option4_7)
+        Me.Frame4.Font = New System.Drawing.Font("ＭＳ Ｐゴシック", 7.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Frame4.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Frame4.Location = New System.Drawing.Point(89, 24)
+        Me.Frame4.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me.Frame4.Name = "Frame4"
+        Me.Frame4.Padding = New System.Windows.Forms.Padding(0)
+        Me.Frame4.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Frame4.Size = New System.Drawing.Size(118, 34)
+        Me.Frame4.TabIndex = 8
+        Me.Frame4.TabStop = False
+        Me.Frame4.Text = "文字サイズ"
+        '
+        '_Option4_13
+        '
+        Me._Option4_13.BackColor = System.Drawing.SystemColors.Control
+        Me._Option4_13.Cursor = System.Windows.Forms.Cursors.Default
+        Me._Option4_13.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me._Option4_13.Font = New System.Drawing.Font("ＭＳ Ｐゴシック", 7.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me._Option4_13.ForeColor = System.Drawing.SystemColors.ControlText
+        Me._Option4_13.Location = New System.Drawing.Point(6, 14)
+        Me._Option4_13.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me._Option4_13.Name = "_Option4_13"
+        Me._Option4_13.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me._Option4_13.Size = New System.Drawing.Size(35, 13)
+        Me._Option4_13.TabIndex = 11
+        Me._Option4_13.TabStop = True
+        Me._Option4_13.Tag = 13
+        Me._Option4_13.Text = "大"
+        Me._Option4_13.UseVisualStyleBackColor = False
+        '
+        '_Option4_10
+        '
+        Me._Option4_10.BackColor = System.Drawing.SystemColors.Control
+        Me._Option4_10.Cursor = System.Windows.Forms.Cursors.Default
+        Me._Option4_10.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me._Option4_10.Font = New System.Drawing.Font("ＭＳ Ｐゴシック", 7.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me._Option4_10.ForeColor = System.Drawing.SystemColors.ControlText
+        Me._Option4_10.Location = New System.Drawing.Point(42, 14)
+        Me._Option4_10.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me._Option4_10.Name = "_Option4_10"
+        Me._Option4_10.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me._Option4_10.Size = New System.Drawing.Size(35, 13)
+        Me._Option4_10.TabIndex = 10
+        Me._Option4_10.TabStop = True
+        Me._Option4_10.Tag = 10
+        Me._Option4_10.Text = "中"
+        Me._Option4_10.UseVisualStyleBackColor = False
+        '
+        '_Option4_7
+        '
+        Me._Option4_7.BackColor = System.Drawing.SystemColors.Control
+        Me._Option4_7.Cursor = System.Windows.Forms.Cursors.Default
+        Me._Option4_7.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me._Option4_7.Font = New System.Drawing.Font("ＭＳ Ｐゴシック", 7.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me._Option4_7.ForeColor = System.Drawing.SystemColors.ControlText
+        Me._Option4_7.Location = New System.Drawing.Point(78, 14)
+        Me._Option4_7.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me._Option4_7.Name = "_Option4_7"
+        Me._Option4_7.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me._Option4_7.Size = New System.Drawing.Size(35, 13)
+        Me._Option4_7.TabIndex = 9
+        Me._Option4_7.TabStop = True
+        Me._Option4_7.Tag = 7
+        Me._Option4_7.Text = "小"
+        Me._Option4_7.UseVisualStyleBackColor = False
+        '
+        '_comSenPrn1_5
+        '
+        Me._comSenPrn1_5.BackColor = System.Drawing.SystemColors.Control
+        Me._comSenPrn1_5.Cursor = System.Windows.Forms.Cursors.Default
+        Me._comSenPrn1_5.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me._comSenPrn1_5.ForeColor = System.Drawing.SystemColors.ControlText
+        Me._comSenPrn1_5.Location = New System.Drawing.Point(346, 2)
+        Me._comSenPrn1_5.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me._comSenPrn1_5.Name = "_comSenPrn1_5"
+        Me._comSenPrn1_5.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me._comSenPrn1_5.Size = New System.Drawing.Size(63, 20)
+        Me._comSenPrn1_5.TabIndex = 7
+        Me._comSenPrn1_5.Tag = 5
+        Me._comSenPrn1_5.Text = "変更分"
+        Me._comSenPrn1_5.UseVisualStyleBackColor = False
+        Me._comSenPrn1_5.Visible = False
+        '
+        '_chkSenPrn1_0
+        '
+        Me._chkSenPrn1_0.BackColor = System.Drawing.SystemColors.Control
+        Me._chkSenPrn1_0.Cursor = System.Windows.Forms.Cursors.Default
+        Me._chkSenPrn1_0.Font = New System.Drawing.Font("ＭＳ Ｐゴシック", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me._chkSenPrn1_0.ForeColor = System.Drawing.SystemColors.ControlText
+        Me._chkSenPrn1_0.Location = New System.Drawing.Point(8, 88)
+        Me._chkSenPrn1_0.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me._chkSenPrn1_0.Name = "_chkSenPrn1_0"
+        Me._chkSenPrn1_0.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me._chkSenPrn1_0.Size = New System.Drawing.Size(95, 14)
+        Me._chkSenPrn1_0.TabIndex = 6
+        Me._chkSenPrn1_0.Tag = 0
+        Me._chkSenPrn1_0.UseVisualStyleBackColor = False
+        Me._chkSenPrn1_0.Visible = False
+        '
+        '_comSenPrn1_4
+        '
+        Me._comSenPrn1_4.BackColor = System.Drawing.SystemColors.Control
+        Me._comSenPrn1_4.Cursor = System.Windows.Forms.Cursors.Default
+        Me._comSenPrn1_4.Enabled = False
+        Me._comSenPrn1_4.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me._comSenPrn1_4.ForeColor = System.Drawing.SystemColors.ControlText
+        Me._comSenPrn1_4.Location = New System.Drawing.Point(418, 2)
+        Me._comSenPrn1_4.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me._comSenPrn1_4.Name = "_comSenPrn1_4"
+        Me._comSenPrn1_4.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me._comSenPrn1_4.Size = New System.Drawing.Size(90, 20)
+        Me._comSenPrn1_4.TabIndex = 1
+        Me._comSenPrn1_4.Tag = 4
+        Me._comSenPrn1_4.Text = "表示頁切替"
+        Me._comSenPrn1_4.UseVisualStyleBackColor = False
+        Me._comSenPrn1_4.Visible = False
+        '
+        'Command1
+        '
+        Me.Command1.BackColor = System.Drawing.SystemColors.Control
+        Me.Command1.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Command1.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.Command1.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Command1.Location = New System.Drawing.Point(346, 2)
+        Me.Command1.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me.Command1.Name = "Command1"
+        Me.Command1.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Command1.Size = New System.Drawing.Size(72, 20)
+        Me.Command1.TabIndex = 0
+        Me.Command1.Text = "ﾍﾙﾌﾟ"
+        Me.Command1.UseVisualStyleBackColor = False
+        '
+        'Label1
+        '
+        Me.Label1.AutoSize = True
+        Me.Label1.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(128, Byte), Integer))
+        Me.Label1.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label1.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label1.Location = New System.Drawing.Point(18, 70)
+        Me.Label1.Name = "Label1"
+        Me.Label1.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label1.Size = New System.Drawing.Size(327, 12)
+        Me.Label1.TabIndex = 14
+        Me.Label1.Text = "「授業としてカウントしない(ノーカウント)」を一括で設定・変更しますす"
+        '
+        'frmTeachOPTSet
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(96.0!, 96.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
+        Me.BackColor = System.Drawing.SystemColors.Control
+        Me.CancelButton = Me._comSenPrn1_1
+        Me.ClientSize = New System.Drawing.Size(590, 222)
+        Me.Controls.Add(Me.Command2)
+        Me.Controls.Add(Me.Command3)
+        Me.Controls.Add(Me._txtSenPrin_0)
+        Me.Controls.Add(Me.Command6)
+        Me.Controls.Add(Me.Frame4)
+        Me.Controls.Add(Me._comSenPrn1_5)
+        Me.Controls.Add(Me._chkSenPrn1_0)
+        Me.Controls.Add(Me._comSenPrn1_0)
+        Me.Controls.Add(Me._comSenPrn1_1)
+        Me.Controls.Add(Me._comSenPrn1_2)
+        Me.Controls.Add(Me._comSenPrn1_3)
+        Me.Controls.Add(Me._comSenPrn1_4)
+        Me.Controls.Add(Me.Command1)
+        Me.Controls.Add(Me.Label1)
+        Me.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.Location = New System.Drawing.Point(3, 25)
+        Me.Margin = New System.Windows.Forms.Padding(3, 2, 3, 2)
+        Me.Name = "frmTeachOPTSet"
+        Me.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
+        Me.Text = "先生個別オプションの一括変更"
+        Me.Frame4.ResumeLayout(False)
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+	End Sub
+#End Region 
+ End Class

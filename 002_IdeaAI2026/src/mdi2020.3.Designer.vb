@@ -1,0 +1,53 @@
+Partial Class mdi2020
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents menuKoma As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents menuSHITEIA As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menuSHITEI3 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menuSHITEIs3 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menuSHITEIsousa As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menuKOMA3 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents menuSHITEIB As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menuSHITEIC As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menuSHITEI4 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menuSHITEIs4 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menuSHITEIssousa As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menuKOMA1 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents menuITIRAN As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menuNOKORIKOMA As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menuTAIRUT As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menuTAIRUC As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menuTAIRUR As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menuTAIRUL As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menuMakebar As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents menuLock As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menuUnlock As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menuZen1 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menuZen2 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menuTile As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menuMake As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents _windowitem_0 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents _windowitem_1 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents _windowitem_2 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents window As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menuHelp As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menuVER As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menuHelpA As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents popCINS As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents popCCUT As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents popCCOPY As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents popCPASTE As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents popCDEL As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents popCbar As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents popCOPEN As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents PopupClass As System.Windows.Forms.ContextMenuStrip
+    Public WithEvents popRINS As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents popRCUT As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents popRCOPY As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents popRPASTE As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents popRDEL As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents popRbar As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents popROPEN As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents PopupRoom As System.Windows.Forms.ContextMenuStrip
+    Public WithEvents popLINS As System.Windows.Forms.ToolStripMenuItem
+End Class

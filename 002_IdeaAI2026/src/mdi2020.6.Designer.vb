@@ -1,0 +1,55 @@
+Partial Class mdi2020
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents HelpProvider1 As HelpProvider
+    Public WithEvents MRecent As ToolStripMenuItem
+    Public WithEvents ToolStripSeparator1 As ToolStripSeparator
+    Public WithEvents menuKantanDE As ToolStripMenuItem
+    Public WithEvents BGsakusei As System.ComponentModel.BackgroundWorker
+    Public WithEvents BGtuduki As System.ComponentModel.BackgroundWorker
+    Public WithEvents pdPrinter As Drawing.Printing.PrintDocument
+    Public WithEvents pop2komaDel As ToolStripMenuItem
+    Public WithEvents menuKantanG As ToolStripMenuItem
+    Public WithEvents ToolStripSeparator2 As ToolStripSeparator
+    Public WithEvents menuchekSJ As ToolStripMenuItem
+    Public WithEvents PopDGV As ContextMenuStrip
+    Public WithEvents CopyToClipB As ToolStripMenuItem
+    Public WithEvents PasteFromClipB As ToolStripMenuItem
+    Public WithEvents POPJCelCOPY As ToolStripMenuItem
+    Public WithEvents POPJCelPASTE As ToolStripMenuItem
+    Public WithEvents MenuIttebar As ToolStripMenuItem
+    Public WithEvents MenuIttebarU As ToolStripMenuItem
+    Public WithEvents POPSJCelCOPY As ToolStripMenuItem
+    Public WithEvents POPSJCelPASTE As ToolStripMenuItem
+    Public WithEvents pop2Kakikae As ToolStripMenuItem
+    Public WithEvents Pop1komaDel As ToolStripMenuItem
+    Public WithEvents Pop1komaAdd As ToolStripMenuItem
+    Public WithEvents Pop2komaAdd As ToolStripMenuItem
+    Public WithEvents menuSaku2 As ToolStripSeparator
+    Public WithEvents MenuLearn As ToolStripMenuItem
+    Public WithEvents menuJSJs As ToolStripMenuItem
+    Public WithEvents MenuJSJconvertJtoS As ToolStripMenuItem
+    Public WithEvents menuJSJaddSJ As ToolStripMenuItem
+    Public WithEvents MenuJSJconvertStoJ As ToolStripMenuItem
+    Public WithEvents NIconMDI As NotifyIcon
+    Public WithEvents menuPICS As ToolStripMenuItem
+    Public WithEvents menuTools As ToolStripMenuItem
+    Public WithEvents ToolsObi As ToolStripMenuItem
+    Public WithEvents menuObiO As ToolStripMenuItem
+    Public WithEvents menuObiSASIKAE As ToolStripMenuItem
+    Public WithEvents ToolsTohgoh As ToolStripMenuItem
+    Public WithEvents menuketugoOP As ToolStripMenuItem
+    Public WithEvents menuketuM As ToolStripMenuItem
+    Public WithEvents ToolStripSeparator3 As ToolStripSeparator
+    Public WithEvents menuketuJ As ToolStripMenuItem
+    Public WithEvents menuBUN As ToolStripMenuItem
+    Public WithEvents ToolStripSeparator4 As ToolStripSeparator
+    Public WithEvents menuketuSASIKAE As ToolStripMenuItem
+    Friend WithEvents menuTryUpdate As ToolStripMenuItem
+    Friend WithEvents menuSJyuAdd As ToolStripMenuItem
+    Friend WithEvents MenuItteAlls As ToolStripMenuItem
+    Friend WithEvents MenuItteModoshiFirst As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator5 As ToolStripSeparator
+    Friend WithEvents MenuItteModoshiUndoEnd As ToolStripMenuItem
+    Friend WithEvents MenuHanZen As ToolStripMenuItem
+End Class
