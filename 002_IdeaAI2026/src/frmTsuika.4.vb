@@ -1,7 +1,6 @@
 Partial Public Class frmTsuika
     Inherits Form
 
-    Private Const TipText_ColorKin As String = "この行にはカラー設定や禁制設定の情報が含まれています。" & vbCrLf & "名称などの情報を操作すると、カラー設定や禁制設定が初期化されます。"
 
 
     Private Sub RoomADD(ByRef Replace As Boolean)

@@ -284,7 +284,6 @@ Partial Public Class frmTsuika
         End If
         Exit Sub
     End Sub
-    Private Const TipText_ColorOnly As String = "この行にはカラー設定のみが含まれています。" & vbCrLf & "名称などの情報を操作すると、カラー設定が初期化されます。"
 
     ''' <summary>
     ''' Ctrl+Backspace without Shift replays CellValueChanged on column 1 of the row of every

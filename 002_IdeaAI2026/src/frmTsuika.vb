@@ -58,8 +58,6 @@ Partial Public Class frmTsuika
     ''' Auto-implemented Boolean properties start as False. A form that is never told otherwise
     ''' treats its data as not new and not yet added.
     ''' </summary>
-    Property Sinki() As Boolean  '新規データかのフラグ
-    Property BComp() As Boolean  'データ追加済みか台帳反映済みかのフラグ　True=追加済み
     ''' <summary>
     ''' These flags are Private, so only this class reads or sets them, unlike SFin.
     ''' </summary>

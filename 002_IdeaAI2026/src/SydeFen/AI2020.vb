@@ -1,14 +1,13 @@
 Imports IdeaAI2026
-Imports SydeFen.TENAOSI
-Imports SydeFen.TEIGI
-Imports SydeFen.JIKANWARI
-Imports SydeFen.Define2
-Imports SydeFen.Define
-Imports SydeFen.gtclsCommonFunc
-Imports SydeFen.AIgogo
+Imports IdeaAI2026.TENAOSI
+Imports IdeaAI2026.TEIGI
+Imports IdeaAI2026.JIKANWARI
+Imports IdeaAI2026.Define2
+Imports IdeaAI2026.Define
+Imports IdeaAI2026.gtclsCommonFunc
+Imports IdeaAI2026.AIgogo
 
 
-Namespace Global.SydeFen
 Partial Module AI2020
 
 
@@ -25,41 +24,14 @@ Partial Module AI2020
     Friend LearnedSaveDirectory As String
 
     '兼担充足ＳＴＫ          2019/12/06
-    Friend JyuDoSTK As Dictionary(Of tblTEIAN, Define2.TblAllJYUGYO)
-    Friend SenDoSTK As Dictionary(Of tblTEIAN, Define2.TblAllJYUGYO)
 
-    Private CountOfJUGYO As Dictionary(Of Integer, Integer)
-    Private CountOfSentaku As Dictionary(Of Integer, Integer)
-    Private CountOfClass As Dictionary(Of Integer, Integer)
-    Private CountOfRoom As Dictionary(Of Integer, Integer)
-    Private CountOfLesson As Dictionary(Of Integer, Integer)
-    Private CountOfTeach As Dictionary(Of Integer, Integer)
-    Private CountOfGakunen As Dictionary(Of String, Integer)
     Private CountOfYohbi As Dictionary(Of Integer, Dictionary(Of tblJIKAN, Integer))
-    Private CountOfCRLT As Dictionary(Of tblCRLT, Integer)
 
-    Private TopofJUGYO As List(Of KeyValuePair(Of Integer, Integer))
-    Private DicTopofJUGYO As Dictionary(Of Integer, Integer)
-    Private TopofSentaku As List(Of KeyValuePair(Of Integer, Integer))
-    Private DicTopofSentaku As Dictionary(Of Integer, Integer)
-    Private TopofCRLT As List(Of KeyValuePair(Of tblCRLT, Integer))
-    Private DicTopofCRLT As Dictionary(Of tblCRLT, Integer)
 
-    Private TopOfClass As List(Of KeyValuePair(Of Integer, Integer))
-    Private DicTopofClass As Dictionary(Of Integer, Integer)
 
-    Private TopOfRoom As List(Of KeyValuePair(Of Integer, Integer))
-    Private DicTopofRoom As Dictionary(Of Integer, Integer)
 
-    Private TopOfLesson As List(Of KeyValuePair(Of Integer, Integer))
-    Private DicTopofLesson As Dictionary(Of Integer, Integer)
 
-    Private TopOfTeach As List(Of KeyValuePair(Of Integer, Integer))
-    Private DicTopofTeach As Dictionary(Of Integer, Integer)
 
-    Private TopOfGakunen As List(Of KeyValuePair(Of String, Integer))
-    Private DicTopofGakunen As Dictionary(Of String, Integer)
-    Private TopOfYohbi As List(Of KeyValuePair(Of tblJIKAN, Integer))
     Friend DicTopOfYohbi As Dictionary(Of Integer, Dictionary(Of tblJIKAN, Integer))
     Friend DicTopOfAllYohbi As Dictionary(Of tblJIKAN, Integer)
 
@@ -377,4 +349,3 @@ Partial Module AI2020
 
 End Module
 
-End Namespace

@@ -1,7 +1,6 @@
 Imports IdeaAI2026
 Imports System.Runtime.CompilerServices
 
-Namespace Global.SydeFen
 Module AI2024
 
     <MethodImpl(MethodImplOptions.AggressiveInlining)>
@@ -343,4 +342,3 @@ Module AI2024
     End Sub
 
 End Module
-End Namespace

@@ -1,5 +1,4 @@
 Imports IdeaAI2026
-Namespace Global.SydeFen
 Module DefinitionOfT
     Friend Function LaunchActivator(ByVal openwindow As Boolean, ByVal args As String) As Integer
         Return 1
@@ -635,4 +634,3 @@ L3:
     End Sub
 
 End Module
-End Namespace

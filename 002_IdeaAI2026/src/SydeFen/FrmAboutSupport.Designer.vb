@@ -1,5 +1,4 @@
 Imports IdeaAI2026
-Namespace Global.SydeFen
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class FrmAboutSupport
     Inherits System.Windows.Forms.Form
@@ -110,4 +109,3 @@ Partial Class FrmAboutSupport
     Friend WithEvents ButtonOpenActivator As System.Windows.Forms.Button
     Friend WithEvents ButtonLicenseRelease As System.Windows.Forms.Button
 End Class
-End Namespace

@@ -1,5 +1,4 @@
 Imports IdeaAI2026
-Namespace Global.SydeFen
 Public Class FrmAboutSupport
 
     Private Sub FrmAboutSupport_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -58,4 +57,3 @@ Public Class FrmAboutSupport
         If Me.Left < 0 Then Me.Left = 0
     End Sub
 End Class
-End Namespace

@@ -5,29 +5,10 @@ Imports IdeaAI2026
 Imports VB = Microsoft.VisualBasic
 Imports HH = System.Runtime.InteropServices
 Imports System.Management
-Namespace Global.SydeFen
 Partial Public Class FrmSJyuAdd
     Inherits System.Windows.Forms.Form
 
-    Private JNO As Integer
-    Private wkSENTAKU As Define2.TblAllJYUGYO
-    Private sFin As Boolean
-    Private PreventDoublePainted As Boolean
-    Private isEdited As Boolean
 
-    Public WithEvents TxtintG As REMOVEcrlfTextBox
-    Public WithEvents JyuGroup As System.Windows.Forms.DataGridViewTextBoxColumn
-    Public WithEvents grdSJyu As DBDataGridView
-    Public WithEvents TextName As REMOVEcrlfTextBox
-    Public WithEvents comboT As System.Windows.Forms.ComboBox
-    Public WithEvents comboL As System.Windows.Forms.ComboBox
-    Public WithEvents comboC As System.Windows.Forms.ComboBox
-    Public WithEvents comboR As System.Windows.Forms.ComboBox
-    Public WithEvents ChkGroup As System.Windows.Forms.CheckBox
-    Public WithEvents TextRY2 As REMOVEcrlfTextBox
-    Public WithEvents TextRY1 As REMOVEcrlfTextBox
-    Friend WithEvents CheckAlwaysDelete As System.Windows.Forms.CheckBox
-    Friend WithEvents CheckEmptyMSG As System.Windows.Forms.CheckBox
 
     ''' <summary>
     ''' Sizes are stored multiplied by GSngSysFntHRatio and read back divided by it, so the saved
@@ -439,4 +420,3 @@ Partial Public Class FrmSJyuAdd
     End Sub
 
 End Class
-End Namespace

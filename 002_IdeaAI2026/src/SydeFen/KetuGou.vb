@@ -4,7 +4,6 @@ Imports IdeaAI2026
 Imports System.Text
 Imports System.IO
 
-Namespace Global.SydeFen
 Partial Module ketugou
 	
 	''ブロックステイタスを全てインデックスに置き換えてファイル保存する
@@ -350,4 +349,3 @@ ErrorHandler:
     End Function
 
 End Module
-End Namespace

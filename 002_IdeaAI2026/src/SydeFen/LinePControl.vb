@@ -1,5 +1,4 @@
 Imports IdeaAI2026
-Namespace Global.SydeFen
 Public Class LinePControl
     Inherits Panel
     Public Property LineColor As Color = Color.Black
@@ -28,4 +27,3 @@ Public Class LinePControl
 
     End Sub
 End Class
-End Namespace

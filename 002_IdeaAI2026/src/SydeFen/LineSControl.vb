@@ -1,5 +1,4 @@
 Imports IdeaAI2026
-Namespace Global.SydeFen
 Public Class LineSControl
     Inherits PictureBox
     Public Property LineColor As Color = Color.Black
@@ -26,4 +25,3 @@ Public Class LineSControl
         G.DrawRectangle(P, LineWidth, LineWidth, Width - LineWidth * 2, Height - LineWidth * 2)
     End Sub
 End Class
-End Namespace

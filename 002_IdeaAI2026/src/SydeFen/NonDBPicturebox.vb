@@ -1,5 +1,4 @@
 Imports IdeaAI2026
-Namespace Global.SydeFen
 Public Class NonDBPicturebox
     Inherits System.Windows.Forms.PictureBox
 
@@ -14,4 +13,3 @@ Public Class NonDBPicturebox
         Me.DoubleBuffered = False
     End Sub
 End Class
-End Namespace

@@ -1,5 +1,4 @@
 Imports IdeaAI2026
-Namespace Global.SydeFen
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class PrnSetExport
     Inherits System.Windows.Forms.Form
@@ -131,4 +130,3 @@ Partial Class PrnSetExport
     Friend WithEvents Button1 As System.Windows.Forms.Button
 
 End Class
-End Namespace

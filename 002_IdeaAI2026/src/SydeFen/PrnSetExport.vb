@@ -5,7 +5,6 @@ Imports System.Windows.Forms
 Imports System.Text
 Imports System.IO
 
-Namespace Global.SydeFen
 Public Class PrnSetExport
 
     Private Shared _instance As PrnSetExport
@@ -123,4 +122,3 @@ Public Class PrnSetExport
 
 
 End Class
-End Namespace

@@ -1,5 +1,4 @@
 Imports IdeaAI2026
-Namespace Global.SydeFen
 Public Class ScrollPrintPreviewControl
     Inherits PrintPreviewControl
     Private Pos As Point
@@ -225,4 +224,3 @@ jmp1:
 
 
 End Class
-End Namespace

@@ -2,7 +2,6 @@ Option Strict Off
 Option Explicit On
 Imports IdeaAI2026
 Imports System.Runtime.CompilerServices
-Namespace Global.SydeFen
 Module TENAOSINEXT
     Friend iSTKCNT As Integer
     Friend PhaseOfTeian As Integer
@@ -1200,4 +1199,3 @@ chutan:
     End Sub
 
 End Module
-End Namespace

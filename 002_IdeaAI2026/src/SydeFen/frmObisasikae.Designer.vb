@@ -1,5 +1,4 @@
 Imports IdeaAI2026
-Namespace Global.SydeFen
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmObisasikae
 #Region "Windows フォーム デザイナで生成されたコード "
@@ -176,4 +175,3 @@ Partial Class frmObisasikae
     End Sub
 #End Region 
 End Class
-End Namespace

@@ -2,7 +2,6 @@ Option Strict Off
 Option Explicit On
 Imports IdeaAI2026
 Imports VB = Microsoft.VisualBasic
-Namespace Global.SydeFen
 ''' <summary>
 ''' Dialog for rearranging band cells by dragging rows, columns or cells. Nothing reaches the
 ''' timetable until the dialog closes with the slide confirmed.
@@ -1336,4 +1335,3 @@ NextLoop9:
         Source = Nothing
     End Sub
 End Class
-End Namespace

@@ -1,11 +1,7 @@
 Imports IdeaAI2026
-Namespace Global.SydeFen
 Partial Public Class frmSJyugyo
 	Inherits System.Windows.Forms.Form
 	
-	Dim pYY, pXX As Single
-	Public WithEvents _Command4_1 As System.Windows.Forms.Button
-	Public WithEvents _Command4_0 As System.Windows.Forms.Button
 	
 	Private Sub Picture1_MouseUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Picture1.MouseUp
 		
@@ -361,4 +357,3 @@ Partial Public Class frmSJyugyo
 	End Sub
 	
 End Class
-End Namespace

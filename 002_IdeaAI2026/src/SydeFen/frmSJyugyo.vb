@@ -2,39 +2,15 @@ Option Strict Off
 Option Explicit On
 
 Imports IdeaAI2026
-Imports SydeFen.Define
+Imports IdeaAI2026.Define
 
-Namespace Global.SydeFen
 Partial Public Class frmSJyugyo
     Inherits System.Windows.Forms.Form
 
-    Dim JCNO, JNO, DwnFlg As Integer
     ''' <summary>
     ''' SNo indexes Sentaku; 0 or below means no elective is selected.
     ''' </summary>
-    Friend SNo As Integer               'Friendに変更し、外部からのアクセスを可能にしました。
-    Dim GrdFlg As Integer
-    Dim CCHGFlg0 As Integer
-    Dim RCHGFlg0 As Integer
-    Dim LCHGFlg0 As Integer
-    Dim TCHGFlg0 As Integer
-    Private COLI As Integer
-    Private COLSEL As Integer
-    Private ROWI As Integer
-    Private ROWSEL As Integer
-    Private PreventDoublePainted As Boolean
 
-    Public WithEvents _lblT_0 As System.Windows.Forms.Label
-    Public WithEvents _lblC_0 As System.Windows.Forms.Label
-    Public WithEvents _lblT_1 As System.Windows.Forms.Label
-    Public WithEvents _lblC_1 As System.Windows.Forms.Label
-    Public WithEvents TextName As REMOVEcrlfTextBox
-    Public WithEvents comboT As System.Windows.Forms.ComboBox
-    Public WithEvents comboR As System.Windows.Forms.ComboBox
-    Public WithEvents comboL As System.Windows.Forms.ComboBox
-    Public WithEvents comboC As System.Windows.Forms.ComboBox
-    Public WithEvents grdSJyu As DBDataGridView
-    Public WithEvents TxtintG As REMOVEcrlfTextBox
 
     ''' <summary>
     ''' Row 0 is the header and is ignored; columns 1 to 5 and 7 open an editor over the cell,
@@ -470,4 +446,3 @@ Partial Public Class frmSJyugyo
         DwnFlg = 1
     End Sub
 End Class
-End Namespace

@@ -1,36 +1,15 @@
 Imports IdeaAI2026
-Namespace Global.SydeFen
 Partial Public Class frmTenav2
     Inherits Form
 
-    Public ToolTip1 As ToolTip
-	Public Xdiff As Single
-	Public Ydiff As Single
-	Public Xstart As Integer
-	Public Ystart As Integer
-	Public Yon As Integer
-	Public Xon As Integer
-	Public XMAX As Integer
-    Public YMAX As Integer
-    Private IntDRAGMOVE As Short
 
 
-    Private curOptLesxM As Integer
-    Private curOptLesyM As Integer
 
 
-    Private curOptLesxMS As Integer
-    Private curOptLesyMS As Integer
-
-    Private AnnNo As Integer 'iTEN1 用
-    Private AnnNo2 As Integer
-
-    Private vRoomNo(,) As Integer
 
 
-    Private HeaderOfGx As Integer
-    Private HeaderOFGy As Integer
-    Private mouseDowned As Boolean
+
+
 
     Private Sub LocationPointerDeltete()
         Using gs As Graphics = Graphics.FromImage(Pic1.Image)
@@ -477,4 +456,3 @@ Partial Public Class frmTenav2
     End Sub
 
 End Class
-End Namespace

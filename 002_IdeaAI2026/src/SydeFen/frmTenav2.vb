@@ -1,5 +1,4 @@
 Imports IdeaAI2026
-Namespace Global.SydeFen
 Partial Public Class frmTenav2
     Inherits System.Windows.Forms.Form
 
@@ -492,4 +491,3 @@ Partial Public Class frmTenav2
     End Sub
 
 End Class
-End Namespace

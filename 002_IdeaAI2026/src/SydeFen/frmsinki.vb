@@ -3,20 +3,10 @@ Option Explicit On
 
 Imports IdeaAI2026
 Imports VB = Microsoft.VisualBasic
-Namespace Global.SydeFen
 Partial Public Class frmsinki
     Inherits System.Windows.Forms.Form
 
-    Public WithEvents Text4 As REMOVEcrlfTextBox
-    Public WithEvents _Label2_9 As System.Windows.Forms.Label
-    Public WithEvents _Text1_Gakkoumei As REMOVEcrlfTextBox
-    Public WithEvents GridJigen As System.Windows.Forms.DataGridView
-    Public WithEvents CheckB_KeepSenseiKinsei As System.Windows.Forms.CheckBox
 
-    Dim ActivRow As Integer
-    Dim sFin As Boolean 'マウスでほかの場所をクリックしたときにも、txt4_leaveが実行されてしまうため
-    Public ToolTip1 As System.Windows.Forms.ToolTip
-    Dim shouldClear As Boolean
     Private Sub Text4_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text4.KeyDown
         Dim KeyCode As Integer = eventArgs.KeyCode
         ' Modifier keys sit in the upper word of KeyData, so dividing by &H10000 leaves 1 for
@@ -184,4 +174,3 @@ Partial Public Class frmsinki
     End Function
 
 End Class
-End Namespace

@@ -1,7 +1,6 @@
 Option Strict Off
 Option Explicit On
 Imports IdeaAI2026
-Namespace Global.SydeFen
 Partial Public Class mdi2020
     Inherits System.Windows.Forms.Form
 
@@ -580,4 +579,3 @@ Partial Public Class mdi2020
     End Sub
 
 End Class
-End Namespace

@@ -4,11 +4,9 @@ Imports IdeaAI2026
 Imports System.Drawing.Printing
 Imports System.Drawing.Drawing2D
 
-Namespace Global.SydeFen
 Partial Public Class mdi2020
     Inherits System.Windows.Forms.Form
     ''　2026年用　1月13日作成
-    Dim WStateBAK
 
     Public Sub popTCUT_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles popTCUT.Click
         TesuCNT += 1  '２月２８日
@@ -322,13 +320,6 @@ Partial Public Class mdi2020
     Private Sub _windowitem_2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _windowitem_2.Click
         Me.LayoutMdi(MdiLayout.ArrangeIcons)
     End Sub
-    Public WithEvents PopITIRAN As System.Windows.Forms.ContextMenuStrip
-    Public WithEvents MRecent As System.Windows.Forms.ToolStripMenuItem
-    Public WithEvents popTINS As System.Windows.Forms.ToolStripMenuItem
-    Public WithEvents popTCUT As System.Windows.Forms.ToolStripMenuItem
-    Public WithEvents popTPASTE As System.Windows.Forms.ToolStripMenuItem
-    Public WithEvents popKCINS As System.Windows.Forms.ToolStripMenuItem
-    Public WithEvents popKPASTE As System.Windows.Forms.ToolStripMenuItem
 
     Public Sub RecentOpen(ByVal index As Short)
         Static bolOpening As Boolean
@@ -535,4 +526,3 @@ Partial Public Class mdi2020
     End Sub
 
 End Class
-End Namespace

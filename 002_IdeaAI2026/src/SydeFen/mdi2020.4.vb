@@ -6,23 +6,12 @@ Imports VB = Microsoft.VisualBasic
 
 Imports System.Linq
 
-Namespace Global.SydeFen
 Partial Public Class mdi2020
     Inherits System.Windows.Forms.Form
 
-    Public WithEvents menuOpen As System.Windows.Forms.ToolStripMenuItem
-    Public WithEvents pop1HuriK As System.Windows.Forms.ToolStripMenuItem
-    Public WithEvents pop1idoK As System.Windows.Forms.ToolStripMenuItem
-    Public WithEvents pop1HazusiK As System.Windows.Forms.ToolStripMenuItem
-    Public WithEvents pop1KinseiK As System.Windows.Forms.ToolStripMenuItem
-    Public WithEvents pop1TuKakuK As System.Windows.Forms.ToolStripMenuItem
-    Public WithEvents pop1JyugyouK As System.Windows.Forms.ToolStripMenuItem
-    Public WithEvents PopITIRANK As System.Windows.Forms.ContextMenuStrip
-    Public WithEvents popSAPASTE As System.Windows.Forms.ToolStripMenuItem
 
 #Region "メニュー・右クリックメニューの設定"
 #Region "右クリックメニューイベント"
-    Private frmNameBAK As Object
     Private Sub popITIRANK_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles PopITIRANK.Opening
         ' The form that owns the clicked control is brought forward before the menu appears.
         PopITIRANK.SourceControl.FindForm.BringToFront()
@@ -626,4 +615,3 @@ Partial Public Class mdi2020
 
 #End Region
 End Class
-End Namespace

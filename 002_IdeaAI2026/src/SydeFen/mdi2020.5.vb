@@ -1,19 +1,10 @@
 Imports IdeaAI2026
 Imports System.ComponentModel
 Imports System.IO
-Imports SydeFen.ItteModosi
+Imports IdeaAI2026.ItteModosi
 
-Namespace Global.SydeFen
 Partial Public Class mdi2020
     Inherits Form
-Public WithEvents ToolsObi As ToolStripMenuItem
-Public WithEvents ToolsTohgoh As ToolStripMenuItem
-    Friend WithEvents Timer2 As Timer
-    Friend WithEvents menuShiteiITIRAN As ToolStripMenuItem
-    Friend WithEvents menuShiteiNo1 As ToolStripMenuItem
-    Friend WithEvents menuShiteiNo2 As ToolStripMenuItem
-    Friend WithEvents menuShiteiNo3 As ToolStripMenuItem
-    Friend WithEvents menuShiteiNo4 As ToolStripMenuItem
 ''' <summary>
 ''' Turns the chosen lessons and electives into parallel runs for one class. Four dialogs come
 ''' first: target class, other classes, their lessons, then their electives. A cancel at any of them
@@ -596,7 +587,6 @@ Private Sub MenuJSJclassInherit_Click(sender As Object, e As EventArgs) Handles 
         End Try
 
     End Sub
-    Private wkimemode As System.Windows.Forms.ImeMode
     Private Sub pop_Opening(sender As Object, e As CancelEventArgs) Handles PopupClass.Opening, PopupLesson.Opening, PopupRoom.Opening, PopupTeach.Opening, PopupJyugyo.Opening, PopupSJyugyo.Opening,
 PopDGV.Opening, PopupClassJ.Opening, PopupKmenu.Opening, PopITIRANK.Opening, PopITIRANN.Opening, PopupSentakuA.Opening, PopITIRAN.Opening
         ' One field serves all these popups, so it holds the mode of the popup opened last.
@@ -604,4 +594,3 @@ PopDGV.Opening, PopupClassJ.Opening, PopupKmenu.Opening, PopITIRANK.Opening, Pop
         sender.ImeMode = Windows.Forms.ImeMode.Off
     End Sub
 End Class
-End Namespace

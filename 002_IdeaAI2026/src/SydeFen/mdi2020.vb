@@ -2,37 +2,13 @@ Option Strict Off
 Option Explicit On
 Imports IdeaAI2026
 Imports System.Math
-Namespace Global.SydeFen
 Partial Public Class mdi2020
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
     ''' Holds the Tag of the build menu item last clicked; BGWork passes it to fTuduki.
     ''' </summary>
-    Dim BGIndex As Integer
 
-    Public WithEvents menuSaveAs As ToolStripMenuItem
-    Public WithEvents menuSaveAuto As ToolStripMenuItem
-    Public WithEvents menuFile As ToolStripMenuItem
-    Public WithEvents menuView As ToolStripMenuItem
-    Public WithEvents menuSettei As ToolStripMenuItem
-    Public WithEvents menuItteModosi As ToolStripMenuItem
-    Public WithEvents menuItteModosiUndo As ToolStripMenuItem
-    Public WithEvents menuIttecls As ToolStripMenuItem
-    Public WithEvents menuItte As ToolStripMenuItem
-    Public WithEvents menuDMake2 As ToolStripMenuItem
-    Public WithEvents menuITIRAN As ToolStripMenuItem
-    Public WithEvents menuMake As ToolStripMenuItem
-    Public WithEvents menuVER As ToolStripMenuItem
-    Public WithEvents MainMenu1 As MenuStrip
-    Public WithEvents Timer1 As Timer
-    Public WithEvents MenuIttebar As ToolStripMenuItem
-    Public WithEvents MenuIttebarU As ToolStripMenuItem
-    Public WithEvents menuTools As ToolStripMenuItem
-    Friend WithEvents MenuItteAlls As ToolStripMenuItem
-    Friend WithEvents MenuItteModoshiFirst As ToolStripMenuItem
-    Friend WithEvents MenuItteModoshiUndoEnd As ToolStripMenuItem
-    Friend WithEvents Timer3 As Timer
 
     Private Sub mdi2020_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         If e.CloseReason = CloseReason.WindowsShutDown Then
@@ -711,4 +687,3 @@ Partial Public Class mdi2020
 
     End Sub
 End Class
-End Namespace

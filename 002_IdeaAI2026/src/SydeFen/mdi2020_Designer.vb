@@ -1,5 +1,4 @@
 Imports IdeaAI2026
-Namespace Global.SydeFen
 Partial Class mdi2020
     Inherits System.Windows.Forms.Form
 
@@ -2277,4 +2276,3 @@ Partial Class mdi2020
     End Sub
 
 End Class
-End Namespace

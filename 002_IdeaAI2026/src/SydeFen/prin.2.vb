@@ -4,40 +4,10 @@ Imports IdeaAI2026
 Imports VB = Microsoft.VisualBasic
 Imports System.Drawing.Printing
 
-Namespace Global.SydeFen
 Partial Module prin
 
-    Public gstrTitles As String
-    Public gintOBIFLG As Integer
-    Public sPH As String
-    Public gintCSVKome As Integer
-    Public gintNNoPage As Integer
-    Public gintNNoPageN As Integer
-    Public gintNNoPageP As Integer
-    Public gintNNoPageT As Integer
-    Public gintPrintPage As Integer
-    Public gintCSVDATE As Integer
-    Public gintCLetters As Integer
-    Public gBakFontSize As Single
-    Public gHEADFontSize As Single
-    Public gintzahyoX As Single
-    Public gintzahyoY As Single
-    Public gintPageYobiSu As Integer
-    Public gintPageTeaSu As Integer
-    Public gintTPflg() As Integer
-    Public gintTCflg() As Integer
-    Public gstrCSVDATE() As String
-    Public gintobiNum(,) As Integer
-    Public GBolPrinter As Boolean
-    Public kaishiSNG As SizeF
-    Public PrintXY As PointF
 
-    Public PrintBSSize As SizeF
-    Public PBrush As System.Drawing.Brush
-    Public PPen As System.Drawing.Pen
-    Public PFont As Font
 
-    Public WKintPrnOptTeach() As tprnTBL
 
     Rem 一覧
 
@@ -447,4 +417,3 @@ OutPutError:
     End Sub
 
 End Module
-End Namespace

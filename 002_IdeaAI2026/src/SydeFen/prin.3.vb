@@ -2,10 +2,8 @@ Option Strict Off
 Option Explicit On
 
 Imports IdeaAI2026
-Namespace Global.SydeFen
 Partial Module prin
 
-	Public gintRCflg() As Integer
 	
 	'   授業時間を印字(教室)2020.05.14
 	Sub prnRomKekaDispF()
@@ -343,4 +341,3 @@ Err_Renamed:
 		End Select
 	End Sub
 End Module
-End Namespace

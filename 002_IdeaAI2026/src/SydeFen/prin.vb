@@ -6,10 +6,7 @@ Imports VB = Microsoft.VisualBasic
 Imports System.IO.Path
 
 
-Namespace Global.SydeFen
 Partial Module prin
-	Public gintPrintDATE As Integer
-	Public gintLetters As Integer
     ''' <summary>
     ''' Writes the frame page to the chosen path, then a menu page numbered 000 and one page per
     ''' room whose FLG is 1, numbered from 001, all in the same folder. Only failures to open a file
@@ -281,12 +278,4 @@ Err_Renamed:
                 ' エラーメッセージを表示し中止する
         End Select
     End Sub
-	Public intLetters As Integer
-	Public printEnd As String
-	Public gintPrnOptRoom() As tprnTBL
-	Public WKintPrnOptRoom() As tprnTBL
-	Public gintRHflg() As Integer
-	Public gstrPrintDATE() As String
-	Public GBolTextFile As Boolean
 End Module
-End Namespace

@@ -2,7 +2,6 @@ Option Strict Off
 Option Explicit On
 Imports IdeaAI2026
 Imports VB = Microsoft.VisualBasic
-Namespace Global.SydeFen
 Partial Module prin2
 	''' <summary>
 	''' Draws each selected class's week grid on one page, for both printing and preview.
@@ -424,4 +423,3 @@ ErrHandler:
 		End Select
 	End Sub
 End Module
-End Namespace

@@ -4,9 +4,7 @@ Option Explicit On
 Imports IdeaAI2026
 Imports VB = Microsoft.VisualBasic
 Imports System.Drawing.Printing
-Namespace Global.SydeFen
 Partial Module prin2
-    Dim NewP As Boolean
     Private xz As Integer
 
     Public Sub prnTeaKekaRanA(ByRef PPEV As System.Drawing.Printing.PrintPageEventArgs, ByRef ViewPage As Integer)
@@ -402,4 +400,3 @@ EndPrnWork:
         End If
     End Sub
 End Module
-End Namespace
