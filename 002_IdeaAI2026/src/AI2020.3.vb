@@ -50,7 +50,7 @@ Partial Module AI2020
 
         Dim INTeacher As tblTeach = Teach(TT)
 
-        Dim GKK As tblGakkyu
+        Dim GKK As tblClass
         Dim BolFS As Boolean
         GKK = Class_Renamed(CC)
         Dim intLESSONNOCount As Integer

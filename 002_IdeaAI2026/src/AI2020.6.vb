@@ -308,7 +308,7 @@ Partial Module AI2020
 									For iK = 1 To gintHour
 										If InClass2020(wkCC).DDHH(iDD)(iK).IntNumZero > 0 Then
 											For m = 1 To InClass2020(wkCC).DDHH(iDD)(iK).IntNumZero
-												If wkNKJH IsNot InClass2020(wkCC).DDHH(iDD)(iK).IntNKJH_AR(m) Then
+												If wkNKJH <> InClass2020(wkCC).DDHH(iDD)(iK).IntNKJH_AR(m) Then
 													wkNKJH = InClass2020(wkCC).DDHH(iDD)(iK).IntNKJH_AR(m)
 													' Single lessons (code below 29) clash only when
 													' gintONAJIJS = 0. For groups, gintONAJIJSEN = 1
@@ -364,7 +364,7 @@ Partial Module AI2020
 							For wkH As Integer = 1 To gintHour
 								If InClass2020(wkC2).DDHH(iDD)(wkH).IntNumZero > 0 Then
 									For m = 1 To InClass2020(wkC2).DDHH(iDD)(wkH).IntNumZero
-										If wkNKJH IsNot InClass2020(wkC2).DDHH(iDD)(wkH).IntNKJH_AR(m) Then
+										If wkNKJH <> InClass2020(wkC2).DDHH(iDD)(wkH).IntNKJH_AR(m) Then
 											wkNKJH = InClass2020(wkC2).DDHH(iDD)(wkH).IntNKJH_AR(m)
 											wkJUGYOU = wkNKJH.intNum
 											Select Case wkNKJH.intHOPT

@@ -6,8 +6,8 @@ Partial Module AI2020
     ''' <summary>
     ''' Keyed by tblTEIAN. StackClear empties this and SenDoSTK together.
     ''' </summary>
-    Friend JyuDoSTK As Dictionary(Of tblTEIAN, Define2.TblAllJYUGYO)
-    Friend SenDoSTK As Dictionary(Of tblTEIAN, Define2.TblAllJYUGYO)
+    Friend JyuDoSTK As New Dictionary(Of tblTEIAN, Define2.TblAllJYUGYO)
+    Friend SenDoSTK As New Dictionary(Of tblTEIAN, Define2.TblAllJYUGYO)
 
     ''' <summary>
     ''' Marks guard periods in sTenaARI around every already placed session related to TenaTEIAN.

@@ -8,33 +8,41 @@ Partial Module AI2020
 
     Friend GInt_Mixmode As Integer
     Friend GInt_MixPercent As Integer
-    Private CountOfSentaku As Dictionary(Of Integer, Integer)
-    Private CountOfGakunen As Dictionary(Of String, Integer)
-    Private CountOfCRLT As Dictionary(Of Define2.tblCRLT, Integer)
-    Friend AnCountOfJUGYO As Dictionary(Of Integer, Integer)
-    Friend AnCountOfSentaku As Dictionary(Of Integer, Integer)
-    Friend AnCountOfClass As Dictionary(Of Integer, Integer)
-    Friend AnCountOfRoom As Dictionary(Of Integer, Integer)
-    Friend AnCountOfLesson As Dictionary(Of Integer, Integer)
-    Friend AnCountOfTeach As Dictionary(Of Integer, Integer)
-    Friend AnCountOfGakunen As Dictionary(Of String, Integer)
-    Friend AnCountOfYohbi As Dictionary(Of Short, Integer)
-    Friend AnCountOfCRLT As Dictionary(Of Define2.tblCRLT, Integer)
-    Private TopofJUGYO As List(Of KeyValuePair(Of Integer, Integer))
-    Private TopofSentaku As List(Of KeyValuePair(Of Integer, Integer))
-    Private DicTopofSentaku As Dictionary(Of Integer, Integer)
-    Private TopofCRLT As List(Of KeyValuePair(Of Define2.tblCRLT, Integer))
-    Private DicTopofCRLT As Dictionary(Of Define2.tblCRLT, Integer)
-    Private AlwaysJUGYO As HashSet(Of Integer)
-    Private AlwaysSentaku As HashSet(Of Integer)
-    Private AlwaysCRLT As HashSet(Of Define2.tblCRLT)
-    Private TopOfClass As List(Of KeyValuePair(Of Integer, Integer))
-    Private TopOfRoom As List(Of KeyValuePair(Of Integer, Integer))
-    Private DicTopofRoom As Dictionary(Of Integer, Integer)
-    Private TopOfLesson As List(Of KeyValuePair(Of Integer, Integer))
-    Private DicTopofLesson As Dictionary(Of Integer, Integer)
-    Private TopOfTeach As List(Of KeyValuePair(Of Integer, Integer))
-    Private TopOfYohbi As List(Of KeyValuePair(Of TENAOSI.tblJIKAN, Integer))
+    ''' <summary>
+    ''' 赤駒・黄駒を表示しないオプション（0:表示する、1:表示しない、3:作成中）
+    ''' </summary>
+    Friend GInt_DoNotShowRedYellow As Integer
+    ''' <summary>
+    ''' 分析した学習の周回数
+    ''' </summary>
+    Friend AnIntOptLearns As Integer
+    Private CountOfSentaku As New Dictionary(Of Integer, Integer)
+    Private CountOfGakunen As New Dictionary(Of String, Integer)
+    Private CountOfCRLT As New Dictionary(Of Define2.tblCRLT, Integer)
+    Friend AnCountOfJUGYO As New Dictionary(Of Integer, Integer)
+    Friend AnCountOfSentaku As New Dictionary(Of Integer, Integer)
+    Friend AnCountOfClass As New Dictionary(Of Integer, Integer)
+    Friend AnCountOfRoom As New Dictionary(Of Integer, Integer)
+    Friend AnCountOfLesson As New Dictionary(Of Integer, Integer)
+    Friend AnCountOfTeach As New Dictionary(Of Integer, Integer)
+    Friend AnCountOfGakunen As New Dictionary(Of String, Integer)
+    Friend AnCountOfYohbi As New Dictionary(Of Short, Integer)
+    Friend AnCountOfCRLT As New Dictionary(Of Define2.tblCRLT, Integer)
+    Private TopofJUGYO As New List(Of KeyValuePair(Of Integer, Integer))
+    Private TopofSentaku As New List(Of KeyValuePair(Of Integer, Integer))
+    Private DicTopofSentaku As New Dictionary(Of Integer, Integer)
+    Private TopofCRLT As New List(Of KeyValuePair(Of Define2.tblCRLT, Integer))
+    Private DicTopofCRLT As New Dictionary(Of Define2.tblCRLT, Integer)
+    Private AlwaysJUGYO As New HashSet(Of Integer)
+    Private AlwaysSentaku As New HashSet(Of Integer)
+    Private AlwaysCRLT As New HashSet(Of Define2.tblCRLT)
+    Private TopOfClass As New List(Of KeyValuePair(Of Integer, Integer))
+    Private TopOfRoom As New List(Of KeyValuePair(Of Integer, Integer))
+    Private DicTopofRoom As New Dictionary(Of Integer, Integer)
+    Private TopOfLesson As New List(Of KeyValuePair(Of Integer, Integer))
+    Private DicTopofLesson As New Dictionary(Of Integer, Integer)
+    Private TopOfTeach As New List(Of KeyValuePair(Of Integer, Integer))
+    Private TopOfYohbi As New List(Of KeyValuePair(Of TENAOSI.tblJIKAN, Integer))
 
     '=============================================================================
     Friend Function fTuduki2020(ByVal KamokuFLG As Integer, Optional ByVal AllFlg As Boolean = False, Optional ByRef notendedmes As Boolean = Nothing) As Integer

@@ -8,21 +8,21 @@ Partial Module AI2020
     ''' 先生重複があった場合に、受け渡し
     ''' </summary>
     ''' <remarks></remarks>
-    Private CountOfJUGYO As Dictionary(Of Integer, Integer)
-    Private CountOfClass As Dictionary(Of Integer, Integer)
-    Private CountOfRoom As Dictionary(Of Integer, Integer)
-    Private CountOfLesson As Dictionary(Of Integer, Integer)
-    Private CountOfTeach As Dictionary(Of Integer, Integer)
+    Private CountOfJUGYO As New Dictionary(Of Integer, Integer)
+    Private CountOfClass As New Dictionary(Of Integer, Integer)
+    Private CountOfRoom As New Dictionary(Of Integer, Integer)
+    Private CountOfLesson As New Dictionary(Of Integer, Integer)
+    Private CountOfTeach As New Dictionary(Of Integer, Integer)
 
     ''' <summary>
     ''' アンケートにつけた印が先頭授業にあったら追加
     ''' </summary>
     ''' <remarks></remarks>
-    Private DicTopofJUGYO As Dictionary(Of Integer, Integer)
-    Private DicTopofClass As Dictionary(Of Integer, Integer)
-    Private DicTopofTeach As Dictionary(Of Integer, Integer)
-    Private TopOfGakunen As List(Of KeyValuePair(Of String, Integer))
-    Private DicTopofGakunen As Dictionary(Of String, Integer)
+    Private DicTopofJUGYO As New Dictionary(Of Integer, Integer)
+    Private DicTopofClass As New Dictionary(Of Integer, Integer)
+    Private DicTopofTeach As New Dictionary(Of Integer, Integer)
+    Private TopOfGakunen As New List(Of KeyValuePair(Of String, Integer))
+    Private DicTopofGakunen As New Dictionary(Of String, Integer)
     ''' <summary>
     ''' 2つ授業を比較した後、どちらが良いかを評価し、入れ換えるかどうかを返す
     ''' </summary>
@@ -48,6 +48,7 @@ Partial Module AI2020
 
         ' Only the first CRLT entry of each lesson is scored below; these calls walk every entry
         ' of both lessons.
+        jnomGakunenA.Clear() : jnomGakunenB.Clear()
         Array.ForEach(JUGYO(setJugyo(0, j)).CRLT, AddressOf jnomsawaseNO)
         Array.ForEach(JUGYO(setJugyo(0, (j + 1))).CRLT, AddressOf jnomsawaseNN)
 
@@ -235,6 +236,58 @@ Partial Module AI2020
         ' lower totals move forward. Example: wktscore -10 and jugyopoint -14 give i = -4, so
         ' True.
         JyugyoHyouka = (i < 0)
+    End Function
+
+    ''' <summary>
+    ''' 比較する2つの授業のクラスの学年（先頭がCRLT(0)のもの）
+    ''' </summary>
+    Private jnomGakunenA As New List(Of String)
+    Private jnomGakunenB As New List(Of String)
+
+    ''' <summary>
+    ''' 比較元（j）の授業の各CRLTのクラスの学年を積む
+    ''' </summary>
+    Private Sub jnomsawaseNO(ByVal wkCRLT As Define2.tblCRLT)
+        jnomGakunenA.Add(Define.Class_Renamed(wkCRLT.intC).strZoku1)
+    End Sub
+
+    ''' <summary>
+    ''' 比較先（j+1）の授業の各CRLTのクラスの学年を積む
+    ''' </summary>
+    Private Sub jnomsawaseNN(ByVal wkCRLT As Define2.tblCRLT)
+        jnomGakunenB.Add(Define.Class_Renamed(wkCRLT.intC).strZoku1)
+    End Sub
+
+    ''' <summary>
+    ''' 学年の順位表の項目が比較元の授業の学年か
+    ''' </summary>
+    Private Function jnomsawaseNGa(ByVal wkKV As KeyValuePair(Of String, Integer)) As Boolean
+        Return jnomGakunenA.Count > 0 AndAlso wkKV.Key = jnomGakunenA(0)
+    End Function
+
+    ''' <summary>
+    ''' 学年の順位表の項目が比較先の授業の学年か
+    ''' </summary>
+    Private Function jnomsawaseNGb(ByVal wkKV As KeyValuePair(Of String, Integer)) As Boolean
+        Return jnomGakunenB.Count > 0 AndAlso wkKV.Key = jnomGakunenB(0)
+    End Function
+
+    ''' <summary>
+    ''' 授業のいずれかのCRLTの先生とクラスが、学習した上位にあれば -1（True）、なければ 0
+    ''' </summary>
+    Private Function CTisinTop(ByVal wkCRLT() As Define2.tblCRLT) As Integer
+        If wkCRLT Is Nothing Then Return 0
+        For Each c As Define2.tblCRLT In wkCRLT
+            If DicTopofTeach.ContainsKey(c.intT) AndAlso DicTopofClass.ContainsKey(c.intC) Then Return CInt(True)
+        Next
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' 選択授業の並べ替え：後ろ（k+1）の方が評価値（setSentaku(1, ...)）が大きければ入れ換える
+    ''' </summary>
+    Friend Function SentakuHyouka(ByVal k As Integer) As Boolean
+        Return setSentaku(1, k + 1) > setSentaku(1, k)
     End Function
 #End Region
 #Region "成立チェック"

@@ -61,7 +61,7 @@ Partial Module AIgogo
                                     ' for each slot.
                                     If tmpJNO <> jBak Then
                                         If Sentaku(tmpJNO).CRLT(jLLL).intL = LL _
-                                        AndAlso Sentaku(tmpJNO).CRLT(jLLL).jFlg(InClass2020(CC).DDHH(iDD)(iHH).IntNKJH_AR(ijlp).intJnum - 1) = 9675 Then
+                                        AndAlso Sentaku(tmpJNO).CRLT(jLLL).jFlg(InClass2020(CC).DDHH(iDD)(iHH).IntNKJH_AR(ijlp).intJnum - 1) = "○"c Then
                                             lsDayMIS(iDD) += 1
                                             jBak = tmpJNO
                                             Exit For
@@ -163,7 +163,7 @@ Partial Module AIgogo
                                 If tmpSNo <> jBak Then
                                     If Sentaku(tmpSNo).CRLT(jLLL).intL = LL Then
                                         If InClass2020(CC).DDHH(iDD)(iHH).IntNKJH_AR(ijlp).intJnum <> jnum OrElse tmpSNo <> SNo Then
-                                            If Sentaku(tmpSNo).CRLT(jLLL).jFlg(InClass2020(CC).DDHH(iDD)(iHH).IntNKJH_AR(ijlp).intJnum - 1) = 9675 Then
+                                            If Sentaku(tmpSNo).CRLT(jLLL).jFlg(InClass2020(CC).DDHH(iDD)(iHH).IntNKJH_AR(ijlp).intJnum - 1) = "○"c Then
                                                 lsDayMIS(iDD) += 1
                                                 jBak = tmpSNo
                                                 Exit For
@@ -316,10 +316,10 @@ Partial Module AIgogo
 
                                         ' A Sentaku entry counts only when intSJ = 2, it has a
                                         ' different jnum, its CRLT row is one of LLAR and its jFlg
-                                        ' entry is 9675. blnHit stops the slot scan after one hit.
+                                        ' entry is "○". blnHit stops the slot scan after one hit.
                                         If intSJ = 2 AndAlso Not (intSJ = 2 AndAlso tmpSNo = intN AndAlso jnum = InClass2020(CC).DDHH(tmpiD)(iHH).IntNKJH_AR(ijlp).intJnum) _
                                                 AndAlso Array.Exists(LLAR, Function(LL As Integer) If(OBIGAS, ((Lesson(LL).int2DayOBI > 0 Or Array.IndexOf(OBISYUSSEKI, LL) > 0) AndAlso Sentaku(tmpSNo).CRLT(jLLL).intL = LL), Sentaku(tmpSNo).CRLT(jLLL).intL = LL)) _
-                                                AndAlso Sentaku(tmpSNo).CRLT(jLLL).jFlg(InClass2020(CC).DDHH(tmpiD)(iHH).IntNKJH_AR(ijlp).intJnum - 1) = 9675 _
+                                                AndAlso Sentaku(tmpSNo).CRLT(jLLL).jFlg(InClass2020(CC).DDHH(tmpiD)(iHH).IntNKJH_AR(ijlp).intJnum - 1) = "○"c _
                                                 AndAlso Not (InClass2020(CC).DDHH(tmpiD)(iHH).IntNKJH_AR(ijlp).intJnum = jnum AndAlso tmpSNo = intN AndAlso intSJ = 2) Then
                                             lsDay(tmpiD) += 1
                                             blnHit = True

@@ -251,7 +251,7 @@ Partial Module AIgogo
                                     If Define.gintONAJIJS = 0 Then
                                         intCOMDATA2 = Define2.InClass2020(intCLASSNO).DDHH(intDDD)(intW).IntNKJH_AR(intLCOUNTJ).intJnum
                                         For intCRLT = 1 To Define.Sentaku(Define2.InClass2020(intCLASSNO).DDHH(intDDD)(intW).IntNKJH_AR(intLCOUNTJ).intNum).intCRLTMAX
-                                            If intCOMDATA2 > 0 AndAlso Define.Sentaku(Define2.InClass2020(intCLASSNO).DDHH(intDDD)(intW).IntNKJH_AR(intLCOUNTJ).intNum).CRLT(intCRLT).intL = intLESSONNO AndAlso Define.Sentaku(Define2.InClass2020(intCLASSNO).DDHH(intDDD)(intW).IntNKJH_AR(intLCOUNTJ).intNum).CRLT(intCRLT).jFlg(intCOMDATA2 - 1) = 9675 Then
+                                            If intCOMDATA2 > 0 AndAlso Define.Sentaku(Define2.InClass2020(intCLASSNO).DDHH(intDDD)(intW).IntNKJH_AR(intLCOUNTJ).intNum).CRLT(intCRLT).intL = intLESSONNO AndAlso Define.Sentaku(Define2.InClass2020(intCLASSNO).DDHH(intDDD)(intW).IntNKJH_AR(intLCOUNTJ).intNum).CRLT(intCRLT).jFlg(intCOMDATA2 - 1) = "○"c Then
                                                 Hyouka.iOnajiFLG = 1
                                                 If Define.gintONAJI > 0 Then
                                                     Hyouka.StatFLG = fHyoukaADD(Hyouka.StatFLG, 7)

@@ -800,6 +800,12 @@ UFO:                result = StrConv(num.ToString, VbStrConv.Wide, 1041)
     Public Const Limit_of_TANISU As Integer = 32
 
     Public Class_Renamed() As tblClass
+    ' Define.[Class] で読む箇所のための別名（中身は Class_Renamed と同じ配列）
+    Public ReadOnly Property [Class] As tblClass()
+        Get
+            Return Class_Renamed
+        End Get
+    End Property
     Public wkClass() As tblClass
     Public wkClass2() As tblClass
     Public Room() As tblClass
@@ -1119,6 +1125,8 @@ UFO:                result = StrConv(num.ToString, VbStrConv.Wide, 1041)
     Public gintKOMA As Integer
     Public gintNOKORI As Integer
     Public gintNOKORISJ As Integer
+    ' 選択授業の一覧から駒を外すとき sOutKakutei2 に渡す ItteF（手戻しに記録し、手数は数えない）
+    Public Const SELECTgrdFLG As Integer = 2
     Public gintNOKORISentaku As Integer
     Public gintNOKORIJugyo As Integer
     Public GintOptLearns As Short

@@ -2517,6 +2517,14 @@ OrElse Room(CRLT(0).intR).intRNoGakunenTime > 0))
         End Function
 
         ''' <summary>
+        ''' DeadOrAliveCRLT を掛けた後の自分を返す（Array.ConvertAll から使う）。
+        ''' </summary>
+        Friend Function SetCRLT(ByVal tbCRLT As tblCRLT) As TblAllJYUGYO
+            DeadOrAliveCRLT(tbCRLT)
+            Return Me
+        End Function
+
+        ''' <summary>
         ''' Removes every row, row 0 included, that shares any non-zero index with tbCRLT; zero
         ''' fields never match. Each removal appends a blank row and blank names. Returns the
         ''' new intCRLTMAX, -2 when nothing matched, and -1 on an exception.
@@ -2943,6 +2951,19 @@ OrElse Room(CRLT(0).intR).intRNoGakunenTime > 0))
             Return wkr
         End Function
     End Structure
+
+    ''' <summary>
+    ''' DDHH(D).HH(H) と DDHH(D).DHH(H) は DDHH(D)(H) と同じ時限を返す。
+    ''' </summary>
+    <Extension>
+    Friend Function HH(ByVal DayRow() As tblINDH2020, ByVal intH As Integer) As tblINDH2020
+        Return DayRow(intH)
+    End Function
+
+    <Extension>
+    Friend Function DHH(ByVal DayRow() As tblINDH2020, ByVal intH As Integer) As tblINDH2020
+        Return DayRow(intH)
+    End Function
 
     Friend Structure TeacherKyuAH
         Public CRLT As tblCRLT

@@ -59,6 +59,8 @@ Partial Public Module FileInOut2
         Else
             swFile = New System.IO.StreamWriter(System.IO.Path.GetDirectoryName(FileName) & "\" & System.IO.Path.GetFileNameWithoutExtension(FileName) & "_" & Define.GintAutoSaveGenCurrentNum.ToString & System.IO.Path.GetExtension(FileName), False, System.Text.Encoding.GetEncoding("shift_jis"))
         End If
+        ' 行末は CRLF（読込側は vbCrLf で行に分ける。Mono の既定の改行は LF）
+        swFile.NewLine = vbCrLf
 
         swFile.WriteLine((2026).ToString() & "," & CStr(GintFileState))
         '状態保存追加
@@ -375,7 +377,6 @@ PUtIdexError:
                 xp = False
             End If
         Else
-            funPutIdexFile = Err.Number
             ' Any error other than access denial is retried silently by re-running the failing
             ' statement while the counter is below 5. Values 0 to 4 give five retries, and the
             ' sixth failure reaches the messages below. Access denials raise the same counter, so
@@ -384,6 +385,9 @@ PUtIdexError:
                 iAuthorizedAccessException = iAuthorizedAccessException + 1
                 Resume
             End If
+            ' The result is set only once the retries are used up, so a retry that succeeds
+            ' returns 0.
+            funPutIdexFile = Err.Number
             Select Case Err.Number
                 Case 53
                     gstrDESTPATH = Define.gstrDataFileName

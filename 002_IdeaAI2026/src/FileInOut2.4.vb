@@ -631,9 +631,9 @@ Partial Public Module FileInOut2
                 ' difference text was added. If the window is already visible, it keeps its old
                 ' text.
                 If Trim(strLOGText) <> "【比較エラーログ】" & vbCrLf & vbCrLf & vbCrLf & vbCrLf & vbCrLf & vbCrLf & vbCrLf & vbCrLf Then
-                    If fmLOG.Visible = False Then
-                        fmLOG.Show()
-                        fmLOG.Text1.Text = strLOGText
+                    If fmLOG.Instance.Visible = False Then
+                        fmLOG.Instance.Show()
+                        fmLOG.Instance.Text1.Text = strLOGText
                     End If
 
                 End If

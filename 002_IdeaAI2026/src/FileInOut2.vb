@@ -1,4 +1,8 @@
 Partial Public Module FileInOut2
+  ' 保存中・読込中フラグ（funPutIdexFile / funGetIdexFile / subFH の再入防止）
+  Private xp As Boolean
+  Private mflgFromFILE As Boolean
+  Private OpenFLGxsubFH As Boolean
   ''' <summary>
   ''' Checks required slots 1 through gintJyugyo, then elective slots 0 through gintSJyugyo; the
   ''' second loop starts after the first finishes.

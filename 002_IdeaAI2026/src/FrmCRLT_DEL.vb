@@ -483,3 +483,12 @@ Public Class FrmCRLT_DEL
 
 
 End Class
+
+''' <summary>FrmCRLT_DEL.INT_DEL_CRLT_KIND の値（str_KindsAR の添字）。</summary>
+Public Enum CRLT_DEL_KIND As Integer
+    ITEM = 0
+    [CLASS] = 1
+    ROOM = 2
+    LESSON = 3
+    TEACHER = 4
+End Enum

@@ -276,10 +276,10 @@ nt:
                         Dim frt3 As frmTenav3 = DirectCast(fm, frmTenav3)
                         ' 厳密一致：条件は (Count > 0) AndAlso (Count = Count) AndAlso ...
                         Dim frt3eq As Boolean = False
-                        ' Each item must equal the window's entry at item.index1. The Count checks
+                        ' Each item must equal the window's entry at the same index. The Count checks
                         ' repeat the length test and add nothing.
                         If findbytblv IsNot Nothing AndAlso frt3.Tenav3tblVI IsNot Nothing AndAlso findbytblv.Length = frt3.Tenav3tblVI.Length Then
-                            frt3eq = Array.TrueForAll(findbytblv, Function(item) (frt3.Tenav3tblVI.Count > 0) AndAlso (findbytblv.Count = frt3.Tenav3tblVI.Count) AndAlso (frt3.Tenav3tblVI(item.index1) = item))
+                            frt3eq = Enumerable.Range(0, findbytblv.Length).All(Function(k) (frt3.Tenav3tblVI.Count > 0) AndAlso (findbytblv.Count = frt3.Tenav3tblVI.Count) AndAlso (frt3.Tenav3tblVI(k) = findbytblv(k)))
                         End If
 
                         ' A negative findbyindex never matches, and the first matching window is

@@ -9,6 +9,11 @@ Imports System.Windows.Forms
 
 Partial Module MainAndSub
 
+    ' fstrGetPathName の intSEL に名前で渡す値（負数は保存ダイアログ）
+    Public Enum fstrPathFlg As Integer
+        FTEA = -10  '先生順テキストデータの出力先
+    End Enum
+
     ' パス名抽出関数
     Public Function fstrGetPathName(ByVal intSEL As Integer, ByRef strFilename As String) As String
 

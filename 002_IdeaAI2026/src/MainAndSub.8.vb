@@ -64,25 +64,25 @@ Partial Module MainAndSub
                     '配列をクリア
                     Array.Clear(int配列SS, 0, int配列SS.Length)
 
-                    If InClass2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNumZero = 0 Then Continue For
-                    int内LoopMax = InClass2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNumZero
+                    If InClass2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNumZero = 0 Then Continue For
+                    int内LoopMax = InClass2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNumZero
 
                     For int外Loop3 = 1 To int内LoopMax
                         ' Only entries with intHOPT below 29 are translated here, while the
                         ' packing below moves all live entries. An intHOPT of exactly 29 is
                         ' translated by neither this routine nor ReNumSJyugyo.
-                        If InClass2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intHOPT < 29 Then
+                        If InClass2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intHOPT < 29 Then
                             ' A number above gintJyugyo is set to 0 without a TranTBL lookup, so
                             ' the packing step drops it.
-                            If InClass2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intNum > gintJyugyo Then
-                                InClass2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intNum = 0
+                            If InClass2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intNum > gintJyugyo Then
+                                InClass2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intNum = 0
                             Else
                                 ' The number of a deleted course points at a TranTBL slot that was
                                 ' never written, so it becomes 0.
-                                InClass2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intNum = TranTBL(InClass2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intNum)
+                                InClass2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intNum = TranTBL(InClass2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intNum)
                             End If
                         End If
-                        If InClass2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intNum > 0 Then
+                        If InClass2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intNum > 0 Then
                             ' CShort(True) is -1, so subtracting it adds 1 while the count is
                             ' below 10. From then on the count stays 10 and each further live
                             ' position overwrites int配列SS(10). With 11 live entries, positions 1
@@ -97,10 +97,10 @@ Partial Module MainAndSub
                     ' keep their values.
                     If int配列SS(0) > 0 Then
                         For int外Loop3 = 1 To int配列SS(0)
-                            InClass2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intNum = InClass2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intNum
-                            InClass2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intKnum = InClass2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intKnum
-                            InClass2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intJnum = InClass2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intJnum
-                            InClass2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intHOPT = InClass2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intHOPT
+                            InClass2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intNum = InClass2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intNum
+                            InClass2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intKnum = InClass2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intKnum
+                            InClass2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intJnum = InClass2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intJnum
+                            InClass2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intHOPT = InClass2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intHOPT
                         Next int外Loop3
                     End If
                 Next int内Loop
@@ -110,28 +110,28 @@ Partial Module MainAndSub
                     '配列をクリア
                     Array.Clear(int配列SS, 0, int配列SS.Length)
 
-                    If InRoom2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNumZero = 0 Then Continue For
-                    int内LoopMax = InRoom2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNumZero
+                    If InRoom2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNumZero = 0 Then Continue For
+                    int内LoopMax = InRoom2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNumZero
 
                     For int外Loop3 = 1 To int内LoopMax
-                        If InRoom2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intHOPT < 29 Then
-                            If InRoom2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intNum > gintJyugyo Then
-                                InRoom2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intNum = 0
+                        If InRoom2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intHOPT < 29 Then
+                            If InRoom2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intNum > gintJyugyo Then
+                                InRoom2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intNum = 0
                             Else
-                                InRoom2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intNum = TranTBL(InRoom2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intNum)
+                                InRoom2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intNum = TranTBL(InRoom2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intNum)
                             End If
                         End If
-                        If InRoom2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intNum > 0 Then
+                        If InRoom2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intNum > 0 Then
                             int配列SS(0) -= CShort(int配列SS(0) < 10) 'コマのつまり有り？
                             int配列SS(int配列SS(0)) = int外Loop3
                         End If
                     Next int外Loop3
                     If int配列SS(0) > 0 Then
                         For int外Loop3 = 1 To int配列SS(0)
-                            InRoom2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intNum = InRoom2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intNum
-                            InRoom2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intKnum = InRoom2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intKnum
-                            InRoom2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intJnum = InRoom2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intJnum
-                            InRoom2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intHOPT = InRoom2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intHOPT
+                            InRoom2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intNum = InRoom2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intNum
+                            InRoom2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intKnum = InRoom2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intKnum
+                            InRoom2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intJnum = InRoom2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intJnum
+                            InRoom2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intHOPT = InRoom2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intHOPT
                         Next int外Loop3
                     End If
                 Next int内Loop
@@ -141,28 +141,28 @@ Partial Module MainAndSub
                     '配列をクリア
                     Array.Clear(int配列SS, 0, int配列SS.Length)
 
-                    If InLesson2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNumZero = 0 Then Continue For
-                    int内LoopMax = InLesson2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNumZero
+                    If InLesson2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNumZero = 0 Then Continue For
+                    int内LoopMax = InLesson2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNumZero
 
                     For int外Loop3 = 1 To int内LoopMax
-                        If InLesson2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intHOPT < 29 Then
-                            If InLesson2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intNum > gintJyugyo Then
-                                InLesson2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intNum = 0
+                        If InLesson2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intHOPT < 29 Then
+                            If InLesson2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intNum > gintJyugyo Then
+                                InLesson2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intNum = 0
                             Else
-                                InLesson2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intNum = TranTBL(InLesson2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intNum)
+                                InLesson2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intNum = TranTBL(InLesson2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intNum)
                             End If
                         End If
-                        If InLesson2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intNum > 0 Then
+                        If InLesson2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intNum > 0 Then
                             int配列SS(0) -= CShort(int配列SS(0) < 10) 'コマのつまり有り？
                             int配列SS(int配列SS(0)) = int外Loop3
                         End If
                     Next int外Loop3
                     If int配列SS(0) > 0 Then
                         For int外Loop3 = 1 To int配列SS(0)
-                            InLesson2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intNum = InLesson2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intNum
-                            InLesson2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intKnum = InLesson2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intKnum
-                            InLesson2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intJnum = InLesson2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intJnum
-                            InLesson2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intHOPT = InLesson2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intHOPT
+                            InLesson2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intNum = InLesson2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intNum
+                            InLesson2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intKnum = InLesson2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intKnum
+                            InLesson2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intJnum = InLesson2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intJnum
+                            InLesson2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intHOPT = InLesson2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intHOPT
                         Next int外Loop3
                     End If
                 Next int内Loop
@@ -173,28 +173,28 @@ Partial Module MainAndSub
                     Array.Clear(int配列SS, 0, int配列SS.Length)
 
                     ' Same translation and packing as for classes, applied to teachers.
-                    If InTeach2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNumZero = 0 Then Continue For
-                    int内LoopMax = InTeach2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNumZero
+                    If InTeach2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNumZero = 0 Then Continue For
+                    int内LoopMax = InTeach2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNumZero
 
                     For int外Loop3 = 1 To int内LoopMax
-                        If InTeach2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intHOPT < 29 Then
-                            If InTeach2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intNum > gintJyugyo Then
-                                InTeach2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intNum = 0
+                        If InTeach2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intHOPT < 29 Then
+                            If InTeach2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intNum > gintJyugyo Then
+                                InTeach2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intNum = 0
                             Else
-                                InTeach2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intNum = TranTBL(InTeach2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intNum)
+                                InTeach2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intNum = TranTBL(InTeach2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intNum)
                             End If
                         End If
-                        If InTeach2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intNum > 0 Then
+                        If InTeach2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intNum > 0 Then
                             int配列SS(0) -= CShort(int配列SS(0) < 10) 'コマのつまり有り？
                             int配列SS(int配列SS(0)) = int外Loop3
                         End If
                     Next int外Loop3
                     If int配列SS(0) > 0 Then
                         For int外Loop3 = 1 To int配列SS(0)
-                            InTeach2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intNum = InTeach2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intNum
-                            InTeach2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intKnum = InTeach2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intKnum
-                            InTeach2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intJnum = InTeach2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intJnum
-                            InTeach2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intHOPT = InTeach2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intHOPT
+                            InTeach2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intNum = InTeach2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intNum
+                            InTeach2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intKnum = InTeach2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intKnum
+                            InTeach2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intJnum = InTeach2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intJnum
+                            InTeach2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intHOPT = InTeach2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intHOPT
                         Next int外Loop3
                     End If
                 Next int内Loop
@@ -255,27 +255,27 @@ Partial Module MainAndSub
                     '配列をクリア
                     Array.Clear(int配列SS, 0, int配列SS.Length)
 
-                    If InClass2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNumZero = 0 Then Continue For
-                    int内LoopMax = InClass2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNumZero
+                    If InClass2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNumZero = 0 Then Continue For
+                    int内LoopMax = InClass2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNumZero
 
                     For int外Loop3 = 1 To int内LoopMax
                         ' There is no range check here, so every elective number stored in a slot
                         ' must lie within TranTBL or the lookup throws. A deleted elective's
                         ' number maps to 0 and is dropped by the packing.
-                        If InClass2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intHOPT > 29 Then
-                            InClass2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intNum = TranTBL(InClass2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intNum)
+                        If InClass2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intHOPT > 29 Then
+                            InClass2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intNum = TranTBL(InClass2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intNum)
                         End If
-                        If InClass2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intNum > 0 Then
+                        If InClass2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intNum > 0 Then
                             int配列SS(0) -= CShort(int配列SS(0) < 10) 'コマのつまり有り？
                             int配列SS(int配列SS(0)) = int外Loop3
                         End If
                     Next int外Loop3
                     If int配列SS(0) > 0 Then
                         For int外Loop3 = 1 To int配列SS(0)
-                            InClass2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intNum = InClass2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intNum
-                            InClass2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intKnum = InClass2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intKnum
-                            InClass2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intJnum = InClass2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intJnum
-                            InClass2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intHOPT = InClass2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intHOPT
+                            InClass2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intNum = InClass2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intNum
+                            InClass2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intKnum = InClass2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intKnum
+                            InClass2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intJnum = InClass2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intJnum
+                            InClass2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intHOPT = InClass2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intHOPT
                         Next int外Loop3
                     End If
                 Next int内Loop
@@ -284,24 +284,24 @@ Partial Module MainAndSub
                     '配列をクリア
                     Array.Clear(int配列SS, 0, int配列SS.Length)
 
-                    If InRoom2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNumZero = 0 Then Continue For
-                    int内LoopMax = InRoom2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNumZero
+                    If InRoom2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNumZero = 0 Then Continue For
+                    int内LoopMax = InRoom2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNumZero
 
                     For int外Loop3 = 1 To int内LoopMax
-                        If InRoom2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intHOPT > 29 Then
-                            InRoom2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intNum = TranTBL(InRoom2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intNum)
+                        If InRoom2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intHOPT > 29 Then
+                            InRoom2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intNum = TranTBL(InRoom2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intNum)
                         End If
-                        If InRoom2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intNum > 0 Then
+                        If InRoom2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intNum > 0 Then
                             int配列SS(0) -= CShort(int配列SS(0) < 10) 'コマのつまり有り？
                             int配列SS(int配列SS(0)) = int外Loop3
                         End If
                     Next int外Loop3
                     If int配列SS(0) > 0 Then
                         For int外Loop3 = 1 To int配列SS(0)
-                            InRoom2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intNum = InRoom2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intNum
-                            InRoom2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intKnum = InRoom2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intKnum
-                            InRoom2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intJnum = InRoom2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intJnum
-                            InRoom2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intHOPT = InRoom2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intHOPT
+                            InRoom2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intNum = InRoom2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intNum
+                            InRoom2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intKnum = InRoom2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intKnum
+                            InRoom2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intJnum = InRoom2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intJnum
+                            InRoom2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intHOPT = InRoom2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intHOPT
                         Next int外Loop3
                     End If
                 Next int内Loop
@@ -310,24 +310,24 @@ Partial Module MainAndSub
                     '配列をクリア
                     Array.Clear(int配列SS, 0, int配列SS.Length)
 
-                    If InLesson2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNumZero = 0 Then Continue For
-                    int内LoopMax = InLesson2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNumZero
+                    If InLesson2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNumZero = 0 Then Continue For
+                    int内LoopMax = InLesson2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNumZero
 
                     For int外Loop3 = 1 To int内LoopMax
-                        If InLesson2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intHOPT > 29 Then
-                            InLesson2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intNum = TranTBL(InLesson2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intNum)
+                        If InLesson2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intHOPT > 29 Then
+                            InLesson2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intNum = TranTBL(InLesson2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intNum)
                         End If
-                        If InLesson2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intNum > 0 Then
+                        If InLesson2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intNum > 0 Then
                             int配列SS(0) -= CShort(int配列SS(0) < 10) 'コマのつまり有り？
                             int配列SS(int配列SS(0)) = int外Loop3
                         End If
                     Next int外Loop3
                     If int配列SS(0) > 0 Then
                         For int外Loop3 = 1 To int配列SS(0)
-                            InLesson2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intNum = InLesson2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intNum
-                            InLesson2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intKnum = InLesson2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intKnum
-                            InLesson2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intJnum = InLesson2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intJnum
-                            InLesson2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intHOPT = InLesson2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intHOPT
+                            InLesson2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intNum = InLesson2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intNum
+                            InLesson2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intKnum = InLesson2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intKnum
+                            InLesson2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intJnum = InLesson2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intJnum
+                            InLesson2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intHOPT = InLesson2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intHOPT
                         Next int外Loop3
                     End If
                 Next int内Loop
@@ -337,24 +337,24 @@ Partial Module MainAndSub
                     '配列をクリア
                     Array.Clear(int配列SS, 0, int配列SS.Length)
 
-                    If InTeach2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNumZero = 0 Then Continue For
-                    int内LoopMax = InTeach2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNumZero
+                    If InTeach2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNumZero = 0 Then Continue For
+                    int内LoopMax = InTeach2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNumZero
 
                     For int外Loop3 = 1 To int内LoopMax
-                        If InTeach2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intHOPT > 29 Then
-                            InTeach2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intNum = TranTBL(InTeach2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intNum)
+                        If InTeach2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intHOPT > 29 Then
+                            InTeach2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intNum = TranTBL(InTeach2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intNum)
                         End If
-                        If InTeach2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intNum > 0 Then
+                        If InTeach2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intNum > 0 Then
                             int配列SS(0) -= CShort(int配列SS(0) < 10) 'コマのつまり有り？
                             int配列SS(int配列SS(0)) = int外Loop3
                         End If
                     Next int外Loop3
                     If int配列SS(0) > 0 Then
                         For int外Loop3 = 1 To int配列SS(0)
-                            InTeach2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intNum = InTeach2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intNum
-                            InTeach2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intKnum = InTeach2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intKnum
-                            InTeach2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intJnum = InTeach2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intJnum
-                            InTeach2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int外Loop3).intHOPT = InTeach2020(int内Loop).DDHH(int外Loop1, int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intHOPT
+                            InTeach2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intNum = InTeach2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intNum
+                            InTeach2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intKnum = InTeach2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intKnum
+                            InTeach2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intJnum = InTeach2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intJnum
+                            InTeach2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int外Loop3).intHOPT = InTeach2020(int内Loop).DDHH(int外Loop1)(int外Loop2).IntNKJH_AR(int配列SS(int外Loop3)).intHOPT
                         Next int外Loop3
                     End If
                 Next int内Loop

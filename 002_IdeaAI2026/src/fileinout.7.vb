@@ -4,9 +4,9 @@ Imports System.Text
 Partial Module fileinout
     '----<< 2016年追加 >> -------
     Public Function funGetIdeFile(ByRef FileName As String) As Integer             '20161225 (内部関数)Ver4.0L より
-        ' Files ending in ".idex" go to a separate loader and its result is returned as is.
+        ' Files ending in ".idex" (any case) go to a separate loader and its result is returned as is.
         ' Nothing below runs for them, not even the learning reset or the re-entry guard.
-        If Path.GetExtension(FileName) = ".idex" Then
+        If String.Equals(Path.GetExtension(FileName), ".idex", StringComparison.OrdinalIgnoreCase) Then
             funGetIdeFile = funGetIdexFile(FileName)
             Exit Function
         End If

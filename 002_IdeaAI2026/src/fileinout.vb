@@ -13,6 +13,9 @@ Partial Module fileinout
     Public gstrJKantanFile As String
     Public gstrGoutFile As String
     Public gintGakujiFFLG As Integer
+    ' 読込中フラグ（funGetIdeFile / funGetIdeFile2 の再入防止）
+    Private ik As Boolean
+    Private il As Boolean
 
 
     Sub subJIDGet()

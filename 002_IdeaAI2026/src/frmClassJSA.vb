@@ -6,6 +6,7 @@ Public Class frmClassJSA
     Dim fonSZ As Single, fonSZW As Single
     Dim DwnFlg As Int32, pX As Single, pY As Single, pXX As Single, pYY As Single
     Dim sFin As Boolean = False
+    Dim ROOM_clear As Boolean
 
     '上記フォームのデフォルトインスタンスを定義する_instance変数群
 

@@ -20,6 +20,7 @@ Partial Public Class frmLessonS
 
         ' sItteL is called while lngColor still holds the old value, and the counters only advance
         ' when the chosen colour differs, so picking the same colour records no step.
+        lngC = Lesson(lNO).lngColor
         Call comColorSetl(lngC)
         If lngC <> Lesson(lNO).lngColor Then
             TesuCNT = TesuCNT + 1
@@ -39,7 +40,7 @@ Partial Public Class frmLessonS
         End If
         Index = lNO
         ' Repaints only this subject's entry in frmLessonA, and only while gLessonAFLG is 1.
-        If gLessonAFLG = 1 Then frmLessonA.Instance.Picture1_Paint(frmLessonA.Instance.Picture1.Item(lNO))
+        If gLessonAFLG = 1 Then frmLessonA.Instance.Picture1_Paint(frmLessonA.Instance.Picture1(lNO))
         System.Windows.Forms.Application.DoEvents()
     End Sub
     Private Sub Command7_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)

@@ -313,16 +313,16 @@ Partial Public Class frmLessonS
                     ' N1 holds the old name, taken before it was overwritten. The short name
                     ' follows the new full name only while it is empty, "新規", the old full name or
                     ' the old derived four-character form, so a hand-edited short name is kept.
-                    If _txtName_1.Text = "" Or _txtName_1.Text = "新規" Or _txtName_1.Text = N1 OrElse _txtName_1.Text = Trim(Left(fsMTrim(N1) & "    ", 4)) Then
+                    If _txtName_1.Text = "" Or _txtName_1.Text = "新規" Or _txtName_1.Text = N1 OrElse _txtName_1.Text = Trim(Strings.Left(fsMTrim(N1) & "    ", 4)) Then
                         ' Padding with four spaces lets Left always take four characters, and Trim
                         ' then drops the padding. A two-character result "AB" becomes "AB  " and
                         ' then "AB".
-                        _txtName_1.Text = Trim(Left(fsMTrim(_txtName_0.Text) & "    ", 4))
+                        _txtName_1.Text = Trim(Strings.Left(fsMTrim(_txtName_0.Text) & "    ", 4))
                         Lesson(lNO).strName1 = Trim(_txtName_1.Text)
                         ' Nested inside the short-name update, so the narrow name is regenerated
                         ' only when the short name was. 1041 is the Japanese locale used for the
                         ' full-width to half-width conversion.
-                        If _txtName_2.Text = "" Or _txtName_2.Text = "新規" Or _txtName_2.Text = StrConv(N1, VbStrConv.Narrow, 1041) OrElse _txtName_2.Text = StrConv(Trim(Left(fsMTrim(N1) & "    ", 4)), VbStrConv.Narrow, 1041) Then
+                        If _txtName_2.Text = "" Or _txtName_2.Text = "新規" Or _txtName_2.Text = StrConv(N1, VbStrConv.Narrow, 1041) OrElse _txtName_2.Text = StrConv(Trim(Strings.Left(fsMTrim(N1) & "    ", 4)), VbStrConv.Narrow, 1041) Then
                             _txtName_2.Text = StrConv(_txtName_1.Text, VbStrConv.Narrow, 1041)
                             Lesson(lNO).strName2 = Trim(_txtName_2.Text)
                         End If

@@ -33,7 +33,7 @@ Partial Public Class frmMeisyoAdd
             Select Case pintClassSEL
                 Case 1 '時間割ﾌｧｲﾙから読み込む
                     '↓↓↓↓↓↓↓    2016/01/27　ide - idexに対応 ↓↓↓↓↓↓↓
-                    If LCase(Right(TextJikanFile.Text, 3)) = "ide" Or LCase(Right(Trim(TextJikanFile.Text), 4)) = "idex" Then
+                    If LCase(Strings.Right(TextJikanFile.Text, 3)) = "ide" Or LCase(Strings.Right(Trim(TextJikanFile.Text), 4)) = "idex" Then
                         '↑↑↑↑↑↑↑    2016/01/27　ide - idexに対応 ↑↑↑↑↑↑↑
                         s = TextJikanFile.Text
                         Call funGetIDEfile2(s, " C    ")  'IDEファイル
@@ -54,7 +54,7 @@ Partial Public Class frmMeisyoAdd
                 ' nothing here.
                 Case 1 '時間割ﾌｧｲﾙから読み込む
                     '↓↓↓↓↓↓↓    2016/01/27　ide - idexに対応 ↓↓↓↓↓↓↓
-                    If LCase(Right(TextJikanFile.Text, 3)) = "ide" Or LCase(Right(Trim(TextJikanFile.Text), 4)) = "idex" Then
+                    If LCase(Strings.Right(TextJikanFile.Text, 3)) = "ide" Or LCase(Strings.Right(Trim(TextJikanFile.Text), 4)) = "idex" Then
                         '↑↑↑↑↑↑↑    2016/01/27　ide - idexに対応 ↑↑↑↑↑↑↑
                         s = TextJikanFile.Text
                         Call funGetIDEfile2(s, "  R   ") 'IDEファイル
@@ -70,7 +70,7 @@ Partial Public Class frmMeisyoAdd
             Select Case pintClassSEL
                 Case 1 '時間割ﾌｧｲﾙから読み込む
                     '↓↓↓↓↓↓↓    2016/01/27　ide - idexに対応 ↓↓↓↓↓↓↓
-                    If LCase(Right(TextJikanFile.Text, 3)) = "ide" Or LCase(Right(Trim(TextJikanFile.Text), 4)) = "idex" Then
+                    If LCase(Strings.Right(TextJikanFile.Text, 3)) = "ide" Or LCase(Strings.Right(Trim(TextJikanFile.Text), 4)) = "idex" Then
                         '↑↑↑↑↑↑↑    2016/01/27　ide - idexに対応 ↑↑↑↑↑↑↑
                         s = TextJikanFile.Text
                         Call funGetIDEfile2(s, "   L  ")  'IDEファイル
@@ -89,7 +89,7 @@ Partial Public Class frmMeisyoAdd
             Select Case pintClassSEL
                 Case 1 '時間割ﾌｧｲﾙから読み込む
                     '↓↓↓↓↓↓↓    2016/01/27　ide - idexに対応 ↓↓↓↓↓↓↓
-                    If LCase(Right(TextJikanFile.Text, 3)) = "ide" Or LCase(Right(Trim(TextJikanFile.Text), 4)) = "idex" Then
+                    If LCase(Strings.Right(TextJikanFile.Text, 3)) = "ide" Or LCase(Strings.Right(Trim(TextJikanFile.Text), 4)) = "idex" Then
                         '↑↑↑↑↑↑↑    2016/01/27　ide - idexに対応 ↑↑↑↑↑↑↑
                         s = TextJikanFile.Text
                         Call funGetIDEfile2(s, "    T ")  'IDEファイル
@@ -154,8 +154,8 @@ Partial Public Class frmMeisyoAdd
         noz = CntColor
         For i2 = 1 To gintLesson                    ' 科目の数だけLoop
             If Lesson(i2).lngColor = 0 Then              ' 色がセットされて無い場合
-                If Left(Lesson(i2).strName, 1) <> strDef Then
-                    strDef = Left(Lesson(i2).strName, 1)
+                If Strings.Left(Lesson(i2).strName, 1) <> strDef Then
+                    strDef = Strings.Left(Lesson(i2).strName, 1)
                     noz = noz + 1
                     If noz > 32 Then noz = 1
                 End If
@@ -203,8 +203,8 @@ Partial Public Class frmMeisyoAdd
         noz = CntColor
         For i2 = 1 To gintTeach                 ' 先生の数だけLoop
             If Teach(i2).lngColor = 0 Then             ' 色がセットされて無い場合
-                If Left(Teach(i2).strName, 1) <> strDef Then
-                    strDef = Left(Teach(i2).strName, 1)
+                If Strings.Left(Teach(i2).strName, 1) <> strDef Then
+                    strDef = Strings.Left(Teach(i2).strName, 1)
                     noz = noz + 1
                     If noz > 32 Then noz = 1
                 End If

@@ -717,12 +717,12 @@ eventExitSub:
 			k = Ys * (i - 1) + ((Ys / 2) - YGs)
 			If Len(gstrHour(i)) > 1 And (Xptr > 10) Then
 				Xptr = 0
-				Call GRPDrawstring(Left(gstrHour(i), 1), Pes, PicJ.Font, PicJ.ForeColor, Xptr, k)
+				Call GRPDrawstring(Strings.Left(gstrHour(i), 1), Pes, PicJ.Font, PicJ.ForeColor, Xptr, k)
 				Xptr = 0
 				Call GRPDrawstring(Mid(gstrHour(i), 2, 1), Pes, PicJ.Font, PicJ.ForeColor, Xptr, k)
 			Else
 				Xptr = 0
-				Call GRPDrawstring(Left(gstrHour(i), 1), Pes, PicJ.Font, PicJ.ForeColor, Xptr, k)
+				Call GRPDrawstring(Strings.Left(gstrHour(i), 1), Pes, PicJ.Font, PicJ.ForeColor, Xptr, k)
 			End If
 
 		Next i
@@ -929,19 +929,19 @@ eventExitSub:
 
 				Select Case Xcount
 					Case 7
-						SNAME = " " & Left(gstrDay(K), 3) & " " & Left(gstrHour(L), 2)
+						SNAME = " " & Strings.Left(gstrDay(K), 3) & " " & Strings.Left(gstrHour(L), 2)
 					Case 6
-						SNAME = " " & Left(gstrDay(K), 2) & " " & Left(gstrHour(L), 2)
+						SNAME = " " & Strings.Left(gstrDay(K), 2) & " " & Strings.Left(gstrHour(L), 2)
 					Case 5
-						SNAME = " " & Left(gstrDay(K), 2) & Left(gstrHour(L), 2)
+						SNAME = " " & Strings.Left(gstrDay(K), 2) & Strings.Left(gstrHour(L), 2)
 					Case 4
-						SNAME = Left(gstrDay(K), 2) & Left(gstrHour(L), 2)
+						SNAME = Strings.Left(gstrDay(K), 2) & Strings.Left(gstrHour(L), 2)
 					Case 3
-						SNAME = " " & Left(gstrDay(K), 1) & Left(gstrHour(L), 1)
+						SNAME = " " & Strings.Left(gstrDay(K), 1) & Strings.Left(gstrHour(L), 1)
 					Case 2, 1, 0
-						SNAME = Left(gstrDay(K), 1) & Left(gstrHour(L), 1)
+						SNAME = Strings.Left(gstrDay(K), 1) & Strings.Left(gstrHour(L), 1)
 					Case Else
-						SNAME = Left(gstrDay(K), 1) & Left(gstrHour(L), 1)
+						SNAME = Strings.Left(gstrDay(K), 1) & Strings.Left(gstrHour(L), 1)
 				End Select
 
 
@@ -1086,7 +1086,7 @@ eventExitSub:
 			PicY.Font = CFontSize(PicY.Font, Xs / 1.3)
 			
 			For i = 1 To gintDay
-				Call GRPDrawstring(Left(gstrDay(i), 1), Pes, PicY.Font, PicY.ForeColor, (YGs * (i - 1) + ((YGs / 2) - Xs)), 0)
+				Call GRPDrawstring(Strings.Left(gstrDay(i), 1), Pes, PicY.Font, PicY.ForeColor, (YGs * (i - 1) + ((YGs / 2) - Xs)), 0)
 			Next i
 		End If
 		

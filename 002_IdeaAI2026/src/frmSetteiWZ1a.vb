@@ -92,8 +92,8 @@ Public Class frmSetteiWZ1a
             ' A colour of 0 marks an entry not yet coloured, so a year colour of 0 would also be
             ' replaced here.
             If Class_Renamed(i).lngColor = 0 Then
-                If Left(Class_Renamed(i).strName, 1) <> mpchr Then
-                    mpchr = Left(Class_Renamed(i).strName, 1)
+                If Strings.Left(Class_Renamed(i).strName, 1) <> mpchr Then
+                    mpchr = Strings.Left(Class_Renamed(i).strName, 1)
                     USEcolNUM = USEcolNUM + 1
                     If USEcolNUM > 32 Then USEcolNUM = 1
                 End If
@@ -119,8 +119,8 @@ Public Class frmSetteiWZ1a
         USEcolNUM = 0
         For i = 1 To gintRoom
             If Room(i).lngColor = 0 Then
-                If Left(Room(i).strName, 1) <> mpchr Then
-                    mpchr = Left(Room(i).strName, 1)
+                If Strings.Left(Room(i).strName, 1) <> mpchr Then
+                    mpchr = Strings.Left(Room(i).strName, 1)
                     USEcolNUM = USEcolNUM + 1
                     If USEcolNUM > 32 Then USEcolNUM = 1
                 End If
@@ -171,8 +171,8 @@ Public Class frmSetteiWZ1a
         ' colours until the counter passes 32 and wraps to 1.
         For i = 1 To gintLesson
             If Lesson(i).lngColor = 0 Then
-                If Left(Lesson(i).strName, 1) <> mpchr Then
-                    mpchr = Left(Lesson(i).strName, 1)
+                If Strings.Left(Lesson(i).strName, 1) <> mpchr Then
+                    mpchr = Strings.Left(Lesson(i).strName, 1)
                     USEcolNUM = USEcolNUM + 1
                     If USEcolNUM > 32 Then USEcolNUM = 1
                 End If
@@ -219,8 +219,8 @@ Public Class frmSetteiWZ1a
         USEcolNUM = USEcolNUM
         For i = 1 To gintTeach
             If Teach(i).lngColor = 0 Then
-                If Left(Teach(i).strName, 1) <> mpchr Then
-                    mpchr = Left(Teach(i).strName, 1)
+                If Strings.Left(Teach(i).strName, 1) <> mpchr Then
+                    mpchr = Strings.Left(Teach(i).strName, 1)
                     USEcolNUM = USEcolNUM + 1
                     If USEcolNUM > 32 Then USEcolNUM = 1
                 End If

@@ -81,7 +81,7 @@ NNN:
         ' by setting RowCount.
         If sx Then Exit Sub
         Call tNOKORISET()
-        DGVRowH(grdNokori, grdNokori.Font.SizeInPoints * 1.333F * 1.5F)
+        DGVRowH(grdNokori, CInt(grdNokori.Font.SizeInPoints * 1.333F * 1.5F))
         If tNOKORI(0).intNum = 0 Then
             grdNokori.RowCount = 1
         Else

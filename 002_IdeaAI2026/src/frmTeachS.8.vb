@@ -210,17 +210,17 @@ Partial Public Class frmTeachS
                             End If
                         Next
                         '一覧表の変更
-                        If _txtName_1.Text = "" Or _txtName_1.Text = "新規" Or _txtName_1.Text = strName OrElse _txtName_1.Text = Trim(Left(fsMTrim(strName) & "    ", 4)) Then
+                        If _txtName_1.Text = "" Or _txtName_1.Text = "新規" Or _txtName_1.Text = strName OrElse _txtName_1.Text = Trim(Strings.Left(fsMTrim(strName) & "    ", 4)) Then
                             ' The short form is the first four characters of fsMTrim of the name,
                             ' padded with spaces so a shorter name still yields a string. A
                             ' two-character name gives those two characters and a six-character
                             ' name gives its first four.
-                            _txtName_1.Text = Trim(Left(fsMTrim(_txtName_0.Text) & "    ", 4))
+                            _txtName_1.Text = Trim(Strings.Left(fsMTrim(_txtName_0.Text) & "    ", 4))
                             Teach(tNO).strName1 = Trim(_txtName_1.Text)
                             ' This is nested so the narrow name is refreshed only when the reading
                             ' was refreshed too. It must match the half-width (locale 1041) form
                             ' of the old name or of its short form.
-                            If _txtName_2.Text = "" Or _txtName_2.Text = "新規" Or _txtName_2.Text = StrConv(strName, vbNarrow, 1041) OrElse _txtName_2.Text = StrConv(Trim(Left(fsMTrim(strName) & "    ", 4)), vbNarrow, 1041) Then
+                            If _txtName_2.Text = "" Or _txtName_2.Text = "新規" Or _txtName_2.Text = StrConv(strName, vbNarrow, 1041) OrElse _txtName_2.Text = StrConv(Trim(Strings.Left(fsMTrim(strName) & "    ", 4)), vbNarrow, 1041) Then
                                 _txtName_2.Text = StrConv(_txtName_1.Text, vbNarrow, 1041)
                                 Teach(tNO).strName2 = Trim(_txtName_2.Text)
                             End If

@@ -393,6 +393,7 @@ Partial Public Class frmTenall2
 
     End Sub
 
+    Private uf As Boolean
     Public Sub frmTenall2_Paint(ByVal eventSender As Object)
         ' Drawing is skipped while Timer1Thr exists and has not stopped.
         If Timer1Thr Is Nothing Then

@@ -4,7 +4,7 @@ Imports System.Management
 Partial Public Class frmTenav3
     Inherits Form
 
-    Private Function NokoItte() As Integer
+    Friend Shared Function NokoItte() As Integer
         'AI残り手の処理
 
         Dim iMax As Integer

@@ -1,6 +1,7 @@
 Option Strict Off
 Option Explicit On
 Imports VB = Microsoft.VisualBasic
+Imports System.Math
 Partial Public Class frmTenav3
 	Inherits System.Windows.Forms.Form
 	'

@@ -5,6 +5,8 @@ Imports IdeaAI2026.Define2
 Partial Public Class frmTenav3
     Inherits System.Windows.Forms.Form
 
+    Private vt As Boolean
+    Private Const gkiKugiri As Integer = 100 ' LsnID = 曜日 * gkiKugiri + 時限
     ''' <summary>
     ''' Opens, refreshes or closes the class, room, teacher and lesson windows for the
     ''' double-clicked slot, in one of three modes chosen by GINT_DBLC_BEHAVIOR and gintRENDO.
@@ -48,8 +50,8 @@ Partial Public Class frmTenav3
         Dim vXLsn2, vXTeMain2, vXRoom2, vXCls2 As Integer
 
 
-        ' y takes curOptLesx and x takes curOptLesy. y drives Lc, the DDHH index, and x drives Cc,
-        ' the HH index and the Tenav3tblVI row, so these pairings must stay as they are.
+        ' y takes curOptLesx and x takes curOptLesy. y drives Lc, the column whose day and period
+        ' (intNarabiD / intNarabiH) index DDHH and HH, and x drives Cc, the Tenav3tblVI row.
         y = curOptLesx
         x = curOptLesy
 
@@ -78,11 +80,10 @@ Partial Public Class frmTenav3
         ' Same sign trick for Cc. With x = 5 and Ystart = 0 it gives -4 * -1 = 4, and x = 0 gives
         ' 0.
         Cc = Cc * (x <> 0)
-        ' Cc is both the slot index inside HH and the row of Tenav3tblVI. Cx holds the same value
-        ' for the second role.
+        ' Cc is the row of Tenav3tblVI; Cx holds the same value.
         Cx = Cc
 
-        LsnID = intNarabiD(Lc) * gkiKugiri + intNarabiH(Cc)
+        LsnID = intNarabiD(Lc) * gkiKugiri + intNarabiH(Lc)
 
         Dim TeMain, Room, LsnMain, Cls1 As Integer
 
@@ -99,14 +100,14 @@ Partial Public Class frmTenav3
                     ' Only the first entry of the slot is examined. If intHOPT is 0 or less, every
                     ' id except the clicked row's own stays 0. Below 29 the booking is read from
                     ' JUGYO row 0, and from 29 upward from Sentaku row 1.
-                    TDat = InTeach2020(TeMain).DDHH(Lc).HH(Cc).IntNKJH_AR(1)
+                    TDat = InTeach2020(TeMain).DDHH(intNarabiD(Lc)).HH(intNarabiH(Lc)).IntNKJH_AR(1)
 
                     If TDat.intHOPT > 0 Then
 
                         '常に重なりのプライマリー開く2011/05/06
-                        If InTeach2020(TeMain).DDHH(Lc).HH(Cc).IntNKJH_AR(1).intHOPT < 29 Then
+                        If InTeach2020(TeMain).DDHH(intNarabiD(Lc)).HH(intNarabiH(Lc)).IntNKJH_AR(1).intHOPT < 29 Then
                             '同一画面回答
-                            pno = InTeach2020(TeMain).DDHH(Lc).HH(Cc).IntNKJH_AR(1).intNum
+                            pno = InTeach2020(TeMain).DDHH(intNarabiD(Lc)).HH(intNarabiH(Lc)).IntNKJH_AR(1).intNum
                             ' TeMain is overwritten with the booking's own teacher, so the teacher
                             ' window shown need not be the row that was clicked.
                             Cls1 = JUGYO(pno).CRLT(0).intC '左側クラス
@@ -119,7 +120,7 @@ Partial Public Class frmTenav3
                             pno = 0
                         Else
                             '            ''ある意味不本意です　注意　カスタマイズの上書き情報ですから⑰"6"として機能
-                            pno = InTeach2020(TeMain).DDHH(Lc).HH(Cc).IntNKJH_AR(1).intNum
+                            pno = InTeach2020(TeMain).DDHH(intNarabiD(Lc)).HH(intNarabiH(Lc)).IntNKJH_AR(1).intNum
                             Cls1 = Sentaku(pno).CRLT(1).intC '左側クラス
 
 
@@ -134,12 +135,12 @@ Partial Public Class frmTenav3
                 Case 1
                     Cls1 = Tenav3tblVI(Cx).crltNumV
 
-                    TDat = InClass2020(Cls1).DDHH(Lc).HH(Cc).IntNKJH_AR(1)
+                    TDat = InClass2020(Cls1).DDHH(intNarabiD(Lc)).HH(intNarabiH(Lc)).IntNKJH_AR(1)
 
                     If TDat.intHOPT > 0 Then
 
-                        If InClass2020(Cls1).DDHH(Lc).HH(Cc).IntNKJH_AR(1).intHOPT < 29 Then
-                            pno = InClass2020(Cls1).DDHH(Lc).HH(Cc).IntNKJH_AR(1).intNum
+                        If InClass2020(Cls1).DDHH(intNarabiD(Lc)).HH(intNarabiH(Lc)).IntNKJH_AR(1).intHOPT < 29 Then
+                            pno = InClass2020(Cls1).DDHH(intNarabiD(Lc)).HH(intNarabiH(Lc)).IntNKJH_AR(1).intNum
                             Cls1 = JUGYO(pno).CRLT(0).intC '左側クラス
 
 
@@ -150,7 +151,7 @@ Partial Public Class frmTenav3
                             pno = 0
                         Else
                             '            ''ある意味不本意です　注意　カスタマイズの上書き情報ですから⑰"6"として機能
-                            pno = InClass2020(Cls1).DDHH(Lc).HH(Cc).IntNKJH_AR(1).intNum
+                            pno = InClass2020(Cls1).DDHH(intNarabiD(Lc)).HH(intNarabiH(Lc)).IntNKJH_AR(1).intNum
                             Cls1 = Sentaku(pno).CRLT(1).intC '左側クラス
 
 
@@ -166,12 +167,12 @@ Partial Public Class frmTenav3
                     Room = Tenav3tblVI(Cx).crltNumV
                     s = 1
 
-                    TDat = InRoom2020(Room).DDHH(Lc).HH(Cc).IntNKJH_AR(s)
+                    TDat = InRoom2020(Room).DDHH(intNarabiD(Lc)).HH(intNarabiH(Lc)).IntNKJH_AR(s)
 
                     If TDat.intHOPT > 0 Then
 
-                        If InRoom2020(Room).DDHH(Lc).HH(Cc).IntNKJH_AR(s).intHOPT < 29 Then
-                            pno = InRoom2020(Room).DDHH(Lc).HH(Cc).IntNKJH_AR(s).intNum
+                        If InRoom2020(Room).DDHH(intNarabiD(Lc)).HH(intNarabiH(Lc)).IntNKJH_AR(s).intHOPT < 29 Then
+                            pno = InRoom2020(Room).DDHH(intNarabiD(Lc)).HH(intNarabiH(Lc)).IntNKJH_AR(s).intNum
                             Cls1 = JUGYO(pno).CRLT(0).intC '左側クラス
 
 
@@ -184,7 +185,7 @@ Partial Public Class frmTenav3
                         Else
                             '            ''ある意味不本意です　注意　カスタマイズの上書き情報ですから⑰"6"として機能
                             '「２」番目のJugyoを検索　Cc C
-                            pno = InRoom2020(Room).DDHH(Lc).HH(Cc).IntNKJH_AR(s).intNum
+                            pno = InRoom2020(Room).DDHH(intNarabiD(Lc)).HH(intNarabiH(Lc)).IntNKJH_AR(s).intNum
                             k = s
                             Dim pp As Integer
                             pp = 0
@@ -192,7 +193,7 @@ Partial Public Class frmTenav3
                             ' s at 1, the only entry scanned is the one pno was read from, so pp
                             ' is 0 and k - pp is 1.
                             For i = 1 To s
-                                If InRoom2020(Room).DDHH(Lc).HH(Cc).IntNKJH_AR(i).intNum <> pno Then
+                                If InRoom2020(Room).DDHH(intNarabiD(Lc)).HH(intNarabiH(Lc)).IntNKJH_AR(i).intNum <> pno Then
                                     pp = pp + 1  '差分
                                 End If
                             Next
@@ -204,7 +205,7 @@ Partial Public Class frmTenav3
                                 If k - pp > 1 Then '縮退の判断
                                     '隣もjugyo番号が同じなら１つ前へ
                                     'これを１とする
-                                    If InRoom2020(Room).DDHH(Lc).HH(Cc).IntNKJH_AR(s).intJnum = InRoom2020(Room).DDHH(Lc).HH(Cc).IntNKJH_AR(s - 1).intJnum Then
+                                    If InRoom2020(Room).DDHH(intNarabiD(Lc)).HH(intNarabiH(Lc)).IntNKJH_AR(s).intJnum = InRoom2020(Room).DDHH(intNarabiD(Lc)).HH(intNarabiH(Lc)).IntNKJH_AR(s - 1).intJnum Then
                                         k = k - 1
                                         GoTo FORSUKIP
                                     End If
@@ -212,7 +213,7 @@ Partial Public Class frmTenav3
 
 
                                 '教室番号が同じで、
-                                If Room = Sentaku(pno).CRLT(i).intR And Mid(Sentaku(pno).CRLT(i).jFlg, InRoom2020(Room).DDHH(Lc).HH(Cc).IntNKJH_AR(s).intKnum, 1) = "○" Then   ''和暦から添字へ看板科目は同一セルの場合「6」「9」の順に作られるから
+                                If Room = Sentaku(pno).CRLT(i).intR And Mid(Sentaku(pno).CRLT(i).jFlg, InRoom2020(Room).DDHH(intNarabiD(Lc)).HH(intNarabiH(Lc)).IntNKJH_AR(s).intKnum, 1) = "○" Then   ''和暦から添字へ看板科目は同一セルの場合「6」「9」の順に作られるから
                                     Exit For
                                 End If
 FORSUKIP:
@@ -236,13 +237,13 @@ FORSUKIP:
                 Case 3
 
                     LsnMain = Tenav3tblVI(Cx).crltNumV
-                    TDat = InLesson2020(LsnMain).DDHH(Lc).HH(Cc).IntNKJH_AR(1)
+                    TDat = InLesson2020(LsnMain).DDHH(intNarabiD(Lc)).HH(intNarabiH(Lc)).IntNKJH_AR(1)
 
                     If TDat.intHOPT > 0 Then
 
-                        If InLesson2020(LsnMain).DDHH(Lc).HH(Cc).IntNKJH_AR(1).intHOPT < 29 Then
+                        If InLesson2020(LsnMain).DDHH(intNarabiD(Lc)).HH(intNarabiH(Lc)).IntNKJH_AR(1).intHOPT < 29 Then
                             '            ''ある意味不本意です　注意　カスタマイズの上書き情報ですから⑰"6"として機能
-                            pno = InLesson2020(LsnMain).DDHH(Lc).HH(Cc).IntNKJH_AR(1).intNum
+                            pno = InLesson2020(LsnMain).DDHH(intNarabiD(Lc)).HH(intNarabiH(Lc)).IntNKJH_AR(1).intNum
                             Cls1 = JUGYO(pno).CRLT(0).intC '左側クラス
 
 
@@ -253,7 +254,7 @@ FORSUKIP:
                             pno = 0
                         Else
                             '            ''ある意味不本意です　注意　カスタマイズの上書き情報ですから⑰"6"として機能
-                            pno = InLesson2020(LsnMain).DDHH(Lc).HH(Cc).IntNKJH_AR(1).intNum
+                            pno = InLesson2020(LsnMain).DDHH(intNarabiD(Lc)).HH(intNarabiH(Lc)).IntNKJH_AR(1).intNum
                             Cls1 = Sentaku(pno).CRLT(1).intC '左側クラス
 
 

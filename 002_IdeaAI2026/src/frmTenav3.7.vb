@@ -141,13 +141,13 @@ Partial Public Class frmTenav3
             End If
 
             ' IntNumZero = 0 means nothing is placed in this cell, so there is nothing to drag.
-            If InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD, TeDDS.sHH).IntNumZero = 0 Then
+            If InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNumZero = 0 Then
                 Call sTeTCRTClear(TeDDS)
 
                 Exit Sub
             End If
             '--優先度
-            If InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intHOPT = 0 Then
+            If InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intHOPT = 0 Then
                 Call sTeTCRTClear(TeDDS)
 
                 Exit Sub
@@ -155,25 +155,25 @@ Partial Public Class frmTenav3
 
 
             '----
-            If InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intHOPT < 19 Then
-                TeDDS.sJJ = InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intNum
-                TeDDS.sjNUM = InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intJnum
-                TeDDS.sKnum = InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intKnum
-                TeDDS.sOPT = InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intHOPT
+            If InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intHOPT < 19 Then
+                TeDDS.sJJ = InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intNum
+                TeDDS.sjNUM = InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intJnum
+                TeDDS.sKnum = InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intKnum
+                TeDDS.sOPT = InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intHOPT
 
                 Call sTeJJCRSTSet(TeDDS)
                 ' TeMigi is assigned after all the fields are filled, so it matches this cell.
                 TeMigi = TenaDDSClones(TeDDS)
 
-            ElseIf InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intHOPT > 29 And InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intHOPT < 39 Then
-                TeDDS.sJJ = InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intNum
-                TeDDS.sjNUM = InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intJnum
-                TeDDS.sKnum = InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intKnum
-                TeDDS.sOPT = InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intHOPT
+            ElseIf InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intHOPT > 29 And InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intHOPT < 39 Then
+                TeDDS.sJJ = InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intNum
+                TeDDS.sjNUM = InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intJnum
+                TeDDS.sKnum = InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intKnum
+                TeDDS.sOPT = InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intHOPT
                 ' Finds the selection entry for this teacher whose jFlg has "○" at position
                 ' intKnum. Mid is 1-based, so intKnum counts from 1.
                 For Q = 1 To Sentaku(TeDDS.sJJ).intCRLTMAX
-                    If TeDDS.sTT = Sentaku(TeDDS.sJJ).CRLT(Q).intT And Mid(Sentaku(TeDDS.sJJ).CRLT(Q).jFlg, InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intKnum, 1) = "○" Then
+                    If TeDDS.sTT = Sentaku(TeDDS.sJJ).CRLT(Q).intT And Mid(Sentaku(TeDDS.sJJ).CRLT(Q).jFlg, InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intKnum, 1) = "○" Then
                         Exit For
                     End If
                 Next Q
@@ -186,11 +186,11 @@ Partial Public Class frmTenav3
                 TeMigi = TenaDDSClones(TeDDS)
             Else
 
-                If InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intHOPT < 29 Then
-                    TeDDS.sJJ = InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intNum
-                    TeDDS.sjNUM = InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intJnum
-                    TeDDS.sKnum = InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intKnum
-                    TeDDS.sOPT = InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intHOPT
+                If InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intHOPT < 29 Then
+                    TeDDS.sJJ = InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intNum
+                    TeDDS.sjNUM = InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intJnum
+                    TeDDS.sKnum = InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intKnum
+                    TeDDS.sOPT = InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intHOPT
 
                     Call sTeJJCRSTSet(TeDDS)
                     TeMigi = TenaDDSClones(TeDDS)
@@ -200,15 +200,15 @@ Partial Public Class frmTenav3
 
                     Exit Sub
 
-                ElseIf InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intHOPT < 49 Then
-                    TeDDS.sJJ = InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intNum
-                    TeDDS.sjNUM = InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intJnum
-                    TeDDS.sKnum = InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intKnum
-                    TeDDS.sOPT = InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intHOPT
+                ElseIf InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intHOPT < 49 Then
+                    TeDDS.sJJ = InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intNum
+                    TeDDS.sjNUM = InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intJnum
+                    TeDDS.sKnum = InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intKnum
+                    TeDDS.sOPT = InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intHOPT
 
                     '再チェック
                     For Q = 1 To Sentaku(TeDDS.sJJ).intCRLTMAX
-                        If TeDDS.sTT = Sentaku(TeDDS.sJJ).CRLT(Q).intT And Mid(Sentaku(TeDDS.sJJ).CRLT(Q).jFlg, InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intKnum, 1) = "○" Then
+                        If TeDDS.sTT = Sentaku(TeDDS.sJJ).CRLT(Q).intT And Mid(Sentaku(TeDDS.sJJ).CRLT(Q).jFlg, InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intKnum, 1) = "○" Then
                             Exit For
                         End If
                     Next Q
@@ -235,7 +235,7 @@ Partial Public Class frmTenav3
             ' The selection number and priority are kept for the mask checks. By this point TeDDS
             ' may have been changed by the Set call.
             sJJ = TeDDS.sJJ
-            sINTHOPT = InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intHOPT
+            sINTHOPT = InTeach2020(TeDDS.sTT).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intHOPT
 
 
         ElseIf TeDDS.sCRLT = 3 Then 'クラス30~ 
@@ -249,30 +249,30 @@ Partial Public Class frmTenav3
                 Exit Sub
             End If
 
-            If InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD, TeDDS.sHH).IntNumZero = 0 Then
+            If InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNumZero = 0 Then
 
                 Call sTeTCRTClear(TeDDS)
                 Exit Sub
             End If
             '----
 
-            If InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intHOPT < 19 Then
-                TeDDS.sJJ = InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intNum
-                TeDDS.sjNUM = InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intJnum
-                TeDDS.sKnum = InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intKnum
-                TeDDS.sOPT = InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intHOPT
+            If InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intHOPT < 19 Then
+                TeDDS.sJJ = InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intNum
+                TeDDS.sjNUM = InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intJnum
+                TeDDS.sKnum = InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intKnum
+                TeDDS.sOPT = InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intHOPT
 
                 Call sTeJJCRSTSet(TeDDS)
                 TeMigi = TenaDDSClones(TeDDS)
 
-            ElseIf InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intHOPT > 29 And InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intHOPT < 39 Then
-                TeDDS.sJJ = InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intNum
-                TeDDS.sjNUM = InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intJnum
-                TeDDS.sKnum = InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intKnum
-                TeDDS.sOPT = InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intHOPT
+            ElseIf InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intHOPT > 29 And InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intHOPT < 39 Then
+                TeDDS.sJJ = InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intNum
+                TeDDS.sjNUM = InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intJnum
+                TeDDS.sKnum = InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intKnum
+                TeDDS.sOPT = InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intHOPT
                 '----
                 For Q = 1 To Sentaku(TeDDS.sJJ).intCRLTMAX
-                    If TeDDS.sLL = Sentaku(TeDDS.sJJ).CRLT(Q).intL And Mid(Sentaku(TeDDS.sJJ).CRLT(Q).jFlg, InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intKnum, 1) = "○" Then
+                    If TeDDS.sLL = Sentaku(TeDDS.sJJ).CRLT(Q).intL And Mid(Sentaku(TeDDS.sJJ).CRLT(Q).jFlg, InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intKnum, 1) = "○" Then
                         Exit For
                     End If
                 Next Q
@@ -283,12 +283,12 @@ Partial Public Class frmTenav3
                 TeMigi = TenaDDSClones(TeDDS)
 
             Else
-                If InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intHOPT < 29 Then
+                If InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intHOPT < 29 Then
 
-                    TeDDS.sJJ = InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intNum
-                    TeDDS.sjNUM = InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intJnum
-                    TeDDS.sKnum = InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intKnum
-                    TeDDS.sOPT = InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intHOPT
+                    TeDDS.sJJ = InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intNum
+                    TeDDS.sjNUM = InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intJnum
+                    TeDDS.sKnum = InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intKnum
+                    TeDDS.sOPT = InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intHOPT
 
                     Call sTeJJCRSTSet(TeDDS)
                     TeMigi = TenaDDSClones(TeDDS)
@@ -298,14 +298,14 @@ Partial Public Class frmTenav3
 
                     Exit Sub
 
-                ElseIf InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intHOPT < 49 Then
-                    TeDDS.sJJ = InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intNum
-                    TeDDS.sjNUM = InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intJnum
-                    TeDDS.sKnum = InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intKnum
-                    TeDDS.sOPT = InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intHOPT
+                ElseIf InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intHOPT < 49 Then
+                    TeDDS.sJJ = InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intNum
+                    TeDDS.sjNUM = InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intJnum
+                    TeDDS.sKnum = InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intKnum
+                    TeDDS.sOPT = InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intHOPT
 
                     For Q = 1 To Sentaku(TeDDS.sJJ).intCRLTMAX
-                        If TeDDS.sLL = Sentaku(TeDDS.sJJ).CRLT(Q).intL And Mid(Sentaku(TeDDS.sJJ).CRLT(Q).jFlg, InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intKnum, 1) = "○" Then
+                        If TeDDS.sLL = Sentaku(TeDDS.sJJ).CRLT(Q).intL And Mid(Sentaku(TeDDS.sJJ).CRLT(Q).jFlg, InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intKnum, 1) = "○" Then
                             Exit For
                         End If
                     Next Q
@@ -330,7 +330,7 @@ Partial Public Class frmTenav3
             End If
 
             sJJ = TeDDS.sJJ
-            sINTHOPT = InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intHOPT
+            sINTHOPT = InLesson2020(TeDDS.sLL).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intHOPT
 
 
         ElseIf TeDDS.sCRLT = 1 Then 'クラス10~ 
@@ -343,29 +343,29 @@ Partial Public Class frmTenav3
                 Call sTeTCRTClear(TeDDS)
                 Exit Sub
             End If
-            If InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD, TeDDS.sHH).IntNumZero = 0 Then
+            If InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNumZero = 0 Then
 
                 Call sTeTCRTClear(TeDDS)
                 Exit Sub
             End If
             '----
-            If InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intHOPT < 19 Then
+            If InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intHOPT < 19 Then
 
-                TeDDS.sJJ = InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intNum
-                TeDDS.sjNUM = InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intJnum
-                TeDDS.sKnum = InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intKnum
-                TeDDS.sOPT = InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intHOPT
+                TeDDS.sJJ = InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intNum
+                TeDDS.sjNUM = InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intJnum
+                TeDDS.sKnum = InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intKnum
+                TeDDS.sOPT = InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intHOPT
 
                 Call sTeJJCRSTSet(TeDDS)
                 TeMigi = TenaDDSClones(TeDDS)
 
-            ElseIf InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intHOPT > 29 And InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intHOPT < 39 Then
-                TeDDS.sJJ = InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intNum
-                TeDDS.sjNUM = InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intJnum
-                TeDDS.sKnum = InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intKnum
-                TeDDS.sOPT = InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intHOPT
+            ElseIf InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intHOPT > 29 And InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intHOPT < 39 Then
+                TeDDS.sJJ = InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intNum
+                TeDDS.sjNUM = InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intJnum
+                TeDDS.sKnum = InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intKnum
+                TeDDS.sOPT = InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intHOPT
                 For Q = 1 To Sentaku(TeDDS.sJJ).intCRLTMAX
-                    If TeDDS.sCC = Sentaku(TeDDS.sJJ).CRLT(Q).intC And Mid(Sentaku(TeDDS.sJJ).CRLT(Q).jFlg, InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intKnum, 1) = "○" Then
+                    If TeDDS.sCC = Sentaku(TeDDS.sJJ).CRLT(Q).intC And Mid(Sentaku(TeDDS.sJJ).CRLT(Q).jFlg, InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intKnum, 1) = "○" Then
                         Exit For
                     End If
                 Next Q
@@ -376,11 +376,11 @@ Partial Public Class frmTenav3
                 TeMigi = TenaDDSClones(TeDDS)
 
             Else
-                If InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intHOPT < 29 Then
-                    TeDDS.sJJ = InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intNum
-                    TeDDS.sjNUM = InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intJnum
-                    TeDDS.sKnum = InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intKnum
-                    TeDDS.sOPT = InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intHOPT
+                If InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intHOPT < 29 Then
+                    TeDDS.sJJ = InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intNum
+                    TeDDS.sjNUM = InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intJnum
+                    TeDDS.sKnum = InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intKnum
+                    TeDDS.sOPT = InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intHOPT
 
                     Call sTeJJCRSTSet(TeDDS)
                     TeMigi = TenaDDSClones(TeDDS)
@@ -390,14 +390,14 @@ Partial Public Class frmTenav3
 
                     Exit Sub
 
-                ElseIf InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intHOPT < 49 Then
-                    TeDDS.sJJ = InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intNum
-                    TeDDS.sjNUM = InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intJnum
-                    TeDDS.sKnum = InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intKnum
-                    TeDDS.sOPT = InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intHOPT
+                ElseIf InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intHOPT < 49 Then
+                    TeDDS.sJJ = InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intNum
+                    TeDDS.sjNUM = InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intJnum
+                    TeDDS.sKnum = InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intKnum
+                    TeDDS.sOPT = InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intHOPT
 
                     For Q = 1 To Sentaku(TeDDS.sJJ).intCRLTMAX
-                        If TeDDS.sCC = Sentaku(TeDDS.sJJ).CRLT(Q).intC And Mid(Sentaku(TeDDS.sJJ).CRLT(Q).jFlg, InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intKnum, 1) = "○" Then
+                        If TeDDS.sCC = Sentaku(TeDDS.sJJ).CRLT(Q).intC And Mid(Sentaku(TeDDS.sJJ).CRLT(Q).jFlg, InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intKnum, 1) = "○" Then
                             Exit For
                         End If
                     Next Q
@@ -423,7 +423,7 @@ Partial Public Class frmTenav3
             End If
 
             sJJ = TeDDS.sJJ
-            sINTHOPT = InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(1).intHOPT
+            sINTHOPT = InClass2020(TeDDS.sCC).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(1).intHOPT
 
 
 
@@ -440,28 +440,28 @@ Partial Public Class frmTenav3
                 Exit Sub
             End If
 
-            If InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD, TeDDS.sHH).IntNumZero = 0 Then
+            If InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNumZero = 0 Then
 
                 Call sTeTCRTClear(TeDDS)
                 Exit Sub
             End If
 
             ' Room cells read entry ii, which is fixed at 1 above.
-            If InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(ii).intHOPT < 19 Then
-                TeDDS.sJJ = InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(ii).intNum
-                TeDDS.sjNUM = InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(ii).intJnum
-                TeDDS.sKnum = InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(ii).intKnum
-                TeDDS.sOPT = InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(ii).intHOPT
+            If InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(ii).intHOPT < 19 Then
+                TeDDS.sJJ = InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(ii).intNum
+                TeDDS.sjNUM = InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(ii).intJnum
+                TeDDS.sKnum = InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(ii).intKnum
+                TeDDS.sOPT = InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(ii).intHOPT
 
                 Call sTeJJCRSTSet(TeDDS)
                 TeMigi = TenaDDSClones(TeDDS)
 
-            ElseIf InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(ii).intHOPT > 29 And InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(ii).intHOPT < 39 Then
-                TeDDS.sJJ = InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(ii).intNum
+            ElseIf InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(ii).intHOPT > 29 And InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(ii).intHOPT < 39 Then
+                TeDDS.sJJ = InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(ii).intNum
                 JJJ = TeDDS.sJJ
-                TeDDS.sjNUM = InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(ii).intJnum
-                TeDDS.sKnum = InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(ii).intKnum
-                TeDDS.sOPT = InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(ii).intHOPT
+                TeDDS.sjNUM = InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(ii).intJnum
+                TeDDS.sKnum = InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(ii).intKnum
+                TeDDS.sOPT = InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(ii).intHOPT
 
                 iDD = TeDDS.sDD
                 iHH = TeDDS.sHH
@@ -470,7 +470,7 @@ Partial Public Class frmTenav3
                 ' AAA counts how many of the first ii entries in the cell belong to another
                 ' selection. ii is 1 here, so only the first entry is looked at.
                 For NN = 1 To ii
-                    If InRoom2020(rrr).DDHH(iDD, iHH).IntNKJH_AR(NN).intNum <> JJJ Then       '（全行に存在）
+                    If InRoom2020(rrr).DDHH(iDD)(iHH).IntNKJH_AR(NN).intNum <> JJJ Then       '（全行に存在）
 
                         AAA = AAA + 1
                     End If
@@ -479,7 +479,7 @@ Partial Public Class frmTenav3
                 ' sKnum. The GoTo leaves NN at the match.
                 For NN = 1 To Sentaku(JJJ).intCRLTMAX
                     If KKK - AAA > 1 Then                     ' ｊNUMが空いている行で他の（その（ｊＮＵＭ行を押した時と同じ）科目が示されているら
-                        If TeDDS.sjNUM = InRoom2020(rrr).DDHH(iDD, iHH).IntNKJH_AR(ii - 1).intJnum And Mid(Sentaku(JJJ).CRLT(NN).jFlg, TeDDS.sKnum, 1) = "○" Then
+                        If TeDDS.sjNUM = InRoom2020(rrr).DDHH(iDD)(iHH).IntNKJH_AR(ii - 1).intJnum And Mid(Sentaku(JJJ).CRLT(NN).jFlg, TeDDS.sKnum, 1) = "○" Then
                             KKK = KKK - 1
                         ElseIf rrr = Sentaku(JJJ).CRLT(NN).intR And Mid(Sentaku(JJJ).CRLT(NN).jFlg, TeDDS.sKnum, 1) = "○" Then
                             GoTo Him ' 記名室なら！
@@ -507,11 +507,11 @@ Him:            If NN > Sentaku(JJJ).intCRLTMAX Then
 
             Else
 
-                If InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(ii).intHOPT < 29 Then
-                    TeDDS.sJJ = InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(ii).intNum
-                    TeDDS.sjNUM = InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(ii).intJnum
-                    TeDDS.sKnum = InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(ii).intKnum
-                    TeDDS.sOPT = InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(ii).intHOPT
+                If InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(ii).intHOPT < 29 Then
+                    TeDDS.sJJ = InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(ii).intNum
+                    TeDDS.sjNUM = InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(ii).intJnum
+                    TeDDS.sKnum = InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(ii).intKnum
+                    TeDDS.sOPT = InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(ii).intHOPT
 
                     Call sTeJJCRSTSet(TeDDS)
                     TeMigi = TenaDDSClones(TeDDS)
@@ -521,14 +521,14 @@ Him:            If NN > Sentaku(JJJ).intCRLTMAX Then
 
                     Exit Sub
 
-                ElseIf InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(ii).intHOPT < 49 Then
-                    TeDDS.sJJ = InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(ii).intNum
-                    TeDDS.sjNUM = InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(ii).intJnum
-                    TeDDS.sKnum = InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(ii).intKnum
-                    TeDDS.sOPT = InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(ii).intHOPT
+                ElseIf InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(ii).intHOPT < 49 Then
+                    TeDDS.sJJ = InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(ii).intNum
+                    TeDDS.sjNUM = InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(ii).intJnum
+                    TeDDS.sKnum = InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(ii).intKnum
+                    TeDDS.sOPT = InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(ii).intHOPT
 
                     For Q = 1 To Sentaku(TeDDS.sJJ).intCRLTMAX
-                        If TeDDS.sRR = Sentaku(TeDDS.sJJ).CRLT(Q).intR And Mid(Sentaku(TeDDS.sJJ).CRLT(Q).jFlg, InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(ii).intKnum, 1) = "○" Then
+                        If TeDDS.sRR = Sentaku(TeDDS.sJJ).CRLT(Q).intR And Mid(Sentaku(TeDDS.sJJ).CRLT(Q).jFlg, InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(ii).intKnum, 1) = "○" Then
                             Exit For
                         End If
                     Next Q
@@ -553,7 +553,7 @@ Him:            If NN > Sentaku(JJJ).intCRLTMAX Then
             End If
 
             sJJ = TeDDS.sJJ
-            sINTHOPT = InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD, TeDDS.sHH).IntNKJH_AR(ii).intHOPT
+            sINTHOPT = InRoom2020(TeDDS.sRR).DDHH(TeDDS.sDD)(TeDDS.sHH).IntNKJH_AR(ii).intHOPT
 
 
         End If

@@ -2,6 +2,7 @@ Option Strict Off
 Option Explicit On
 Partial Public Class frmTenav3
     Inherits System.Windows.Forms.Form
+    Private vv As Boolean
 #Region "Pic1_MouseUp"
     Private Sub Pic1_MouseUp(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Pic1.MouseUp
         ' MouseButtons.Left is &H100000, Right &H200000 and Middle &H400000, so the integer

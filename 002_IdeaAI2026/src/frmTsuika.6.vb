@@ -228,7 +228,7 @@ Partial Public Class frmTsuika
 
         ' GetSetting returns a string, and the comparison with 1 relies on VB coercion. The TK
         ' variant is used only with 6 grades and both settings equal to 1.
-        If intGAKKYU = 6 And GetSetting(gappName, "USER", "TYUU", 0) = 1 And GetSetting(gappName, "USER", "KOUK", 0) = 1 Then
+        If intGAKKYU = 6 And GetSetting("ideaAI2026T", "USER", "TYUU", 0) = 1 And GetSetting("ideaAI2026T", "USER", "KOUK", 0) = 1 Then
             '主前の場合
             Call subMakeClassRoomTK(intGAKKYU, intKUMI, strHyphen, intNensu, intClsname, _Checkh_1.Checked, bolRomRep)
         Else

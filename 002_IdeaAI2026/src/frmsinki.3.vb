@@ -390,13 +390,13 @@ Partial Public Class frmsinki
                     Else
                         MessageBox.Show(mdi2020.Instance, "日数は１～１２の範囲で指定してください")
                         _Text2_0.Text = gintDay
-                        Call Text2_Sel(_Text2_0)
+                        Call MainAndSub.Text_Sel(_Text2_0)
                         Exit Sub
                     End If
                 Else
                     MessageBox.Show(mdi2020.Instance, "日数は数字で入力してください")
                     _Text2_0.Text = gintDay
-                    Call Text2_Sel(_Text2_0)
+                    Call MainAndSub.Text_Sel(_Text2_0)
                     Exit Sub
                 End If
             Case 1
@@ -518,13 +518,13 @@ Partial Public Class frmsinki
                     Else
                         MessageBox.Show(mdi2020.Instance, "時限数は１～１６の範囲で指定してください")
                         _Text2_1.Text = gintHour
-                        Call Text2_Sel(_Text2_1)
+                        Call MainAndSub.Text_Sel(_Text2_1)
                         Exit Sub
                     End If
                 Else
                     MessageBox.Show(mdi2020.Instance, "時限数は数字で入力してください")
                     _Text2_1.Text = gintHour
-                    Call Text2_Sel(_Text2_1)
+                    Call MainAndSub.Text_Sel(_Text2_1)
                     Exit Sub
                 End If
         End Select

@@ -8,6 +8,7 @@ Partial Module ketugou
         Dim WFunJoinFile As Integer
         Dim i As Integer
         Dim s, t, u, intMaxC, intMaxR, intMaxL, intMaxT As Short
+        Static iz As Boolean
 
 
         kv = ""
@@ -653,6 +654,8 @@ Partial Module ketugou
                 ' Scrolls the log to its end so the closing message shows.
                 fmLOG.Instance.Text1.SelectionStart = fmLOG.Instance.Text1.Text.Length
                 fmLOG.Instance.Text1.ScrollToCaret()
+                ' 読み込みと同じく、授業の駒入れ用の表を作り直す
+                AI2020.AllSJ_PrepareAI()
                 WFunJoinFile = 0
                 iz = False
             End If

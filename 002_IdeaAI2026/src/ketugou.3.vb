@@ -738,6 +738,9 @@ Partial Module ketugou
         DicMerRoom = New Dictionary(Of Integer, Integer)()
         DicMerTeach = New Dictionary(Of Integer, Integer)()
 
+        ' 読み込みと同じく、授業の駒入れ用の表を作り直す
+        AI2020.AllSJ_PrepareAI()
+
         SaveMsg = SaveMsg & vbCrLf & "結合の処理を終わりました。名前をつけて保存してください" & vbCrLf
 
         fmLOG.Instance.Text1.Text = SaveMsg

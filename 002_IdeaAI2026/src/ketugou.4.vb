@@ -42,6 +42,7 @@ Partial Module ketugou
         Dim strWork As String
 
         Dim intDAY, intHR As Short
+        Static iu As Boolean
         ' This is reset before the busy check, so a call refused as busy still clears the
         ' flag.
         NOKORIMsgFlg = 0

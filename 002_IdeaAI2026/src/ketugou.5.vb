@@ -13,6 +13,7 @@ Partial Module ketugou
         Dim intHT As Short
         Dim intT As Short
         Dim x As System.IO.StreamWriter
+        Static iw As Boolean
         If System.IO.Path.GetExtension(FileName) = ".idex" Then
             Return funBunIdexFile(FileName, False)
         End If
@@ -33,6 +34,7 @@ Partial Module ketugou
 
         ' Characters with no Shift-JIS mapping are replaced by the encoding's fallback character.
         x = New System.IO.StreamWriter(FileName, False, System.Text.Encoding.GetEncoding("shift_jis"))
+        x.NewLine = vbCrLf '読み込み側は CRLF で行を分ける
         funBunIdeFile = 0
 
 
@@ -266,6 +268,7 @@ err_Renamed:
                 gstrDataPathName = System.IO.Path.GetDirectoryName(FileName) & "\"
                 FileName = System.IO.Path.Combine(gstrDataPathName, gstrDataFileName)
                 x = New System.IO.StreamWriter(FileName, False, System.Text.Encoding.GetEncoding("shift_jis"))
+                x.NewLine = vbCrLf
                 ' Resumes after the statement that failed. When that was the first open, the whole
                 ' file is written to the new path and 0 is returned.
                 Resume Next

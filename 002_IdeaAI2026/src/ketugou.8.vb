@@ -14,6 +14,7 @@ Partial Module ketugou
         Dim RDAT() As String, typ As Integer
         Dim tMode As Integer, cPos As Integer, tBF() As Char
         Dim DATLEN As Integer
+        Static typFLG As Boolean
         rtFLG = 0
         '--指定されたファイルの拡張子をチェック
         If Path.GetExtension(FileName) = ".idex" Then

@@ -4,11 +4,19 @@ Imports VB = Microsoft.VisualBasic
 Partial Public Class mdi2020
     Inherits System.Windows.Forms.Form
 
+    ' intHOPT of a placed period (TeMigi.sOPT): 10 to 13 a regular lesson, 20 to 23 the same
+    ' confirmed, 30 to 33 an elective (リ) lesson and 40 to 43 the same confirmed. The last digit
+    ' gives the period's place in its block: 0 single, 1 first, 2 middle, 3 last.
+    Private Const OpeFLG通常 As Integer = 10, OpeFLG通常CK As Integer = 11, OpeFLG通常C As Integer = 12, OpeFLG通常K As Integer = 13
+    Private Const OpeFLG確定 As Integer = 20, OpeFLG確定CK As Integer = 21, OpeFLG確定C As Integer = 22, OpeFLG確定K As Integer = 23
+    Private Const OpeFLG通常リ As Integer = 30, OpeFLG通常リCK As Integer = 31, OpeFLG通常リC As Integer = 32, OpeFLG通常リK As Integer = 33
+    Private Const OpeFLG確定リ As Integer = 40, OpeFLG確定リCK As Integer = 41, OpeFLG確定リC As Integer = 42, OpeFLG確定リK As Integer = 43
+
     Sub menuSMake_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles menuSMake.Click
 
         ' Stays set for the whole run and is cleared near the end, after the list form may have
         ' been shown.
-        frmTenall2.TimerP = True
+        frmTenall2.Instance.TimerP = True
 
 
         ' Read before the run, so toggling the menu during the run does not change whether the
@@ -51,12 +59,12 @@ Partial Public Class mdi2020
 
                     If gintCHUDAN = 0 Then
                         If gintSINTYOK <= 0 Then
-                            iDame = MessageBox.Show(mdi2020, "時間割作成を終了しました。一覧表示をおこないますか？", "時間割作成", MessageBoxButtons.YesNo)
+                            iDame = MessageBox.Show(Me, "時間割作成を終了しました。一覧表示をおこないますか？", "時間割作成", MessageBoxButtons.YesNo)
                         Else
-                            iDame = MessageBox.Show(mdi2020, "時間割作成を終了しました。", "時間割作成")
+                            iDame = MessageBox.Show(Me, "時間割作成を終了しました。", "時間割作成")
                         End If
                     Else
-                        iDame = MessageBox.Show(mdi2020, "時間割作成を終了しました。", "時間割作成")
+                        iDame = MessageBox.Show(Me, "時間割作成を終了しました。", "時間割作成")
                     End If
                 Else 'add 1.15.0.6
                     ' 6 is the Yes result, so with guide messages off the list opens without
@@ -68,14 +76,14 @@ Partial Public Class mdi2020
                 fmLOG.Text1.Text = fmLOG.Text1.Text & vbCrLf & "指定時間が短いので、選択と連続授業の一部のみ試行して終了しました" & vbCrLf
                 'add 1.12.0.0
                 If gintGuideMSG = 0 Then 'add if 1.15.0.6
-                    MessageBox.Show(mdi2020, "指定時間が短いので、選択と連続授業の一部のみ試行して終了しました", "時間割作成")
+                    MessageBox.Show(Me, "指定時間が短いので、選択と連続授業の一部のみ試行して終了しました", "時間割作成")
                 End If 'add 1.15.0.6
             Case -4, -3, -2, -1
                 'add start 1.6.0.4 ＡＩ２０１２全学年指定
                 fmLOG.Text1.Text = fmLOG.Text1.Text & vbCrLf & "時間割作成を終了しました" & vbCrLf
                 'add end   1.6.0.4 ＡＩ２０１２全学年指定
                 If gintGuideMSG = 0 Then 'add if 1.15.0.6
-                    MessageBox.Show(mdi2020, "時間割作成を終了しました", "時間割作成")
+                    MessageBox.Show(Me, "時間割作成を終了しました", "時間割作成")
                 End If 'add 1.15.0.6
             Case Else
                 'add start 1.6.0.4 ＡＩ２０１２全学年指定
@@ -84,9 +92,9 @@ Partial Public Class mdi2020
                 If gintGuideMSG = 0 Then 'add if 1.15.0.6
 
                     If gintSINTYOK <= 0 Then
-                        iDame = MessageBox.Show(mdi2020, "指定時間になりましたので、時間割作成を終了しました。一覧表示をおこないますか？", "時間割作成", MessageBoxButtons.YesNo)
+                        iDame = MessageBox.Show(Me, "指定時間になりましたので、時間割作成を終了しました。一覧表示をおこないますか？", "時間割作成", MessageBoxButtons.YesNo)
                     Else
-                        iDame = MessageBox.Show(mdi2020, "時間割作成を終了しました。", "時間割作成")
+                        iDame = MessageBox.Show(Me, "時間割作成を終了しました。", "時間割作成")
                     End If
                 Else 'add 1.15.0.6
                     ' With guide messages off the list opens without asking, as in Case 0.
@@ -112,16 +120,16 @@ Partial Public Class mdi2020
             ' The display table is rebuilt after the flags are cleared and before frmTenall2
             ' opens.
             Call TenaTBLMake()
-            frmTenall2.Show()
+            frmTenall2.Instance.Show()
             If gintNOKORI > 0 Then
-                frmNOKORI.Show()
-                frmNOKORI.BringToFront()
-                frmNOKORI.WindowState = FormWindowState.Normal
+                frmNOKORI.Instance.Show()
+                frmNOKORI.Instance.BringToFront()
+                frmNOKORI.Instance.WindowState = FormWindowState.Normal
             End If
             'add end   1.9.3.1 // 表示とエクセル関連で全てクリアにしておく
         End If
         ' Cleared whether or not the list opened.
-        frmTenall2.TimerP = False
+        frmTenall2.Instance.TimerP = False
 
         sfrmPaintALL()
     End Sub
@@ -175,12 +183,12 @@ Partial Public Class mdi2020
                     'add end   1.6.0.4 ＡＩ２０１２全学年指定
                     If gintCHUDAN = 0 Then
                         If gintSINTYOK <= 0 Then
-                            iDame = MessageBox.Show(mdi2020, "赤駒の自動振替を試行しました。一覧表示をおこないますか？", "時間割作成", MessageBoxButtons.YesNo)
+                            iDame = MessageBox.Show(Me, "赤駒の自動振替を試行しました。一覧表示をおこないますか？", "時間割作成", MessageBoxButtons.YesNo)
                         Else
-                            iDame = MessageBox.Show(mdi2020, "赤駒の自動振替を試行しました。", "時間割作成")
+                            iDame = MessageBox.Show(Me, "赤駒の自動振替を試行しました。", "時間割作成")
                         End If
                     Else
-                        iDame = MessageBox.Show(mdi2020, "赤駒の自動振替を中断しました。", "時間割作成")
+                        iDame = MessageBox.Show(Me, "赤駒の自動振替を中断しました。", "時間割作成")
                     End If
                 Else 'add 1.15.0.6
                     ' When interrupted with guide messages off, iDame stays 0 and the list does
@@ -192,7 +200,7 @@ Partial Public Class mdi2020
                 fmLOG.Text1.Text = fmLOG.Text1.Text & vbCrLf & "赤駒の自動振替を中断しました" & vbCrLf
                 'add end   1.6.0.4 ＡＩ２０１２全学年指定
                 If gintGuideMSG = 0 Then 'add if 1.15.0.6
-                    MessageBox.Show(mdi2020, "赤駒の自動振替を中断しました", "時間割作成")
+                    MessageBox.Show(Me, "赤駒の自動振替を中断しました", "時間割作成")
                 Else 'add 1.15.0.6
                     ' The list opens here only when guide messages are off; with them on, the
                     ' result of the message above is not stored.
@@ -203,18 +211,18 @@ Partial Public Class mdi2020
                 fmLOG.Text1.Text = fmLOG.Text1.Text & vbCrLf & "振替対象の赤駒がありません。赤駒の自動振替を終了しました" & vbCrLf
 
                 If gintSINTYOK <= 0 Then
-                    iDame = MessageBox.Show(mdi2020, "振替対象の赤駒がありません。赤駒の自動振替を終了しました。一覧表示をおこないますか？", "時間割作成", MessageBoxButtons.YesNo)
+                    iDame = MessageBox.Show(Me, "振替対象の赤駒がありません。赤駒の自動振替を終了しました。一覧表示をおこないますか？", "時間割作成", MessageBoxButtons.YesNo)
                 Else
-                    iDame = MessageBox.Show(mdi2020, "振替対象の赤駒がありません。赤駒の自動振替を終了しました。", "時間割作成")
+                    iDame = MessageBox.Show(Me, "振替対象の赤駒がありません。赤駒の自動振替を終了しました。", "時間割作成")
                 End If
             Case Else
                 'add start 1.6.0.4 ＡＩ２０１２全学年指定
                 fmLOG.Text1.Text = fmLOG.Text1.Text & vbCrLf & "指定時間になりましたので、赤駒の自動振替を中断しました" & vbCrLf
                 'add end   1.6.0.4 ＡＩ２０１２全学年指定
                 If gintSINTYOK <= 0 Then
-                    iDame = MessageBox.Show(mdi2020, "指定時間になりましたので、赤駒の自動振替を中断しました。一覧表示をおこないますか？", "時間割作成", MessageBoxButtons.YesNo)
+                    iDame = MessageBox.Show(Me, "指定時間になりましたので、赤駒の自動振替を中断しました。一覧表示をおこないますか？", "時間割作成", MessageBoxButtons.YesNo)
                 Else
-                    iDame = MessageBox.Show(mdi2020, "指定時間になりましたので、赤駒の自動振替を中断しました。", "時間割作成")
+                    iDame = MessageBox.Show(Me, "指定時間になりましたので、赤駒の自動振替を中断しました。", "時間割作成")
                 End If
         End Select
 
@@ -228,7 +236,7 @@ Partial Public Class mdi2020
 
         ' As in menuSMake_Click, an OK-only message also opens the list.
         If iDame = vbYes Or iDame = vbOK Then
-            frmTenall2.Show()
+            frmTenall2.Instance.Show()
         End If
 
         sfrmPaintALL()
@@ -257,9 +265,9 @@ Partial Public Class mdi2020
         Try
 
 
-            frmLessonA.Show()
-            frmLessonA.BringToFront()
-            frmLessonA.WindowState = FormWindowState.Normal
+            frmLessonA.Instance.Show()
+            frmLessonA.Instance.BringToFront()
+            frmLessonA.Instance.WindowState = FormWindowState.Normal
         Catch exc As Exception
 
         End Try
@@ -270,9 +278,9 @@ Partial Public Class mdi2020
 
         Try
 
-            frmRoomA.Show()
-            frmRoomA.BringToFront()
-            frmRoomA.WindowState = FormWindowState.Normal
+            frmRoomA.Instance.Show()
+            frmRoomA.Instance.BringToFront()
+            frmRoomA.Instance.WindowState = FormWindowState.Normal
         Catch exc As Exception
 
         End Try
@@ -285,9 +293,9 @@ Partial Public Class mdi2020
         Try
 
 
-            frmTeachA.Show()
-            frmTeachA.BringToFront()
-            frmTeachA.WindowState = FormWindowState.Normal
+            frmTeachA.Instance.Show()
+            frmTeachA.Instance.BringToFront()
+            frmTeachA.Instance.WindowState = FormWindowState.Normal
         Catch exc As Exception
 
         End Try
@@ -300,9 +308,9 @@ Partial Public Class mdi2020
         Try
 
 
-            frmTeachA.Show()
-            frmTeachA.BringToFront()
-            frmTeachA.WindowState = FormWindowState.Normal
+            frmTeachA.Instance.Show()
+            frmTeachA.Instance.BringToFront()
+            frmTeachA.Instance.WindowState = FormWindowState.Normal
         Catch exc As Exception
 
         End Try
@@ -335,9 +343,9 @@ Partial Public Class mdi2020
 
         Try
 
-            frmTeachJA.Show()
-            frmTeachJA.BringToFront()
-            frmTeachJA.WindowState = FormWindowState.Normal
+            frmTeachJA.Instance.Show()
+            frmTeachJA.Instance.BringToFront()
+            frmTeachJA.Instance.WindowState = FormWindowState.Normal
         Catch exc As Exception
 
         End Try
@@ -380,7 +388,7 @@ Partial Public Class mdi2020
         fvi = System.Diagnostics.FileVersionInfo.GetVersionInfo(System.Reflection.Assembly.GetExecutingAssembly().Location)
 
         Dim iret As Integer
-        iret = MessageBox.Show(mdi2020, "現在のバージョン　V " & fvi.FileMajorPart & " . " & fvi.FileMinorPart & " . " & fvi.FileBuildPart & " . " & fvi.FilePrivatePart, _
+        iret = MessageBox.Show(Me, "現在のバージョン　V " & fvi.FileMajorPart & " . " & fvi.FileMinorPart & " . " & fvi.FileBuildPart & " . " & fvi.FilePrivatePart, _
                                     "バージョン情報", _
                                     MessageBoxButtons.OK, MessageBoxIcon.Information)
 
@@ -436,21 +444,21 @@ Partial Public Class mdi2020
         '//==== mask check START====2005/10/11 追加 
         '//==== そのコマが提案マスクされている場合 ====//
         If gintMASK.iNM(0, 0) = 1 And gintMASK.iNM(dd, hh) = 1 And dd > 0 And hh > 0 Then
-            MessageBox.Show(mdi2020, "提案マスクが有効なため、提案できません", _
+            MessageBox.Show(Me, "提案マスクが有効なため、提案できません", _
                                 "マスクされています")
             Exit Sub
         End If
 
         '//==== 先生マスクの場合 ====//
         If gintTeachMASK > 0 And Teach(tt).optMASK > 0 Then
-            MessageBox.Show(mdi2020, "先生マスクが有効なため、提案できません", _
+            MessageBox.Show(Me, "先生マスクが有効なため、提案できません", _
                                 "マスクされています")
             Exit Sub
         End If
         ' Checks the first entry at this day and period.
         If fTeachMASKCheck(InTeach2020(tt).DDHH(dd)(hh).IntNKJH_AR(1).intNum, _
                            InTeach2020(tt).DDHH(dd)(hh).IntNKJH_AR(1).intHOPT, 0) Then
-            MessageBox.Show(mdi2020, "先生マスクが有効なため、提案できません", _
+            MessageBox.Show(Me, "先生マスクが有効なため、提案できません", _
                                 "マスクされています")
             Exit Sub
         End If
@@ -458,26 +466,26 @@ Partial Public Class mdi2020
 
         '//==== クラスマスクの場合 ====//
         If gintClassMASK > 0 And Class_Renamed(cc).optMASK > 0 Then
-            MessageBox.Show(mdi2020, "クラスマスクが有効なため、提案できません", _
+            MessageBox.Show(Me, "クラスマスクが有効なため、提案できません", _
                                 "マスクされています")
             Exit Sub
         End If
         If fClassMASKCheck(InClass2020(cc).DDHH(dd)(hh).IntNKJH_AR(1).intNum, _
                            InClass2020(cc).DDHH(dd)(hh).IntNKJH_AR(1).intHOPT, 0) Then
-            MessageBox.Show(mdi2020, "クラスマスクが有効なため、提案できません", _
+            MessageBox.Show(Me, "クラスマスクが有効なため、提案できません", _
                                 "マスクされています")
             Exit Sub
         End If
 
         '//==== 科目マスクの場合 ====//
         If gintLessonMASK > 0 And Lesson(ll).optMASK > 0 Then
-            MessageBox.Show(mdi2020, "科目マスクが有効なため、提案できません", _
+            MessageBox.Show(Me, "科目マスクが有効なため、提案できません", _
                                 "マスクされています")
             Exit Sub
         End If
         If fLessonMASKCheck(InLesson2020(ll).DDHH(dd)(hh).IntNKJH_AR(1).intNum, _
                            InLesson2020(ll).DDHH(dd)(hh).IntNKJH_AR(1).intHOPT, 0) Then
-            MessageBox.Show(mdi2020, "科目マスクが有効なため、提案できません", _
+            MessageBox.Show(Me, "科目マスクが有効なため、提案できません", _
                                 "マスクされています")
             Exit Sub
         End If
@@ -510,7 +518,7 @@ Partial Public Class mdi2020
                     ' A confirmed period stops the loop, but periods already removed earlier in
                     ' the loop stay removed.
                     Case OpeFLG確定, OpeFLG確定CK, OpeFLG確定C, OpeFLG確定K, OpeFLG確定リ, OpeFLG確定リCK, OpeFLG確定リC, OpeFLG確定リK
-                        MessageBox.Show(mdi2020, "確定授業は駒はずしできません。通常授業に変えてから作業して下さい", _
+                        MessageBox.Show(Me, "確定授業は駒はずしできません。通常授業に変えてから作業して下さい", _
                                             "確定授業です", MessageBoxButtons.OKCancel)
                         Exit For
                 End Select
@@ -545,8 +553,8 @@ Partial Public Class mdi2020
 
         ' Pic1 stays disabled while the proposal is set up, and is enabled again at the end or on
         ' cancel.
-        If frmTenall2.Visible AndAlso frmTenall2.Pic1.Visible Then
-            frmTenall2.Pic1.Enabled = False
+        If frmTenall2.Instance.Visible AndAlso frmTenall2.Instance.Pic1.Visible Then
+            frmTenall2.Instance.Pic1.Enabled = False
         End If
 
         Dim cc As Integer
@@ -573,16 +581,16 @@ Partial Public Class mdi2020
         '//==== mask check START====2005/10/11 追加 
         '//==== そのコマが提案マスクされている場合 ====//
         If gintMASK.iNM(0, 0) = 1 And gintMASK.iNM(dd, hh) = 1 And dd > 0 And hh > 0 Then
-            MessageBox.Show(mdi2020, "提案マスクが有効なため、提案できません", _
+            MessageBox.Show(Me, "提案マスクが有効なため、提案できません", _
                                 "マスクされています")
 
             '//==== 先生マスクの場合 ====//
         ElseIf gintTeachMASK > 0 And Teach(tt).optMASK > 0 Then
-            MessageBox.Show(mdi2020, "先生マスクが有効なため、提案できません", _
+            MessageBox.Show(Me, "先生マスクが有効なため、提案できません", _
                                 "マスクされています")
         ElseIf fTeachMASKCheck(InTeach2020(tt).DDHH(dd)(hh).IntNKJH_AR(1).intNum, _
                            InTeach2020(tt).DDHH(dd)(hh).IntNKJH_AR(1).intHOPT, 0) Then
-            MessageBox.Show(mdi2020, "先生マスクが有効なため、提案できません", _
+            MessageBox.Show(Me, "先生マスクが有効なため、提案できません", _
                                 "マスクされています")
 
             '//==== mask check END 2005/10/11 追加
@@ -601,9 +609,9 @@ Partial Public Class mdi2020
                 If F_Bol_LimitDH Then
                     If F_Int_LimitAlwaysViewUI > 0 Then
                         '上限ダイアログがあり。
-                        If FrmRemoveFromThisDH.ShowDialog(mdi2020) = Windows.Forms.DialogResult.Cancel Then
+                        If FrmRemoveFromThisDH.ShowDialog(Me) = Windows.Forms.DialogResult.Cancel Then
                             ' Enabled without the visibility check used at the start and end.
-                            frmTenall2.Pic1.Enabled = True
+                            frmTenall2.Instance.Pic1.Enabled = True
                             Exit Sub
                         End If
                     End If
@@ -620,18 +628,18 @@ Partial Public Class mdi2020
 
                         ' Modeless and owned by this form, so this handler goes on and re-enables
                         ' Pic1 at once.
-                        frmTEIAN.Show(Me)
+                        frmTEIAN.Instance.Show(Me)
 
                     Case OpeFLG確定, OpeFLG確定CK, OpeFLG確定C, OpeFLG確定K, OpeFLG確定リ, OpeFLG確定リCK, OpeFLG確定リC, OpeFLG確定リK
-                        MessageBox.Show(mdi2020, "確定授業は提案できません。通常授業に変えてから作業して下さい", _
+                        MessageBox.Show(Me, "確定授業は提案できません。通常授業に変えてから作業して下さい", _
                                             "確定授業です", MessageBoxButtons.OKCancel)
                 End Select
             End If
         End If
 
 
-        If frmTenall2.Visible AndAlso frmTenall2.Pic1.Visible Then
-            frmTenall2.Pic1.Enabled = True
+        If frmTenall2.Instance.Visible AndAlso frmTenall2.Instance.Pic1.Visible Then
+            frmTenall2.Instance.Pic1.Enabled = True
         End If
     End Sub
 
@@ -670,20 +678,20 @@ Partial Public Class mdi2020
         '//==== mask check START====2005/10/11 追加 
         '//==== そのコマが提案マスクされている場合 ====//
         If gintMASK.iNM(0, 0) = 1 And gintMASK.iNM(dd, hh) = 1 And dd > 0 And hh > 0 Then
-            MessageBox.Show(mdi2020, "提案マスクが有効なため、提案できません", _
+            MessageBox.Show(Me, "提案マスクが有効なため、提案できません", _
                                 "マスクされています")
             Exit Sub
         End If
 
         '//==== 先生マスクの場合 ====//
         If gintTeachMASK > 0 And Teach(tt).optMASK > 0 Then
-            MessageBox.Show(mdi2020, "先生マスクが有効なため、提案できません", _
+            MessageBox.Show(Me, "先生マスクが有効なため、提案できません", _
                                 "マスクされています")
             Exit Sub
         End If
         If fTeachMASKCheck(InTeach2020(tt).DDHH(dd)(hh).IntNKJH_AR(1).intNum, _
                            InTeach2020(tt).DDHH(dd)(hh).IntNKJH_AR(1).intHOPT, 0) Then
-            MessageBox.Show(mdi2020, "先生マスクが有効なため、提案できません", _
+            MessageBox.Show(Me, "先生マスクが有効なため、提案できません", _
                                 "マスクされています")
             Exit Sub
         End If
@@ -708,10 +716,10 @@ Partial Public Class mdi2020
                     TenaDD = TeMigi.sDD
                     TenaHH = TeMigi.sHH
 
-                    frmTEIAN.Show(Me)
+                    frmTEIAN.Instance.Show(Me)
 
                 Case OpeFLG確定, OpeFLG確定CK, OpeFLG確定C, OpeFLG確定K, OpeFLG確定リ, OpeFLG確定リCK, OpeFLG確定リC, OpeFLG確定リK
-                    MessageBox.Show(mdi2020, "確定授業は提案できません。通常授業に変えてから作業して下さい", _
+                    MessageBox.Show(Me, "確定授業は提案できません。通常授業に変えてから作業して下さい", _
                                         "確定授業です", MessageBoxButtons.OKCancel)
             End Select
             ' Repaints right after the modeless form opens, before anything is chosen in it.
@@ -754,8 +762,8 @@ Partial Public Class mdi2020
         If TeMigi.sSJ = 1 Then
 
 
-            frmJyugyo.Show()
-            frmJyugyo.BringToFront()
+            frmJyugyo.Instance.Show()
+            frmJyugyo.Instance.BringToFront()
             ' Lets the form finish showing before its grid is scrolled and selected.
             Application.DoEvents()
 
@@ -764,19 +772,19 @@ Partial Public Class mdi2020
 
 
                 ' Scrolling is skipped when no rows are displayed.
-                If frmJyugyo.grdJyu.DisplayedRowCount(True) > 0 Then
-                    frmJyugyo.grdJyu.FirstDisplayedScrollingRowIndex = TeMigi.sJJ
+                If frmJyugyo.Instance.grdJyu.DisplayedRowCount(True) > 0 Then
+                    frmJyugyo.Instance.grdJyu.FirstDisplayedScrollingRowIndex = TeMigi.sJJ
                 End If
 
-                frmJyugyo.grdJyu.ClearSelection()
-                frmJyugyo.grdJyu.Item(6, TeMigi.sJJ).Selected = True
-                frmJyugyo.grdJyu.ClearSelection()
+                frmJyugyo.Instance.grdJyu.ClearSelection()
+                frmJyugyo.Instance.grdJyu.Item(6, TeMigi.sJJ).Selected = True
+                frmJyugyo.Instance.grdJyu.ClearSelection()
                 ' The column is 6 plus sKnum; for example, sKnum 2 selects column 8. Only this
                 ' selection remains after ClearSelection.
-                frmJyugyo.grdJyu.Item(TeMigi.sKnum + 6, TeMigi.sJJ).Selected = True
+                frmJyugyo.Instance.grdJyu.Item(TeMigi.sKnum + 6, TeMigi.sJJ).Selected = True
 
                 '1.26.1.3 20240810 複数クラス選択時に、最後の要素が選択されないケース対応 ClearSelectionで全消しをしているのでここが処理されないためPaint直後にしてみる
-                Call frmJyugyo.frmJyugyo_Paint((frmJyugyo), True)
+                Call frmJyugyo.Instance.frmJyugyo_Paint((frmJyugyo.Instance), True)
 
             End If
 

@@ -162,7 +162,7 @@ Partial Public Class mdi2020
                     frmTsuika.Instance.SFin = False
                     DGV.PasteData(DGV.COPY_PASTE_MODE)
                     frmTsuika.Instance.SFin = True
-                    frmTsuika.AllComboCheck()
+                    frmTsuika.Instance.AllComboCheck()
                 Else
                     DGV.PasteData(DGV.COPY_PASTE_MODE)
                 End If

@@ -629,7 +629,7 @@ ErrorHandler3:
         KK = 0
         ' The array is rebuilt with one entry per WKPrnTable element; with KK at 0, every entry is
         ' 0.
-        gintHutoSen = Array.ConvertAll(WKPrnTable, Function(e) If(e.pCol = 0, KK, 0))
+        gintHutoSen = Array.ConvertAll(WKPrnTable, Function(e) If(e.iCNT = 0, KK, 0))
         ' This shifts entries from index CountSen down to start at index 1, and the last CountSen
         ' - 1 entries keep their values. For example, length 10 and CountSen 4 move entries 4 to 9
         ' into 1 to 6. CountSen must be between 1 and the length, or Array.Copy throws.

@@ -2,6 +2,7 @@ Option Strict Off
 Option Explicit On
 
 Partial Module prin
+    Private Const CON_DQw As String = """"
 
     Sub prnTeaKekaDispH()
         Dim Xsw As Integer

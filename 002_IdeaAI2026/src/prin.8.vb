@@ -101,7 +101,7 @@ Partial Module prin
 
             'キーを開く
             regkey = Registry.CurrentUser.OpenSubKey(
-                            "Software\VB and VBA Program Settings\ideaai" & 2026.ToString())
+                            "Software\VB and VBA Program Settings\ideaAI2026T")
 
             Try
                 '対象のキーを開く
@@ -155,8 +155,7 @@ Partial Module prin
                 Dim arr As String() = stream.Replace(vbLf, "").Split(vbCr)
 
                 Dim regkey As RegistryKey = Registry.CurrentUser.CreateSubKey(
-                                               "Software\VB and VBA Program Settings\ideaai" &
-                                                2026.ToString())
+                                               "Software\VB and VBA Program Settings\ideaAI2026T")
 
                 Dim intC As Integer = 0
                 Try

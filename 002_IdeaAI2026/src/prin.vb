@@ -92,6 +92,30 @@ Partial Module prin
     Public gintprnRYAKU As Integer
     Public gintprnRYAKUM As Integer
     ''' <summary>
+    ''' Name form for gintprnRYAKU / gintprnRYAKUM: 0 strName, 1 strName1, 2 strName2.
+    ''' </summary>
+    Public Enum prnRyaku
+        Zen = 0
+        Ryaku1 = 1
+        Ryaku2 = 2
+    End Enum
+    ''' <summary>
+    ''' Results of fintLjikanT: 1 counted, 2 not counted, 3 and 4 the same for intSpecialP lessons.
+    ''' </summary>
+    Public Enum ljkn
+        Teach = 1
+        TeachExcept = 2
+        small = 3
+        smallexcept = 4
+    End Enum
+    ''' <summary>
+    ''' Range of weeks prnClsKekaRanA prints: one timetable, so 1 to 1.
+    ''' </summary>
+    Public giKikanTopPage As Integer = 1
+    Public gKikanCount As Integer = 1
+    Public gintDelPageFlg As Integer
+    Public gstrPrnStr As String
+    ''' <summary>
     ''' Chooses the name variant the CSV cell functions write. Only 0, 1 and 2 produce text.
     ''' </summary>
     Public gintCSVRYAKU As Integer
@@ -179,6 +203,7 @@ Partial Module prin
     Public gintLHflg(4) As Integer
     Public gintobiNum(16, 16) As Integer
     Public gstrRDevName As Object
+    Private xv As String
 
     Public GObjTextWriter As TextWriter
     Public GObjTextReader As TextReader

@@ -151,10 +151,10 @@ Partial Module prin2
                                 ' When the first entry's intHOPT is 29 or more, the cell is built
                                 ' by the fstrS form with the subject index and 3; below 29 the
                                 ' fstrJ form is used. All four kinds split the same way.
-                                If InLesson2020(k).DDHH(iDay, iHour).IntNKJH_AR(1).intHOPT < 29 Then
-                                    strJTT = fstrJT(InLesson2020(k).DDHH(iDay, iHour))
+                                If InLesson2020(k).DDHH(iDay)(iHour).IntNKJH_AR(1).intHOPT < 29 Then
+                                    strJTT = fstrJT(InLesson2020(k).DDHH(iDay)(iHour))
                                 Else
-                                    strJTT = fstrST(InLesson2020(k).DDHH(iDay, iHour), k, 3)
+                                    strJTT = fstrST(InLesson2020(k).DDHH(iDay)(iHour), k, 3)
                                 End If
                                 Write(j, strJTT)
                             Next
@@ -169,10 +169,10 @@ Partial Module prin2
                         End If
                         For iDay = 1 To gintDay
                             For iHour = 1 To gintHour
-                                If InLesson2020(k).DDHH(iDay, iHour).IntNKJH_AR(1).intHOPT < 29 Then
-                                    strJTC = fstrJC(InLesson2020(k).DDHH(iDay, iHour))
+                                If InLesson2020(k).DDHH(iDay)(iHour).IntNKJH_AR(1).intHOPT < 29 Then
+                                    strJTC = fstrJC(InLesson2020(k).DDHH(iDay)(iHour))
                                 Else
-                                    strJTC = fstrSC(InLesson2020(k).DDHH(iDay, iHour), k, 3)
+                                    strJTC = fstrSC(InLesson2020(k).DDHH(iDay)(iHour), k, 3)
                                 End If
                                 Write(j, strJTC)
                             Next
@@ -187,10 +187,10 @@ Partial Module prin2
                         End If
                         For iDay = 1 To gintDay
                             For iHour = 1 To gintHour
-                                If InLesson2020(k).DDHH(iDay, iHour).IntNKJH_AR(1).intHOPT < 29 Then
-                                    strJTR = fstrJR(InLesson2020(k).DDHH(iDay, iHour))
+                                If InLesson2020(k).DDHH(iDay)(iHour).IntNKJH_AR(1).intHOPT < 29 Then
+                                    strJTR = fstrJR(InLesson2020(k).DDHH(iDay)(iHour))
                                 Else
-                                    strJTR = fstrSR(InLesson2020(k).DDHH(iDay, iHour), k, 3)
+                                    strJTR = fstrSR(InLesson2020(k).DDHH(iDay)(iHour), k, 3)
                                 End If
                                 Write(j, strJTR)
                             Next
@@ -205,10 +205,10 @@ Partial Module prin2
                         End If
                         For iDay = 1 To gintDay
                             For iHour = 1 To gintHour
-                                If InLesson2020(k).DDHH(iDay, iHour).IntNKJH_AR(1).intHOPT < 29 Then
-                                    strJTJ = fstrJJ(InLesson2020(k).DDHH(iDay, iHour))
+                                If InLesson2020(k).DDHH(iDay)(iHour).IntNKJH_AR(1).intHOPT < 29 Then
+                                    strJTJ = fstrJJ(InLesson2020(k).DDHH(iDay)(iHour))
                                 Else
-                                    strJTJ = fstrSS(InLesson2020(k).DDHH(iDay, iHour), k, 3, True)
+                                    strJTJ = fstrSS(InLesson2020(k).DDHH(iDay)(iHour), k, 3, True)
                                 End If
                                 Write(j, strJTJ)
                             Next
@@ -342,10 +342,10 @@ prnLsnKekaRanF_err:
                             For jj = 1 To WKintPrnOptLesson(0).iNum
                                 k = WKintPrnOptLesson(jj).iNum
                                 ' Same intHOPT split at 29 as in the subject layout.
-                                If InLesson2020(k).DDHH(iLay, iihh).IntNKJH_AR(1).intHOPT < 29 Then
-                                    strJTT = fstrJT(InLesson2020(k).DDHH(iLay, iihh))
+                                If InLesson2020(k).DDHH(iLay)(iihh).IntNKJH_AR(1).intHOPT < 29 Then
+                                    strJTT = fstrJT(InLesson2020(k).DDHH(iLay)(iihh))
                                 Else
-                                    strJTT = fstrST(InLesson2020(k).DDHH(iLay, iihh), k, 3)
+                                    strJTT = fstrST(InLesson2020(k).DDHH(iLay)(iihh), k, 3)
                                 End If
                                 Write(j, strJTT)
                             Next
@@ -373,10 +373,10 @@ prnLsnKekaRanF_err:
                         If WKintPrnOptLesson(0).iNum > 0 Then
                             For jj = 1 To WKintPrnOptLesson(0).iNum
                                 k = WKintPrnOptLesson(jj).iNum
-                                If InLesson2020(k).DDHH(iLay, iihh).IntNKJH_AR(1).intHOPT < 29 Then
-                                    strJTC = fstrJC(InLesson2020(k).DDHH(iLay, iihh))
+                                If InLesson2020(k).DDHH(iLay)(iihh).IntNKJH_AR(1).intHOPT < 29 Then
+                                    strJTC = fstrJC(InLesson2020(k).DDHH(iLay)(iihh))
                                 Else
-                                    strJTC = fstrSC(InLesson2020(k).DDHH(iLay, iihh), k, 3)
+                                    strJTC = fstrSC(InLesson2020(k).DDHH(iLay)(iihh), k, 3)
                                 End If
                                 Write(j, strJTC)
                             Next
@@ -404,10 +404,10 @@ prnLsnKekaRanF_err:
                         If WKintPrnOptLesson(0).iNum > 0 Then
                             For jj = 1 To WKintPrnOptLesson(0).iNum
                                 k = WKintPrnOptLesson(jj).iNum
-                                If InLesson2020(k).DDHH(iLay, iihh).IntNKJH_AR(1).intHOPT < 29 Then
-                                    strJTR = fstrJR(InLesson2020(k).DDHH(iLay, iihh))
+                                If InLesson2020(k).DDHH(iLay)(iihh).IntNKJH_AR(1).intHOPT < 29 Then
+                                    strJTR = fstrJR(InLesson2020(k).DDHH(iLay)(iihh))
                                 Else
-                                    strJTR = fstrSR(InLesson2020(k).DDHH(iLay, iihh), k, 3)
+                                    strJTR = fstrSR(InLesson2020(k).DDHH(iLay)(iihh), k, 3)
                                 End If
                                 Write(j, strJTR)
                             Next
@@ -435,10 +435,10 @@ prnLsnKekaRanF_err:
                         If WKintPrnOptLesson(0).iNum > 0 Then
                             For jj = 1 To WKintPrnOptLesson(0).iNum
                                 k = WKintPrnOptLesson(jj).iNum
-                                If InLesson2020(k).DDHH(iLay, iihh).IntNKJH_AR(1).intHOPT < 29 Then
-                                    strJTJ = fstrJJ(InLesson2020(k).DDHH(iLay, iihh))
+                                If InLesson2020(k).DDHH(iLay)(iihh).IntNKJH_AR(1).intHOPT < 29 Then
+                                    strJTJ = fstrJJ(InLesson2020(k).DDHH(iLay)(iihh))
                                 Else
-                                    strJTJ = fstrSS(InLesson2020(k).DDHH(iLay, iihh), k, 3, True)
+                                    strJTJ = fstrSS(InLesson2020(k).DDHH(iLay)(iihh), k, 3, True)
                                 End If
                                 Write(j, strJTJ)
                             Next

@@ -278,15 +278,15 @@ Partial Module prin2
                                                 Graph.DrawString(fstrMoji(Sentaku(jugyo).strName2, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
                                         End Select
                                     Else
-                                        Call prnLColorSet(Graph, JUGYO(jugyo).CRLT(0).intL)
+                                        Call prnLColorSet(Graph, Define.JUGYO(jugyo).CRLT(0).intL)
 
                                         Select Case gintprnRYAKU
                                             Case 0
-                                                Graph.DrawString(fstrMoji(Lesson(JUGYO(jugyo).CRLT(0).intL).strName, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
+                                                Graph.DrawString(fstrMoji(Lesson(Define.JUGYO(jugyo).CRLT(0).intL).strName, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
                                             Case 1
-                                                Graph.DrawString(fstrMoji(Lesson(JUGYO(jugyo).CRLT(0).intL).strName1, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
+                                                Graph.DrawString(fstrMoji(Lesson(Define.JUGYO(jugyo).CRLT(0).intL).strName1, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
                                             Case 2
-                                                Graph.DrawString(fstrMoji(Lesson(JUGYO(jugyo).CRLT(0).intL).strName2, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
+                                                Graph.DrawString(fstrMoji(Lesson(Define.JUGYO(jugyo).CRLT(0).intL).strName2, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
                                         End Select
                                     End If
 
@@ -320,14 +320,14 @@ Partial Module prin2
                                         Next
 
                                     Else
-                                        Call prnTColorSet(Graph, JUGYO(jugyo).CRLT(0).intT)
+                                        Call prnTColorSet(Graph, Define.JUGYO(jugyo).CRLT(0).intT)
                                         Select Case gintprnRYAKU
                                             Case 0
-                                                Graph.DrawString(fstrMoji(Teach(JUGYO(jugyo).CRLT(0).intT).strName, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
+                                                Graph.DrawString(fstrMoji(Teach(Define.JUGYO(jugyo).CRLT(0).intT).strName, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
                                             Case 1
-                                                Graph.DrawString(fstrMoji(Teach(JUGYO(jugyo).CRLT(0).intT).strName1, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
+                                                Graph.DrawString(fstrMoji(Teach(Define.JUGYO(jugyo).CRLT(0).intT).strName1, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
                                             Case 2
-                                                Graph.DrawString(fstrMoji(Teach(JUGYO(jugyo).CRLT(0).intT).strName2, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
+                                                Graph.DrawString(fstrMoji(Teach(Define.JUGYO(jugyo).CRLT(0).intT).strName2, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
                                         End Select
                                     End If
                                 End If
@@ -357,14 +357,14 @@ Partial Module prin2
                                             End If
                                         Next
                                     Else
-                                        Call prnRColorSet(Graph, JUGYO(jugyo).CRLT(0).intR)
+                                        Call prnRColorSet(Graph, Define.JUGYO(jugyo).CRLT(0).intR)
                                         Select Case gintprnRYAKU
                                             Case 0
-                                                Graph.DrawString(fstrMoji(Room(JUGYO(jugyo).CRLT(0).intR).strName, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
+                                                Graph.DrawString(fstrMoji(Room(Define.JUGYO(jugyo).CRLT(0).intR).strName, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
                                             Case 1
-                                                Graph.DrawString(fstrMoji(Room(JUGYO(jugyo).CRLT(0).intR).strName1, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
+                                                Graph.DrawString(fstrMoji(Room(Define.JUGYO(jugyo).CRLT(0).intR).strName1, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
                                             Case 2
-                                                Graph.DrawString(fstrMoji(Room(JUGYO(jugyo).CRLT(0).intR).strName2, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
+                                                Graph.DrawString(fstrMoji(Room(Define.JUGYO(jugyo).CRLT(0).intR).strName2, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
                                         End Select
                                     End If
                                 End If
@@ -383,8 +383,8 @@ Partial Module prin2
                                             End If
                                         Next
                                     Else
-                                        Call prnJColorSet(Graph, JUGYO(jugyo).CRLT(0).intC, JUGYO(jugyo).CRLT(0).intR, JUGYO(jugyo).CRLT(0).intL, JUGYO(jugyo).CRLT(0).intT)
-                                        Graph.DrawString(fstrMoji(JUGYO(jugyo).strName, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
+                                        Call prnJColorSet(Graph, Define.JUGYO(jugyo).CRLT(0).intC, Define.JUGYO(jugyo).CRLT(0).intR, Define.JUGYO(jugyo).CRLT(0).intL, Define.JUGYO(jugyo).CRLT(0).intT)
+                                        Graph.DrawString(fstrMoji(Define.JUGYO(jugyo).strName, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
                                     End If
                                 End If
                             Next
@@ -587,14 +587,14 @@ Partial Module prin2
                                                 Graph.DrawString(fstrMoji(Sentaku(jugyo).strName2, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
                                         End Select
                                     Else
-                                        Call prnLColorSet(Graph, JUGYO(jugyo).CRLT(0).intL)
+                                        Call prnLColorSet(Graph, Define.JUGYO(jugyo).CRLT(0).intL)
                                         Select Case gintprnRYAKU
                                             Case 0
-                                                Graph.DrawString(fstrMoji(Lesson(JUGYO(jugyo).CRLT(0).intL).strName, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
+                                                Graph.DrawString(fstrMoji(Lesson(Define.JUGYO(jugyo).CRLT(0).intL).strName, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
                                             Case 1
-                                                Graph.DrawString(fstrMoji(Lesson(JUGYO(jugyo).CRLT(0).intL).strName1, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
+                                                Graph.DrawString(fstrMoji(Lesson(Define.JUGYO(jugyo).CRLT(0).intL).strName1, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
                                             Case 2
-                                                Graph.DrawString(fstrMoji(Lesson(JUGYO(jugyo).CRLT(0).intL).strName2, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
+                                                Graph.DrawString(fstrMoji(Lesson(Define.JUGYO(jugyo).CRLT(0).intL).strName2, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
                                         End Select
                                     End If
 
@@ -628,14 +628,14 @@ Partial Module prin2
                                         Next
 
                                     Else
-                                        Call prnCColorSet(Graph, JUGYO(jugyo).CRLT(0).intC)
+                                        Call prnCColorSet(Graph, Define.JUGYO(jugyo).CRLT(0).intC)
                                         Select Case gintprnRYAKU
                                             Case 0
-                                                Graph.DrawString(fstrMoji(Class_Renamed(JUGYO(jugyo).CRLT(0).intC).strName, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
+                                                Graph.DrawString(fstrMoji(Class_Renamed(Define.JUGYO(jugyo).CRLT(0).intC).strName, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
                                             Case 1
-                                                Graph.DrawString(fstrMoji(Class_Renamed(JUGYO(jugyo).CRLT(0).intC).strName1, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
+                                                Graph.DrawString(fstrMoji(Class_Renamed(Define.JUGYO(jugyo).CRLT(0).intC).strName1, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
                                             Case 2
-                                                Graph.DrawString(fstrMoji(Class_Renamed(JUGYO(jugyo).CRLT(0).intC).strName2, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
+                                                Graph.DrawString(fstrMoji(Class_Renamed(Define.JUGYO(jugyo).CRLT(0).intC).strName2, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
                                         End Select
                                     End If
                                 End If
@@ -666,14 +666,14 @@ Partial Module prin2
                                             End If
                                         Next
                                     Else
-                                        Call prnRColorSet(Graph, JUGYO(jugyo).CRLT(0).intR)
+                                        Call prnRColorSet(Graph, Define.JUGYO(jugyo).CRLT(0).intR)
                                         Select Case gintprnRYAKU
                                             Case 0
-                                                Graph.DrawString(fstrMoji(Room(JUGYO(jugyo).CRLT(0).intR).strName, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
+                                                Graph.DrawString(fstrMoji(Room(Define.JUGYO(jugyo).CRLT(0).intR).strName, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
                                             Case 1
-                                                Graph.DrawString(fstrMoji(Room(JUGYO(jugyo).CRLT(0).intR).strName1, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
+                                                Graph.DrawString(fstrMoji(Room(Define.JUGYO(jugyo).CRLT(0).intR).strName1, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
                                             Case 2
-                                                Graph.DrawString(fstrMoji(Room(JUGYO(jugyo).CRLT(0).intR).strName2, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
+                                                Graph.DrawString(fstrMoji(Room(Define.JUGYO(jugyo).CRLT(0).intR).strName2, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
                                         End Select
                                     End If
                                 End If
@@ -691,7 +691,7 @@ Partial Module prin2
                                             End If
                                         Next
                                     Else
-                                        Graph.DrawString(fstrMoji(JUGYO(jugyo).strName, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
+                                        Graph.DrawString(fstrMoji(Define.JUGYO(jugyo).strName, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
                                     End If
 
                                 End If

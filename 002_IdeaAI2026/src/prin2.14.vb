@@ -293,7 +293,7 @@ Partial Module prin2
                                 End If
                             Next Jt2
                             'PFont.Bold Italic ↓
-                            PFont = New Font(PFont.FontFamily, PFont.SizeInPoints, Math.Abs(1 And gstrRFontBold) Or Math.Abs(2 And gstrRFontItalic))
+                            PFont = New Font(PFont.FontFamily, PFont.SizeInPoints, CType(Math.Abs(1 And gstrRFontBold) Or Math.Abs(2 And gstrRFontItalic), FontStyle))
                             If gintPrintNaname = 0 Then  'IIdea7（年）
                                 ' A diagonal is drawn corner to corner across this period's cell
                                 ' in the row block when the class's iNM value is 0 or above 89.
@@ -488,7 +488,7 @@ Partial Module prin2
                                 End If
                             Next JK
                             'PFont.Bold Italic ↓
-                            PFont = New Font(PFont.FontFamily, PFont.SizeInPoints, Math.Abs(1 And gstrRFontBold) Or Math.Abs(2 And gstrRFontItalic))
+                            PFont = New Font(PFont.FontFamily, PFont.SizeInPoints, CType(Math.Abs(1 And gstrRFontBold) Or Math.Abs(2 And gstrRFontItalic), FontStyle))
                             If gintPrintNaname = 0 Then  'IIdea7（年）
                                 ' The same diagonal rule is applied using the teacher's iNM value
                                 ' for this day and period.

@@ -365,7 +365,7 @@ Partial Module prin2
                             Next n
                             ' The bold and italic style is rebuilt from the saved settings after
                             ' FontBI changed it for this cell; the current size is kept.
-                            PFont = New System.Drawing.Font(PFont.FontFamily, PFont.SizeInPoints, Math.Abs(FontStyle.Bold And CInt(gstrRFontBold)) Or Math.Abs(FontStyle.Italic And CInt(gstrRFontItalic))) '元に戻して。
+                            PFont = New System.Drawing.Font(PFont.FontFamily, PFont.SizeInPoints, CType(Math.Abs(FontStyle.Bold And CInt(gstrRFontBold)) Or Math.Abs(FontStyle.Italic And CInt(gstrRFontItalic)), FontStyle)) '元に戻して。
 
                             ' A diagonal is drawn from the cell's top-left to its bottom-right
                             ' corner when iNM is 0 or is 90 and over, but only while
@@ -658,7 +658,7 @@ Partial Module prin2
                                     End If
                                 End If
                             Next i
-                            PFont = New System.Drawing.Font(PFont.FontFamily, PFont.SizeInPoints, Math.Abs(FontStyle.Bold And CInt(gstrRFontBold)) Or Math.Abs(FontStyle.Italic And CInt(gstrRFontItalic)))
+                            PFont = New System.Drawing.Font(PFont.FontFamily, PFont.SizeInPoints, CType(Math.Abs(FontStyle.Bold And CInt(gstrRFontBold)) Or Math.Abs(FontStyle.Italic And CInt(gstrRFontItalic)), FontStyle))
                             If gintPrintNaname = 0 Then
                                 If Teach(k).iOPT.iNM(intMaxhanni, y) = 0 Or Teach(k).iOPT.iNM(intMaxhanni, y) >= 90 Then
                                     g.DrawLine(PPen, (gintzahyoX * gintLetters + 2) * x + kaishiSNG.Width, (k1 - 1) * (gintzahyoY * intHMax + 2) * gintHour + (gintzahyoY * intHMax + 2) * y + gintzahyoY * 2 + kaishiSNG.Height, (gintzahyoX * gintLetters + 2) * (x + 1) + kaishiSNG.Width, (k1 - 1) * (gintzahyoY * intHMax + 2) * gintHour + (gintzahyoY * intHMax + 2) * (y + 1) + gintzahyoY * 2 + kaishiSNG.Height)

@@ -60,7 +60,7 @@ Partial Module prin2
         ' Shrinks the font to 80% per pass until the estimated title width fits in 80% of the page
         ' width. The size saved at gBakFontSize is restored after the page number is drawn.
         Do While PFont.Size * (Len(gstrTitles) + 12) * 1 > PPEV.PageBounds.Width * 0.8
-            PFont = New Font(PFont.FontFamily, PFont.Size * 0.8, PFont.Style)        'Add Start 21/10/04
+            PFont = New Font(PFont.FontFamily, CSng(PFont.Size * 0.8), PFont.Style)        'Add Start 21/10/04
         Loop
         gHEADFontSize = PFont.Size
 

@@ -5,6 +5,8 @@ Imports VB = Microsoft.VisualBasic
 Imports System.Drawing.Printing
 Partial Module prin2
     Private NewP As Boolean
+    Private ya As Integer
+    Private yb As Integer
 
     ''' <summary>
     ''' Works out how many tables go across and down the sheet and the cell size and font size to

@@ -366,9 +366,9 @@ prnLsnKekaRanFA_Err:
         If gintIttePrintFLG > 0 And ItteVFLG > 0 Then
             ' FontStyle.Regular is 0, so Or-ing it with Bold or Italic leaves that style
             ' unchanged.
-            PFont = New System.Drawing.Font(PFont.FontFamily, PFont.SizeInPoints, IIf(gstrRFontBold = True, FontStyle.Regular, FontStyle.Bold) Or IIf(gstrRFontItalic = True, FontStyle.Regular, FontStyle.Italic))
+            PFont = New System.Drawing.Font(PFont.FontFamily, PFont.SizeInPoints, CType(IIf(gstrRFontBold = True, FontStyle.Regular, FontStyle.Bold) Or IIf(gstrRFontItalic = True, FontStyle.Regular, FontStyle.Italic), FontStyle))
         Else
-            PFont = New System.Drawing.Font(PFont.FontFamily, PFont.SizeInPoints, IIf(gstrRFontBold = True, FontStyle.Bold, FontStyle.Regular) Or IIf(gstrRFontItalic = True, FontStyle.Italic, FontStyle.Regular))
+            PFont = New System.Drawing.Font(PFont.FontFamily, PFont.SizeInPoints, CType(IIf(gstrRFontBold = True, FontStyle.Bold, FontStyle.Regular) Or IIf(gstrRFontItalic = True, FontStyle.Italic, FontStyle.Regular), FontStyle))
         End If
 
     End Sub

@@ -219,7 +219,7 @@ Partial Module prin2
                         Wyobi = sItteModosiTZN(giKikanTopPage, w_kiikan_tb, 0, dienbr, wITTE, J, False)
 
                         Call FontBI(CShort(Wyobi))
-                        gstrPrnStr = WKPrnStr3(Weki.KakuFLG)
+                        gstrPrnStr = Weki.KakuFLG
                         '線表示
                         For Wko = 1 To wsては
                             If gintCPflg(1) = Wko Then
@@ -287,7 +287,7 @@ Partial Module prin2
                         Next Wko
                         ' Resets the style to the configured bold and italic before the next
                         ' cell.
-                        prin.PFont = New Font(prin.PFont.FontFamily, prin.PFont.SizeInPoints, (gstrRFontBold And FontStyle.Bold) Or (gstrRFontItalic And FontStyle.Italic))
+                        prin.PFont = New Font(prin.PFont.FontFamily, prin.PFont.SizeInPoints, CType((gstrRFontBold And FontStyle.Bold) Or (gstrRFontItalic And FontStyle.Italic), FontStyle))
                         '罫線表示
 
                         If gintPrintNaname = 0 Then

@@ -309,7 +309,7 @@ Partial Module prin2
                         Next
                         ' The style is reset to the configured bold and italic after each period,
                         ' so whatever FontBI set does not carry over.
-                        PFont = New Font(PFont.FontFamily, PFont.SizeInPoints, IIf(gstrRFontBold = True, FontStyle.Bold, 0) Or IIf(gstrRFontItalic = True, FontStyle.Italic, 0))
+                        PFont = New Font(PFont.FontFamily, PFont.SizeInPoints, CType(IIf(gstrRFontBold = True, FontStyle.Bold, 0) Or IIf(gstrRFontItalic = True, FontStyle.Italic, 0), FontStyle))
 
                         If gintPrintNaname = 0 Then
                             '休講の場合

@@ -390,7 +390,7 @@ Partial Module prin2
                         Next
                         ' This rebuilds the font from the saved bold and italic settings, dropping
                         ' any style FontBI set for this cell.
-                        PFont = New Font(PFont.FontFamily, PFont.SizeInPoints, Math.Abs(FontStyle.Bold And CInt(gstrRFontBold)) Or Math.Abs(FontStyle.Italic And CInt(gstrRFontItalic)))
+                        PFont = New Font(PFont.FontFamily, PFont.SizeInPoints, CType(Math.Abs(FontStyle.Bold And CInt(gstrRFontBold)) Or Math.Abs(FontStyle.Italic And CInt(gstrRFontItalic)), FontStyle))
 
                     Next
                 Next

@@ -357,7 +357,7 @@ Partial Friend Module prin2
                             Next
                             ' Resets bold and italic to the report settings after FontBI changed
                             ' them for this cell.
-                            PFont = New Font(PFont.FontFamily, PFont.SizeInPoints, Math.Abs(FontStyle.Bold And gstrRFontBold) Or Math.Abs(FontStyle.Italic And gstrRFontItalic))
+                            PFont = New Font(PFont.FontFamily, PFont.SizeInPoints, CType(Math.Abs(FontStyle.Bold And gstrRFontBold) Or Math.Abs(FontStyle.Italic And gstrRFontItalic), FontStyle))
                         Next
                     Next
                 Next

@@ -4,6 +4,7 @@ Imports Microsoft.VisualBasic.Devices
 Imports Microsoft.Win32
 
 Public Class PrnPICS
+    Private Delegate Sub DBeginInvoke()
 
 #Region "定数等"
     Private WKintNarabiD() As Integer

@@ -25,15 +25,15 @@ Partial Module AI2020
 
     '兼担充足ＳＴＫ          2019/12/06
 
-    Private CountOfYohbi As Dictionary(Of Integer, Dictionary(Of tblJIKAN, Integer))
+    Private CountOfYohbi As New Dictionary(Of Integer, Dictionary(Of tblJIKAN, Integer))
 
 
 
 
 
 
-    Friend DicTopOfYohbi As Dictionary(Of Integer, Dictionary(Of tblJIKAN, Integer))
-    Friend DicTopOfAllYohbi As Dictionary(Of tblJIKAN, Integer)
+    Friend DicTopOfYohbi As New Dictionary(Of Integer, Dictionary(Of tblJIKAN, Integer))
+    Friend DicTopOfAllYohbi As New Dictionary(Of tblJIKAN, Integer)
 
     Friend BolLearnSaved As Boolean
 
@@ -46,33 +46,8 @@ Partial Module AI2020
     Friend Function AlwaysThis(Shitei As Short) As Boolean
         Try
             Dim NKRate As Short = 0
-            Array.ForEach(NOKORI, Sub(iNK)
-                                      Dim Result = InClass2020(iNK.Class_NUM).DDHH(iNK.DD)(iNK.HH)
-                                      With Result
-                                          'IntNumZeroは０でないときに順番などを表す変数
-                                          If .StrGrade <> iNK.Grade_TEXT Then Return
-                                          ' Only entries whose grade matches the cell's StrGrade
-                                          ' add to the total. The check above returns before both
-                                          ' the sum and the status loop.
-                                          NKRate = NKRate + .IntNum
-                                          If iNK.LstTS Is Nothing Then Return
-                                          '.GTK instead of .BLD
-                                          For Each iTS In iNK.LstTS
-                                              ' Once the cell carries a nonzero IntNumZero, none
-                                              ' of the remaining teacher entries can change its
-                                              ' status.
-                                              If .IntNumZero <> 0 Then Exit For
-                                              If iTS.GTK IsNot Nothing Then Continue For
-                                              If iTS.KSK.TeiU Is Nothing AndAlso iTS.KYS.TeiU Is Nothing Then Continue For
-                                              If Not (PRI(Shitei)).Keys.Contains(iTS.KSK.TeiU.STE_BeforeExceptionalTrans) Then
-                                                  Continue For
-                                              Else
-                                                  '.StatKigouのStatusを変えたいけど．．． -> TNifを参照しているので変えたらもとに戻っている
-                                                  .StatKigou = STATUS_YKREQ_toInt
-                                              End If
-                                          Next iTS
-                                      End With
-                                  End Sub)
+            ' 残り駒の数（NOKORI(0).intNumに件数、1から各駒）
+            NKRate = CShort(NOKORI(0).intNum)
             'ガイダンスを学習結果に反映
             If GintLearnedSave = 1 AndAlso
                 (LearnedNKRate > NKRate OrElse LearnedNKRate = 0 OrElse NKRate = 0) Then

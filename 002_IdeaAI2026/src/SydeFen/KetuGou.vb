@@ -8,6 +8,7 @@ Partial Module ketugou
 	
 	''ブロックステイタスを全てインデックスに置き換えてファイル保存する
     Public Function funBunIdexFile(ByRef FileName As String, Optional ByVal Backup As Boolean = False) As Integer
+        Static iv As Boolean
         funBunIdexFile = 1
 
         ' The guard stops a second call from writing while a save is running. That call gets 1
@@ -36,6 +37,7 @@ Partial Module ketugou
         FileNum = FreeFile()
 
         Dim sw As StreamWriter = New StreamWriter(FileName, False, Encoding.GetEncoding("shift_jis"))
+        sw.NewLine = vbCrLf '読み込み側は CRLF で行を分ける
 
         sw.WriteLine("2021," & Define.GintFileState)
         sw.WriteLine("")
@@ -289,6 +291,7 @@ ErrorHandler:
                     gstrDataPathName = Path.GetDirectoryName(FileName) & "\"
                     FileName = Path.Combine(gstrDataPathName, gstrDataFileName)
                     sw = New StreamWriter(FileName, False, Encoding.GetEncoding("shift_jis"))
+                    sw.NewLine = vbCrLf
                     ' Resume Next carries on after the statement that raised. When that was
                     ' opening the writer, the whole file is written from the first header line
                     ' through the new writer.

@@ -21,6 +21,27 @@ Module TENAOSINEXT
 
     Friend IsISTKTry As Boolean = False
     ''' <summary>
+    ''' Set by pop1HuriSeigen: the proposal may not stay at its own slot (F_Int_LimitDHType 1) or day.
+    ''' F_CRLT_LimitDHCRLT holds which of class, room, subject and teacher the displaced lessons must share.
+    ''' </summary>
+    Friend F_Bol_LimitDH As Boolean
+    Friend F_CRLT_LimitDHCRLT As Define2.tblCRLT
+    ''' <summary>True while a learning round of MenuLearnClick places lessons.</summary>
+    Friend F_Bol_KomaireMode As Boolean
+    ''' <summary>
+    ''' Free and Selection are INMSet.RType values: Selection (0) is a start the lesson can take now,
+    ''' Free (-1) a blocked start that only displacing other lessons could open. Lunch, H3 and
+    ''' NotReplaceSpecial are the ToIntegerAI codes of a start held by a regular lesson of the class
+    ''' (20) or of the teacher (22), or by an elective lesson (27); modes 2 and 5 push those out.
+    ''' </summary>
+    Friend Enum enuINMSetRType As Short
+        Free = -1
+        Selection = 0
+        Lunch = 20
+        H3 = 22
+        NotReplaceSpecial = 27
+    End Enum
+    ''' <summary>
     ''' Clears the day and hour of every placement no mask holds. intsentaku covers Sentaku and
     ''' intjyugyo covers JUGYO, while Three limits JUGYO clearing to intHOPT 10. Any exception ends
     ''' the clearing where it is, leaving earlier entries cleared.
@@ -136,7 +157,7 @@ Module TENAOSINEXT
         bolBUBUNKAIHI = True
         ' Cancel leaves only when gintLIMIT is 0; otherwise learning still starts.
         If frmLearnGo.ShowDialog(mdi2020) = System.Windows.Forms.DialogResult.Cancel Then
-            frmTenall2.TimerP = False
+            frmTenall2.Instance.TimerP = False
 
             If gintLIMIT = 0 Then
                 Exit Sub
@@ -191,14 +212,14 @@ Module TENAOSINEXT
 
 
         If gintSINTYOK > 0 Then
-            frmTenall2.Show()
+            frmTenall2.Instance.Show()
             If gintSINTYOK = 1 Then
-                frmTenall2.Option1(1).Checked = True
+                frmTenall2.Instance.Option1(1).Checked = True
 
             Else
-                frmTenall2.Option1(0).Checked = True
+                frmTenall2.Instance.Option1(0).Checked = True
             End If
-            frmTenall2.Timer1.Enabled = True
+            frmTenall2.Instance.Timer1.Enabled = True
         End If
         fmLOG.BringToFront()
         frmMsg.BringToFront()
@@ -264,7 +285,7 @@ GintOptLearnType = 1 OrElse GintOptLearnType = 2 OrElse GintOptLearnType = 3, Gi
                 gintShiteFLG = 0
                 Call TENAOSI.TenaTBLMake()
                 gintCHUDAN = 0
-                frmTenall2.TimerP = False
+                frmTenall2.Instance.TimerP = False
                 loopCNT = fTuduki2020(0, GintOptLearnType = 1, bolBUBUNKAIHI)
 
                 sJSSETALL(True)
@@ -293,8 +314,8 @@ GintOptLearnType = 1 OrElse GintOptLearnType = 2 OrElse GintOptLearnType = 3, Gi
         ' gintCHUDAN 1 makes STeianGoNext2 return at once. It is cleared to 0 after the message
         ' box.
         gintCHUDAN = 1
-        If frmTenall2.Timer1.Enabled = True Then
-            frmTenall2.Timer1.Enabled = False
+        If frmTenall2.Instance.Timer1.Enabled = True Then
+            frmTenall2.Instance.Timer1.Enabled = False
         End If
 
         If frmMsg.Timer2.Enabled = False Then
@@ -303,7 +324,7 @@ GintOptLearnType = 1 OrElse GintOptLearnType = 2 OrElse GintOptLearnType = 3, Gi
             gTimeUp = 0
         End If
         sJSSETALL(False)
-        frmTenall2.Timer1.Enabled = True
+        frmTenall2.Instance.Timer1.Enabled = True
         frmMsg.Close()
         Call sfrmPaintALL()
         Call subEnabledAll(True)
@@ -332,7 +353,7 @@ GintOptLearnType = 1 OrElse GintOptLearnType = 2 OrElse GintOptLearnType = 3, Gi
         End If
 
         Try
-            mdi2020.MainMenuStrip.Enabled = True
+            mdi2020.Instance.MainMenuStrip.Enabled = True
             If GintLearnedSave > 0 Then
 
                 If System.IO.File.Exists(LearnedSavePath) Then

@@ -813,7 +813,7 @@ NextLoop9:
 
 				' Saves the next unused band number so the following slide continues the rotation.
 				gintObiStart = ObiNum
-				Call SaveSetting("zenbeTo", "OBI", "Start", CStr(gintObiStart))
+				Call SaveSetting("ideaAI2026T", "OBI", "Start", CStr(gintObiStart))
 
             Case 2, 7
                 Exit Sub

@@ -40,7 +40,7 @@ Partial Public Class frmTenav2
         ' caption.
         For m = 1 To 4
             sAA = Trim(m)
-            gstrItiranSetteiv2(m) = GetSetting("zenbeTo", "v2SIZE" & sAA, "SetteiName", "")
+            gstrItiranSetteiv2(m) = GetSetting("ideaAI2026T", "v2SIZE" & sAA, "SetteiName", "")
             If gstrItiranSetteiv2(m) <> "" Then
                 Option2(m).Text = gstrItiranSetteiv2(m)
                 ' True is -1 here, so the size drops by 1 for each threshold passed, and the >5
@@ -50,22 +50,22 @@ Partial Public Class frmTenav2
             End If
         Next m
 
-        iSizeSEL = GetSetting("zenbeTo", "v2SIZE", "iSizeSEL", 1)
+        iSizeSEL = GetSetting("ideaAI2026T", "v2SIZE", "iSizeSEL", 1)
         Option2(iSizeSEL).Enabled = False
         Option2(iSizeSEL).Checked = True
         Option2(iSizeSEL).Enabled = True
         ' sAA selects the slot for every per-slot key below. ATOP and ALEFT are shared by all
         ' slots, and the font ratio uses the "SIZE" prefix.
         sAA = Trim(iSizeSEL)
-        iYOKOFLG = GetSetting("zenbeTo", "v2SIZE" & sAA, "iYokoFLG", 0)
-        BSFLG = GetSetting("zenbeTo", "v2SIZE" & sAA, "BSFLG", True)
-        YMAX = GetSetting("zenbeTo", "v2SIZE" & sAA, "YMAX", 8)
+        iYOKOFLG = GetSetting("ideaAI2026T", "v2SIZE" & sAA, "iYokoFLG", 0)
+        BSFLG = GetSetting("ideaAI2026T", "v2SIZE" & sAA, "BSFLG", True)
+        YMAX = GetSetting("ideaAI2026T", "v2SIZE" & sAA, "YMAX", 8)
         If YMAX <= 0 Then YMAX = 8
-        XMAX = GetSetting("zenbeTo", "v2SIZE" & sAA, "XMAX", 12)
+        XMAX = GetSetting("ideaAI2026T", "v2SIZE" & sAA, "XMAX", 12)
         If XMAX <= 0 Then XMAX = 12
-        Hiritu = GetSetting("zenbeTo", "v2SIZE" & sAA, "Hiritu", 4)
+        Hiritu = GetSetting("ideaAI2026T", "v2SIZE" & sAA, "Hiritu", 4)
         If Hiritu <= 0 Then Hiritu = 8
-        gintFontRatiov2 = GetSetting("zenbeTo", "SIZE" & sAA, "FontRatiov2", 10)
+        gintFontRatiov2 = GetSetting("ideaAI2026T", "SIZE" & sAA, "FontRatiov2", 10)
         If gintFontRatiov2 = 12 Or gintFontRatiov2 = 10 Or gintFontRatiov2 = 7 Then
             Option4(gintFontRatiov2).Checked = True
         End If
@@ -73,15 +73,15 @@ Partial Public Class frmTenav2
         ' Sizes and positions are stored in twips, 15 per pixel, and multiplied back by 15 when
         ' saved. 7830 becomes 522 pixels. Abs keeps a negative stored value from giving a negative
         ' size.
-        Me.Height = 0.06666666666666667 * Math.Abs(CDbl(GetSetting("zenbeTo", "v2SIZE" & sAA, "TenaHei", 7830)))
-        Me.Width = 0.06666666666666667 * Math.Abs(CDbl(GetSetting("zenbeTo", "v2SIZE" & sAA, "Tenawid", 14820)))
-        Me.Top = 0.06666666666666667 * Math.Abs(CDbl(GetSetting("zenbeTo", "v2SIZE", "ATOP", 240)))
-        Me.Left = 0.06666666666666667 * Math.Abs(CDbl(GetSetting("zenbeTo", "v2SIZE", "ALEFT", 240)))
+        Me.Height = 0.06666666666666667 * Math.Abs(CDbl(GetSetting("ideaAI2026T", "v2SIZE" & sAA, "TenaHei", 7830)))
+        Me.Width = 0.06666666666666667 * Math.Abs(CDbl(GetSetting("ideaAI2026T", "v2SIZE" & sAA, "Tenawid", 14820)))
+        Me.Top = 0.06666666666666667 * Math.Abs(CDbl(GetSetting("ideaAI2026T", "v2SIZE", "ATOP", 240)))
+        Me.Left = 0.06666666666666667 * Math.Abs(CDbl(GetSetting("ideaAI2026T", "v2SIZE", "ALEFT", 240)))
 
-        _Check1_0.CheckState = CType(CShort(GetSetting("zenbeTo", "v2SIZE" & sAA, "Chk10", 1)), System.Windows.Forms.CheckState)
-        _Check1_1.CheckState = CType(CShort(GetSetting("zenbeTo", "v2SIZE" & sAA, "Chk11", 1)), System.Windows.Forms.CheckState)
-        _Check1_2.CheckState = CType(CShort(GetSetting("zenbeTo", "v2SIZE" & sAA, "Chk12", 0)), System.Windows.Forms.CheckState)
-        _Check1_3.CheckState = CType(CShort(GetSetting("zenbeTo", "v2SIZE" & sAA, "Chk13", 0)), System.Windows.Forms.CheckState)
+        _Check1_0.CheckState = CType(CShort(GetSetting("ideaAI2026T", "v2SIZE" & sAA, "Chk10", 1)), System.Windows.Forms.CheckState)
+        _Check1_1.CheckState = CType(CShort(GetSetting("ideaAI2026T", "v2SIZE" & sAA, "Chk11", 1)), System.Windows.Forms.CheckState)
+        _Check1_2.CheckState = CType(CShort(GetSetting("ideaAI2026T", "v2SIZE" & sAA, "Chk12", 0)), System.Windows.Forms.CheckState)
+        _Check1_3.CheckState = CType(CShort(GetSetting("ideaAI2026T", "v2SIZE" & sAA, "Chk13", 0)), System.Windows.Forms.CheckState)
 
         ' The minimum is 2450 by 5120 twips. A smaller saved size is replaced by 521 by 988
         ' pixels.
@@ -121,8 +121,8 @@ Partial Public Class frmTenav2
 
         ' Ydiff is read here only to size the font. It is recomputed from the picture height a few
         ' lines below.
-        Ydiff = CInt(GetSetting("zenbeTo", "v2SIZE" & sAA, "Ydiff", (15 * Me.Height - 1620) / (YMAX + 2) / 15))
-        Xdiff = CInt(GetSetting("zenbeTo", "v2SIZE" & sAA, "Xdiff", Ydiff * Hiritu / 5))
+        Ydiff = CInt(GetSetting("ideaAI2026T", "v2SIZE" & sAA, "Ydiff", (15 * Me.Height - 1620) / (YMAX + 2) / 15))
+        Xdiff = CInt(GetSetting("ideaAI2026T", "v2SIZE" & sAA, "Xdiff", Ydiff * Hiritu / 5))
         If XMAX <= 0 Then XMAX = 7
         If XMAX > AIgogo.Narabi Then
             XMAX = AIgogo.Narabi
@@ -205,12 +205,12 @@ Partial Public Class frmTenav2
             ' 21 and Value is 14. With no lessons placed, it sits at Minimum.
             Slider1.Value = Slider1.Maximum - YMAX + Slider1.Minimum
         End If
-        iNokoriDisp = GetSetting("zenbeTo", "v2SIZE" & sAA, "iNokoriDisp", 10)
+        iNokoriDisp = GetSetting("ideaAI2026T", "v2SIZE" & sAA, "iNokoriDisp", 10)
         Vbar.Enabled = True
         Hbar.Enabled = True
         Slider1.Enabled = True
 
-        iOption = GetSetting("zenbeTo", "v2SIZE" & sAA, "AOption", 1)
+        iOption = GetSetting("ideaAI2026T", "v2SIZE" & sAA, "AOption", 1)
         Option1(iOption).Checked = True
 
         ' When every row already fits, all columns are shown too, and the button offers the
@@ -284,14 +284,16 @@ Partial Public Class frmTenav2
     Private Sub frmTenav2_LostFocus(eventSender As System.Object, eventArgs As System.EventArgs) Handles MyBase.LostFocus
     End Sub
 
+    Private vb_Renamed As Boolean
+    Private vc As Boolean
     Public Sub frmTenav2_Paint(eventSender As System.Object)
         Dim i, j As Integer
 
         On Error Resume Next
-        ' The vb flag blocks re-entry. With Resume Next, an error in the loop still reaches the
-        ' reset of vb.
-        If vb Then Exit Sub
-        vb = True
+        ' The vb_Renamed flag blocks re-entry. With Resume Next, an error in the loop still reaches the
+        ' reset of vb_Renamed.
+        If vb_Renamed Then Exit Sub
+        vb_Renamed = True
 
         ClsP(Pic1)
         Dim GRAPH As Drawing.Graphics = Drawing.Graphics.FromImage(Pic1.Image)
@@ -302,16 +304,16 @@ Partial Public Class frmTenav2
             Next j
         Next i
 
-        vb = False
+        vb_Renamed = False
 
-        SaveSetting("zenbeTo", "v2SIZE" & sAA, "YMAX", YMAX)
-        SaveSetting("zenbeTo", "v2SIZE" & sAA, "XMAX", XMAX)
-        SaveSetting("zenbeTo", "v2SIZE" & sAA, "Hiritu", Hiritu)
-        SaveSetting("zenbeTo", "v2SIZE" & sAA, "TenaHei", 15 * Me.Height)
-        SaveSetting("zenbeTo", "v2SIZE" & sAA, "Tenawid", 15 * Me.Width)
-        SaveSetting("zenbeTo", "v2SIZE" & sAA, "Ydiff", Ydiff)
-        SaveSetting("zenbeTo", "v2SIZE" & sAA, "Xdiff", Xdiff)
-        SaveSetting("zenbeTo", "v2SIZE" & sAA, "iYokoFLG", iYOKOFLG)
+        SaveSetting("ideaAI2026T", "v2SIZE" & sAA, "YMAX", YMAX)
+        SaveSetting("ideaAI2026T", "v2SIZE" & sAA, "XMAX", XMAX)
+        SaveSetting("ideaAI2026T", "v2SIZE" & sAA, "Hiritu", Hiritu)
+        SaveSetting("ideaAI2026T", "v2SIZE" & sAA, "TenaHei", 15 * Me.Height)
+        SaveSetting("ideaAI2026T", "v2SIZE" & sAA, "Tenawid", 15 * Me.Width)
+        SaveSetting("ideaAI2026T", "v2SIZE" & sAA, "Ydiff", Ydiff)
+        SaveSetting("ideaAI2026T", "v2SIZE" & sAA, "Xdiff", Xdiff)
+        SaveSetting("ideaAI2026T", "v2SIZE" & sAA, "iYokoFLG", iYOKOFLG)
 
     End Sub
 
@@ -418,15 +420,15 @@ Partial Public Class frmTenav2
 
             Call subSDisp(0)
 
-            SaveSetting("zenbeTo", "v2SIZE" & sAA, "YMAX", YMAX)
-            SaveSetting("zenbeTo", "v2SIZE" & sAA, "XMAX", XMAX)
-            SaveSetting("zenbeTo", "v2SIZE" & sAA, "Hiritu", Hiritu)
-            SaveSetting("zenbeTo", "v2SIZE" & sAA, "TenaHei", 15 * Me.Height)
-            SaveSetting("zenbeTo", "v2SIZE" & sAA, "Tenawid", 15 * Me.Width)
-            SaveSetting("zenbeTo", "v2SIZE" & sAA, "Ydiff", Ydiff)
-            SaveSetting("zenbeTo", "v2SIZE" & sAA, "Xdiff", Xdiff)
-            SaveSetting("zenbeTo", "v2SIZE" & sAA, "iYokoFLG", iYOKOFLG)
-            SaveSetting("zenbeTo", "v2SIZE" & sAA, "BSFLG", BSFLG)
+            SaveSetting("ideaAI2026T", "v2SIZE" & sAA, "YMAX", YMAX)
+            SaveSetting("ideaAI2026T", "v2SIZE" & sAA, "XMAX", XMAX)
+            SaveSetting("ideaAI2026T", "v2SIZE" & sAA, "Hiritu", Hiritu)
+            SaveSetting("ideaAI2026T", "v2SIZE" & sAA, "TenaHei", 15 * Me.Height)
+            SaveSetting("ideaAI2026T", "v2SIZE" & sAA, "Tenawid", 15 * Me.Width)
+            SaveSetting("ideaAI2026T", "v2SIZE" & sAA, "Ydiff", Ydiff)
+            SaveSetting("ideaAI2026T", "v2SIZE" & sAA, "Xdiff", Xdiff)
+            SaveSetting("ideaAI2026T", "v2SIZE" & sAA, "iYokoFLG", iYOKOFLG)
+            SaveSetting("ideaAI2026T", "v2SIZE" & sAA, "BSFLG", BSFLG)
 
         End If
 
@@ -449,17 +451,17 @@ Partial Public Class frmTenav2
             If Me.WindowState = FormWindowState.Minimized Then
                 Me.WindowState = FormWindowState.Normal
             End If
-            SaveSetting("zenbeTo", "v2SIZE" & sAA, "YMAX", YMAX)
-            SaveSetting("zenbeTo", "v2SIZE" & sAA, "XMAX", XMAX)
-            SaveSetting("zenbeTo", "v2SIZE" & sAA, "Hiritu", Hiritu)
-            SaveSetting("zenbeTo", "v2SIZE" & sAA, "TenaHei", 15 * Me.Height)
-            SaveSetting("zenbeTo", "v2SIZE" & sAA, "Tenawid", 15 * Me.Width)
-            SaveSetting("zenbeTo", "v2SIZE" & sAA, "Ydiff", Ydiff)
-            SaveSetting("zenbeTo", "v2SIZE" & sAA, "Xdiff", Xdiff)
-            SaveSetting("zenbeTo", "v2SIZE", "ATOP", 15 * Me.Top)
-            SaveSetting("zenbeTo", "v2SIZE", "ALEFT", 15 * Me.Left)
-            SaveSetting("zenbeTo", "v2SIZE" & sAA, "iYokoFLG", iYOKOFLG)
-            SaveSetting("zenbeTo", "v2SIZE" & sAA, "BSFLG", BSFLG)
+            SaveSetting("ideaAI2026T", "v2SIZE" & sAA, "YMAX", YMAX)
+            SaveSetting("ideaAI2026T", "v2SIZE" & sAA, "XMAX", XMAX)
+            SaveSetting("ideaAI2026T", "v2SIZE" & sAA, "Hiritu", Hiritu)
+            SaveSetting("ideaAI2026T", "v2SIZE" & sAA, "TenaHei", 15 * Me.Height)
+            SaveSetting("ideaAI2026T", "v2SIZE" & sAA, "Tenawid", 15 * Me.Width)
+            SaveSetting("ideaAI2026T", "v2SIZE" & sAA, "Ydiff", Ydiff)
+            SaveSetting("ideaAI2026T", "v2SIZE" & sAA, "Xdiff", Xdiff)
+            SaveSetting("ideaAI2026T", "v2SIZE", "ATOP", 15 * Me.Top)
+            SaveSetting("ideaAI2026T", "v2SIZE", "ALEFT", 15 * Me.Left)
+            SaveSetting("ideaAI2026T", "v2SIZE" & sAA, "iYokoFLG", iYOKOFLG)
+            SaveSetting("ideaAI2026T", "v2SIZE" & sAA, "BSFLG", BSFLG)
 
             ' Clears the drag source so that no pending drop outlives the window.
             TeDDS.sCC = 0

@@ -222,6 +222,9 @@ Partial Public Class mdi2020
         Catch ex As Exception
         End Try
     End Sub
+    Private xf As Boolean
+    Private xg As Boolean
+    Private xh As Boolean
     Public Sub menuOpen_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles menuOpen.Click
         If MainMenu1.Enabled = False Then Exit Sub
         ' xf is a re-entry guard. Every exit after this point must reset it, or Open stays
@@ -468,20 +471,20 @@ Partial Public Class mdi2020
         If gintSaveAuto > 0 Then
             gintSaveAuto = 0 - System.Math.Abs(gintSaveAuto)
             MessageBox.Show(Instance, "自動バックアップは解除されました", "自動バックアップの設定")
-            SaveSetting("zenbeTo", "OPTION", "SAVEAUTO", gintSaveAuto)
+            SaveSetting("ideaAI2026T", "OPTION", "SAVEAUTO", gintSaveAuto)
             Exit Sub
         End If
 
         ' The setting defaults to AplPath plus "自動バックアップ.ide", and AplPath defaults to ".\". Only
         ' the folder part is checked.
-        If IO.Directory.Exists(System.IO.Path.GetDirectoryName(GetSetting("zenbeTo", "OPTION", "SAVEPATH", GetSetting("zenbeTo", "USER", "AplPath", ".\") & "自動バックアップ.ide"))) = False Then
+        If IO.Directory.Exists(System.IO.Path.GetDirectoryName(GetSetting("ideaAI2026T", "OPTION", "SAVEPATH", GetSetting("ideaAI2026T", "USER", "AplPath", ".\") & "自動バックアップ.ide"))) = False Then
             MessageBox.Show(Instance, "バックアップ先のフォルダが正しく設定されていません。再設定してください。", "自動バックアップの設定")
             frmOption.Instance.Show()
             frmOption.Instance.TabOptions.SelectedIndex = 1
             frmOption.Instance.BringToFront()
             frmOption.Instance.WindowState = FormWindowState.Normal
 
-            If IO.Directory.Exists(System.IO.Path.GetDirectoryName(GetSetting("zenbeTo", "OPTION", "SAVEPATH", GetSetting("zenbeTo", "USER", "AplPath", ".\") & "自動バックアップ.ide"))) = False Then
+            If IO.Directory.Exists(System.IO.Path.GetDirectoryName(GetSetting("ideaAI2026T", "OPTION", "SAVEPATH", GetSetting("ideaAI2026T", "USER", "AplPath", ".\") & "自動バックアップ.ide"))) = False Then
                 MessageBox.Show(Instance, "自動バックアップは正しく設定されませんでした。", "自動バックアップの設定")
             End If
         End If
@@ -502,7 +505,7 @@ Partial Public Class mdi2020
             MessageBox.Show(Instance, "自動バックアップは解除されました", "自動バックアップの設定")
         End If
         gintSaveAuto = iSaveAuto
-        SaveSetting("zenbeTo", "OPTION", "SAVEAUTO", gintSaveAuto)
+        SaveSetting("ideaAI2026T", "OPTION", "SAVEAUTO", gintSaveAuto)
 
     End Sub
     Public Sub menuSettei_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles menuSettei.DropDownOpening

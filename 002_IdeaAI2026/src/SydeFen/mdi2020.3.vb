@@ -340,7 +340,7 @@ Partial Public Class mdi2020
             Dim strNewPath As String
             intCheckSJ = subUNLoadAll()
             ' GetSetting returns an empty string when the slot is missing.
-            strNewPath = GetSetting("zenbeTo", "Recent", index)
+            strNewPath = GetSetting("ideaAI2026T", "Recent", index)
             subPutRecentFiles(strNewPath)
             RegSort(0)
             If gintUpdateFlg Then
@@ -518,6 +518,7 @@ Partial Public Class mdi2020
     End Sub
     ''2024年12月
 
+    Private Delegate Sub B()
     Private Sub menuchekSJ_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuchekSJ.Click
         Dim umm = New B(Sub() AIgogo.fCheckSJ())
         ' BeginInvoke queues the call, so fCheckSJ runs after this click handler returns.

@@ -72,25 +72,25 @@ Partial Public Class mdi2020
         Select Case WindowState
             Case FormWindowState.Normal
                 ' CStr of the enum stores its numeric value, for example 2 for Maximized.
-                SaveSetting("zenbeTo", "Rect", "state", CStr(Me.WindowState))
+                SaveSetting("ideaAI2026T", "Rect", "state", CStr(Me.WindowState))
                 ' ウィンドウの状態を保存する 
             Case FormWindowState.Minimized
                 WindowState = FormWindowState.Normal
                 ' 通常に戻してからウィンドウの位置やサイズを記録する 
-                SaveSetting("zenbeTo", "Rect", "state", CStr(Me.WindowState))
+                SaveSetting("ideaAI2026T", "Rect", "state", CStr(Me.WindowState))
             ' The Maximized state is saved first, and the form is then restored so that the bounds
             ' saved below are the normal-size bounds, not the full-screen ones.
             Case FormWindowState.Maximized
-                SaveSetting("zenbeTo", "Rect", "state", CStr(Me.WindowState))
+                SaveSetting("ideaAI2026T", "Rect", "state", CStr(Me.WindowState))
                 ' 通常に戻してからウィンドウの位置やサイズを記録する 
                 WindowState = FormWindowState.Normal
         End Select
         ' Bounds are stored in twips at 15 per pixel, so a Top of 40 pixels is saved as 600;
         ' whatever reads these values back must divide by 15.
-        SaveSetting("zenbeTo", "Rect", "top", CStr(15 * Me.Top))
-        SaveSetting("zenbeTo", "Rect", "left", CStr(15 * Me.Left))
-        SaveSetting("zenbeTo", "Rect", "height", CStr(15 * Me.Height))
-        SaveSetting("zenbeTo", "Rect", "width", CStr(15 * Me.Width))
+        SaveSetting("ideaAI2026T", "Rect", "top", CStr(15 * Me.Top))
+        SaveSetting("ideaAI2026T", "Rect", "left", CStr(15 * Me.Left))
+        SaveSetting("ideaAI2026T", "Rect", "height", CStr(15 * Me.Height))
+        SaveSetting("ideaAI2026T", "Rect", "width", CStr(15 * Me.Width))
         Try
             ' The help guide is closed only if the PDF exists in the current directory, a help
             ' process was started and its process name is known; only the first window whose title

@@ -1,0 +1,227 @@
+Option Strict Off
+Option Explicit On
+
+Partial Public Class frmTeachS
+
+    ''' <summary>XButton1 は前へ、XButton2 は次へ（GintMoveWithXButtonWheel が 0 より大きいとき）。</summary>
+    Private Sub XButton_Click(sender As Object, e As System.Windows.Forms.MouseEventArgs)
+        If GintMoveWithXButtonWheel > 0 Then
+            If e.Button = Windows.Forms.MouseButtons.XButton1 Then
+                Call AllLeave()
+                Command5_Click(Command5, New EventArgs())
+            ElseIf e.Button = Windows.Forms.MouseButtons.XButton2 Then
+                Call AllLeave()
+                Command4_Click(Command4, New EventArgs())
+            End If
+        End If
+    End Sub
+
+    ''' <summary>入力中の欄の確定処理を、ほかの操作より先に走らせる。</summary>
+    Private Sub AllLeave()
+        If _txtName_0.Focused Then _txtName_0.ForceLeave()
+        If _txtName_1.Focused Then _txtName_1.ForceLeave()
+        If _txtName_2.Focused Then _txtName_2.ForceLeave()
+        If _Text1_0.Focused Then _Text1_0.ForceLeave()
+        If _Text1_2.Focused Then _Text1_2.ForceLeave()
+        If _Text1_3.Focused Then _Text1_3.ForceLeave()
+        If TextRen.Focused Then TextRen.ForceLeave()
+        If TextDAY.Focused Then TextDAY.ForceLeave()
+        If TextDAY_AM.Focused Then TextDAY_AM.ForceLeave()
+        If TextDAY_PM.Focused Then TextDAY_PM.ForceLeave()
+        If TextDAY_Kousoku.Focused Then TextDAY_Kousoku.ForceLeave()
+    End Sub
+
+    ''' <summary>禁制表の 複写(0)・貼付(1)・全禁制(2)・全解除(3)。Tag が番号。</summary>
+    Private Sub Command3_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+        If Lockflg = 1 Then Exit Sub
+        Dim Index As Integer = CInt(Val(eventSender.Tag))
+        Dim inT As Define2.TblIN2020 = Nothing
+        If InTeach2020 IsNot Nothing AndAlso tNO <= UBound(InTeach2020) Then inT = InTeach2020(tNO)
+        If KinseiEdit.KinseiCommand(Index, Teach(tNO).iOPT, inT,
+                                    Sub()
+                                        TesuCNT = TesuCNT + 1
+                                        ItteCount = ItteCount + 1
+                                        Call sItteT(tNO)
+                                    End Sub) Then
+            Call sfrmPaintALL()
+        End If
+    End Sub
+
+    ''' <summary>次の先生（最後の次は最初）をこのウインドウに読み込む。</summary>
+    Private Sub Command4_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command4.Click
+        If gintTeach <= 0 Then Exit Sub
+        Call AllLeave()
+        gintTNO = If(tNO >= gintTeach, 1, tNO + 1)
+        frmTeachS_Load(Me, New System.EventArgs())
+        frmTeachS_Paint(Me)
+    End Sub
+
+    ''' <summary>前の先生（最初の前は最後）をこのウインドウに読み込む。</summary>
+    Private Sub Command5_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command5.Click
+        If gintTeach <= 0 Then Exit Sub
+        Call AllLeave()
+        gintTNO = If(tNO <= 1, gintTeach, tNO - 1)
+        frmTeachS_Load(Me, New System.EventArgs())
+        frmTeachS_Paint(Me)
+    End Sub
+
+    Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command1.Click
+        Call AllLeave()
+        Me.Close()
+    End Sub
+
+    ''' <summary>設定（禁制の指定）と手直し（授業の表示）を切り替える。iLock = Lockflg * 10 + JyuFLG。</summary>
+    Private Sub Command2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Click
+        JyuFLG = If(JyuFLG = 1, 0, 1)
+        Teach(tNO).iLock = Lockflg * 10 + JyuFLG
+        frmTeachS_Load(Me, New System.EventArgs())
+        frmTeachS_Paint(Me)
+    End Sub
+
+    ''' <summary>一手戻し。</summary>
+    Private Sub Command6_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command6.Click
+        Static CSelFlg As Boolean
+        If CSelFlg = True Then Exit Sub
+        If gintDAME > 0 Then Exit Sub
+        CSelFlg = True
+        Call sItteModosi(True)
+        CSelFlg = False
+    End Sub
+
+    ''' <summary>先生の色。キャンセルなら変えない。</summary>
+    Private Sub Command7_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command7.Click
+        Dim lngC As Integer = Teach(tNO).lngColor
+        Call comColorSetl(lngC)
+        If lngC <> Teach(tNO).lngColor Then
+            TesuCNT = TesuCNT + 1
+            ItteCount = ItteCount + 1
+            Call sItteT(tNO)
+            Teach(tNO).lngColor = lngC
+        End If
+        _txtName_0.ForeColor = System.Drawing.ColorTranslator.FromOle(Teach(tNO).lngColor)
+        _txtName_1.ForeColor = System.Drawing.ColorTranslator.FromOle(Teach(tNO).lngColor)
+        _txtName_2.ForeColor = System.Drawing.ColorTranslator.FromOle(Teach(tNO).lngColor)
+        If Teach(tNO).lngColor = 0 Then
+            Picture3.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
+        Else
+            Picture3.BackColor = System.Drawing.ColorTranslator.FromOle(Teach(tNO).lngColor)
+        End If
+        Call sfrmPaintALL()
+    End Sub
+
+    ''' <summary>一手戻しを取り消す（やり直し）。</summary>
+    Private Sub Command8_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command8.Click
+        Static CSelFlg As Boolean
+        If CSelFlg = True Then Exit Sub
+        If gintDAME > 0 Then Exit Sub
+        CSelFlg = True
+        Call sItteModosiUndo(True)
+        CSelFlg = False
+    End Sub
+
+    ''' <summary>上部（設定のタブ）を隠す／全て表示。</summary>
+    Private Sub comMODE_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles comMODE.Click
+        Lockflg = If(Lockflg = 0, 1, 0)
+        Teach(tNO).iLock = Lockflg * 10 + JyuFLG
+        If Lockflg = 1 Then
+            comMODE.Text = "全て表示"
+            TabControl1.Visible = False
+        Else
+            comMODE.Text = "上部を隠す"
+            TabControl1.Visible = True
+        End If
+        frmTeachS_Paint(Me)
+    End Sub
+
+    ''' <summary>番号の表示が正しくないウインドウはダブルクリックで閉じる。</summary>
+    Private Sub frmTeachS_DoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.DoubleClick
+        Dim n As Integer = CInt(Val(lblTeach.Text))
+        If n = 0 Or n > gintTeach Then Me.Close()
+    End Sub
+
+    ''' <summary>担任のクラス。添字 0 は担任なし、1 からはクラス番号。</summary>
+    Private Sub Combo1_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Combo1.SelectedIndexChanged
+        If sFin = False OrElse Combo1.Enabled = False OrElse Combo1.SelectedIndex < 0 OrElse gintClass <= 0 Then Exit Sub
+        If Teach(tNO).intRoom = Combo1.SelectedIndex Then Exit Sub
+        TesuCNT = TesuCNT + 1
+        ItteCount = ItteCount + 1
+        sItteT(tNO)
+        Teach(tNO).intRoom = Combo1.SelectedIndex
+        Call sfrmPaintALL()
+        Me.BringToFront()
+    End Sub
+
+    ''' <summary>学年。</summary>
+    Private Sub Combo2_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Combo2.SelectedIndexChanged
+        If sFin = False OrElse Combo2.Enabled = False OrElse Combo2.SelectedIndex < 0 Then Exit Sub
+        If Trim(Teach(tNO).strZoku1) = Combo2.Text Then Exit Sub
+        TesuCNT = TesuCNT + 1
+        ItteCount = ItteCount + 1
+        sItteT(tNO)
+        Teach(tNO).strZoku1 = Combo2.Text
+        Call sfrmPaintALL()
+        Me.BringToFront()
+    End Sub
+
+    Private Sub Combo2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Combo2.KeyPress
+        If eventArgs.KeyChar = ChrW(13) Then
+            Me.SelectNextControl(Combo2, True, True, True, True)
+        End If
+        eventArgs.Handled = True
+    End Sub
+
+    ''' <summary>
+    ''' 一日・午前・午後・拘束の上限時数の欄。1 ～ 一日の時限数。値は有効なら正、チェックを外すと
+    ''' 負で持つので、ここでは有効なときだけ書く。
+    ''' </summary>
+    Private Sub TextDAYs_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextDAY.Leave, TextDAY_AM.Leave, TextDAY_PM.Leave, TextDAY_Kousoku.Leave
+        Dim tb As REMOVEcrlfTextBox = CType(sender, REMOVEcrlfTextBox)
+        If sFin = False OrElse tb.Enabled = False Then Exit Sub
+        tb.Text = StrConv(tb.Text, vbNarrow, 1041)
+        If Not IsNumeric(tb.Text) Then
+            MessageBox.Show(mdi2020.Instance, "数字で入力してください", "入力エラー")
+            Call Text_Sel(tb)
+            Exit Sub
+        End If
+        Dim v As Integer = CInt(Val(tb.Text))
+        If v <= 0 Or v > gintHour Then
+            MessageBox.Show(mdi2020.Instance, "時限数は１～一日の時限数までの範囲で指定してください", "入力エラー")
+            Call Text_Sel(tb)
+            Exit Sub
+        End If
+        Dim cur As Integer
+        If tb Is TextDAY Then
+            cur = Teach(tNO).optMAX
+        ElseIf tb Is TextDAY_AM Then
+            cur = Teach(tNO).optMAXAM
+        ElseIf tb Is TextDAY_PM Then
+            cur = Teach(tNO).optMAXPM
+        Else
+            cur = Teach(tNO).optMAXKousoku
+        End If
+        If cur = v Then Exit Sub
+        ItteModosi.TesuCNT += 1
+        ItteModosi.ItteCount += 1
+        Call ItteModosi.sItteT(tNO)
+        If tb Is TextDAY Then
+            Teach(tNO).optMAX = v
+        ElseIf tb Is TextDAY_AM Then
+            Teach(tNO).optMAXAM = v
+        ElseIf tb Is TextDAY_PM Then
+            Teach(tNO).optMAXPM = v
+        Else
+            Teach(tNO).optMAXKousoku = v
+        End If
+        If Me.Visible = True Then
+            Call sfrmPaintALL()
+            Me.BringToFront()
+        End If
+    End Sub
+
+    Private Sub TextDAYs_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextDAY.KeyPress, TextDAY_AM.KeyPress, TextDAY_PM.KeyPress, TextDAY_Kousoku.KeyPress
+        If e.KeyChar = ChrW(13) Then
+            Call TextDAYs_Leave(sender, New System.EventArgs())
+            e.Handled = True
+        End If
+    End Sub
+End Class

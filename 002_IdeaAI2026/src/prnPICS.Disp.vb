@@ -1,0 +1,38 @@
+Option Strict Off
+Option Explicit On
+Imports IdeaAI2026.AIgogo
+
+Partial Public Class PrnPICS
+
+    ''' <summary>
+    ''' Draws cell (i, j) of the picture on GRP: column 0 and row 0 are the headings, column i is the
+    ''' i-th period of the chosen days (WKintNarabiD/H), row j the (Ystart + j - 1)-th teacher,
+    ''' class or room. The cell itself is drawn as in the timetable list window.
+    ''' </summary>
+    Private Sub Disp1(ByVal i As Integer, ByVal j As Integer, ByVal rmgNum As Integer, ByVal GRP As Graphics)
+        If GRP Is Nothing OrElse Xdiff <= 0 OrElse Ydiff <= 0 Then Exit Sub
+        Dim s As Integer = 0
+        If i > 0 Then
+            s = Narabi + 1
+            If i <= XMAX AndAlso WKintNarabiD IsNot Nothing Then
+                For k As Integer = 1 To Narabi
+                    If intNarabiD(k) = WKintNarabiD(i) AndAlso intNarabiH(k) = WKintNarabiH(i) Then s = k : Exit For
+                Next
+            End If
+        End If
+        Dim entMax As Integer
+        Select Case indexofOption1
+            Case 0 : entMax = gintTeach
+            Case 1 : entMax = gintClass
+            Case Else : entMax = If(vRoomNo Is Nothing, 0, vRoomNo(0, 0))
+        End Select
+        Dim ent As Integer = If(j = 0, 0, j + Ystart - 1)
+        If ent > entMax Then ent = -1
+        iXdiff = i * Xdiff
+        jYdiff = j * Ydiff
+        Dim chk() As Boolean = {_Check1_0.Checked, _Check1_1.Checked, _Check1_2.Checked, _Check1_3.Checked}
+        Using fnt As New Font(Pic1.Font.FontFamily, Math.Max(0.1F, P1FS))
+            TenaListCell.DrawListCell(GRP, s, indexofOption1, ent, vRoomNo, iXdiff, jYdiff, Xdiff, Ydiff, aida, chk, fnt, False, rmgNum)
+        End Using
+    End Sub
+End Class

@@ -1,0 +1,242 @@
+Option Strict Off
+Option Explicit On
+
+Imports System.Reflection
+
+''' <summary>
+''' Part 4: setting forms (details of lessons/teachers, new timetable, sort, quick lesson setup,
+''' elective choice, lessons grid). Behind the licence check: each test builds a timetable in
+''' memory and drives the forms as mdi2020's menus open them.
+''' </summary>
+<Collection("IdeaAI2026 UI")>
+Public Class Part4_SettingFormsTests
+
+    ''' <summary>5 days x 6 periods, 2 classes (grade 1), rooms, lessons, teachers; lesson 1 placed on day 1 period 2.</summary>
+    Private Shared Sub MakeTimetable(Optional hopt As Integer = 10)
+        Dim f = mdi2020.Instance
+        subInitTBL()
+        gintDAME = 0 : gintItteFLG = 0 : GSngSysFntHRatio = 1
+        ' What Main sets up after the licence check: the piece mark pictures.
+        For i = 0 To 63
+            If ClsO(i) Is Nothing Then ClsO(i) = If(CType(IdeaAI2026.My.Resources.ResourceManager.GetObject("New_Mark_" & i), System.Drawing.Bitmap), New System.Drawing.Bitmap(16, 16))
+        Next
+        gintDay = 5 : gintHour = 6
+        For i = 1 To 5 : gstrDay(i) = "月火水木金".Substring(i - 1, 1) : Next
+        For i = 1 To 6 : gstrHour(i) = CStr(i) : Next
+        gintKihon = New tbl1416(True)
+        For d = 1 To 5 : For h = 1 To 6 : gintKihon.iNM(d, h) = 1 : Next : Next
+        gstrNEN(1) = "１年"
+        gintClass = 2 : gintRoom = 2 : gintLesson = 2 : gintTeach = 2
+        ReDim Class_Renamed(3) : ReDim Room(3) : ReDim Lesson(3) : ReDim Teach(3)
+        For i = 0 To 3
+            Class_Renamed(i) = New tblClass(True) : Room(i) = New tblClass(True)
+            Lesson(i) = New tblLesson(True) : Teach(i) = New tblTeach(True)
+        Next
+        For i = 1 To 2
+            Class_Renamed(i).intNum = i : Class_Renamed(i).strName = i & "A" : Class_Renamed(i).strZoku1 = "１年"
+            Room(i).intNum = i : Room(i).strName = i & "A"
+            Lesson(i).intNum = i : Lesson(i).strName = If(i = 1, "国語", "数学")
+            Teach(i).intNum = i : Teach(i).strName = "先生" & i
+            Class_Renamed(i).iOPT.iNM = CType(gintKihon.iNM.Clone, Integer(,))
+            Room(i).iOPT.iNM = CType(gintKihon.iNM.Clone, Integer(,))
+            Lesson(i).iOPT.iNM = CType(gintKihon.iNM.Clone, Integer(,))
+            Teach(i).iOPT.iNM = CType(gintKihon.iNM.Clone, Integer(,))
+        Next
+        gintJyugyo = 1 : ReDim JUGYO(2)
+        For i = 0 To 2 : JUGYO(i) = New TblAllJYUGYO(True) : Next
+        With JUGYO(1)
+            .intNum = 1 : .strName = "1A国語" : .iOPT = CType(gintKihon.iNM.Clone, Integer(,))
+            .CRLT(0).intC = 1 : .CRLT(0).intR = 1 : .CRLT(0).intL = 1 : .CRLT(0).intT = 2
+            .numMAX = 3
+            For j = 1 To 3
+                .intNKJH(j).intJnum = j : .intNKJH(j).intKnum = j : .intNKJH(j).intHOPT = hopt
+                Mid(.CRLT(0).jFlg, j, 1) = "○"
+            Next
+            .intDnum(1) = 1 : .intHnum(1) = 2
+        End With
+        gintSJyugyo = 0 : ReDim Sentaku(1)
+        For i = 0 To 1 : Sentaku(i) = New TblAllJYUGYO(True) : Next
+        sJSSETALL(False)
+    End Sub
+
+    Private Shared Sub Invoke(ByVal o As Object, ByVal name As String, ParamArray args() As Object)
+        o.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(o, args)
+    End Sub
+
+    ''' <summary>
+    ''' Builds a detail window as its constructor does (InitializeComponent) but, as a top-level window,
+    ''' without the constructor's MdiParent and mdi2020.Instance.Show(): showing the main window runs
+    ''' Sub Main and its licence check, and the tests start behind that check.
+    ''' </summary>
+    Private Shared Function NewChild(Of T As Form)(Optional fix As Action(Of T) = Nothing) As T
+        Dim o As T = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(T)), T)
+        GetType(Form).GetConstructor(Type.EmptyTypes).Invoke(o, Nothing)
+        GetType(T).GetMethod("InitializeComponent", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(o, Nothing)
+        If fix IsNot Nothing Then fix(o)
+        Return o
+    End Function
+
+    Private Shared Sub SetField(ByVal o As Object, ByVal name As String, ByVal v As Object)
+        o.GetType().GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).SetValue(o, v)
+    End Sub
+
+    ''' <summary>Closes the message boxes a code path opens, so a test never blocks on one.</summary>
+    Private Shared Function CloseMessageBoxes() As System.Windows.Forms.Timer
+        Dim t As New System.Windows.Forms.Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               For Each fm As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                   If fm.GetType().Name.Contains("MessageBox") Then fm.Close()
+                               Next
+                           End Sub
+        t.Start()
+        Return t
+    End Function
+
+    <Fact>
+    Public Sub Part4_LessonDetail_AllForbid_CopyToNextLesson_AndClear()
+        MakeTimetable()
+        gintLNO = 1 : MESfrmLessonS = 1
+        Dim f As frmLessonS = NewChild(Of frmLessonS)()
+        f.Show()
+        Invoke(f, "Command3_Click", f._Command3_2, EventArgs.Empty)      ' 全禁制
+        Assert.Equal(90, Lesson(1).iOPT.iNM(1, 2))                       ' placed normal lesson may be forbidden
+        Assert.Equal(90, Lesson(1).iOPT.iNM(5, 6))
+        Invoke(f, "Command3_Click", f._Command3_0, EventArgs.Empty)      ' 複写
+        f.Command4.PerformClick()                                        ' 次へ → lesson 2
+        Assert.Equal("2", f.lblLesson.Text)
+        Invoke(f, "Command3_Click", f._Command3_1, EventArgs.Empty)      ' 貼付
+        Assert.Equal(90, Lesson(2).iOPT.iNM(3, 4))
+        Invoke(f, "Command3_Click", f._Command3_3, EventArgs.Empty)      ' 全解除
+        Assert.Equal(gintKihon.iNM(3, 4), Lesson(2).iOPT.iNM(3, 4))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Part4_LessonDetail_AllForbid_LeavesAFixedLessonsPeriodOpen()
+        MakeTimetable(20)                                                 ' 20 = confirmed (fixed) piece
+        gintLNO = 1 : MESfrmLessonS = 1
+        Dim f As frmLessonS = NewChild(Of frmLessonS)()
+        f.Show()
+        Invoke(f, "Command3_Click", f._Command3_2, EventArgs.Empty)
+        Assert.NotEqual(90, Lesson(1).iOPT.iNM(1, 2))
+        Assert.Equal(90, Lesson(1).iOPT.iNM(1, 3))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Part4_TeacherDetail_DayLimitBoxStoresTheLimit_AndNextShowsNextTeacher()
+        MakeTimetable()
+        Teach(1).optMAX = 3
+        gintTNO = 1 : MESfrmTeachS = 1
+        Dim f As frmTeachS = NewChild(Of frmTeachS)(Sub(x) SetField(x, "tNOKORI", New AIgogo.tblNOKORI(32) {}))
+        f.Show()
+        f.TextDAY.Text = "４"
+        Invoke(f, "TextDAYs_Leave", f.TextDAY, EventArgs.Empty)
+        Assert.Equal(4, Teach(1).optMAX)
+        f.Command4.PerformClick()
+        Assert.Equal("2", f.lblTeach.Text)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Part4_NewTimetable_DayNamesEditAndBandCheck()
+        MakeTimetable()
+        sinkiMODE = 0 : gintOBIFLG = -4
+        Dim f As frmsinki = NewChild(Of frmsinki)(Sub(x)
+                                                     SetField(x, "pstrDay", New String(14) {})
+                                                     SetField(x, "pstrHour", New String(16) {})
+                                                     SetField(x, "pintKihon", New tbl1416(True))
+                                                 End Sub)
+        f.Show()
+        Assert.Equal("5", f._Text2_0.Text)
+        f._Command2_0.PerformClick()                                      ' 曜日と時限の設定変更
+        Assert.True(f.Picture3.Visible)
+        f.GridYoubi.Item(0, 0).Value = "Mon"
+        f._Command2_1.PerformClick()                                      ' 設定終了
+        Assert.False(f.Picture3.Visible)
+        f._Command2_0.PerformClick()
+        Assert.Equal("Mon", CStr(f.GridYoubi.Item(0, 0).Value))           ' the edited name was kept
+        f._Command2_2.PerformClick()
+        f.CheckObi.Checked = True                                         ' 帯時間割を設定する
+        Assert.Equal(4, gintOBIFLG)
+        f.CheckObi.Checked = False
+        Assert.Equal(-4, gintOBIFLG)
+    End Sub
+
+    <Fact>
+    Public Sub Part4_ClassSortByName_ThenRenumberMovesTheLessonsClass()
+        MakeTimetable()
+        Class_Renamed(1).strName = "B組" : Class_Renamed(2).strName = "A組"
+        Dim f As frmCSort = frmCSort.Instance
+        f.Show()
+        f.ButtonName.PerformClick()
+        f.ButtonOK.PerformClick()
+        ReNumClass(False)
+        Assert.Equal("A組", Trim(Class_Renamed(1).strName))
+        Assert.Equal(2, JUGYO(1).CRLT(0).intC)                            ' lesson stays with class B組
+    End Sub
+
+    <Fact>
+    Public Sub Part4_QuickLessonSetup_MakesLessonsAndAJointLesson()
+        MakeTimetable()
+        Dim f As frmSetteiWZ2 = frmSetteiWZ2.Instance
+        f.Show()
+        f.grdjyu.Rows.Clear()
+        f.grdjyu.Rows.Add("１年", "数学", "先生1", "4", "", "1,2")
+        f.grdjyu.Rows.Add("１年", "国語", "先生2", "2", "", "1-2")
+        f.ButtonOK.PerformClick()
+        Assert.Equal(3, gintJyugyo)
+        Assert.Equal(2, JUGYO(3).CRLT(0).intC)
+        Assert.Equal(4, JUGYO(3).numMAX)
+        Assert.Equal(1, gintSJyugyo)
+        Assert.Equal(2, Sentaku(1).intCRLTMAX)
+    End Sub
+
+    <Fact>
+    Public Sub Part4_QuickLessonSetup_RowWithoutTeacher_IsRefused()
+        MakeTimetable()
+        Dim f As frmSetteiWZ2 = frmSetteiWZ2.Instance
+        f.Show()
+        f.grdjyu.Rows.Clear()
+        f.grdjyu.Rows.Add("１年", "数学", Nothing, "4", "", "1")
+        Dim t = CloseMessageBoxes()
+        Try
+            f.ButtonOK.PerformClick()
+        Finally
+            t.Stop()
+        End Try
+        Assert.Equal(1, gintJyugyo)
+        Assert.True(f.Visible)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Part4_ElectiveChoice_DecideMarksTheCheckedElectives()
+        MakeTimetable()
+        gintSJyugyo = 2 : ReDim Sentaku(3)
+        For i = 0 To 3 : Sentaku(i) = New TblAllJYUGYO(True) : Next
+        Sentaku(1).strName = "選択A" : Sentaku(2).strName = "選択B"
+        Dim f As New frmSenCheck
+        f.KindofDialog = 1
+        f.Show()
+        f.chkSenPrn3(2).Checked = True
+        f._comSenPrn3_0.PerformClick()
+        Assert.Equal(0, prin.gintPrnOptSen(1).FLG)
+        Assert.Equal(1, prin.gintPrnOptSen(2).FLG)
+        Assert.True(f._comSenPrn1_2.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub Part4_LessonsGrid_PastedTeacherNameChangesTheLessonsTeacher()
+        MakeTimetable()
+        MESfrmJyugyo = 1
+        Dim f As frmJyugyo = NewChild(Of frmJyugyo)()
+        f.Show()
+        f.grdJyu.Item(2, 1).Value = "先生1"
+        f.grdJyu.ClearSelection()
+        f.grdJyu.Item(2, 1).Selected = True
+        Invoke(f, "grdJyu_Pasted")
+        Assert.Equal(1, JUGYO(1).CRLT(0).intT)
+        f.Close()
+    End Sub
+End Class
