@@ -26,7 +26,8 @@ Module CntMake
                 cntArray(i) = New T()
                 cntArray(i).Name = GetType(T).Name & "ARM_" & CStr(i)
                 cntArray(i).Tag = i
-                cntArray(i).Visible = bVisible
+                ' 添字 0 はひな形の場所なので見せない。
+                cntArray(i).Visible = bVisible AndAlso i > 0
             End If
         Next
     End Sub

@@ -78,6 +78,9 @@ Partial Module MainAndSub
         gstrUsrID = GetSetting("ideaAI2026T", "OPTION", "OID", gstrUserID)
 
         GINT_DBLC_BEHAVIOR = GetSetting("ideaAI2026T", "OPTVIEW", "DBLC_BEHAV", "1")
+        GBolUseLegacyUI = (GetSetting("ideaAI2026T", "OPTION", "USELEGACYUI", "0") = "1")
+        GintAfter_CLAB = GetSetting("ideaAI2026T", "OPTION", "AfterCLAB", "0")
+        GintAfter_TEAB = GetSetting("ideaAI2026T", "OPTION", "AfterTEAB", "0")
         ' Only rows 1 to 3 are read; row 0 keeps whatever it held. Keys look like "DBLC_JYUC2_3"
         ' for row 2, column 3.
         For Item As Integer = 1 To 3

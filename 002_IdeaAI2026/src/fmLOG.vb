@@ -9,16 +9,12 @@ Option Explicit On
 Partial Public Class fmLOG
     Inherits System.Windows.Forms.Form
 
-    Private Shared _instance As fmLOG
     Public WithEvents Text1 As System.Windows.Forms.TextBox
 
     Public Shared ReadOnly Property Instance As fmLOG
         Get
-            ' 閉じたウインドウは破棄されているので、作り直す
-            If _instance Is Nothing OrElse _instance.IsDisposed Then
-                _instance = New fmLOG()
-            End If
-            Return _instance
+            ' fmLOG.X と書く呼び出し（既定のインスタンス）と同じウインドウ
+            Return My.Forms.fmLOG
         End Get
     End Property
 

@@ -1056,7 +1056,7 @@ Partial Public Class frmClassJS
         End If
     End Sub
 
-    Private Sub grdJyu_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub grdJyu_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles grdJyu.Leave
         sSaveRegC()
 
     End Sub

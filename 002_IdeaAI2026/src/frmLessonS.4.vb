@@ -475,7 +475,7 @@ Partial Public Class frmLessonS
     ''' text unchanged. A valid entry is recorded as an undo step even when it equals the stored
     ''' value.
     ''' </summary>
-    Private Sub TextB_2PD_N_Leave(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub TextB_2PD_N_Leave(ByVal sender As Object, ByVal e As EventArgs) Handles TextB_2PD_N.Leave
         Dim temp As Integer
         If TextB_2PD_N.Enabled = True Then
             If TextB_2PD_N.Text <> "" Then
@@ -492,7 +492,7 @@ Partial Public Class frmLessonS
             End If
         End If
     End Sub
-    Private Sub TextB_2PD_N_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextB_2PD_N_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles TextB_2PD_N.KeyPress
         Dim KeyAscii As Integer = Asc(eventArgs.KeyChar)
         If KeyAscii = 13 Then
             ' Enter keeps its code here, so unlike the name boxes it is not marked handled.
@@ -509,7 +509,7 @@ Partial Public Class frmLessonS
     ''' Check4 follows this box's state. Changes made while this box is disabled only toggle Check4
     ''' and are not stored. CheckState converts to 0, 1 or 2 (indeterminate).
     ''' </summary>
-    Private Sub CheckCareAFTN_CheckStateChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub CheckCareAFTN_CheckStateChanged(ByVal sender As Object, ByVal e As EventArgs) Handles CheckCareAFTN.CheckStateChanged
         If CheckCareAFTN.CheckState = CheckState.Checked Then
             Check4.Enabled = True
         Else
@@ -526,7 +526,7 @@ Partial Public Class frmLessonS
     ''' <summary>
     ''' Changes made while the box is disabled are not stored.
     ''' </summary>
-    Private Sub Check2PDEach_CheckStateChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub Check2PDEach_CheckStateChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Check2PDEach.CheckStateChanged
         If Check2PDEach.Enabled = True Then
             TesuCNT = TesuCNT + 1
             ItteCount = ItteCount + 1

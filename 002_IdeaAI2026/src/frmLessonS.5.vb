@@ -11,7 +11,7 @@ Partial Public Class frmLessonS
 #Region "span=ComboBoxGRADE、ComboBoxDEPT が変化するたびに、、、　時限リストの作成"
 
     '=====公比ラジオボタン２PＤに貼り付けられたラジオボタンの動き
-    Private Sub RadioB_2PD_CheckedChanged(sender As Object, e As System.EventArgs)
+    Private Sub RadioB_2PD_CheckedChanged(sender As Object, e As System.EventArgs) Handles RadioB_2PD_N.CheckedChanged, RadioB_2PD_Any.CheckedChanged
 
         If sender.Enabled = True Then
             ' Switching options raises this event for the button turning off as well. Only the
@@ -50,7 +50,7 @@ Partial Public Class frmLessonS
 
 
     '=============特殊コマの存在
-    Private Sub CheckBSpecialP_CheckedChanged(sender As Object, e As System.EventArgs)
+    Private Sub CheckBSpecialP_CheckedChanged(sender As Object, e As System.EventArgs) Handles CheckBSpecialP.CheckedChanged
 
         If CheckBSpecialP.Enabled = True Then
 

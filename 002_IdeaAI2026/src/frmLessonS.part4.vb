@@ -112,6 +112,26 @@ Partial Public Class frmLessonS
         sfrmPaintALL()
     End Sub
 
+    ''' <summary>週末曜日と週先頭曜日を連続とみなす。</summary>
+    Private Sub Check2DayWKEND_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Check2DayWKEND.CheckStateChanged
+        If Check2DayWKEND.Enabled = False Then Exit Sub
+        TesuCNT = TesuCNT + 1
+        ItteCount = ItteCount + 1
+        sItteL(lNO)
+        Lesson(lNO).int2DayWKEND = CType(Check2DayWKEND.CheckState, Integer)
+        sfrmPaintALL()
+    End Sub
+
+    ''' <summary>２単位の時だけ二日連続で配置しない。</summary>
+    Private Sub Check2DayOnly2_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Check2DayOnly2.CheckStateChanged
+        If Check2DayOnly2.Enabled = False Then Exit Sub
+        TesuCNT = TesuCNT + 1
+        ItteCount = ItteCount + 1
+        sItteL(lNO)
+        Lesson(lNO).int2DayOnly2 = CType(Check2DayOnly2.CheckState, Integer)
+        sfrmPaintALL()
+    End Sub
+
     ''' <summary>特別教室。添字 0 は普通教室、1 からは教室番号。</summary>
     Private Sub Combo1_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Combo1.SelectedIndexChanged
         If Combo1.Enabled = False OrElse Combo1.SelectedIndex < 0 OrElse gintRoom <= 0 Then Exit Sub

@@ -14,7 +14,6 @@ Option Explicit On
 Partial Public Class frmMsg
     Inherits System.Windows.Forms.Form
 
-    Private Shared _instance As frmMsg
     Private components As System.ComponentModel.IContainer
     Public WithEvents lblMessage As System.Windows.Forms.Label
     Public WithEvents comCHUDAN As System.Windows.Forms.Button
@@ -25,10 +24,8 @@ Partial Public Class frmMsg
 
     Public Shared ReadOnly Property Instance As frmMsg
         Get
-            If _instance Is Nothing OrElse _instance.IsDisposed Then
-                _instance = New frmMsg()
-            End If
-            Return _instance
+            ' frmMsg.X と書く呼び出し（既定のインスタンス）と同じウインドウ
+            Return My.Forms.frmMsg
         End Get
     End Property
 

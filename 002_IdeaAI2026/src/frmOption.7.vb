@@ -267,18 +267,17 @@ Partial Public Class frmOption
     End Sub
 
     ''' <summary>
-    ''' This writes and then deletes a probe file. Its path is the saved SAVEPATH with "aaaa"
-    ''' appended, or AplPath &amp; "自動バックアップ.ide" &amp; "aaaa" when no SAVEPATH is stored. Failure
-    ''' at any of the open, close or delete steps shows the same error message.
+    ''' This writes and then deletes a probe file: FileName, the backup file chosen, with "aaaa"
+    ''' appended. Failure at any of the open, close or delete steps shows the same error message.
     ''' </summary>
     Public Sub filechk(ByRef FileName As String)
 
         Try
             Dim intFI As Integer
             intFI = FreeFile()
-            FileOpen(intFI, GetSetting("ideaAI2026T", "OPTION", "SAVEPATH", GetSetting("ideaAI2026T", "USER", "AplPath", ".\") & "自動バックアップ.ide") & "aaaa", OpenMode.Output)
+            FileOpen(intFI, FileName & "aaaa", OpenMode.Output)
             FileClose(intFI)
-            Kill(GetSetting("ideaAI2026T", "OPTION", "SAVEPATH", GetSetting("ideaAI2026T", "USER", "AplPath", ".\") & "自動バックアップ.ide") & "aaaa")
+            Kill(FileName & "aaaa")
         Catch ex As Exception
             System.Windows.Forms.MessageBox.Show(mdi2020.Instance, "指定された保存先にはバックアップファイルを書き出せません。権限なども確認して保存できる先を設定して下さい。", "保存先指定エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
@@ -594,8 +593,7 @@ Partial Public Class frmOption
         ' An empty result leaves the previous gstrSavePath in place, and nothing is saved.
         If gstrSavePath <> "" Then
             TextSavePath.Text = (gstrSavePath)
-            ' SAVEPATH is stored before filechk runs, because filechk reads the path from
-            ' settings. Stored in this order, the probe tests the folder just chosen.
+            ' SAVEPATH is stored, then the probe tests the folder just chosen.
             SaveSetting("ideaAI2026T", "OPTION", "SAVEPATH", gstrSavePath)
             filechk(gstrSavePath)
         Else

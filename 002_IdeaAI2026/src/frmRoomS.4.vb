@@ -269,7 +269,7 @@ Private Sub Text1_Leave(eventSender As object, eventArgs As EventArgs)
     Me.BringToFront()
 End Sub
 
-Private Sub Text2_KeyPress(eventSender As object, eventArgs As KeyPressEventArgs)
+Private Sub Text2_KeyPress(eventSender As object, eventArgs As KeyPressEventArgs) Handles Text2.KeyPress
     Dim KeyAscii As Integer = Asc(eventArgs.KeyChar)
     On Error Resume Next
     If KeyAscii = 13 Then
@@ -299,7 +299,7 @@ Private Sub Text2_KeyPress(eventSender As object, eventArgs As KeyPressEventArgs
 
 End Sub
 
-Private Sub Text2_Leave(eventSender As object, eventArgs As EventArgs)
+Private Sub Text2_Leave(eventSender As object, eventArgs As EventArgs) Handles Text2.Leave
     ' With Japanese locale 1041, Narrow turns full-width digits into ASCII so that IsNumeric and
     ' Val can read them, e.g. "１２" becomes "12".
     If Text2.Text <> "" Then Text2.Text = StrConv(Text2.Text, VbStrConv.Narrow, 1041)

@@ -47,7 +47,7 @@ Partial Public Class frmRoomS
         frmRoomS_Paint(Me)
     End Sub
 
-    Private Sub CheckB_RNoGakkouTime_CheckStateChanged(sender As Object, e As EventArgs)
+    Private Sub CheckB_RNoGakkouTime_CheckStateChanged(sender As Object, e As EventArgs) Handles CheckB_RNoGakkouTime.CheckStateChanged
         Dim d1 As Integer
 
         ' Nothing is recorded while sFin is False or the box is disabled.
@@ -83,7 +83,7 @@ Partial Public Class frmRoomS
         End If
     End Sub
 
-    Private Sub CheckB_RNoGakunenTime_CheckStateChanged(sender As Object, e As EventArgs)
+    Private Sub CheckB_RNoGakunenTime_CheckStateChanged(sender As Object, e As EventArgs) Handles CheckB_RNoGakunenTime.CheckStateChanged
         Dim d1 As Integer
 
         If sFin Then
@@ -115,7 +115,7 @@ Partial Public Class frmRoomS
         End If
     End Sub
 
-    Private Sub CheckB_NoGakkouRenzoku_CheckStateChanged(sender As Object, e As EventArgs)
+    Private Sub CheckB_NoGakkouRenzoku_CheckStateChanged(sender As Object, e As EventArgs) Handles CheckB_NoGakkouRenzoku.CheckStateChanged
         If sFin Then
             If CheckB_NoGakkouRenzoku.Enabled Then
                 TesuCNT = TesuCNT + 1 : ItteCount += 1 : sItteR(rNO)
@@ -127,7 +127,7 @@ Partial Public Class frmRoomS
         End If
     End Sub
 
-    Private Sub CheckB_NoGakunenRenzoku_CheckStateChanged(sender As Object, e As EventArgs)
+    Private Sub CheckB_NoGakunenRenzoku_CheckStateChanged(sender As Object, e As EventArgs) Handles CheckB_NoGakunenRenzoku.CheckStateChanged
         If sFin Then
             If CheckB_NoGakunenRenzoku.Enabled Then
                 TesuCNT = TesuCNT + 1 : ItteCount += 1 : sItteR(rNO)
@@ -138,7 +138,7 @@ Partial Public Class frmRoomS
         End If
     End Sub
 
-    Private Sub RadioB_GNoGakkouTime_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub RadioB_GNoGakkouTime_CheckedChanged(sender As Object, e As EventArgs) Handles RadioB_GNoDiffGakkouTime.CheckedChanged, RadioB_GNoSameGakkouTime.CheckedChanged
         If Not sFin Then Exit Sub
         If sender Is Nothing Then Exit Sub
         ' Both radios fire on a switch, but only the newly checked one acts, so one switch counts
@@ -157,7 +157,7 @@ Partial Public Class frmRoomS
         End If
     End Sub
 
-    Private Sub RadioB_NoGakunenTime_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub RadioB_NoGakunenTime_CheckedChanged(sender As Object, e As EventArgs) Handles RadioB_NoDiffGakunenTime.CheckedChanged, RadioB_NoSameGakunenTime.CheckedChanged
         If Not sFin Then Exit Sub
         If sender Is Nothing Then Exit Sub
         If sender.Enabled = True AndAlso sender.Checked = True Then

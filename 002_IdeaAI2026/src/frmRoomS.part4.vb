@@ -24,6 +24,8 @@ Partial Public Class frmRoomS
         If gintRoom <= 0 Then Exit Sub
         Call AllLeave()
         gintRNO = If(rNO >= gintRoom, 1, rNO + 1)
+        ' 読み込みの間は変更の処理を止める（読み込みの最後に戻る）。
+        sFin = False
         frmRoomS_Load(Me, New System.EventArgs())
     End Sub
 
@@ -32,6 +34,8 @@ Partial Public Class frmRoomS
         If gintRoom <= 0 Then Exit Sub
         Call AllLeave()
         gintRNO = If(rNO <= 1, gintRoom, rNO - 1)
+        ' 読み込みの間は変更の処理を止める（読み込みの最後に戻る）。
+        sFin = False
         frmRoomS_Load(Me, New System.EventArgs())
     End Sub
 

@@ -39,7 +39,6 @@ Public Class frmSetteiWZ2
         grdjyu.SetBounds(8, 44, 744, 392)
         grdjyu.Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right
         grdjyu.AllowUserToAddRows = True
-        grdjyu.EditMode = DataGridViewEditMode.EditOnEnter
         grdjyu.Columns.Add(New DataGridViewComboBoxColumn With {.HeaderText = "学年", .Width = 80, .FlatStyle = FlatStyle.Flat})
         grdjyu.Columns.Add(New DataGridViewComboBoxColumn With {.HeaderText = "科目", .Width = 130, .FlatStyle = FlatStyle.Flat})
         grdjyu.Columns.Add(New DataGridViewComboBoxColumn With {.HeaderText = "先生", .Width = 130, .FlatStyle = FlatStyle.Flat})
@@ -172,7 +171,7 @@ Public Class frmSetteiWZ2
         For k As Integer = 0 To clipRows.Count - 1
             Dim i As Integer = at + k
             If i >= grdjyu.RowCount - 1 Then
-                grdjyu.Rows.Insert(grdjyu.RowCount - 1, clipRows(k).Clone())
+                grdjyu.Rows.Insert(grdjyu.RowCount - 1, CType(clipRows(k).Clone(), Object()))
             Else
                 For c As Integer = 0 To grdjyu.ColumnCount - 1 : grdjyu.Item(c, i).Value = clipRows(k)(c) : Next
             End If

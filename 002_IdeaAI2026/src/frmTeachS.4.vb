@@ -409,7 +409,7 @@ NNN:
         Call sSaveRegS()
     End Sub
 
-    Private Sub grdNokori_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub grdNokori_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles grdNokori.Leave
         Call sSaveRegS()
     End Sub
 

@@ -52,6 +52,8 @@ Partial Public Class frmTeachS
         If gintTeach <= 0 Then Exit Sub
         Call AllLeave()
         gintTNO = If(tNO >= gintTeach, 1, tNO + 1)
+        ' 読み込みの間は変更の処理を止める（読み込みの最後に戻る）。
+        sFin = False
         frmTeachS_Load(Me, New System.EventArgs())
         frmTeachS_Paint(Me)
     End Sub
@@ -61,6 +63,8 @@ Partial Public Class frmTeachS
         If gintTeach <= 0 Then Exit Sub
         Call AllLeave()
         gintTNO = If(tNO <= 1, gintTeach, tNO - 1)
+        ' 読み込みの間は変更の処理を止める（読み込みの最後に戻る）。
+        sFin = False
         frmTeachS_Load(Me, New System.EventArgs())
         frmTeachS_Paint(Me)
     End Sub
@@ -74,6 +78,10 @@ Partial Public Class frmTeachS
     Private Sub Command2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Click
         JyuFLG = If(JyuFLG = 1, 0, 1)
         Teach(tNO).iLock = Lockflg * 10 + JyuFLG
+        ' 読み込み直しは gintTNO の先生を開くので、この窓の先生にしておく。
+        gintTNO = tNO
+        ' 読み込みの間は変更の処理を止める（読み込みの最後に戻る）。
+        sFin = False
         frmTeachS_Load(Me, New System.EventArgs())
         frmTeachS_Paint(Me)
     End Sub

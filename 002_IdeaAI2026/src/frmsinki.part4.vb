@@ -157,13 +157,14 @@ Partial Public Class frmsinki
     ''' <summary>帯（スライド・テープ）時間割。gintOBIFLG は正なら使う、負なら使わない（絶対値は残す）。</summary>
     Private Sub CheckObi_CheckStateChanged(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles CheckObi.CheckStateChanged
         If sFin = False Then Exit Sub
-        If gintOBIFLG = 0 Then gintOBIFLG = 4
+        ' 初めて使うときの帯の数は、閉じるときと同じく一日の時限数 - 1。
+        If gintOBIFLG = 0 AndAlso gintHour > 0 Then gintOBIFLG = gintHour - 1
         If CheckObi.CheckState = CheckState.Checked Then
             gintOBIFLG = Math.Abs(gintOBIFLG)
         Else
             gintOBIFLG = -Math.Abs(gintOBIFLG)
         End If
-        SaveSetting(gconstRegName, "OPTION", "OBIFLG", CStr(gintOBIFLG))
+        SaveSetting("ideaAI2026T", "OPTION", "OBIFLG", CStr(gintOBIFLG))
         Picture1_Paint(Picture1)
     End Sub
 

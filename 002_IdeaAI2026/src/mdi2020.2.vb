@@ -9,7 +9,7 @@ Partial Public Class mdi2020
 			System.Windows.Forms.Application.EnableVisualStyles()
 			' A disposed frame is replaced with a new one rather than returned.
 			If _instance Is Nothing OrElse _instance.IsDisposed Then
-				_instance = New mdi2020()
+				_instance = My.Forms.mdi2020
 			End If
 			Return _instance
 		End Get

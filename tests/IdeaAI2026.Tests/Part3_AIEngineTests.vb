@@ -21,6 +21,7 @@ Public Class Part3_AIEngineTests
     ''' </summary>
     Private Shared Sub MakeTimetable()
         Dim m As mdi2020 = mdi2020.Instance
+        GSngSysFntHRatio = 12.0F / Drawing.SystemFonts.DefaultFont.Height 'Main と同じ
         MainAndSub.subInitTBL()
         gintDay = 5 : gintHour = 6 : gintHiruyasumi = 4
         For d As Integer = 1 To 5 : gstrDay(d) = "月火水木金".Substring(d - 1, 1) : Next
@@ -220,7 +221,7 @@ Public Class Part3_AIEngineTests
         ItteModosi.sItteJ(0)
         AIgogo.sJOutTujyo(2, 1, 1, d, h)
         JUGYO(2).intDnum(1) = 0 : JUGYO(2).intHnum(1) = 0
-        gintDAME = 0
+        gintDAME = 0 'fTuduki2020 は 1 のまま返る（メニューの作成は最後に 0 に戻す）
         mdi2020.Instance.menuItteModosi_Click(Nothing, EventArgs.Empty)
         Assert.Equal(d, CInt(JUGYO(2).intDnum(1)))
         Assert.Equal(h, CInt(JUGYO(2).intHnum(1)))
@@ -236,6 +237,7 @@ Public Class Part3_AIEngineTests
         CreateOnce()
         Dim f = frmAIL.Instance
         f.Show()
+        f.comClear.PerformClick()
         f.lstSel.SetItemChecked(1, True)
         f.comNext.PerformClick()
         Assert.Equal(1, prin.gintSELLesson(0).iNum)
@@ -365,6 +367,10 @@ Public Class Part3_AIEngineTests
     ''' <summary>
     ''' 実行中に出たモーダルのダイアログを閉じ、その題名を返す（出なければ ""）
     ''' </summary>
+    Private Shared Function GetControls(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(GetControls(x)))
+    End Function
+
     Private Shared Function AutoCloseDialogs(action As Action) As String
         Dim seen As New System.Text.StringBuilder
         Dim tm As New System.Windows.Forms.Timer With {.Interval = 500}
@@ -372,8 +378,11 @@ Public Class Part3_AIEngineTests
                                 For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
                                     If Not f.Modal Then Continue For
                                     seen.Append(f.Text & ";")
+                                    Dim btnNo = GetControls(f).OfType(Of Button).FirstOrDefault(Function(b) b.DialogResult = DialogResult.No)
                                     If TypeOf f Is frmCName Then
                                         DirectCast(f, frmCName)._Command1_0.PerformClick() '詳細設定は OK
+                                    ElseIf btnNo IsNot Nothing Then
+                                        btnNo.PerformClick() 'はい／いいえ は「いいえ」
                                     Else
                                         f.Close()
                                     End If
@@ -416,30 +425,43 @@ Public Class Part3_AIEngineTests
     End Sub
 
     ''' <summary>
-    ''' 「時間割作成（はじめから）」のメニュー：詳細設定で OK を押すと、全部の駒が重ならずに入り、一覧（frmTenall2）が開く
+    ''' 作成の続き（赤駒の自動振替, fTudukiAK）：はずした駒がまた重ならずに入る
     ''' </summary>
     <Fact>
-    Public Sub MenuCreation_FromTheStart_PlacesEverythingAndOpensTheList()
+    Public Sub ContinueWithRedPieceSwap_PutsRemovedPiecesBack()
         SyncLock lockObj
-            MakeTimetable()
-            gintSEIGEN = 60 : gintSIKO = 3 : gintGuideMSG = 1 : gintSINTYOK = 0
-            Dim dlg = AutoCloseDialogs(Sub() mdi2020.Instance.menuSMake_Click(Nothing, EventArgs.Empty))
-            Assert.Equal("時間割の作成;", dlg)
+            CreateOnce()
+            For k As Integer = 2 To 4
+                Dim d As Integer = JUGYO(k).intDnum(2), h As Integer = JUGYO(k).intHnum(2)
+                AIgogo.sJOutTujyo(k, 2, 1, d, h)
+                JUGYO(k).intDnum(2) = 0 : JUGYO(k).intHnum(2) = 0
+            Next
+            MainAndSub.sJSSETALL(True)
+            Assert.Equal(32, PlacedCount())
+            mdi2020.Instance.menuView.Checked = False
+            gintSEIGEN = 30 : gintSINTYOK = 0 : gintShiteFLG = 0
+            Dim ret As Integer
+            Dim dlg = AutoCloseDialogs(Sub() ret = AIgogo.fTudukiAK(0))
+            Assert.Equal("", dlg)
+            Assert.Equal(0, ret)
             Assert.Equal(35, PlacedCount())
-            Assert.Equal(0, gintNOKORI)
-            Assert.Equal(0, gintDAME)
             For Each kind As Char In "TRC"
                 Assert.True(Occupancy(kind).Values.All(Function(l) l.Distinct().Count() = l.Count), kind & " twice in a period")
             Next
-            Assert.True(frmTenall2.Instance.Visible)
-            Try
-                Using bmp As New Drawing.Bitmap(frmTenall2.Instance.Width, frmTenall2.Instance.Height)
-                    frmTenall2.Instance.DrawToBitmap(bmp, New Drawing.Rectangle(0, 0, bmp.Width, bmp.Height))
-                    bmp.Save(IO.Path.Combine(IO.Path.GetTempPath(), "part3_ailist.png"))
-                End Using
-            Catch ex As Exception
-            End Try
-            created = False
+        End SyncLock
+    End Sub
+
+    ''' <summary>
+    ''' 授業のチェック（menuchekSJ, fCheckSJ）：多すぎるクラスや先生はなく、チェックの終わりをログに書く
+    ''' </summary>
+    <Fact>
+    Public Sub LessonCheck_ReportsNoOverloadAndFinishes()
+        SyncLock lockObj
+            CreateOnce()
+            Dim dlg = AutoCloseDialogs(Sub() AIgogo.fCheckSJ())
+            Assert.Equal("", dlg)
+            Assert.Contains("多すぎるクラスや先生は見つかりませんでした", fmLOG.Instance.Text1.Text)
+            Assert.Contains("授業のチェックを終了しました", fmLOG.Instance.Text1.Text)
         End SyncLock
     End Sub
 

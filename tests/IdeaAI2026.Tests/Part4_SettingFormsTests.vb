@@ -64,15 +64,19 @@ Public Class Part4_SettingFormsTests
     End Sub
 
     ''' <summary>
-    ''' Builds a detail window as its constructor does (InitializeComponent) but, as a top-level window,
-    ''' without the constructor's MdiParent and mdi2020.Instance.Show(): showing the main window runs
+    ''' Builds and shows a detail window as its constructor and Show do (InitializeComponent, Load) but as a
+    ''' top-level window, without the constructor's MdiParent and mdi2020.Instance.Show(): showing the main window runs
     ''' Sub Main and its licence check, and the tests start behind that check.
     ''' </summary>
-    Private Shared Function NewChild(Of T As Form)(Optional fix As Action(Of T) = Nothing) As T
+    Private Shared Function NewChild(Of T As Form)(Optional fix As Action(Of T) = Nothing, Optional show As Boolean = True) As T
         Dim o As T = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(T)), T)
         GetType(Form).GetConstructor(Type.EmptyTypes).Invoke(o, Nothing)
         GetType(T).GetMethod("InitializeComponent", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(o, Nothing)
         If fix IsNot Nothing Then fix(o)
+        If Not show Then Return o
+        o.Show()
+        ' The constructor also joins the form's own Load handler (Handles MyBase.Load); run it as Show would.
+        Invoke(o, GetType(T).Name & "_Load", o, EventArgs.Empty)
         Return o
     End Function
 
@@ -97,7 +101,6 @@ Public Class Part4_SettingFormsTests
         MakeTimetable()
         gintLNO = 1 : MESfrmLessonS = 1
         Dim f As frmLessonS = NewChild(Of frmLessonS)()
-        f.Show()
         Invoke(f, "Command3_Click", f._Command3_2, EventArgs.Empty)      ' 全禁制
         Assert.Equal(90, Lesson(1).iOPT.iNM(1, 2))                       ' placed normal lesson may be forbidden
         Assert.Equal(90, Lesson(1).iOPT.iNM(5, 6))
@@ -116,7 +119,6 @@ Public Class Part4_SettingFormsTests
         MakeTimetable(20)                                                 ' 20 = confirmed (fixed) piece
         gintLNO = 1 : MESfrmLessonS = 1
         Dim f As frmLessonS = NewChild(Of frmLessonS)()
-        f.Show()
         Invoke(f, "Command3_Click", f._Command3_2, EventArgs.Empty)
         Assert.NotEqual(90, Lesson(1).iOPT.iNM(1, 2))
         Assert.Equal(90, Lesson(1).iOPT.iNM(1, 3))
@@ -129,7 +131,6 @@ Public Class Part4_SettingFormsTests
         Teach(1).optMAX = 3
         gintTNO = 1 : MESfrmTeachS = 1
         Dim f As frmTeachS = NewChild(Of frmTeachS)(Sub(x) SetField(x, "tNOKORI", New AIgogo.tblNOKORI(32) {}))
-        f.Show()
         f.TextDAY.Text = "４"
         Invoke(f, "TextDAYs_Leave", f.TextDAY, EventArgs.Empty)
         Assert.Equal(4, Teach(1).optMAX)
@@ -147,7 +148,6 @@ Public Class Part4_SettingFormsTests
                                                      SetField(x, "pstrHour", New String(16) {})
                                                      SetField(x, "pintKihon", New tbl1416(True))
                                                  End Sub)
-        f.Show()
         Assert.Equal("5", f._Text2_0.Text)
         f._Command2_0.PerformClick()                                      ' 曜日と時限の設定変更
         Assert.True(f.Picture3.Visible)
@@ -157,9 +157,9 @@ Public Class Part4_SettingFormsTests
         f._Command2_0.PerformClick()
         Assert.Equal("Mon", CStr(f.GridYoubi.Item(0, 0).Value))           ' the edited name was kept
         f._Command2_2.PerformClick()
-        f.CheckObi.Checked = True                                         ' 帯時間割を設定する
+        f.CheckObi.CheckState = CheckState.Checked                        ' 帯時間割を設定する
         Assert.Equal(4, gintOBIFLG)
-        f.CheckObi.Checked = False
+        f.CheckObi.CheckState = CheckState.Unchecked
         Assert.Equal(-4, gintOBIFLG)
     End Sub
 
@@ -231,12 +231,78 @@ Public Class Part4_SettingFormsTests
         MakeTimetable()
         MESfrmJyugyo = 1
         Dim f As frmJyugyo = NewChild(Of frmJyugyo)()
-        f.Show()
         f.grdJyu.Item(2, 1).Value = "先生1"
         f.grdJyu.ClearSelection()
         f.grdJyu.Item(2, 1).Selected = True
         Invoke(f, "grdJyu_Pasted")
         Assert.Equal(1, JUGYO(1).CRLT(0).intT)
         f.Close()
+    End Sub
+    <Fact>
+    Public Sub Part4_EventQuickSetup_MakesAnEventElectiveForTheCheckedClasses()
+        MakeTimetable()
+        Teach(1).intRoom = 2                                              ' 先生1 is the homeroom teacher of 2A
+        Dim f As New frmSetteiWZ3
+        f.Show()
+        f.TextName.Text = "文化祭"
+        f.NumTani.Value = 2
+        Dim t = CloseMessageBoxes()
+        Try
+            f.ButtonOK.PerformClick()
+        Finally
+            t.Stop()
+        End Try
+        Assert.Equal(1, gintSJyugyo)
+        Assert.Equal("行事", Sentaku(1).JName(0))
+        Assert.Equal(2, Sentaku(1).intCRLTMAX)
+        Assert.Equal(1, Sentaku(1).CRLT(2).intT)
+        Assert.Equal("文化祭", Trim(Lesson(Sentaku(1).CRLT(1).intL).strName))   ' a subject of that name was made
+    End Sub
+
+    <Fact>
+    Public Sub Part4_ElectiveBulkDelete_PacksTheRestAndKeepsTheirOldNumbers()
+        MakeTimetable()
+        gintSJyugyo = 3 : ReDim Sentaku(4)
+        For i = 0 To 4 : Sentaku(i) = New TblAllJYUGYO(True) : Sentaku(i).intNum = i : Sentaku(i).strName = "S" & i : Next
+        SelSentaku = 0
+        Dim f As New FrmSDelNew
+        f.Show()
+        f.ListPick.SetItemChecked(1, True)
+        f.ButtonOK.PerformClick()
+        Assert.Equal(2, gintSJyugyo)
+        Assert.Equal("S3", Sentaku(2).strName)
+        Assert.Equal(3, Sentaku(2).intNum)                                ' ReNumSJyugyo maps 3 to 2 from this
+        ReNumSJyugyo(3)
+        Assert.Equal(2, Sentaku(2).intNum)
+    End Sub
+    <Fact>
+    Public Sub Part4_Options_BackupFolderProbeTestsTheNewlyChosenFolder()
+        Dim good As String = IO.Path.Combine(IO.Path.GetTempPath(), "Part4ok")
+        IO.Directory.CreateDirectory(good)
+        SaveSetting("ideaAI2026T", "OPTION", "SAVEPATH", IO.Path.Combine(good, "bk.ide"))
+        Dim f As frmOption = NewChild(Of frmOption)(show:=False)
+        Dim seen As Boolean = False
+        Dim t As New System.Windows.Forms.Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               For Each fm As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                   If fm.GetType().Name.Contains("MessageBox") Then seen = True : fm.Close()
+                               Next
+                           End Sub
+        t.Start()
+        Try
+            f.filechk(IO.Path.Combine(good, "no_such_folder", "bk.ide"))   ' a folder that cannot be written
+        Finally
+            t.Stop()
+        End Try
+        Assert.True(seen)                                                 ' the new folder was probed, not the stored one
+        seen = False
+        t.Start()
+        Try
+            f.filechk(IO.Path.Combine(good, "bk2.ide"))
+        Finally
+            t.Stop()
+        End Try
+        Assert.False(seen)
+        Assert.False(IO.File.Exists(IO.Path.Combine(good, "bk2.ideaaaa")))
     End Sub
 End Class
