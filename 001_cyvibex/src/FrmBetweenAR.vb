@@ -205,4 +205,17 @@ Public Class FrmBetweenAR
             End If
         End If
     End Sub
+    ''' <summary>
+    ''' 貼り付けた値のうち分の整数（0 以上）でないものと、昼休み・最終時限の隠れた行は、
+    ''' 記録されている間隔に戻す。
+    ''' </summary>
+    Private Sub DGV_BetweenAR_Pasted()
+        Dim iRet As Integer
+        For i As Integer = 1 To Math.Min(gintHMAX, DGV_BetweenAR.RowCount - 1)
+            If i = gintHMAX OrElse i = gintHiruyasumi OrElse Not Integer.TryParse(CStr(If(DGV_BetweenAR(0, i).Value, "")), iRet) OrElse iRet < 0 Then
+                DGV_BetweenAR(0, i).Value = GTimeSpanBetweenAR(i).TotalMinutes
+            End If
+        Next i
+    End Sub
+
 End Class

@@ -538,4 +538,44 @@ Partial Public Class FrmKihonDateTime
     Private Sub NumUD_TimeSpanLunch_ValueChanged(sender As Object, e As EventArgs) Handles NumUD_TimeSpanLunch.ValueChanged
         If sfin = True Then notApplied = 1
     End Sub
+    ''' <summary>
+    ''' 選んだセルの時刻を wkKihonTime に入れる（Redraw と同じ行・列の対応。偶数行は開始、
+    ''' 奇数行は終了）。value が Nothing か時刻でなければ未設定（DateTime.MinValue）。
+    ''' </summary>
+    Private Sub SetKihonCell(ByVal cel As DataGridViewCell, ByVal value As Object)
+        Dim wkRow As Integer = cel.RowIndex
+        Dim wkColumn As Integer = cel.ColumnIndex
+        If wkColumn < 1 OrElse wkRow < 0 Then Exit Sub
+        Dim d, h As Integer
+        If OptViewVH = 0 Then
+            d = wkColumn : h = Int(wkRow / 2) + 1
+        Else
+            d = Int(wkRow / 2) : h = wkColumn
+        End If
+        If wkKihonTime Is Nothing OrElse d >= wkKihonTime.Length OrElse wkKihonTime(d) Is Nothing OrElse h >= wkKihonTime(d).Length Then Exit Sub
+        Dim t As DateTime = DateTime.MinValue
+        If value IsNot Nothing AndAlso Not DateTime.TryParse(CStr(value), t) Then t = DateTime.MinValue
+        If wkRow Mod 2 = 0 Then
+            wkKihonTime(d)(h).DateFrom = t
+        Else
+            wkKihonTime(d)(h).DateTo = t
+        End If
+    End Sub
+
+    Private Sub DGV_KihonDT_Pasted()
+        wkedited = 1
+        For Each cel As DataGridViewCell In DGV_KihonDT.SelectedCells
+            SetKihonCell(cel, cel.Value)
+        Next
+        Redraw()
+    End Sub
+
+    Private Sub DGV_KihonDT_Deleted()
+        wkedited = 1
+        For Each cel As DataGridViewCell In DGV_KihonDT.SelectedCells
+            SetKihonCell(cel, Nothing)
+        Next
+        Redraw()
+    End Sub
+
 End Class

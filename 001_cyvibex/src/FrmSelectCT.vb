@@ -25,6 +25,22 @@ Public Class FrmSelectCT
         Call Me.Close()
     End Sub
 
+    ''' <summary>
+    ''' 表示頁切替：今の頁のチェックボックスを隠して次の頁を出す。最後の頁の次は 1 頁に戻る。
+    ''' </summary>
+    Private Sub _comSenPrn3_4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _comSenPrn3_4.Click
+        Dim i As Integer
+        Dim cnt As Integer = chkSenPrn3.Length - 1
+        For i = (PageNow - 1) * PagePer + 1 To Math.Min(PageNow * PagePer, cnt)
+            chkSenPrn3(i).Visible = False
+        Next i
+        PageNow = PageNow + 1
+        If PageMax < PageNow Then PageNow = 1
+        For i = (PageNow - 1) * PagePer + 1 To Math.Min(PageNow * PagePer, cnt)
+            chkSenPrn3(i).Visible = True
+        Next i
+    End Sub
+
 
     Private Sub Option4_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _Option4_13.CheckedChanged, _Option4_10.CheckedChanged, _Option4_7.CheckedChanged
 
@@ -44,13 +60,13 @@ Public Class FrmSelectCT
 
             If TargetType = 1 Then
                 basFileN.gintFontRatioC = Index
-                SaveSetting(定義.gconstCyviBexRegName, "SIZE", "FontRatioC", CStr(basFileN.gintFontRatioC)) '印刷設定保存関数
+                SaveSetting(gconstCyviBexRegName, "SIZE", "FontRatioC", CStr(basFileN.gintFontRatioC)) '印刷設定保存関数
                 ' The reload sets the same button that is already checked, which raises no further
                 ' CheckedChanged, so this does not loop.
                 Call LoadingC()
             ElseIf TargetType = 2 Then
                 basFileN.gintFontRatioT = Index
-                SaveSetting(定義.gconstCyviBexRegName, "SIZE", "FontRatioT", CStr(basFileN.gintFontRatioT)) '印刷設定保存関数
+                SaveSetting(gconstCyviBexRegName, "SIZE", "FontRatioT", CStr(basFileN.gintFontRatioT)) '印刷設定保存関数
                 Call LoadingT()
             End If
         End If
@@ -85,7 +101,7 @@ Public Class FrmSelectCT
         Try
             ' The default is 10 when nothing is saved; a non-numeric saved value throws, and the
             ' catch skips the rest of the layout.
-            basFileN.gintFontRatioC = CShort(GetSetting(定義.gconstCyviBexRegName, "SIZE", "FontRatioC", CStr(10))) '保存した印刷設定読込み関数
+            basFileN.gintFontRatioC = CShort(GetSetting(gconstCyviBexRegName, "SIZE", "FontRatioC", CStr(10))) '保存した印刷設定読込み関数
             ' Larger text gives fewer rows per page: 7 gives 26, 10 gives 20, 13 gives 14.
             LowPer = 20 + 2 * (10 - basFileN.gintFontRatioC)
 
@@ -145,7 +161,7 @@ Public Class FrmSelectCT
 
         Me.SuspendLayout()
         Try
-            basFileN.gintFontRatioT = CShort(GetSetting(定義.gconstCyviBexRegName, "SIZE", "FontRatioT", CStr(10))) '保存した印刷設定読込み関数
+            basFileN.gintFontRatioT = CShort(GetSetting(gconstCyviBexRegName, "SIZE", "FontRatioT", CStr(10))) '保存した印刷設定読込み関数
             LowPer = 20 + 2 * (10 - basFileN.gintFontRatioT)
 
             For i = 0 To filedefine.gintTMAX

@@ -4,7 +4,7 @@ Module Module1
 
     Public Sub SentakuPrepareAI()
         定義.Sentaku = Array.ConvertAll(定義.Sentaku, Function(wkinside)
-                                                       wkinside.PrepareForAI()
+                                                       wkinside.S_PrepareForAI(0)
                                                        Return wkinside
                                                    End Function)
     End Sub

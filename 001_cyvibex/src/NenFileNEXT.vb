@@ -16,6 +16,7 @@ Module NenFileNEXT
             gstrDataFileName = fileout.gstrDESTPATH
 
             Dim sw As New System.IO.StreamWriter(gstrDataFileName, False, System.Text.Encoding.GetEncoding("shift_jis"))
+            sw.NewLine = vbCrLf ' 読込は CRLF で行を分けるので、Mono でも CRLF で書く
 
             Dim wstrKeiST As String = PeriodStart
             If PeriodStartDay <> "" Then

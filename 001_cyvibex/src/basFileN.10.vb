@@ -24,6 +24,7 @@ Partial Module basFileN
             End If
             ' The file is written in Shift_JIS and any existing file is overwritten.
             Dim datafile As System.IO.StreamWriter = New System.IO.StreamWriter(gstrPATH, False, System.Text.Encoding.GetEncoding("shift_jis"))
+            datafile.NewLine = vbCrLf ' 読込は CRLF で行を分けるので、Mono でも CRLF で書く
             file1 = PeriodStart
             If PeriodStartDay <> "" Then file1 = file1 & "/" & PeriodStartDay
             file2 = PeriodEnd
@@ -447,15 +448,16 @@ Partial Module basFileN
 
     Public Sub menuoptNewOk()
         '「パラメーターのクリア」メニューをイネーブルに
+        GintFileSuccess = 1
         fmdiNenkan.ToolStripMenuItem4.Enabled = True
         fmdiNenkan.ToolStripMenuItem5.Enabled = True '「上書き保存」'ボタンをアクティブに
         fmdiNenkan.ToolStripMenuItem6.Enabled = True '「プレビュー」'メニューをイネーブルに
         fmdiNenkan.ToolStripMenuItem7.Enabled = True '「実績取込∨」メニューをイネーブルに
-        fmdiNenkan.jjisseki.Enabled = True
-        fmdiNenkan.fmdiNen.Enabled = True
+        fmdiNenkan.RecordsMenu.Enabled = True
+        fmdiNenkan.SummaryMenu.Enabled = True
         fmdiNenkan.window.Enabled = True
-        fmdiNenkan.jjisseki.Enabled = True
-        fmdiNenkan.fmdiNen.Enabled = True
+        fmdiNenkan.RecordsMenu.Enabled = True
+        fmdiNenkan.SummaryMenu.Enabled = True
         fmdiNenkan.window.Enabled = True
         fmdiNenkan.ToolStripButton3.Enabled = True
         fmdiNenkan.ToolStripButton4.Enabled = True

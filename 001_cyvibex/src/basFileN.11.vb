@@ -14,6 +14,14 @@ Partial Module basFileN
         Dim strMemo() As Char   '.行事内容
         Dim strGyoji() As Char  '.行事内容
         Dim intJigen() As Short 'intJigen(Tnum)=n,n>0 n時間 intJigen(Tnum)=0 行事
+        Property intYOBI() As Short
+            Get
+                Return _weekday
+            End Get
+            Set(value As Short)
+                _weekday = value
+            End Set
+        End Property
         '...intJigen(0)は合計時数
         Sub Initialize() '時数積み上げ初期化
             ' Gives 17 slots (0 to 16), with slot 0 holding the total and 1 to 16 the periods.
@@ -43,6 +51,30 @@ Partial Module basFileN
         Dim _lessonNumbers() As Short     '._lessonNumbers(Hnum)=教科番号
         Dim Rnum() As Short     '.Rnum(Hnum)=部屋番号
         Dim DateJigenFromTo() As FromToDateTime ' intJigen と代替
+        Property CNUM() As Short
+            Get
+                Return _classNumber
+            End Get
+            Set(value As Short)
+                _classNumber = value
+            End Set
+        End Property
+        Property Tnum() As Short()
+            Get
+                Return _teacherNumbers
+            End Get
+            Set(value As Short())
+                _teacherNumbers = value
+            End Set
+        End Property
+        Property Lnum() As Short()
+            Get
+                Return _lessonNumbers
+            End Get
+            Set(value As Short())
+                _lessonNumbers = value
+            End Set
+        End Property
         Sub Initialize()
             ReDim _teacherNumbers(16)
             ReDim _lessonNumbers(16)
@@ -64,6 +96,22 @@ Partial Module basFileN
         Dim CLMAX As Short      'クラス数（特別クラスは含まない）
         Dim _classes() As ClassSlot    'クラスマードレベルクラス番号、教科、教師　＋　行事用時数
         Dim updated As Boolean
+        Property CL() As ClassSlot()
+            Get
+                Return _classes
+            End Get
+            Set(value As ClassSlot())
+                _classes = value
+            End Set
+        End Property
+        Property obiNo() As Short()
+            Get
+                Return _periodNumbers
+            End Get
+            Set(value As Short())
+                _periodNumbers = value
+            End Set
+        End Property
         ''' <summary>
         ''' ClassCount must be set first, since it sizes _classes to ClassCount + 1 slots.
         ''' </summary>
@@ -127,6 +175,14 @@ Partial Module basFileN
         Dim _order As Integer
         Dim _flag As Integer
         Dim iCNT As Integer
+        Property FLG() As Integer
+            Get
+                Return _flag
+            End Get
+            Set(value As Integer)
+                _flag = value
+            End Set
+        End Property
         Public Function Clones() As PrintRow
             Dim obj = MemberwiseClone()
             If obj Is Nothing Then

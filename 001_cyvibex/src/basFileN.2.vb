@@ -107,34 +107,35 @@ Partial Module basFileN
         ' states. menuMdi must have at least 5 elements.
         menuMdi(1) = CShort(fmdiNenkan.fmdiFile.Enabled)
         menuMdi(2) = CShort(frmReport.Visible)
-        menuMdi(3) = CShort(fmdiNenkan.jjisseki.Enabled)
-        menuMdi(4) = CShort(fmdiNenkan.fmdiNen.Enabled)
+        menuMdi(3) = CShort(fmdiNenkan.RecordsMenu.Enabled)
+        menuMdi(4) = CShort(fmdiNenkan.SummaryMenu.Enabled)
     End Sub
     Public Sub hyojiBACK()
         fmdiNenkan.fmdiFile.Enabled = CBool(menuMdi(1))
         frmReport.Visible = CBool(menuMdi(2))
-        fmdiNenkan.jjisseki.Enabled = CBool(menuMdi(3))
-        fmdiNenkan.fmdiNen.Enabled = CBool(menuMdi(4))
+        fmdiNenkan.RecordsMenu.Enabled = CBool(menuMdi(3))
+        fmdiNenkan.SummaryMenu.Enabled = CBool(menuMdi(4))
     End Sub
     Public Sub hihyojiALL()
         fmdiNenkan.fmdiFile.Enabled = True
         frmReport.Visible = False
-        fmdiNenkan.jjisseki.Enabled = False
-        fmdiNenkan.fmdiNen.Enabled = False
+        fmdiNenkan.RecordsMenu.Enabled = False
+        fmdiNenkan.SummaryMenu.Enabled = False
     End Sub
     Public Sub menuGoOk()
+        GintFileSuccess = 1
         fmdiNenkan.fmdiFile.Enabled = True
         fmdiNenkan.ToolStripButton3.Enabled = True  '//2003. 3.25
         fmdiNenkan.ToolStripButton4.Enabled = True  '//2003. 3.25
         frmReport.Visible = True
-        fmdiNenkan.jjisseki.Enabled = True
-        fmdiNenkan.fmdiNen.Enabled = True
+        fmdiNenkan.RecordsMenu.Enabled = True
+        fmdiNenkan.SummaryMenu.Enabled = True
         fmdiNenkan.ToolStripMenuItem4.Enabled = True
         fmdiNenkan.ToolStripMenuItem5.Enabled = True
         fmdiNenkan.ToolStripMenuItem6.Enabled = True
         fmdiNenkan.ToolStripMenuItem7.Enabled = True
-        fmdiNenkan.jjisseki.Enabled = True
-        fmdiNenkan.fmdiNen.Enabled = True
+        fmdiNenkan.RecordsMenu.Enabled = True
+        fmdiNenkan.SummaryMenu.Enabled = True
         fmdiNenkan.window.Enabled = True
         fmdiNenkan.window.Enabled = True
     End Sub

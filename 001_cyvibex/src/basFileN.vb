@@ -382,6 +382,8 @@ ErrorHandler:
         End If
 
         initWrk()
+        ' 授業時刻の設定を読んでおく（年間ファイルの読込が SaveRegTimes で書き戻すため）
+        GetRegTimes()
 
         GstrNameOfHelpP = GetSetting(gconstCyviBexRegName, "USER", "NameOfHelp", "")
 
@@ -473,7 +475,7 @@ StartPrint:
         Select Case gintPrnBANGO
             Case 1
                 gstrTAN = "ケ月分"
-                prnCALENDER(gintPrnMojiNum)
+                prnCALENDER(gintLetters) ' カレンダーのこまの文字数（印刷設定 Letters）
             Case 2
                 gstrTAN = "　クラス"
                 prnCALCLS()

@@ -616,8 +616,10 @@ L1:
     Public Sub subHELPOpen(ByRef Cnt As Control, ByVal iD As Object)
 
         Try
+            ' 詳細ガイド.pdf はプログラムのフォルダに置かれる。
+            Dim strHelpPDF As String = System.IO.Path.Combine(Application.StartupPath, "詳細ガイド.pdf")
 
-            If System.IO.File.Exists(gstrAplPath + "\詳細ガイド.pdf") = False Then
+            If System.IO.File.Exists(strHelpPDF) = False Then
                 MsgBox("ヘルプ用のファイルが見つかりません。再インストールにより復旧してください。")
                 Exit Sub
             End If
@@ -640,7 +642,7 @@ L1:
 
             PRCHelp = New System.Diagnostics.Process
             ' Passing the PDF path starts the program the shell links to .pdf files.
-            PINFHelp = New System.Diagnostics.ProcessStartInfo(gstrAplPath + "\詳細ガイド.pdf")
+            PINFHelp = New System.Diagnostics.ProcessStartInfo(strHelpPDF)
             PINFHelp.WindowStyle = ProcessWindowStyle.Normal
 
             PRCHelp.StartInfo = PINFHelp

@@ -40,17 +40,17 @@ Partial Friend Class fmdcPrnSettei
 		Dim iMinOrNot, iTanTYpe, iTanNUMUD As Integer
 		' A missing or non-numeric registry value falls back to the same default passed to
 		' GetSetting: 0, 0 and 50.
-		If Not Integer.TryParse(GetSetting(定義.gconstCyviBexRegName, "Print", "MinOrNot", "0"), iMinOrNot) Then
+		If Not Integer.TryParse(GetSetting(gconstCyviBexRegName, "Print", "MinOrNot", "0"), iMinOrNot) Then
 			iMinOrNot = 0
 		End If
 		basFileN.GIntPrint_Hun_or_Jisuu = iMinOrNot
 
-		If Not Integer.TryParse(GetSetting(定義.gconstCyviBexRegName, "Print", "TanType", "0"), iTanTYpe) Then
+		If Not Integer.TryParse(GetSetting(gconstCyviBexRegName, "Print", "TanType", "0"), iTanTYpe) Then
 			iTanTYpe = 0
 		End If
 		basFileN.GIntPrint_Tan_Hun_or_Percent = iTanTYpe
 
-		If Not Integer.TryParse(GetSetting(定義.gconstCyviBexRegName, "Print", "TanNumUD", "50"), iTanNUMUD) Then
+		If Not Integer.TryParse(GetSetting(gconstCyviBexRegName, "Print", "TanNumUD", "50"), iTanNUMUD) Then
 			iTanNUMUD = 50
 		End If
 		basFileN.GIntPrint_Tan_NumUD = iTanNUMUD
@@ -60,13 +60,13 @@ Partial Friend Class fmdcPrnSettei
 
 	Private Sub SaveRegPrivate()
 
-		SaveSetting(定義.gconstCyviBexRegName, "Print", "MinOrNot", basFileN.GIntPrint_Hun_or_Jisuu.ToString())
+		SaveSetting(gconstCyviBexRegName, "Print", "MinOrNot", basFileN.GIntPrint_Hun_or_Jisuu.ToString())
 		' The divisor key carries the mode as a suffix, so "DivideBy0" and "DivideBy1" hold a
 		' separate divisor for each output mode.
-		SaveSetting(定義.gconstCyviBexRegName, "Print", "DivideBy" & basFileN.GIntPrint_Hun_or_Jisuu.ToString(), basFileN.GIntPrint_DivideBy.ToString())
+		SaveSetting(gconstCyviBexRegName, "Print", "DivideBy" & basFileN.GIntPrint_Hun_or_Jisuu.ToString(), basFileN.GIntPrint_DivideBy.ToString())
 
-		SaveSetting(定義.gconstCyviBexRegName, "Print", "TanType", basFileN.GIntPrint_Tan_Hun_or_Percent.ToString())
-		SaveSetting(定義.gconstCyviBexRegName, "Print", "TanNumUD", basFileN.GIntPrint_Tan_NumUD.ToString())
+		SaveSetting(gconstCyviBexRegName, "Print", "TanType", basFileN.GIntPrint_Tan_Hun_or_Percent.ToString())
+		SaveSetting(gconstCyviBexRegName, "Print", "TanNumUD", basFileN.GIntPrint_Tan_NumUD.ToString())
 	End Sub
 	Private Sub CmbPrnSet1_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmbPrnSet1.SelectedIndexChanged
 		If sfin = False Then Exit Sub
@@ -218,11 +218,11 @@ ERR_Renamed:
 		' In VB, True is -1 with all bits set, so FontStyle.Bold And True gives Bold, and And
 		' False gives 0. This preset also means a cancelled font dialog hands back the current
 		' font unchanged.
-		fmdiSt.cdlgMdiFont.Font = New Font(Trim(gstrRFontName), gintRFontSize, _
+		fmdiSt.cdlgMdiFont.Font = New Font(Trim(gstrRFontName), gintRFontSize, CType( _
 					(FontStyle.Bold And gstrRFontBold) Or _
 					(FontStyle.Italic And gstrRFontItalic) Or _
 					(FontStyle.Strikeout And gstrRFontStrike) Or _
-		(FontStyle.Underline And gstrRFontLine))
+		(FontStyle.Underline And gstrRFontLine), FontStyle))
 
 		' The labels show PrnDoc's printer and paper, not the staged device name.
 		Me._lblFontSET_1.Text = PrnDoc.PrinterSettings.PrinterName.ToString

@@ -345,6 +345,7 @@ Friend Class fmdiNenkan
     ''' re-enabled, so it ends up enabled.
     ''' </summary>
     Public Sub menuStart_Renamed()
+        GintFileSuccess = 0
         ToolStripButton1.Enabled = True
         ToolStripButton2.Enabled = True
         ToolStripButton3.Enabled = False
@@ -714,7 +715,7 @@ Friend Class fmdiNenkan
             Case 10 ''クラスの授業実績集計
                 frmJyuDilgClass.Show()
             Case 12 ''クラスの授業実績一覧
-                frmJyuDilgClassA.Show()
+                ClassResultsForm.Show()
             Case 20 ''先生の授業実績集計
                 frmJyuDilgTea.Show()
             Case 22 ''先生の授業実績一覧

@@ -76,7 +76,7 @@ Partial Friend Class frmCalChilSet2
         '    クリックした場所と同内容なら何もしない
         If Combo0.SelectedIndex = c0K Then Exit Sub
 
-        basCommon.SetMousePtr(gintMOUSE_HOURGLASS)
+        SetMousePtr(gintMOUSE_HOURGLASS)
 
         Grid1.Item(c0C, c0R).Selected = True
 
@@ -101,7 +101,7 @@ Partial Friend Class frmCalChilSet2
         '    ホーカス復帰
         Grid1.Item(c, r).Selected = True
 
-        basCommon.SetMousePtr(gintMOUSE_DEFAULT)
+        SetMousePtr(gintMOUSE_DEFAULT)
         Application.DoEvents()
     End Sub
 
@@ -134,7 +134,7 @@ Partial Friend Class frmCalChilSet2
 
         If Combo1.SelectedIndex = c1K Then Exit Sub
 
-        basCommon.SetMousePtr(gintMOUSE_HOURGLASS)
+        SetMousePtr(gintMOUSE_HOURGLASS)
 
         Grid1.Item(c1C, c1R).Selected = True
         If Combo1.SelectedIndex < 0 Then Combo1.SelectedIndex = 0
@@ -149,7 +149,7 @@ Partial Friend Class frmCalChilSet2
         '    ホーカス復帰
         Grid1.Item(c, r).Selected = True
 
-        basCommon.SetMousePtr(gintMOUSE_DEFAULT)
+        SetMousePtr(gintMOUSE_DEFAULT)
         Application.DoEvents()
     End Sub
 
@@ -181,7 +181,7 @@ Partial Friend Class frmCalChilSet2
 
         If Combo2.SelectedIndex = c2K Then Exit Sub
 
-        basCommon.SetMousePtr(gintMOUSE_HOURGLASS)
+        SetMousePtr(gintMOUSE_HOURGLASS)
 
         If Combo2.SelectedIndex < 0 Then Combo2.SelectedIndex = 0
         ' The band is chosen for header column c2C, and index 0 clears it outside band mode.
@@ -190,7 +190,7 @@ Partial Friend Class frmCalChilSet2
         If SFin Then UpdateFlg = 1
         AllDELflg = 0
 
-        basCommon.SetMousePtr(gintMOUSE_DEFAULT)
+        SetMousePtr(gintMOUSE_DEFAULT)
     End Sub
 
     ''' <summary>
@@ -265,7 +265,7 @@ Partial Friend Class frmCalChilSet2
                     End If
                 Next
 
-                basCommon.SetMousePtr(gintMOUSE_HOURGLASS)
+                SetMousePtr(gintMOUSE_HOURGLASS)
 
                 ' Confirmation is asked at most once per click for closure periods and once for
                 ' event periods, with No as the default. Answers are kept as MsgBoxResult values,
@@ -433,9 +433,9 @@ Partial Friend Class frmCalChilSet2
                             Or basFileN.workIJigen(CLNEW) = 3 And JigenMatch(2) = 6 _
                             Or basFileN.workIJigen(CLNEW) = 9 Then
                                 If TakeFlg = 1 Then
-                                    KNUM = Define2.InClass2020(ClassIdx).DDHH(ki)(KMNo).intNum(1)
+                                    KNUM = If(Define2.InClass2020(ClassIdx).DDHH(ki)(KMNo).IntNumZero > 0, Define2.InClass2020(ClassIdx).DDHH(ki)(KMNo).IntNKJH_AR(1).intNum, 0)
                                     '2020kme
-                                    If Define2.InClass2020(ClassIdx).DDHH(ki)(KMNo).intHOPT(1) > 29 Then
+                                    If Define2.InClass2020(ClassIdx).DDHH(ki)(KMNo).IntNumZero > 0 AndAlso Define2.InClass2020(ClassIdx).DDHH(ki)(KMNo).IntNKJH_AR(1).intHOPT > 29 Then
 
                                         basFileN.WorkNnTBL(workNenIndex).CL(k5).CNUM = k5
 
@@ -486,11 +486,11 @@ Partial Friend Class frmCalChilSet2
                 If SFin Then UpdateFlg = 1
                 AllDELflg = 0
 
-                basCommon.SetMousePtr(gintMOUSE_DEFAULT)
+                SetMousePtr(gintMOUSE_DEFAULT)
 
             Case 1
 
-                basCommon.SetMousePtr(gintMOUSE_HOURGLASS)
+                SetMousePtr(gintMOUSE_HOURGLASS)
 
                 ' Every class and period is cleared regardless of the selection, and the day is
                 ' marked for a full wipe on save. A later edit clears AllDELflg, and the day is
@@ -529,10 +529,10 @@ Partial Friend Class frmCalChilSet2
                 Next
                 subGridDISP_J()
                 If SFin Then UpdateFlg = 1
-                basCommon.SetMousePtr(gintMOUSE_DEFAULT)
+                SetMousePtr(gintMOUSE_DEFAULT)
             Case 2
 
-                basCommon.SetMousePtr(gintMOUSE_HOURGLASS)
+                SetMousePtr(gintMOUSE_HOURGLASS)
 
                 If (GridForUse.SelectedCells(0).RowIndex <> GridForUse.SelectedCells(GridForUse.SelectedCells.Count - 1).RowIndex _
                     OrElse (GridForUse.SelectedCells(0).RowIndex = GridForUse.SelectedCells(GridForUse.SelectedCells.Count - 1).RowIndex _
@@ -593,7 +593,7 @@ Partial Friend Class frmCalChilSet2
                 subGridDISP_J()
                 If SFin Then UpdateFlg = 1
 
-                basCommon.SetMousePtr(gintMOUSE_DEFAULT)
+                SetMousePtr(gintMOUSE_DEFAULT)
 
         End Select
     End Sub
@@ -798,7 +798,7 @@ Partial Friend Class frmCalChilSet2
         ' into ActualRecords.
         If endType = 2 Or endType = 0 Then Exit Sub
 
-        basCommon.SetMousePtr(gintMOUSE_HOURGLASS)
+        SetMousePtr(gintMOUSE_HOURGLASS)
 
         If UpdateFlg = 1 Then
             ' The program-wide changed marker is set here, when this day is actually saved.
@@ -849,7 +849,7 @@ Partial Friend Class frmCalChilSet2
 
         End If
 
-        basCommon.SetMousePtr(gintMOUSE_DEFAULT)
+        SetMousePtr(gintMOUSE_DEFAULT)
     End Sub
 
     Private Sub subGridDISP_TIME()
@@ -1264,7 +1264,7 @@ Partial Friend Class frmCalChilSet2
                     b = Brushes.Yellow
             End Select
             g.FillRectangle(b, ((c - 1) * 21 + 3) / GSngSysFntHRatio, 10 / GSngSysFntHRatio, 15 / GSngSysFntHRatio, 8 / GSngSysFntHRatio)
-            FandS.PSTRMaker((c * 21 - 15) / GSngSysFntHRatio, 1 / GSngSysFntHRatio, c.ToString(), picDaySet.Font, picDaySet.ForeColor, g)
+            PSTRMaker((c * 21 - 15) / GSngSysFntHRatio, 1 / GSngSysFntHRatio, c.ToString(), picDaySet.Font, picDaySet.ForeColor, g)
         Next
 
         picDaySet.Refresh()
@@ -1406,7 +1406,7 @@ Partial Friend Class frmCalChilSet2
     End Sub
 
     Private Sub Grid1_CellMouseUp(sender As Object, e As DataGridViewCellMouseEventArgs) Handles Grid1.CellMouseUp
-        If e.Button = MouseButtons.Middle AndAlso FandS.DataGrid_DeltaClick(Grid1, e) Then
+        If e.Button = MouseButtons.Middle AndAlso DataGrid_DeltaClick(Grid1, e) Then
             Grid1.Focus()
         ElseIf e.Button = MouseButtons.Right Then
         ElseIf Grid1.SelectedCells.Count <= 1 AndAlso Grid1.SelectedCells.Count <> 0 AndAlso Grid1.SelectedCells(0).RowIndex = 0 Then
@@ -1452,7 +1452,7 @@ Partial Friend Class frmCalChilSet2
             For i = 0 To Grid1.RowCount - 1
                 Grid1.Item(0, i).Selected = False
             Next
-            FandS.SColRowRange(RowFrom, ColFrom, RowTo, ColTo, Grid1)
+            Grid1.SColRowRange(RowFrom, ColFrom, RowTo, ColTo)
             For ri = RowFrom To RowTo
                 For ci = ColFrom To ColTo
                     If Grid1.Item(ci, ri).Selected Then
@@ -1481,7 +1481,7 @@ Partial Friend Class frmCalChilSet2
             For i = 0 To DGV_Times.RowCount - 1
                 DGV_Times.Item(0, i).Selected = False
             Next
-            FandS.SColRowRange(RowFrom, ColFrom, RowTo, ColTo, DGV_Times)
+            DGV_Times.SColRowRange(RowFrom, ColFrom, RowTo, ColTo)
             For ri = RowFrom To RowTo
                 For ci = ColFrom To ColTo
                     If DGV_Times.Item(ci, ri).Selected Then
@@ -1719,7 +1719,7 @@ Partial Friend Class frmCalChilSet2
     End Sub
 
     Private Sub DGV_Times_CellMouseUp(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DGV_Times.CellMouseUp
-        If e.Button = MouseButtons.Middle AndAlso FandS.DataGrid_DeltaClick(DGV_Times, e) Then
+        If e.Button = MouseButtons.Middle AndAlso DataGrid_DeltaClick(DGV_Times, e) Then
             DGV_Times.Focus()
         ElseIf e.Button = MouseButtons.Right Then
         ElseIf DGV_Times.SelectedCells.Count <= 1 AndAlso DGV_Times.SelectedCells.Count <> 0 AndAlso DGV_Times.SelectedCells(0).RowIndex = 0 Then
@@ -1750,6 +1750,60 @@ Partial Friend Class frmCalChilSet2
     ''' </summary>
     Private Sub DGV_Times_Deleted() Handles DGV_Times.Deleted
         subGridDISP_J()
+    End Sub
+
+    ''' <summary>
+    ''' 貼り付けた教科名（奇数行）と先生名（偶数行）を番号にして WorkNnTBL に入れ、表を作り直す。
+    ''' 名前のないものは 0（空き）になる。
+    ''' </summary>
+    Private Sub Grid1_Pasted()
+        Dim ri, ci, clIdx, j As Integer
+        Dim strV As String
+        For Each cel As DataGridViewCell In Grid1.SelectedCells
+            ri = cel.RowIndex : ci = cel.ColumnIndex
+            If ri < 1 OrElse ci < 1 OrElse ci > gintHMAX Then Continue For
+            clIdx = CInt(Int((ri + 1) / 2))
+            If clIdx > ClassCount Then Continue For
+            strV = Trim(CStr(If(cel.Value, "")))
+            If ri Mod 2 = 1 Then
+                basFileN.WorkNnTBL(workNenIndex).CL(clIdx).Lnum(ci) = 0
+                For j = 1 To LessonColumnMax
+                    If strV <> "" AndAlso Trim(strLname(j)) = strV Then basFileN.WorkNnTBL(workNenIndex).CL(clIdx).Lnum(ci) = j : Exit For
+                Next j
+            Else
+                basFileN.WorkNnTBL(workNenIndex).CL(clIdx).Tnum(ci) = 0
+                For j = 1 To TeacherCount
+                    If strV <> "" AndAlso Trim(strTname(j)) = strV Then basFileN.WorkNnTBL(workNenIndex).CL(clIdx).Tnum(ci) = j : Exit For
+                Next j
+            End If
+        Next
+        subGridDISP_J()
+        If SFin Then UpdateFlg = 1
+        AllDELflg = 0
+    End Sub
+
+    ''' <summary>
+    ''' 貼り付けた時刻を開始（奇数行）と終了（偶数行）として WorkNnTBL に入れ、表を作り直す。
+    ''' 時刻として読めないものは Date.MinValue（未設定）になる。
+    ''' </summary>
+    Private Sub DGV_Times_Pasted()
+        Dim ri, ci, clIdx As Integer
+        Dim dt As DateTime
+        For Each cel As DataGridViewCell In DGV_Times.SelectedCells
+            ri = cel.RowIndex : ci = cel.ColumnIndex
+            If ri < 1 OrElse ci < 1 OrElse ci > gintHMAX Then Continue For
+            clIdx = CInt(Int((ri + 1) / 2))
+            If clIdx > ClassCount Then Continue For
+            If Not DateTime.TryParse(Trim(CStr(If(cel.Value, ""))), dt) Then dt = Date.MinValue
+            If ri Mod 2 = 1 Then
+                basFileN.WorkNnTBL(workNenIndex).CL(clIdx).DateJigenFromTo(ci).DateFrom = dt
+            Else
+                basFileN.WorkNnTBL(workNenIndex).CL(clIdx).DateJigenFromTo(ci).DateTo = dt
+            End If
+        Next
+        subGridDISP_J()
+        If SFin Then UpdateFlg = 1
+        AllDELflg = 0
     End Sub
 
 End Class

@@ -5,14 +5,14 @@ Friend Class frmJyuDilgClass
         Dim sWk As String
         Dim wk As Integer
         ' A missing entry gives "0", which is count mode.
-        sWk = GetSetting(定義.gconstCyviBexRegName, "DiClsN", "MinOrNot", "0")
+        sWk = GetSetting(gconstCyviBexRegName, "DiClsN", "MinOrNot", "0")
         If Integer.TryParse(sWk, wk) = False Then
             wk = 0
         End If
         wkIntRadioB_Hun_or_Jisuu = wk
     End Sub
     Private Sub SaveRegPrivate()
-        SaveSetting(定義.gconstCyviBexRegName, "DiClsN", "MinOrNot", wkIntRadioB_Hun_or_Jisuu.ToString)
+        SaveSetting(gconstCyviBexRegName, "DiClsN", "MinOrNot", wkIntRadioB_Hun_or_Jisuu.ToString)
     End Sub
 
     Private Sub cmbJyuDilg1_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmbJyuDilg1.SelectedIndexChanged
@@ -70,7 +70,7 @@ Friend Class frmJyuDilgClass
         Dim Bytindex, index2 As Short
         GetRegPrivate()
         For Each con As Control In Me.Controls   'このフォーム上の全てのコントロールに対して
-            FandS.addmousehandlers(con, AddressOf Me.moveFB)
+            FandS.MouseUpComplete(con, AddressOf Me.moveFB)
         Next
 
         SetMousePtr(gintMOUSE_HOURGLASS)

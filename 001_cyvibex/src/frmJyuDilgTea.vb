@@ -109,7 +109,7 @@ Friend Class frmJyuDilgTea
 
         Dim i, K As Short
         For Each ctrl As Control In Me.Controls
-            addmousehandlers(ctrl, AddressOf moveFB)
+            FandS.MouseUpComplete(ctrl, AddressOf moveFB)
         Next
 
         ' The mode must be loaded before the header row and radio buttons below, because both

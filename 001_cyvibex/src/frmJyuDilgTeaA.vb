@@ -168,7 +168,7 @@ Friend Class frmJyuDilgTeaA
                                 End If
                                 ' intTimes is stored in tenths, so 35 shows as 3.5. Adding it to
                                 ' an existing "1.0" gives "4.5".
-                                grdJyuTea1.Item(1 + TeacherLessons(i).intCnum, wkintCNT).Value = Right(Format$((TeacherLessons(i).intTimes / 10) + CDbl(Trim(grdJyuTea1.Item(1 + TeacherLessons(i).intCnum, wkintCNT).Value)), "#,##0.0"), 7) '/* óÔì˙êî */
+                                grdJyuTea1.Item(1 + TeacherLessons(i).intCnum, wkintCNT).Value = Strings.Right(Format$((TeacherLessons(i).intTimes / 10) + CDbl(Trim(grdJyuTea1.Item(1 + TeacherLessons(i).intCnum, wkintCNT).Value)), "#,##0.0"), 7) '/* óÔì˙êî */
                             Else
                                 If grdJyuTea1.Item(1 + TeacherLessons(i).intCnum, wkintCNT).Value = "" Then
                                     grdJyuTea1.Item(1 + TeacherLessons(i).intCnum, wkintCNT).Value = "0"
@@ -181,7 +181,7 @@ Friend Class frmJyuDilgTeaA
 
                 If wkIntRadioB_Hun_or_Jisuu = 0 Then
                     ' Entry 0 feeds the total column.
-                    grdJyuTea1.Item(1, wkintCNT).Value = Right(Format$(TeacherLessons(0).intTimes / 10, "#,##0.0"), 7) '/* óÔêî */
+                    grdJyuTea1.Item(1, wkintCNT).Value = Strings.Right(Format$(TeacherLessons(0).intTimes / 10, "#,##0.0"), 7) '/* óÔêî */
                 Else
                     grdJyuTea1.Item(1, wkintCNT).Value = Format$(TeacherLessons(0).intMinutes, "#,##0.0")
                 End If

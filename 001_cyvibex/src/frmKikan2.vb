@@ -438,10 +438,10 @@ Friend Class frmKikan2
                                         tara = False
                                     End If
                                     If tara Then
-                                        SetNo = Define2.InClass2020(CNUM).DDHH(jj)(wkDY).intNum(1)
+                                        SetNo = If(Define2.InClass2020(CNUM).DDHH(jj)(wkDY).IntNumZero > 0, Define2.InClass2020(CNUM).DDHH(jj)(wkDY).IntNKJH_AR(1).intNum, 0)
                                         ' intHOPT above 29 uses the set tables. Otherwise SetNo
                                         ' indexes JUGYO.
-                                        If Define2.InClass2020(CNUM).DDHH(jj)(wkDY).intHOPT(1) > 29 Then
+                                        If Define2.InClass2020(CNUM).DDHH(jj)(wkDY).IntNumZero > 0 AndAlso Define2.InClass2020(CNUM).DDHH(jj)(wkDY).IntNKJH_AR(1).intHOPT > 29 Then
                                             basFileN.ActualRecords(basFileN.workNenIndex).CL(classNo).CNUM = classNo
                                             If basFileN.GintInputType = 0 OrElse basFileN.GintInputType = 1 Then
                                                 basFileN.ActualRecords(basFileN.workNenIndex).CL(classNo).Lnum(gX) = basFileN.strSLNUM(SetNo)

@@ -22,7 +22,7 @@ Friend Class frmSinki
         Else
             basFileN.GintNoDoyoubi = 0
         End If
-        SaveSetting(定義.gconstCyviBexRegName, "CALENDAR", "NoDoyoubi", CStr(basFileN.GintNoDoyoubi))
+        SaveSetting(gconstCyviBexRegName, "CALENDAR", "NoDoyoubi", CStr(basFileN.GintNoDoyoubi))
     End Sub
 
     Private Sub ComOkCan_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles _ComOkCan_0.Click, _ComOkCan_1.Click, _ComOkCan_2.Click
@@ -47,9 +47,9 @@ Friend Class frmSinki
         End Select
     End Sub
     Private Sub frmSinki_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
-        basFileN.GintNoJPNHoliday = CInt(GetSetting(定義.gconstCyviBexRegName, "CALENDAR", "NOJPNHOLIDAY", "0"))
-        basFileN.GintNoDoyoubi = CInt(GetSetting(定義.gconstCyviBexRegName, "CALENDAR", "NoDoyoubi", "0"))
-        gintObiflg = (GetSetting(定義.gconstCyviBexRegName, "Print", "Obiflg", CStr(0)))
+        basFileN.GintNoJPNHoliday = CInt(GetSetting(gconstCyviBexRegName, "CALENDAR", "NOJPNHOLIDAY", "0"))
+        basFileN.GintNoDoyoubi = CInt(GetSetting(gconstCyviBexRegName, "CALENDAR", "NoDoyoubi", "0"))
+        gintObiflg = (GetSetting(gconstCyviBexRegName, "Print", "Obiflg", CStr(0)))
 
         ' Checking a box here runs its change handler, which saves the same value back to the
         ' settings.
@@ -266,7 +266,7 @@ Friend Class frmSinki
 
     Private Sub CheckB_JPNHOLIDAY_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckB_NoJPNHOLIDAY.CheckedChanged
         basFileN.GintNoJPNHoliday = CheckB_NoJPNHOLIDAY.CheckState
-        SaveSetting(定義.gconstCyviBexRegName, "CALENDAR", "NOJPNHOLIDAY", CStr(basFileN.GintNoJPNHoliday))
+        SaveSetting(gconstCyviBexRegName, "CALENDAR", "NOJPNHOLIDAY", CStr(basFileN.GintNoJPNHoliday))
     End Sub
 
 End Class

@@ -660,6 +660,7 @@ Partial Public Class FrmSJyuAdd
         CCHGFlg0 = -1 : RCHGFlg0 = -1 : LCHGFlg0 = -1 : TCHGFlg0 = -1 : MouseFlg = 0
 
         ' A new group starts with one lesson and no rows.
+        wkSENTAKU = New Define2.TblAllJYUGYO(True)
         wkSENTAKU.numMAX = 1
         wkSENTAKU.intCRLTMAX = 0
 

@@ -367,8 +367,8 @@ Public Class frmSetteiWZ1b
         Select Case Index
             Case 0
                 ' The existence check runs only while that kind is checked and the active
-                ' control's name is "ComTUGI".
-                If Me.ChkClass.CheckState = 1 And Me.ActiveControl.Name = "ComTUGI" Then
+                ' control is the Complete button.
+                If Me.ChkClass.CheckState = 1 And Me.ActiveControl.Name Like "_ComTUGI_#" Then
                     If basCommon.FileExists(TextCSVFile(Index).Text) = False Then
                         MessageBox.Show(mdi2020.Instance, "指定された時間割ファイルは、存在しないか現在使用できません。参照ボタンを使って、別のファイルを指定してください。", "ファイルのエラー")
                         Call MainAndSub.Text_Sel(TextCSVFile(Index))
@@ -376,21 +376,21 @@ Public Class frmSetteiWZ1b
                 End If
 
             Case 1
-                If Me.ChkLesson.CheckState = 1 And Me.ActiveControl.Name = "ComTUGI" Then
+                If Me.ChkLesson.CheckState = 1 And Me.ActiveControl.Name Like "_ComTUGI_#" Then
                     If basCommon.FileExists(TextCSVFile(Index).Text) = False Then
                         MessageBox.Show(mdi2020.Instance, "指定された時間割ファイルは、存在しないか現在使用できません。参照ボタンを使って、別のファイルを指定してください。", "ファイルのエラー")
                         Call MainAndSub.Text_Sel(TextCSVFile(Index))
                     End If
                 End If
             Case 2
-                If Me.ChkTeach.CheckState = 1 And Me.ActiveControl.Name = "ComTUGI" Then
+                If Me.ChkTeach.CheckState = 1 And Me.ActiveControl.Name Like "_ComTUGI_#" Then
                     If basCommon.FileExists(TextCSVFile(Index).Text) = False Then
                         MessageBox.Show(mdi2020.Instance, "指定された時間割ファイルは、存在しないか現在使用できません。参照ボタンを使って、別のファイルを指定してください。", "ファイルのエラー")
                         Call MainAndSub.Text_Sel(TextCSVFile(Index))
                     End If
                 End If
             Case 3
-                If Me.ChkRoom.CheckState = 1 And Me.ActiveControl.Name = "ComTUGI" Then
+                If Me.ChkRoom.CheckState = 1 And Me.ActiveControl.Name Like "_ComTUGI_#" Then
                     If basCommon.FileExists(TextCSVFile(Index).Text) = False Then
                         MessageBox.Show(mdi2020.Instance, "指定された時間割ファイルは、存在しないか現在使用できません。参照ボタンを使って、別のファイルを指定してください。", "ファイルのエラー")
                         Call MainAndSub.Text_Sel(TextCSVFile(Index))

@@ -1151,9 +1151,9 @@ Module JKantan
             aText = Trim(Join(aItem))
             aItem = Split(aText, """")
             aText = Trim(Join(aItem))
-            aItem = Split(aText, Chr(-32408))
+            aItem = Split(aText, ChrW(&H201D))
             aText = Trim(Join(aItem))
-            aItem = Split(aText, Chr(-32409))
+            aItem = Split(aText, ChrW(&H201C))
             aText = Trim(Join(aItem))
             aItem = Split(aText, "、")
             aText = Trim(Join(aItem, ","))
@@ -2461,10 +2461,10 @@ L0:
             PrefixNow = "１－"
         End If
 
-        ' Searches the first rcnt characters of PrefixNow, right to left, for a separator: - － ー の
-        ' or 年. Example: "１－３" with rcnt 3 gives PrefixNow "１－" and Prefix "１". With no separator,
+        ' Searches PrefixNow, right to left, for a separator: - － ー の
+        ' or 年. Example: "１－３" gives PrefixNow "１－" and Prefix "１". With no separator,
         ' PrefixNow stays the whole name and Prefix stays empty.
-        For i = rcnt To 1 Step -1
+        For i = Len(PrefixNow) To 1 Step -1
             If Mid(PrefixNow, i, 1) = "-" Or Mid(PrefixNow, i, 1) = "－" Or Mid(PrefixNow, i, 1) = "ー" _
                 Or Mid(PrefixNow, i, 1) = "の" Or Mid(PrefixNow, i, 1) = "年" Then
                 PrefixNow = Left(PrefixNow, i)

@@ -264,6 +264,7 @@ fstrSSName_Exit:
         Call VB.SaveSetting("ideaAI2026T", "OPTION" & gstrOptReg, "OPTMASK", fstriNMComp(gintMASK))
         Call VB.SaveSetting("ideaAI2026T", "OPTION" & gstrOptReg, "OPTMASKT", CStr(gintTeachMASK))
         Call VB.SaveSetting("ideaAI2026T", "OPTION" & gstrOptReg, "SMASK", CStr(gintSMASK))
+        Call VB.SaveSetting("ideaAI2026T", "OPTION" & gstrOptReg, "DoNotShowREDYELLOW", CStr(GInt_DoNotShowRedYellow))
 
         Call VB.SaveSetting("ideaAI2026T", "OPTION" & gstrOptReg, "OBIFLG", CStr(gintOBIFLG))
         Call VB.SaveSetting("ideaAI2026T", "OPTION" & gstrOptReg, "NIDOBI", CStr(gintNIDOBI))

@@ -43,12 +43,12 @@ Module fileinout
         strAA = Trim(Join(m))
 
         'コンマの変換
-        m = Split(strAA, Chr(-32408))
+        m = Split(strAA, ChrW(&H201D))
         ' Each of these two characters is also replaced by a space before the line is split.
         strAA = Trim(Join(m))
 
         'ブロックの変換
-        m = Split(strAA, Chr(-32409))
+        m = Split(strAA, ChrW(&H201C))
         strAA = Trim(Join(m))
 
 
@@ -322,11 +322,11 @@ ERR_2:
         strAA = Trim(Join(m))
 
         'コンマの変換
-        m = Split(strAA, Chr(-32408))
+        m = Split(strAA, ChrW(&H201D))
         strAA = Trim(Join(m))
 
         'ブロックの変換
-        m = Split(strAA, Chr(-32409))
+        m = Split(strAA, ChrW(&H201C))
         strAA = Trim(Join(m))
 
 

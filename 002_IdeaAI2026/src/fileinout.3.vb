@@ -180,9 +180,9 @@ ErrorClose:
             strAA = Trim(Join(.strList))
             ' Split with a limit of 9 yields at most nine fields, so any commas after the eighth
             ' stay inside the last field, e.g. "a,b,c,d,e,f,g,h,i,j" gives strList(8) = "i,j".
-            .strList = Split(strAA, Chr(-32408))
+            .strList = Split(strAA, ChrW(&H201D))
             strAA = Trim(Join(.strList))
-            .strList = Split(strAA, Chr(-32409))
+            .strList = Split(strAA, ChrW(&H201C))
             strAA = Trim(Join(.strList))
             '手入力アイテム途中でsplit　2020.5.5
             .strList = Split(strAA, "," _

@@ -39,9 +39,9 @@ Partial Module fileinout
         pBuf = Split(strAA, Chr(&H22))
         strAA = Trim(Join(pBuf))
 
-        pBuf = Split(strAA, Chr(-32408))
+        pBuf = Split(strAA, ChrW(&H201D))
         strAA = Trim(Join(pBuf))
-        pBuf = Split(strAA, Chr(-32409))
+        pBuf = Split(strAA, ChrW(&H201C))
         strAA = Trim(Join(pBuf))
 
         pBuf = strAA.Split(Chr(&H2C))

@@ -54,9 +54,9 @@ Partial Module fileinout
                     HikisuuArray = Split(instrx, """")
                     instrx = Trim(Join(HikisuuArray))
                     '「：」を「=」に置換なんだけど　連結されて半角になってるから以下で半角に置き換える
-                    HikisuuArray = Split(instrx, Chr(-32408))
+                    HikisuuArray = Split(instrx, ChrW(&H201D))
                     instrx = Trim(Join(HikisuuArray))
-                    HikisuuArray = Split(instrx, Chr(-32409))
+                    HikisuuArray = Split(instrx, ChrW(&H201C))
                     instrx = Trim(Join(HikisuuArray))
                     ' Only a line with exactly one "=" gives an upper bound of 1. Lines with no
                     ' "=" or with more than one are skipped without notice.

@@ -58,8 +58,8 @@ Partial Module fileinout
             L = Split(ss, ";"c) : ss = Trim(Join(L))
             L = Split(ss, "；"c) : ss = Trim(Join(L))
             L = Split(ss, Chr(&H22)) : ss = Trim(Join(L))
-            L = Split(ss, Chr(&H8168S)) : ss = Trim(Join(L))
-            L = Split(ss, Chr(&H8167S)) : ss = Trim(Join(L))
+            L = Split(ss, ChrW(&H201D)) : ss = Trim(Join(L)) '”（Shift_JIS &H8168。Chr は日本語コードページでしか通らない）
+            L = Split(ss, ChrW(&H201C)) : ss = Trim(Join(L)) '“（Shift_JIS &H8167）
             L = Split(ss, "＝") : ss = Trim(Join(L, "="))
             ' All separators have now become spaces, and the full-width equals sign has become
             ' "=". The limit of 5 keeps at most four left-hand keys per line, and the last part is

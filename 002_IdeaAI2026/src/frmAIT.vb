@@ -250,5 +250,6 @@ Partial Public Class frmAIT
 
 	Private Sub frmAIT_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
 		Array.ForEach(Of CheckBox)(chkSenPrn1, Sub(cBox As CheckBox) cBox.Dispose())
+		Dispose()
 	End Sub
 End Class

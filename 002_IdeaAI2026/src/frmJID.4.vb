@@ -29,7 +29,7 @@ Partial Public Class frmJID
             .Item(1, 0).Value = " 変更前"
             .Columns(2).Width = 120 / GSngSysFntHRatio
             .Item(2, 0).Value = " 変更後"
-            .Columns(0).Width = 1 / GSngSysFntHRatio
+            .Columns(0).Width = .Columns(0).MinimumWidth '幅 1 は MinimumWidth 未満で例外になるので最小幅に
             .Columns(3).Visible = False
             Dim ii As Integer
             For ii = 1 To gintAtoBMAX

@@ -664,6 +664,7 @@ Partial Public Class frmOption
         If PanelAfterCLTE.Visible Then
             ButtonShowSettingCLTEs.PerformClick()
         End If
+        subSetOptReg() '起動時はオプション設定（OPTION＋番号）も読むので、その区分にも記憶する
 
         Call MainAndSub.sfrmPaintALLnMe(Me, False)
     End Sub

@@ -1134,7 +1134,7 @@ Partial Public Class frmSetteiWZ
         Dim Index As Integer = eventSender.Tag
         Select Case Index
             Case 0
-                If OptClass(2).Checked And ActiveControl.Name = "ComTUGI" Then
+                If OptClass(2).Checked And ActiveControl.Name Like "_ComTUGI_#" Then
                     '存在チェック
                     If Not FileExists(TextCSVFile(Index).Text) Then
                         System.Windows.Forms.MessageBox.Show(mdi2020.Instance, "指定されたテキストデータファイルは、存在しないか現在使用できません。参照ボタンを使って、別のファイルを指定してください。", "ファイルのエラー")
@@ -1142,7 +1142,7 @@ Partial Public Class frmSetteiWZ
                     End If
                 End If
             Case 1
-                If OptLesson(2).Checked And ActiveControl.Name = "ComTUGI" Then
+                If OptLesson(2).Checked And ActiveControl.Name Like "_ComTUGI_#" Then
                     '存在チェック
                     If Not FileExists(TextCSVFile(Index).Text) Then
                         System.Windows.Forms.MessageBox.Show(mdi2020.Instance, "指定されたテキストデータファイルは、存在しないか現在使用できません。参照ボタンを使って、別のファイルを指定してください。", "ファイルのエラー")
@@ -1161,7 +1161,7 @@ Partial Public Class frmSetteiWZ
         Dim Index As Integer = eventSender.Tag
         Select Case Index
             Case 0
-                If OptClass(1).Checked And ActiveControl.Name = "ComTUGI" Then
+                If OptClass(1).Checked And ActiveControl.Name Like "_ComTUGI_#" Then
                     '存在チェック
                     If Not FileExists(TextJikanFile(Index).Text) Then
                         System.Windows.Forms.MessageBox.Show(mdi2020.Instance, "指定された時間割データファイルは、存在しないか現在使用できません。参照ボタンを使って、別のファイルを指定してください。", "ファイルのエラー")
@@ -1169,7 +1169,7 @@ Partial Public Class frmSetteiWZ
                     End If
                 End If
             Case 1
-                If OptLesson(1).Checked And ActiveControl.Name = "ComTUGI" Then
+                If OptLesson(1).Checked And ActiveControl.Name Like "_ComTUGI_#" Then
                     '存在チェック
                     If Not FileExists(TextJikanFile(Index).Text) Then
                         System.Windows.Forms.MessageBox.Show(mdi2020.Instance, "指定された時間割データファイルは、存在しないか現在使用できません。参照ボタンを使って、別のファイルを指定してください。", "ファイルのエラー")

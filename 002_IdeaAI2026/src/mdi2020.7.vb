@@ -323,7 +323,7 @@ Partial Public Class mdi2020
         TesuCNT = TesuCNT + 1
         ITTECOUNT = ITTECOUNT + 1
         gintUpdateFlg = 1
-
+        sItteJ(0)
         AddJyuGyoRange(PopJUGYOS, popJINDEX)
         Call sJSSETALL(True)
 

@@ -317,6 +317,7 @@ Partial Public Class mdi2020
                         JUGYO(iJJ).intNKJH(i).intHOPT = 0
                         JUGYO(iJJ).intNKJH(i).intJnum = 0
                         JUGYO(iJJ).intNKJH(i).intKnum = 0
+                        Mid(JUGYO(iJJ).CRLT(0).jFlg, i, 1) = "　"
                     Next
                     JUGYO(iJJ).numMAX = JUGYO(iJJ).numMAX - j
                 Else

@@ -389,6 +389,16 @@ ErrOpen:
     ''' The caller should keep drawing while this returns True. PPEV and prnOBJ are ByRef and come
     ''' back pointing at the new page.
     ''' </summary>
+    ''' <summary>
+    ''' Under Mono the printer or preview page context travels in the internal
+    ''' PrintPageEventArgs.GraphicsContext, which the next OnEndPage needs; a rebuilt PPEV takes it
+    ''' from the old one. The .NET Framework has no such member, so there this does nothing.
+    ''' </summary>
+    Private Sub CarryPrintContext(ByVal fromArgs As PrintPageEventArgs, ByVal toArgs As PrintPageEventArgs)
+        Dim p As PropertyInfo = GetType(PrintPageEventArgs).GetProperty("GraphicsContext", BindingFlags.Instance Or BindingFlags.NonPublic)
+        If p IsNot Nothing AndAlso p.CanWrite Then p.SetValue(toArgs, p.GetValue(fromArgs, Nothing), Nothing)
+    End Sub
+
     Public Function NewPage(ByRef PPEV As PrintPageEventArgs, ByRef prnOBJ As Graphics) As Boolean
         If GBolPrinter Then
             ' Pages before the first requested one are counted but wiped. The same sheet is
@@ -412,7 +422,9 @@ ErrOpen:
 
                     ' PPEV is rebuilt because the old args still hold the Graphics of the ended
                     ' page.
+                    Dim oldPPEV As PrintPageEventArgs = PPEV
                     PPEV = New PrintPageEventArgs(prnOBJ, PPEV.MarginBounds, PPEV.PageBounds, PPEV.PageSettings.Clone)
+                    CarryPrintContext(oldPPEV, PPEV)
 
                     '2014.06.05
                     PPen = New Pen(Color.Black)
@@ -430,7 +442,9 @@ ErrOpen:
             mdi2020.Instance.pdPrinter.PrintController.OnEndPage(mdi2020.Instance.pdPrinter, PPEV)
             prnOBJ = mdi2020.Instance.pdPrinter.PrintController.OnStartPage(mdi2020.Instance.pdPrinter, PPEV)
 
+            Dim oldPPEV As PrintPageEventArgs = PPEV
             PPEV = New PrintPageEventArgs(prnOBJ, PPEV.MarginBounds, PPEV.PageBounds, PPEV.PageSettings.Clone)
+            CarryPrintContext(oldPPEV, PPEV)
             prnInit(PPEV)
             PPen = New Pen(Color.Black)
             NewPage = True

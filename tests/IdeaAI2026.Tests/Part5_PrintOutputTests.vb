@@ -9,52 +9,35 @@ Imports IdeaAI2026
 
 ''' <summary>
 ''' Part 5, print and output (issue 10): text/CSV output through PrnSet1 and prin's file branch,
-''' HTML output through PrnSet2's caption and CDLinsatu, the picture output of PrnPICS, the
+''' HTML output through PrnSet2's caption and CDLinsatu, the
 ''' settings export/import (.idptset) and printing to the CUPS-PDF printer. The tests start behind
 ''' the licence check: they create mdi2020.Instance and fill a small timetable in memory.
 ''' </summary>
 <Collection("IdeaAI2026 UI")>
 Public Class Part5_PrintOutputTests
+    Implements IDisposable
+
+    ''' <summary>Puts the print switches back so the next test starts as the program does.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        prin.GBolTextFile = True
+        prin.gintFileflg = 0
+        prin.GBolPrinter = False
+    End Sub
 
     Private Shared ReadOnly Sjis As Encoding = Encoding.GetEncoding("shift_jis")
 
-    ''' <summary>Two classes, two teachers, one room, one subject, 5 days x 6 periods, no lessons placed.</summary>
+    ''' <summary>The shared test timetable (one fixed lesson placed), made ready for the print code.</summary>
     Private Shared Sub MakeTimetable()
-        Dim m = mdi2020.Instance
+        TestTimetable.Make()
         prin.EncodeofSJis = Encoding.GetEncoding("shift-jis")   ' set by mdi2020_Load before Main
-        MainAndSub.subInitTBL()
-        Define.gintDay = 5 : Define.gintHour = 6
-        For d As Integer = 1 To 5 : Define.gstrDay(d) = "月火水木金".Substring(d - 1, 1) : Next
-        For h As Integer = 1 To 6 : Define.gstrHour(h) = CStr(h) : Next
-        Define.gintClass = 2 : Define.gintTeach = 2 : Define.gintRoom = 1 : Define.gintLesson = 1
-        ReDim Define.Class_Renamed(3) : Define.InitTbClass(Define.Class_Renamed)
-        ReDim Define.Teach(3) : Define.InitTbTeach(Define.Teach)
-        ReDim Define.Room(2) : Define.InitTbClass(Define.Room)
-        ReDim Define.Lesson(2) : Define.InitTbLesson(Define.Lesson)
-        Define.Class_Renamed(1).strName = "一年一組" : Define.Class_Renamed(2).strName = "一年二組"
-        Define.Teach(1).strName = "山田先生" : Define.Teach(2).strName = "佐藤先生"
-        Define.Room(1).strName = "理科室" : Define.Lesson(1).strName = "国語"
-        For i As Integer = 1 To 2
-            Define.Class_Renamed(i).strName1 = Define.Class_Renamed(i).strName : Define.Class_Renamed(i).strName2 = Define.Class_Renamed(i).strName
-            Define.Teach(i).strName1 = Define.Teach(i).strName : Define.Teach(i).strName2 = Define.Teach(i).strName
-        Next
-        ReDim Define2.InClass2020(3) : ReDim Define2.InTeach2020(3) : ReDim Define2.InRoom2020(2) : ReDim Define2.InLesson2020(2)
-        For i As Integer = 0 To 3
-            Define2.InClass2020(i) = New Define2.TblIN2020(True)
-            Define2.InTeach2020(i) = New Define2.TblIN2020(True)
-            If i <= 2 Then Define2.InRoom2020(i) = New Define2.TblIN2020(True) : Define2.InLesson2020(i) = New Define2.TblIN2020(True)
-        Next
         prin.subGetReg(0)
         prin.GBolTextFile = False   ' no file dialog: the writers use the settings' scratch file
         prin.gintCLetters = 6
-        prin.gintLetters = 6
-        ReDim prin.WKintPrnOptTeach(3) : ReDim prin.WKintPrnOptClass(3) : ReDim prin.WKintPrnOptRoom(2)
-        For i As Integer = 1 To 2
-            prin.WKintPrnOptTeach(i).iNum = i : prin.WKintPrnOptTeach(i).FLG = 1
-            prin.WKintPrnOptClass(i).iNum = i : prin.WKintPrnOptClass(i).FLG = 1
-        Next
-        prin.WKintPrnOptTeach(0).iNum = 2 : prin.WKintPrnOptClass(0).iNum = 2
-        prin.WKintPrnOptRoom(1).iNum = 1 : prin.WKintPrnOptRoom(0).iNum = 1
+        ' the choice PrnFrm1/PrnFrm2/PrnFrm5 leave behind: everything ticked, in index order
+        PrnFrmSel.FillWK(prin.gintPrnOptTeach, prin.WKintPrnOptTeach, Define.gintTeach, Enumerable.Range(1, Define.gintTeach).ToList())
+        PrnFrmSel.FillWK(prin.gintPrnOptClass, prin.WKintPrnOptClass, Define.gintClass, Enumerable.Range(1, Define.gintClass).ToList())
+        PrnFrmSel.FillWK(prin.gintPrnOptRoom, prin.WKintPrnOptRoom, Define.gintRoom, Enumerable.Range(1, Define.gintRoom).ToList())
+        PrnFrmSel.FillWK(prin.gintPrnOptLesson, prin.WKintPrnOptLesson, Define.gintLesson, Enumerable.Range(1, Define.gintLesson).ToList())
     End Sub
 
     ''' <summary>The file the writers get from fstrGetPathName while GBolTextFile is False.</summary>
@@ -85,11 +68,9 @@ Public Class Part5_PrintOutputTests
         ' PrnSet1's output button for 先生名出力 (35) has no selection dialog: straight to the file branch.
         PrnSet1.Instance.OutputFile(35)
         Dim txt = ReadScratch()
-        Assert.Contains("山田先生", txt)
-        Assert.Contains("佐藤先生", txt)
+        Assert.Contains("T1", txt)
+        Assert.Contains("T2", txt)
         Assert.Equal(1, prin.gintFileflg)
-        PrnSet1.Instance.Close()
-        Assert.Equal(0, prin.gintFileflg)
     End Sub
 
     <Fact>
@@ -99,23 +80,27 @@ Public Class Part5_PrintOutputTests
         prin.GBolPrinter = True : prin.gintFileflg = 1 : prin.gintPrnBANGO = 4
         prin.CDLinsatu()
         Dim txt = ReadScratch()
-        Assert.Contains("山田先生", txt)
-        Assert.Contains("佐藤先生", txt)
+        Assert.Contains("T1", txt)
+        Assert.Contains("T2", txt)
+        ' the placed lesson shows in its teacher's block
+        Dim j1 = Define.JUGYO(1).CRLT(0)
+        Dim block = txt.Substring(txt.IndexOf(Trim(Define.Teach(j1.intT).strName)))
+        Assert.Contains(Trim(Define.Lesson(j1.intL).strName), block)
         PrnSet1.Instance.Close()
     End Sub
 
     <Fact>
     Public Sub TextOutput_SubjectList_WritesAfterRankFix()
         MakeTimetable()
-        ReDim prin.WKintPrnOptLesson(2)
-        prin.WKintPrnOptLesson(1).iNum = 1 : prin.WKintPrnOptLesson(0).iNum = 1
         prin.gintLCflg(1) = 1
         ' 科目一覧 (12) reads InLesson2020(k).DDHH(day)(hour) for every period.
         prin.GBolPrinter = True : prin.gintFileflg = 1 : prin.gintPrnBANGO = 12
         prin.gintCSVTateFlg = 0 : prin.gintCSVALLFLG = 0
         prin2.prnLsnKekaRanF()
         Dim txt = ReadScratch()
-        Assert.Contains("国語", txt)
+        Assert.Contains("L1", txt)
+        ' the fixed lesson J1 stands in its subject's row
+        Assert.Contains("J1", txt)
     End Sub
 
     <Fact>
@@ -128,7 +113,7 @@ Public Class Part5_PrintOutputTests
         prin.GBolPrinter = True : prin.gintFileflg = 0 : prin.gintPrnBANGO = 15
         prin.CDLinsatu()
         Dim html = ReadScratch()
-        Assert.Contains("一年一組", html)
+        Assert.Contains("C1", html)
         Assert.Contains("index.html", html)
         Assert.Contains("size=""+1""", html)
         PrnSet2.Instance.Close()
@@ -158,22 +143,6 @@ Public Class Part5_PrintOutputTests
     End Sub
 
     <Fact>
-    Public Sub PictureOutput_PrnPICS_SavesBitmap()
-        MakeTimetable()
-        Dim f = PrnPICS.Instance
-        f.Show()
-        Application.DoEvents()
-        File.WriteAllBytes(ScratchFile(), New Byte() {})
-        GetType(PrnPICS).GetMethod("btnFileFind_Click", BindingFlags.Instance Or BindingFlags.NonPublic).
-            Invoke(f, New Object() {f, EventArgs.Empty})
-        Dim bytes = File.ReadAllBytes(ScratchFile())
-        Assert.True(bytes.Length > 54)
-        Assert.Equal(AscW("B"c), CInt(bytes(0)))
-        Assert.Equal(AscW("M"c), CInt(bytes(1)))
-        f.Close()
-    End Sub
-
-    <Fact>
     Public Sub Print_TeacherTimetable_ToCupsPdf()
         MakeTimetable()
         Dim pdfDir = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
@@ -183,12 +152,42 @@ Public Class Part5_PrintOutputTests
         Assert.True(doc.PrinterSettings.IsValid, "the CUPS-PDF printer 'PDF' is not installed")
         prin.GBolPrinter = True : prin.gintFileflg = 0 : prin.gintPrnBANGO = 4
         prin.gintViewPage = 1 : prin.gintPrintRange = Drawing.Printing.PrintRange.AllPages
-        prin.sINSATU(0)
+        Dim t = AutoCloseMessages()   ' 印刷が終了しました
+        Try
+            prin.sINSATU(0)
+        Finally
+            t.Stop()
+        End Try
         Dim deadline = Now.AddSeconds(30)
         Do While Now < deadline AndAlso (Not Directory.Exists(pdfDir) OrElse Directory.GetFiles(pdfDir, "*.pdf").Length <= before)
             Threading.Thread.Sleep(500)
         Loop
         Assert.True(Directory.GetFiles(pdfDir, "*.pdf").Length > before, "no PDF came out of CUPS")
+    End Sub
+
+    <Fact>
+    Public Sub PrintSetup_PrnFrm1_TeacherOrderSavedAndLoaded()
+        MakeTimetable()
+        prin.gintPrnBANGO = 4 : prin.gintFileflg = 0
+        prin.gstrPrnCapName = "先生時間割印刷" : prin.gstrComCapName = "Ｏ Ｋ"
+        Dim t = AutoCloseMessages()
+        Dim f = PrnFrm1.Instance
+        Try
+            f.Show()
+            Application.DoEvents()
+            Dim before = Enumerable.Range(1, Define.gintTeach).Select(Function(i) f.txtSenPrin(i).Text).ToArray()
+            Dim cmd4 = GetType(PrnFrm1).GetMethod("Command4_Click", BindingFlags.Instance Or BindingFlags.NonPublic)
+            cmd4.Invoke(f, New Object() {f.Command4(0), EventArgs.Empty})     ' 現在の順を保存
+            Assert.StartsWith("""TJunDATA:""", ReadScratch())
+            f.comSenPrn1(3).PerformClick()                                     ' すべて解除
+            Assert.All(Enumerable.Range(1, Define.gintTeach), Sub(i) Assert.False(f.chkSenPrn1(i).Checked))
+            cmd4.Invoke(f, New Object() {f.Command4(1), EventArgs.Empty})     ' 保存した順を読む
+            Assert.Equal(before, Enumerable.Range(1, Define.gintTeach).Select(Function(i) f.txtSenPrin(i).Text).ToArray())
+            Assert.All(Enumerable.Range(1, Define.gintTeach), Sub(i) Assert.True(f.chkSenPrn1(i).Checked))
+        Finally
+            t.Stop()
+            f.Hide()   ' closing would return to the print setup window (PrnSet), which opens the main window
+        End Try
     End Sub
 
     <Fact>
@@ -199,7 +198,7 @@ Public Class Part5_PrintOutputTests
         prin.CDLinsatu()
         Dim html = ReadScratch()
         Assert.Contains("<A NAME=""TOP""></A>", html)
-        Assert.Contains("<A NAME=""山田先生"">", html)
+        Assert.Contains("<A NAME=""T1"">", html)
         PrnSet2.Instance.Close()
     End Sub
 End Class

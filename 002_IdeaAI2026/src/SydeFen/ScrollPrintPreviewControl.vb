@@ -8,7 +8,7 @@ Public Class ScrollPrintPreviewControl
     Public Sub New()
         MyBase.New()
         DoubleBuffered = True
-        BackgroundImage = New Bitmap(ClientRectangle.Width, ClientRectangle.Height)
+        BackgroundImage = New Bitmap(Math.Max(1, ClientRectangle.Width), Math.Max(1, ClientRectangle.Height))
     End Sub
     ''' <summary>
     ''' With Ctrl+Alt held, every message goes straight to the base. Message 526 is handled here

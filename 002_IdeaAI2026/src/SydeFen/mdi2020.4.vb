@@ -206,6 +206,7 @@ Partial Public Class mdi2020
 
                         ' Converted lessons are appended after the current last regular lesson.
                         AddJyuGyoRange(tt, gintJyugyo + 1)
+                        gintJyugyo += tt.Length
                     Next
 
                     MessageBox.Show(Instance, "選択授業が単独の授業に変換されました。", "選択授業の変換", MessageBoxButtons.OK)

@@ -1,0 +1,731 @@
+Option Strict Off
+Option Explicit On
+
+Imports System.Reflection
+Imports IdeaAI2026.Define
+
+''' <summary>
+''' Helper 7: the joined events of frmRoomS, frmTenall2 and frmTenav2, and the lesson jobs of the
+''' 授業 menus (lessons grid, electives, checks, deleting, changing pieces, special operations).
+''' Everything runs behind the licence check on TestTimetable.Make(), without showing mdi2020.
+''' </summary>
+<Collection("IdeaAI2026 UI")>
+Public Class Part7_LessonsTests
+
+    Private Const BF As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
+
+    Private Shared Sub Make()
+        TestTimetable.Make()
+        gintDAME = 0 : gintItteFLG = 0
+        gstrNEN(1) = "1年" : gstrNEN(2) = "2年"
+        ItteModosi.gintItteFLG = 0 : ItteModosi.sItteCLEAR()             ' a fresh undo history (sItteCLEAR clears only while the flag is 0)
+        ItteModosi.gintItteFLG = 1
+        For i = 0 To 63
+            If ClsO(i) Is Nothing Then ClsO(i) = If(CType(IdeaAI2026.My.Resources.ResourceManager.GetObject("New_Mark_" & i), System.Drawing.Bitmap), New System.Drawing.Bitmap(16, 16))
+        Next
+    End Sub
+
+    Private Shared Function Invoke(ByVal o As Object, ByVal name As String, ParamArray args() As Object) As Object
+        Dim t As Type = o.GetType()
+        Do While t IsNot Nothing
+            Dim m As MethodInfo = t.GetMethod(name, BF Or BindingFlags.DeclaredOnly)
+            If m IsNot Nothing Then Return m.Invoke(o, args)
+            t = t.BaseType
+        Loop
+        Throw New MissingMethodException(name)
+    End Function
+
+    Private Shared Sub SetField(ByVal o As Object, ByVal name As String, ByVal v As Object)
+        o.GetType().GetField(name, BF).SetValue(o, v)
+    End Sub
+
+    ''' <summary>A form built as its constructor does, without the constructor's MdiParent and mdi2020.Instance.Show().</summary>
+    Private Shared Function Bare(Of T As Form)() As T
+        Dim o As T = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(T)), T)
+        GetType(Form).GetConstructor(Type.EmptyTypes).Invoke(o, Nothing)
+        GetType(T).GetMethod("InitializeComponent", BF).Invoke(o, Nothing)
+        Return o
+    End Function
+
+    ''' <summary>Answers every message box opened meanwhile with the given button (else closes it); counts them.</summary>
+    Private Class BoxAnswer
+        Implements IDisposable
+        Public Seen As Integer
+        Private ReadOnly t As New System.Windows.Forms.Timer With {.Interval = 150}
+        Public Sub New(ByVal answer As DialogResult)
+            AddHandler t.Tick, Sub()
+                                   For Each fm As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                       If Not fm.GetType().Name.Contains("MessageBox") Then Continue For
+                                       Seen += 1
+                                       Dim b As Button = AllControls(fm).OfType(Of Button).FirstOrDefault(Function(x) x.DialogResult = answer OrElse x.Text = answer.ToString())
+                                       If b IsNot Nothing Then b.PerformClick() Else fm.Close()
+                                   Next
+                               End Sub
+            t.Start()
+        End Sub
+        Private Shared Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
+            Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(AllControls(x)))
+        End Function
+        Public Sub Dispose() Implements IDisposable.Dispose
+            t.Stop()
+        End Sub
+    End Class
+
+    ''' <summary>
+    ''' Drives the dialogs a code path opens (ShowDialog, MessageBox, InputBox): each tick hands every open
+    ''' form to the steps in turn; a step returns True when it has dealt with the form and is then dropped.
+    ''' Message boxes no step takes are answered with the given button.
+    ''' </summary>
+    Private Class Driver
+        Implements IDisposable
+        Public ReadOnly Steps As New List(Of Func(Of Form, Boolean))
+        Public Boxes As Integer
+        Private ReadOnly t As New System.Windows.Forms.Timer With {.Interval = 150}
+        Public Sub New(ByVal answer As DialogResult, ParamArray steps() As Func(Of Form, Boolean))
+            Me.Steps.AddRange(steps)
+            AddHandler t.Tick, Sub()
+                                   For Each fm As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                       If Not fm.Visible Then Continue For
+                                       Dim st = Me.Steps.FirstOrDefault(Function(x) x(fm))
+                                       If st IsNot Nothing Then Me.Steps.Remove(st) : Continue For
+                                       If fm.GetType().Name.Contains("MessageBox") Then
+                                           Boxes += 1
+                                           Dim b As Button = AllControls(fm).OfType(Of Button).FirstOrDefault(Function(x) x.DialogResult = answer OrElse x.Text = answer.ToString())
+                                           If b IsNot Nothing Then b.PerformClick() Else fm.Close()
+                                       End If
+                                   Next
+                               End Sub
+            t.Start()
+        End Sub
+        Public Shared Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
+            Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(AllControls(x)))
+        End Function
+        ''' <summary>A step answering an input box (a form with one text box and an OK button) with the text.</summary>
+        Public Shared Function Input(ByVal text As String) As Func(Of Form, Boolean)
+            Return Function(fm)
+                       If fm.GetType().Assembly Is GetType(mdi2020).Assembly Then Return False
+                       Dim tb = AllControls(fm).OfType(Of TextBox).ToList()
+                       Dim ok = AllControls(fm).OfType(Of Button).FirstOrDefault(Function(b) b.DialogResult = DialogResult.OK OrElse b.Text = "OK")
+                       If tb.Count <> 1 OrElse ok Is Nothing Then Return False
+                       tb(0).Text = text
+                       ok.PerformClick()
+                       Return True
+                   End Function
+        End Function
+        Public Sub Dispose() Implements IDisposable.Dispose
+            t.Stop()
+        End Sub
+    End Class
+
+    Private Shared Sub Raise(ByVal c As Control, ByVal onName As String, ByVal e As EventArgs)
+        GetType(Control).GetMethod(onName, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(c, New Object() {e})
+    End Sub
+
+    Private Shared Function OpenClassWindow(ByVal lbl As String) As Form
+        Return mdi2020.Instance.MdiChildren.OfType(Of frmClassS).FirstOrDefault(Function(x) x.Name = "frmClassS" AndAlso x.lblClass.Text = lbl)
+    End Function
+
+    Private Shared Sub CloseClassWindows()
+        For Each x As Form In mdi2020.Instance.MdiChildren.Where(Function(f) f.Name = "frmClassS").ToArray()
+            x.Close()
+        Next
+    End Sub
+
+    ' ---------------- issue 4: joined events ----------------
+
+    <Fact>
+    Public Sub Part7_RoomDetail_Command2_SwitchesToRepairModeAndStoresIt()
+        Make()
+        gintRNO = 2 : MESfrmRoomS = 1                                     ' 1: the guide (frmAutoReport) was shown already
+        Dim f As frmRoomS = Bare(Of frmRoomS)()
+        f.Show()
+        Invoke(f, "frmRoomS_Load", f, EventArgs.Empty)
+        Room(2).iLock = 0
+        f.Command2.PerformClick()                                         ' 手直しへ
+        Assert.Equal(1, Room(2).iLock)
+        Assert.Equal("設定へ", f.Command2.Text)
+        f.Command2.PerformClick()                                         ' 設定へ
+        Assert.Equal(0, Room(2).iLock)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Part7_ListView_Pic2DoubleClick_OpensTheShownClass()
+        Make()
+        CloseClassWindows()
+        Dim f As frmTenall2 = Bare(Of frmTenall2)()
+        f._Option1_0.Checked = True                                      ' 先生の一覧: Pic2 shows a class
+        SetField(f, "Pic2ID", 2)
+        Raise(f.Pic2, "OnDoubleClick", EventArgs.Empty)
+        Assert.NotNull(OpenClassWindow("2"))
+        CloseClassWindows()
+    End Sub
+
+    <Fact>
+    Public Sub Part7_SubList_Pic1DoubleClickOnTheHeaderColumn_OpensThatRowsClass()
+        Make()
+        CloseClassWindows()
+        Dim f As frmTenav2 = Bare(Of frmTenav2)()
+        f._Option1_1.Checked = True                                      ' クラスの一覧
+        f.Xdiff = 40 : f.Ydiff = 20 : f.Ystart = 1 : f.Xstart = 1
+        Raise(f.Pic1, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 5, 65, 0))  ' column 0, row 3
+        Assert.NotNull(OpenClassWindow("3"))
+        CloseClassWindows()
+    End Sub
+
+    ' ---------------- issue 7: deleting lessons (each takes its undo snapshot first) ----------------
+
+    Private Shared Sub Undo()
+        mdi2020.Instance.menuItteModosi_Click(Nothing, EventArgs.Empty)
+    End Sub
+
+    <Fact>
+    Public Sub Part7_DeleteRemainingPieces_KeepsThePlacedPiece_UndoGivesTheRestBack()
+        Make()
+        Dim m As mdi2020 = mdi2020.Instance
+        Using New BoxAnswer(DialogResult.Yes)
+            m.menuJugyoDelNokori_Click(Nothing, EventArgs.Empty)
+        End Using
+        Assert.Equal(1, JUGYO(1).numMAX)                                  ' the piece on Mon 1 stays
+        Assert.Equal(1, CInt(JUGYO(1).intDnum(1)))
+        Assert.Equal(0, JUGYO(2).numMAX)
+        Assert.Equal(0, Sentaku(1).numMAX)
+        Undo()
+        Assert.Equal(3, JUGYO(2).numMAX)
+        Assert.Equal(2, Sentaku(1).numMAX)
+    End Sub
+
+    <Fact>
+    Public Sub Part7_DeleteAll_NormalOnly_ElectivesOnly_EachUndoable()
+        Make()
+        Dim m As mdi2020 = mdi2020.Instance
+        Using New BoxAnswer(DialogResult.Yes)
+            m.menuJugyoDel_Click(Nothing, EventArgs.Empty)
+            Assert.Equal(0, gintJyugyo) : Assert.Equal(0, gintSJyugyo)
+            Undo()
+            Assert.Equal(12, gintJyugyo) : Assert.Equal(1, gintSJyugyo)
+            m.menuJugyoDelJ_Click(Nothing, EventArgs.Empty)
+            Assert.Equal(0, gintJyugyo) : Assert.Equal(1, gintSJyugyo)
+            Undo()
+            Assert.Equal(12, gintJyugyo)
+            m.menuJugyoDelS_Click(Nothing, EventArgs.Empty)
+            Assert.Equal(12, gintJyugyo) : Assert.Equal(0, gintSJyugyo)
+            Undo()
+            Assert.Equal(1, gintSJyugyo)
+            Assert.Equal("S1", Trim(Sentaku(1).strName))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Part7_DeleteByGrade_RemovesTheGradesLessonsAndElectives()
+        Make()
+        Dim f As frmJSNenDSEL = frmJSNenDSEL.Instance
+        f.Show()
+        Assert.True(f.chkSenPrn1(2).Enabled)                              ' 2年 has lessons (class C3)
+        f.chkSenPrn1(2).CheckState = CheckState.Checked
+        f._comSenPrn1_0.PerformClick()                                    ' 削除実行
+        Assert.Equal(8, gintJyugyo)
+        Assert.True(Enumerable.Range(1, 8).All(Function(j) JUGYO(j).CRLT(0).intC <> 3 AndAlso JUGYO(j).intNum = j))
+        Assert.Equal(0, gintSJyugyo)                                      ' S1 had only class C3
+        Undo()
+        Assert.Equal(12, gintJyugyo)
+        Assert.Equal(1, gintSJyugyo)
+    End Sub
+
+    <Fact>
+    Public Sub Part7_DeleteByDayAndPeriod_RemovesThePieceOnTheMarkedSlot()
+        Make()
+        Dim f As frmJDHDel = frmJDHDel.Instance
+        f.Show()
+        Dim xo As Single = CSng(f.GetType().GetField("XOsize", BF).GetValue(f))
+        Dim yo As Single = CSng(f.GetType().GetField("YOsize", BF).GetValue(f))
+        Raise(f.Picture1, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, CInt(xo / 2), CInt(yo / 2), 0))   ' Mon 1
+        f.Command4.PerformClick()
+        Assert.Equal(2, JUGYO(1).numMAX)
+        Assert.Equal(0, CInt(JUGYO(1).intDnum(1)))
+        Assert.Equal(3, JUGYO(2).numMAX)
+        Undo()
+        Assert.Equal(3, JUGYO(1).numMAX)
+        Assert.Equal(1, CInt(JUGYO(1).intDnum(1)))
+        f.Close()
+    End Sub
+
+    ' ---------------- issue 7: changing pieces ----------------
+
+    <Fact>
+    Public Sub Part7_AllTeachersUnset_ClearsEveryTeacherField_AndUnplacesThePieces()
+        Make()
+        Using New BoxAnswer(DialogResult.OK)
+            mdi2020.Instance.menuJugyoTTDel_Click(Nothing, EventArgs.Empty)
+        End Using
+        Assert.True(Enumerable.Range(1, gintJyugyo).All(Function(j) JUGYO(j).CRLT(0).intT = 0))
+        Assert.Equal(0, Sentaku(1).CRLT(1).intT)
+        Assert.Equal(0, Sentaku(1).CRLT(2).intT)
+        Assert.Equal(0, CInt(JUGYO(1).intDnum(1)))                        ' the fixed piece became a remaining one
+        Assert.Equal(10, CInt(JUGYO(1).intNKJH(1).intHOPT))
+        Undo()
+        Assert.Equal(1, JUGYO(1).CRLT(0).intT)
+        Assert.Equal(2, Sentaku(1).CRLT(2).intT)
+    End Sub
+
+    <Fact>
+    Public Sub Part7_HoursOfASubject_ForTheCheckedClass_ChangesOnlyThatLesson()
+        Make()
+        Dim f As frmJTLessonSEL = frmJTLessonSEL.Instance
+        f.Show()
+        f.ListPick.SetItemChecked(1, True)                                ' L2
+        f.NumTani.Value = 5
+        Using New Driver(DialogResult.Yes, Function(fm)
+                                               Dim c = TryCast(fm, frmJTClassSEL)
+                                               If c Is Nothing Then Return False
+                                               c.chkSenPrn1(1).CheckState = CheckState.Checked   ' class C1
+                                               c._comSenPrn1_0.PerformClick()                   ' 完了
+                                               Return True
+                                           End Function)
+            f.ButtonOK.PerformClick()
+        End Using
+        Assert.Equal(5, JUGYO(2).numMAX)                                  ' C1 L2
+        Assert.Equal(3, JUGYO(6).numMAX)                                  ' C2 L2 stays
+        Assert.Equal(3, JUGYO(1).numMAX)
+        Undo()
+        Assert.Equal(3, JUGYO(2).numMAX)
+    End Sub
+
+    <Fact>
+    Public Sub Part7_HoursOfAnElective_TheCheckedOneGetsTheEnteredCount()
+        Make()
+        Dim f As frmSTChoice = frmSTChoice.Instance
+        Using New Driver(DialogResult.OK, Driver.Input("4"))
+            f.Show()
+            f.chkSenPrn3(1).CheckState = CheckState.Checked                ' asks for the new count
+            f._comSenPrn3_0.PerformClick()                                 ' OK -> 確認 OK
+        End Using
+        Assert.Equal(4, Sentaku(1).numMAX)
+        Assert.Equal("○○○○", New String(Sentaku(1).CRLT(2).jFlg).Substring(0, 4))
+        Undo()
+        Assert.Equal(2, Sentaku(1).numMAX)
+    End Sub
+
+    ' ---------------- issue 7: lessons grid (frmJyugyo, popup5, unset check, lesson-ID table) ----------------
+
+    ''' <summary>frmJyugyo as mdi2020's menu opens it (frmJyugyo.Instance), built without showing the main window.</summary>
+    Private Shared Function LessonsGrid() As frmJyugyo
+        MESfrmJyugyo = 1
+        Dim f As frmJyugyo = Bare(Of frmJyugyo)()
+        GetType(frmJyugyo).GetField("_instance", BindingFlags.Static Or BindingFlags.NonPublic).SetValue(Nothing, f)
+        f.Show()
+        Invoke(f, "frmJyugyo_Load", f, EventArgs.Empty)
+        Return f
+    End Function
+
+    ''' <summary>Selects rows r1..r2 of the grid and right-clicks on r2 (the grid's CellMouseUp sets the popup's rows).</summary>
+    Private Shared Sub RightClickRows(ByVal f As frmJyugyo, ByVal r1 As Integer, ByVal r2 As Integer, Optional ByVal col As Integer = 1)
+        f.grdJyu.ClearSelection()
+        For r As Integer = r1 To r2 : f.grdJyu.Item(col, r).Selected = True : Next
+        Invoke(f, "grdJyu_CellMouseUp", f.grdJyu, New DataGridViewCellMouseEventArgs(col, r2, 3, 3, New MouseEventArgs(MouseButtons.Right, 1, 3, 3, 0)))
+        mdi2020.Instance.PopupJyugyo.Close()
+    End Sub
+
+    Private Shared Function Names(ByVal a As Integer, ByVal b As Integer) As String
+        Return String.Join(",", Enumerable.Range(a, b - a + 1).Select(Function(j) Trim(JUGYO(j).strName)))
+    End Function
+
+    <Fact>
+    Public Sub Part7_LessonsPopup_InsertCopyPasteDeleteCutAndInsertCut()
+        Make()
+        Dim m As mdi2020 = mdi2020.Instance
+        Dim f As frmJyugyo = LessonsGrid()
+        RightClickRows(f, 2, 3)
+        m.popJCOPY_Click(Nothing, EventArgs.Empty)                        ' 行のコピー J2,J3
+        m.popJNINS_Click(Nothing, EventArgs.Empty)                        ' 空白行の挿入
+        Assert.Equal(14, gintJyugyo)
+        Assert.Equal(",,J2,J3", Names(2, 5))
+        m.popJPASTE_Click(Nothing, EventArgs.Empty)                       ' 貼り付け（上書き）
+        Assert.Equal("J2,J3,J2,J3", Names(2, 5))
+        Assert.Equal(2, JUGYO(2).CRLT(0).intL)
+        m.popJDEL_Click(Nothing, EventArgs.Empty)                         ' 行の削除
+        Assert.Equal(12, gintJyugyo)
+        Assert.Equal("J1,J2,J3,J4", Names(1, 4))
+        RightClickRows(f, 3, 4)
+        m.popJCUT_Click(Nothing, EventArgs.Empty)                         ' 切り取り J3,J4
+        Assert.Equal(10, gintJyugyo)
+        Assert.Equal("J1,J2,J5", Names(1, 3))
+        RightClickRows(f, 2, 2)
+        m.popJCINS_Click(Nothing, EventArgs.Empty)                        ' 切り取った行の挿入
+        Assert.Equal(12, gintJyugyo)
+        Assert.Equal("J1,J3,J4,J2,J5", Names(1, 5))
+        Undo()
+        Assert.Equal(10, gintJyugyo)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Part7_LessonsPopup_PasteCanBeUndone()
+        Make()
+        Dim m As mdi2020 = mdi2020.Instance
+        Dim f As frmJyugyo = LessonsGrid()
+        RightClickRows(f, 1, 1)
+        m.popJCOPY_Click(Nothing, EventArgs.Empty)
+        RightClickRows(f, 5, 5)
+        m.popJPASTE_Click(Nothing, EventArgs.Empty)
+        Assert.Equal("J1", Trim(JUGYO(5).strName))
+        Undo()
+        Assert.Equal("J5", Trim(JUGYO(5).strName))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Part7_LessonsPopup_OpenDetail_OpensTheClassOfTheRow()
+        Make()
+        CloseClassWindows()
+        Dim f As frmJyugyo = LessonsGrid()
+        RightClickRows(f, 9, 9, 4)                                        ' column 4 = class, row 9 = class C3
+        Invoke(mdi2020.Instance, "POPJYU_Show_SFrms_Click", Nothing, EventArgs.Empty)
+        Assert.NotNull(OpenClassWindow("3"))
+        CloseClassWindows()
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Part7_LessonsGrid_UnsetCheck_ShowsTheFirstUnsetRow_ElseSaysNone()
+        Make()
+        Dim f As frmJyugyo = LessonsGrid()
+        f.Height = 150                                                    ' a few rows on screen, so the grid can scroll
+        Using d As New Driver(DialogResult.OK)
+            f.grdJyu.ClearSelection() : f.grdJyu.Item(1, 2).Selected = True
+            f.Command10.PerformClick()
+            Assert.Equal(1, d.Boxes)                                      ' 未設定項目などのエラーは見つかりませんでした
+            JUGYO(7).CRLT(0).intR = 0                                     ' room unset
+            f.grdJyu.FirstDisplayedScrollingRowIndex = 0
+            f.Command10.PerformClick()
+            Assert.Equal(7, f.grdJyu.FirstDisplayedScrollingRowIndex)
+        End Using
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Part7_LessonIdTable_AddWriteClearAndReadBack()
+        Make()
+        prin.GBolTextFile = False                                         ' no file dialog: the program's scratch file
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "Part7_jid.txt")
+        IO.File.WriteAllText(file, "")
+        SaveSetting("ideaAI2026T", "OPTION", "TEMPPATH", file)
+        giJIDJS = 0 : giJIDJJ = 1 : MESfrmJID = 1                          ' 1: the guide (frmAutoReport) was shown already
+        Dim f As frmJID = frmJID.Instance
+        Using New Driver(DialogResult.Yes)
+            f.Show()
+            f._Option1_5.Checked = True                                    ' 対応表
+            f.ComDel.PerformClick()
+            f.Text1.Text = "国語" : f.Text2.Text = "KOKU" : f.ComTuika.PerformClick()
+            f.Text1.Text = "数学" : f.Text2.Text = "SU" : f.ComTuika.PerformClick()
+            Assert.Equal(2, gintAtoBMAX)
+            f.ComPut.PerformClick()                                        ' 書き出し
+            Assert.Equal({"国語=KOKU", "数学=SU"}, IO.File.ReadAllLines(file))
+            f.ComDel.PerformClick()
+            Assert.Equal(0, gintAtoBMAX)
+            IO.File.WriteAllLines(file, {"国語=KOKU", "理科=社会=RS"})      ' 変更前が二つなら同じ変更後で二行に
+            f.ComGet.PerformClick()                                        ' 読み込み
+        End Using
+        Assert.Equal(3, gintAtoBMAX)
+        Assert.Equal("社会", gstrAtoB(3, 1)) : Assert.Equal("RS", gstrAtoB(3, 2))
+        Assert.Equal(3, f.grdAtoB.RowCount - 1)
+        sJIDLoad()                                                        ' it was saved in the settings too
+        Assert.Equal("RS", gstrAtoB(2, 2))
+        f.Close()
+    End Sub
+
+    ' ---------------- issue 7: checks ----------------
+
+    <Fact>
+    Public Sub Part7_ClassHoursTable_ShowsEachClassTotalAndItsLessonHours()
+        Make()
+        MESfrmClassJSA = 1
+        Dim f As frmClassJSA = Bare(Of frmClassJSA)()
+        f.Show()
+        Invoke(f, "frmClassJSA_Load", f, EventArgs.Empty)
+        Assert.Equal("C1", CStr(f.grdJyu.Item(0, 1).Value))
+        Assert.Equal("L4", CStr(f.grdJyu.Item(5, 0).Value))
+        Assert.Equal("11", CStr(f.grdJyu.Item(1, 1).Value))               ' 3+3+2+3
+        Assert.Equal("3", CStr(f.grdJyu.Item(2, 1).Value))                ' C1 L1
+        Assert.StartsWith("5 (3 +", CStr(f.grdJyu.Item(2, 3).Value))      ' C3 L1: 3 + elective S1 (2)
+        Assert.Contains("S1", CStr(f.grdJyu.Item(2, 3).Value))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Part7_CheckWindows_OneTilePerClassRoomSubjectAndTeacher()
+        Make()
+        MESfrmClassJA = 1 : MESfrmRoomJA = 1 : MESfrmLessonJA = 1 : MESfrmTeachJA = 1
+        Dim c As frmClassJA = Bare(Of frmClassJA)() : c.Show() : Invoke(c, "frmClassJA_Load", c, EventArgs.Empty)
+        Dim r As frmRoomJA = Bare(Of frmRoomJA)() : r.Show() : Invoke(r, "frmRoomJA_Load", r, EventArgs.Empty)
+        Dim l As frmLessonJA = Bare(Of frmLessonJA)() : l.Show() : Invoke(l, "frmLessonJA_Load", l, EventArgs.Empty)
+        Dim t As frmTeachJA = Bare(Of frmTeachJA)() : t.Show() : Invoke(t, "frmTeachJA_Load", t, EventArgs.Empty)
+        Invoke(l, "frmLessonJA_Shown", l, EventArgs.Empty)                 ' Shown: frmLessonJA lays its tiles out there
+        For Each x In New Object() {c, r, l, t}
+            Dim pics() As PictureBox = CType(x.GetType().GetField("Picture1", BF).GetValue(x), PictureBox())
+            Dim n As Integer = If(x Is c, gintClass, If(x Is r, gintRoom, If(x Is l, gintLesson, gintTeach)))
+            Assert.Equal(n, pics.Length - 1)
+            Assert.True(pics.Skip(1).All(Function(p) p.Visible AndAlso p.Image IsNot Nothing), x.GetType().Name)
+        Next
+        For Each x As Form In New Form() {c, r, l, t} : x.Close() : Next
+    End Sub
+
+    ' ---------------- issue 7: special operations ----------------
+
+    Private Shared Function Pick(Of T As Form)(ByVal act As Action(Of T)) As Func(Of Form, Boolean)
+        Return Function(fm)
+                   If Not TypeOf fm Is T Then Return False
+                   act(CType(fm, T))
+                   Return True
+               End Function
+    End Function
+
+    <Fact>
+    Public Sub Part7_NormalToElective_TheCheckedLessonsBecomeOneElective()
+        Make()
+        Using New Driver(DialogResult.OK, Pick(Of frmJyuSen)(Sub(d)
+                                                                 d.chkSenPrn3(3).CheckState = CheckState.Checked   ' C1 L3
+                                                                 d.chkSenPrn3(7).CheckState = CheckState.Checked   ' C2 L3
+                                                                 d.TextB_SentakuName.Text = "理科選択"
+                                                                 d._comSenPrn3_0.PerformClick()
+                                                             End Sub))
+            Invoke(mdi2020.Instance, "MenuJSJconvertJtoS_Click", Nothing, EventArgs.Empty)
+        End Using
+        Assert.Equal(10, gintJyugyo)
+        Assert.Equal(2, gintSJyugyo)
+        With Sentaku(2)
+            Assert.Equal("理科選択", Trim(.strName))
+            Assert.Equal(2, .intCRLTMAX)
+            Assert.Equal(2, .numMAX)
+            Assert.Equal(1, .CRLT(1).intC) : Assert.Equal(2, .CRLT(2).intC)
+            Assert.Equal(3, .CRLT(2).intL)
+        End With
+        Assert.True(Enumerable.Range(1, 10).All(Function(j) Not (JUGYO(j).CRLT(0).intL = 3 AndAlso JUGYO(j).CRLT(0).intC < 3)))
+        Undo()
+        Assert.Equal(12, gintJyugyo)
+        Assert.Equal(1, gintSJyugyo)
+    End Sub
+
+    <Fact>
+    Public Sub Part7_ElectiveToNormal_EachRowBecomesALesson()
+        Make()
+        Using New Driver(DialogResult.OK, Pick(Of frmSenCheck)(Sub(d)
+                                                                   d.chkSenPrn3(1).CheckState = CheckState.Checked
+                                                                   d._comSenPrn3_0.PerformClick()
+                                                               End Sub))
+            Invoke(mdi2020.Instance, "MenuJSJconvertStoJ_Click", Nothing, EventArgs.Empty)
+        End Using
+        Assert.Equal(0, gintSJyugyo)
+        Assert.Equal(14, gintJyugyo)
+        Assert.Equal(3, JUGYO(13).CRLT(0).intC) : Assert.Equal(1, JUGYO(13).CRLT(0).intL) : Assert.Equal(1, JUGYO(13).CRLT(0).intT)
+        Assert.Equal(2, JUGYO(14).CRLT(0).intL) : Assert.Equal(2, JUGYO(14).numMAX)
+        Undo()
+        Assert.Equal(1, gintSJyugyo)
+        Assert.Equal(12, gintJyugyo)
+    End Sub
+
+    <Fact>
+    Public Sub Part7_BlankElectives_TheEnteredNumberIsAdded()
+        Make()
+        Using New Driver(DialogResult.OK, Driver.Input("2"))
+            Invoke(mdi2020.Instance, "menuJSJaddSJ_Click", Nothing, EventArgs.Empty)
+        End Using
+        Assert.Equal(3, gintSJyugyo)
+        Assert.Equal("選択3", Trim(Sentaku(3).strName))
+        Assert.Equal(1, Sentaku(3).numMAX)
+        Undo()
+        Assert.Equal(1, gintSJyugyo)
+    End Sub
+
+    ''' <summary>frmSJyugyo as its menu opens it (frmSJyugyo.Instance), built without showing the main window.</summary>
+    Private Shared Function ElectivesWindow() As frmSJyugyo
+        MESfrmSJyugyo = 1
+        SaveSetting("ideaAI2026T", "SSIZE", "COLW00", "150")              ' Mono refuses the hidden default width 0
+        Dim f As frmSJyugyo = Bare(Of frmSJyugyo)()
+        GetType(frmSJyugyo).GetField("_instance", BindingFlags.Static Or BindingFlags.NonPublic).SetValue(Nothing, f)
+        f.Show()
+        Invoke(f, "frmSJyugyo_Load", f, EventArgs.Empty)
+        Return f
+    End Function
+
+    ''' <summary>A second elective S2 for class C1 (two rows), copied from S1 the way the loader leaves one.</summary>
+    Private Shared Sub AddSecondElective()
+        gintSJyugyo = 2
+        ReDim Preserve Sentaku(3)
+        Sentaku(2) = Sentaku(1).Clones : Sentaku(3) = New TblAllJYUGYO(True)
+        Sentaku(2).intNum = 2 : Sentaku(2).strName = "S2"
+        Sentaku(2).CRLT(1).intC = 1 : Sentaku(2).CRLT(2).intC = 1
+        AI2020.AllSJ_PrepareAI()
+        MainAndSub.sJSSETALL(True)
+    End Sub
+
+    <Fact>
+    Public Sub Part7_MergeElectives_TheCheckedOneJoinsTheChosenOne()
+        Make()
+        AddSecondElective()
+        ElectivesWindow()
+        Using New Driver(DialogResult.OK,
+                         Pick(Of frmSSelect)(Sub(d)
+                                                 d.ListPick.SetItemChecked(0, True)        ' into S1
+                                                 d.ButtonOK.PerformClick()
+                                             End Sub),
+                         Pick(Of frmSenCheck)(Sub(d)
+                                                  d.chkSenPrn3(2).CheckState = CheckState.Checked   ' S2
+                                                  d._comSenPrn3_0.PerformClick()
+                                              End Sub))
+            Invoke(mdi2020.Instance, "MenuJSJmergeSS_Click", Nothing, EventArgs.Empty)
+        End Using
+        Assert.Equal(1, gintSJyugyo)
+        Assert.Equal(4, Sentaku(1).intCRLTMAX)
+        Assert.Equal(1, Sentaku(1).CRLT(3).intC)
+        Assert.Equal(3, Sentaku(1).CRLT(2).intC)
+        Undo()
+        Assert.Equal(2, gintSJyugyo)
+        Assert.Equal(2, Sentaku(1).intCRLTMAX)
+    End Sub
+
+    <Fact>
+    Public Sub Part7_MergeElectives_MoreThan50RowsIsRefused()
+        Make()
+        AddSecondElective()
+        Sentaku(2).intCRLTMAX = 49                                        ' 2 + 49 rows
+        ElectivesWindow()
+        Using d As New Driver(DialogResult.OK,
+                              Pick(Of frmSSelect)(Sub(x)
+                                                      x.ListPick.SetItemChecked(0, True)
+                                                      x.ButtonOK.PerformClick()
+                                                  End Sub),
+                              Pick(Of frmSenCheck)(Sub(x)
+                                                       x.chkSenPrn3(2).CheckState = CheckState.Checked
+                                                       x._comSenPrn3_0.PerformClick()
+                                                   End Sub))
+            Invoke(mdi2020.Instance, "MenuJSJmergeSS_Click", Nothing, EventArgs.Empty)
+            Assert.Equal(1, d.Boxes)                                      ' 50行以内になるように
+        End Using
+        Assert.Equal(2, gintSJyugyo)
+        Assert.Equal(2, Sentaku(1).intCRLTMAX)
+    End Sub
+
+    ' ---------------- issue 7: electives window (frmSJyugyo with popup6) ----------------
+
+    <Fact>
+    Public Sub Part7_ElectivesPopup_CopyInsertAndDeleteRows()
+        Make()
+        Dim m As mdi2020 = mdi2020.Instance
+        Dim f As frmSJyugyo = ElectivesWindow()
+        f.ComboS.SelectedIndex = 1                                        ' S1
+        f.grdSJyu.ClearSelection() : f.grdSJyu.Item(2, 2).Selected = True ' row 2: L2/T2/R4
+        Invoke(f, "grdSJyu_CellMouseUp", f.grdSJyu, New DataGridViewCellMouseEventArgs(2, 2, 3, 3, New MouseEventArgs(MouseButtons.Right, 1, 3, 3, 0)))
+        m.PopupSJyugyo.Close()
+        Assert.Equal(2, popupDEF1.MultiJINDEXf)
+        m.popSJCOPY_Click(Nothing, EventArgs.Empty)
+        popupDEF1.MultiJINDEXf = 1 : popupDEF1.MultiJINDEXt = 1
+        m.popSJCINS_Click(Nothing, EventArgs.Empty)                       ' copied row goes in before row 1
+        Assert.Equal(3, Sentaku(1).intCRLTMAX)
+        Assert.Equal(2, Sentaku(1).CRLT(1).intL) : Assert.Equal(1, Sentaku(1).CRLT(2).intL)
+        m.popSJDEL_Click(Nothing, EventArgs.Empty)                        ' and out again
+        Assert.Equal(2, Sentaku(1).intCRLTMAX)
+        Assert.Equal(1, Sentaku(1).CRLT(1).intL)
+        Undo()
+        Assert.Equal(3, Sentaku(1).intCRLTMAX)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Part7_ElectivesOverview_CopyInsertDelete_AndDoubleClickOpensTheElective()
+        Make()
+        Dim m As mdi2020 = mdi2020.Instance
+        Dim sj As frmSJyugyo = ElectivesWindow()
+        Dim f As frmSentakuA = frmSentakuA.Instance
+        f.Show()
+        Invoke(f, "frmSentakuA_Load", f, EventArgs.Empty)                 ' (an MDI child of the hidden main window gets no Load of its own)
+        Raise(f.Picture1(1), "OnMouseUp", New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0))
+        m.PopupSentakuA.Close()
+        Assert.Equal(1, popupDEF1.popSAINDEX)
+        m.popSACOPY_Click(Nothing, EventArgs.Empty)
+        m.popSAINS_Click(Nothing, EventArgs.Empty)                        ' the copy goes in before tile 1
+        Assert.Equal(2, gintSJyugyo)
+        Assert.Equal("S1", Trim(Sentaku(2).strName))
+        Assert.Equal(2, Sentaku(1).intCRLTMAX)
+        f.frmSentakuA_Paint(f) : MainAndSub.FrmTHREAD(sj)                 ' what sfrmPaintALL does for the child windows on screen
+        Assert.Equal(2, f.Picture1.Length - 1)
+        Raise(f.Picture1(2), "OnDoubleClick", EventArgs.Empty)
+        Assert.Equal(2, sj.ComboS.SelectedIndex)
+        m.popSADEL_Click(Nothing, EventArgs.Empty)
+        Assert.Equal(1, gintSJyugyo)
+        f.Close() : sj.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Part7_ElectiveTableInput_PastedRowsAreAddedAsANewElective()
+        Make()
+        Dim f As FrmSJyuAdd = FrmSJyuAdd.Instance
+        f.Show()
+        Invoke(f, "FrmSJyuAdd_Load", f, EventArgs.Empty)
+        f.grdSJyu.RowCount = 4
+        Dim rows = {New String() {"T1", "L1", "C1", "R1"}, New String() {"T2", "L2", "C2", "X9"}}   ' X9: no such room
+        f.grdSJyu.ClearSelection()
+        For r As Integer = 1 To 2
+            For c As Integer = 2 To 5
+                f.grdSJyu.Item(c, r).Value = rows(r - 1)(c - 2)
+                f.grdSJyu.Item(c, r).Selected = True
+            Next
+        Next
+        Using d As New Driver(DialogResult.Yes)
+            Invoke(f, "grdSJyu_Pasted")
+            Assert.Equal("", CStr(f.grdSJyu.Item(5, 2).Value))             ' the unknown room is cleared (and reported)
+            f.CommandAdd.PerformClick()                                    ' 追加 (asks about the unset room, then says done)
+        End Using
+        Assert.Equal(2, gintSJyugyo)
+        With Sentaku(2)
+            Assert.Equal(2, .intCRLTMAX)
+            Assert.Equal(1, .CRLT(1).intT) : Assert.Equal(1, .CRLT(1).intR)
+            Assert.Equal(2, .CRLT(2).intC) : Assert.Equal(2, .CRLT(2).intL) : Assert.Equal(0, .CRLT(2).intR)
+        End With
+        Undo()
+        Assert.Equal(1, gintSJyugyo)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Part7_ClassInParallel_TheChosenLessonBecomesAnElectiveWithTheTargetClass()
+        Make()
+        Dim steps As New List(Of Func(Of Form, Boolean)) From {
+            Function(fm)
+                Dim d = TryCast(fm, FrmClassSelect)
+                If d Is Nothing OrElse d.ControlType <> 0 Then Return False
+                d.RadioSenPrn(3).Checked = True                           ' target class C3
+                d._comSenPrn3_0.PerformClick()
+                Return True
+            End Function,
+            Function(fm)
+                Dim d = TryCast(fm, FrmClassSelect)
+                If d Is Nothing OrElse d.ControlType <> 1 Then Return False
+                d.checkSenPrn(1).Checked = True                           ' runs in parallel with C1
+                d._comSenPrn3_0.PerformClick()
+                Return True
+            End Function,
+            Pick(Of frmJyuSen)(Sub(d)
+                                   Assert.False(d.chkSenPrn3(5).Enabled)             ' a lesson of C2 is not offered
+                                   d.chkSenPrn3(2).CheckState = CheckState.Checked   ' C1 L2 T2
+                                   d._comSenPrn3_0.PerformClick()
+                               End Sub),
+            Pick(Of frmSenCheck)(Sub(d) d._comSenPrn3_0.PerformClick())  ' no elective
+        }
+        Using New Driver(DialogResult.OK, steps.ToArray())
+            Invoke(mdi2020.Instance, "MenuJSJclassInherit_Click", Nothing, EventArgs.Empty)
+        End Using
+        Assert.Equal(11, gintJyugyo)
+        Assert.Equal(2, gintSJyugyo)
+        With Sentaku(2)
+            Assert.Equal(2, .intCRLTMAX)
+            Assert.Equal(1, .CRLT(1).intC) : Assert.Equal(3, .CRLT(2).intC)
+            Assert.Equal(2, .CRLT(2).intL) : Assert.Equal(2, .CRLT(2).intT)
+            Assert.Equal(3, .numMAX)
+        End With
+        Undo()
+        Assert.Equal(12, gintJyugyo)
+        Assert.Equal(1, gintSJyugyo)
+    End Sub
+
+End Class

@@ -1,0 +1,434 @@
+Option Strict Off
+Option Explicit On
+
+Imports System.Reflection
+Imports IdeaAI2026.Define
+Imports IdeaAI2026.Define2
+
+''' <summary>
+''' Part 8: the 設定と表示 menu (quick setups, basic settings, find and replace, masters, tile layout)
+''' on TestTimetable.Make(), behind the licence check. The main window is never shown: frmAutoReport
+''' (whose constructor shows it) is put in place as its designer builds it, without that constructor.
+''' </summary>
+<Collection("IdeaAI2026 UI")>
+Public Class Part8_SetteiMenuTests
+
+    Private Const BF As BindingFlags = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.NonPublic Or BindingFlags.Public
+
+    Private Shared Function Invoke(ByVal o As Object, ByVal name As String, ParamArray args() As Object) As Object
+        Return o.GetType().GetMethod(name, BF).Invoke(o, args)
+    End Function
+
+    Private Shared Function GetF(ByVal o As Object, ByVal name As String) As Object
+        Return o.GetType().GetField(name, BF).GetValue(o)
+    End Function
+
+    Private Shared Sub SetF(ByVal o As Object, ByVal name As String, ByVal v As Object)
+        o.GetType().GetField(name, BF).SetValue(o, v)
+    End Sub
+
+    ''' <summary>The information window as its designer builds it, without the constructor that shows mdi2020.</summary>
+    Private Shared Sub AutoReportWithoutMain()
+        Dim fi = GetType(frmAutoReport).GetField("_instance", BF)
+        Dim cur = CType(fi.GetValue(Nothing), frmAutoReport)
+        If cur IsNot Nothing AndAlso Not cur.IsDisposed Then Exit Sub
+        Dim o = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(frmAutoReport)), frmAutoReport)
+        GetType(Form).GetConstructor(Type.EmptyTypes).Invoke(o, Nothing)
+        Invoke(o, "InitializeComponent")
+        Invoke(o, "frmAutoReport_Load", o, EventArgs.Empty)
+        fi.SetValue(Nothing, o)
+    End Sub
+
+    ''' <summary>A form built as its constructor does (InitializeComponent) but without MdiParent, then Load run as Show would.</summary>
+    Private Shared Function NewChild(Of T As Form)(Optional show As Boolean = True) As T
+        Dim o As T = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(T)), T)
+        GetType(Form).GetConstructor(Type.EmptyTypes).Invoke(o, Nothing)
+        Invoke(o, "InitializeComponent")
+        If show Then
+            o.Show()
+            Invoke(o, GetType(T).Name & "_Load", o, EventArgs.Empty)
+        End If
+        Return o
+    End Function
+
+    ''' <summary>
+    ''' Answers the dialogs a code path opens: message boxes get <paramref name="button"/> (recorded in seen),
+    ''' an input box gets <paramref name="answer"/> and OK.
+    ''' </summary>
+    Private Class Answerer
+        Implements IDisposable
+        Public seen As New List(Of String)
+        Private t As New System.Windows.Forms.Timer With {.Interval = 150}
+        Public Sub New(Optional answer As String = Nothing, Optional button As DialogResult = DialogResult.OK, Optional own As Action(Of Form) = Nothing)
+            Dim skip As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form)())
+            AddHandler t.Tick, Sub()
+                                   For Each fm As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                       If skip.Contains(fm) OrElse Not fm.Visible Then Continue For
+                                       If fm.GetType().Name.Contains("MessageBox") Then
+                                           seen.Add(String.Join("|", fm.Controls.Cast(Of Control).Select(Function(c) c.Text)) & "|" & fm.Text)
+                                           fm.DialogResult = button
+                                           fm.Close()
+                                       ElseIf fm.Modal AndAlso own IsNot Nothing AndAlso fm.GetType().Assembly Is GetType(mdi2020).Assembly Then
+                                           seen.Add("form:" & fm.Text) : skip.Add(fm)
+                                           own(fm)
+                                       ElseIf fm.GetType().Assembly IsNot GetType(mdi2020).Assembly Then
+                                           Dim tb = AllControls(fm).OfType(Of TextBox).FirstOrDefault()
+                                           If tb IsNot Nothing AndAlso answer IsNot Nothing Then tb.Text = answer
+                                           seen.Add("input:" & fm.Text)
+                                           fm.DialogResult = If(answer Is Nothing, DialogResult.Cancel, DialogResult.OK)
+                                           Dim ok = AllControls(fm).OfType(Of Button).FirstOrDefault(Function(b) b.DialogResult = DialogResult.OK OrElse b.Text.Contains("OK"))
+                                           If ok IsNot Nothing AndAlso answer IsNot Nothing Then ok.PerformClick() Else fm.Close()
+                                       End If
+                                   Next
+                               End Sub
+            t.Start()
+        End Sub
+        Public Sub Dispose() Implements IDisposable.Dispose
+            t.Stop() : t.Dispose()
+        End Sub
+    End Class
+
+    Private Shared Iterator Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
+        For Each x As Control In c.Controls
+            Yield x
+            For Each y In AllControls(x) : Yield y : Next
+        Next
+    End Function
+
+    ''' <summary>What a right click on the control does to its popup (Mono's Show(control, point) leaves SourceControl unset).</summary>
+    Private Shared Sub RightClick(ByVal menu As ContextMenuStrip, ByVal c As Control)
+        GetType(ContextMenuStrip).GetField("source_control", BF).SetValue(menu, c)
+        GetType(ToolStripDropDown).GetMethod("OnOpening", BF).Invoke(menu, {New ComponentModel.CancelEventArgs})
+    End Sub
+
+    Private Shared Function TempDir() As String
+        Dim d = IO.Path.Combine(IO.Path.GetTempPath(), "part8_" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(d)
+        Return d
+    End Function
+
+    Private Shared Function WriteFile(ByVal dir As String, ByVal name As String, ParamArray lines() As String) As String
+        Dim p = IO.Path.Combine(dir, name)
+        IO.File.WriteAllBytes(p, Text.Encoding.Default.GetBytes(String.Join(vbCrLf, lines) & vbCrLf))           ' the ANSI code page FileOpen reads with
+        Return p
+    End Function
+
+    ' ---------------------------------------------------------------- 基本設定
+
+    <Fact>
+    Public Sub Part8_YearRollover_MovesClassesRoomsAndTeachersUpAGrade()
+        TestTimetable.Make()
+        Class_Renamed(1).strZoku1 = gstrNEN(1) : Class_Renamed(2).strZoku1 = gstrNEN(1) : Class_Renamed(3).strZoku1 = gstrNEN(2)
+        Class_Renamed(1).strName = "1-1" : Class_Renamed(2).strName = "1-2" : Class_Renamed(3).strName = "2-1"
+        Room(1).strZoku1 = gstrNEN(1) : Room(1).strName = "1-1" : Room(2).strZoku1 = gstrNEN(2) : Room(2).strName = "2-1"
+        Teach(1).strZoku1 = gstrNEN(1) : Teach(1).strZoku3 = "1-2"
+        Teach(2).strZoku1 = gstrNEN(2)
+        Using a As New Answerer("1")
+            mdi2020.Instance.menuKantanN_Click(Nothing, EventArgs.Empty)
+        End Using
+        Dim names = Enumerable.Range(1, gintClass).Select(Function(i) Trim(Class_Renamed(i).strName) & "/" & Class_Renamed(i).strZoku1).ToList()
+        Assert.Contains("2-1/" & gstrNEN(2), names)                       ' 1-1 moved up
+        Assert.Contains("2-2/" & gstrNEN(2), names)
+        Assert.Equal(3, gintClass)                                         ' old 2-1 gone, one new first-grade class
+        Assert.Equal("1-１/" & gstrNEN(1), names(0))                        ' the new first-grade class takes the grade's prefix
+        Assert.Equal(gstrNEN(2), Teach(1).strZoku1)
+        Assert.Equal("2-2", Teach(1).strZoku3)                             ' homeroom follows its class
+        Assert.Equal(gstrNEN(1), Teach(2).strZoku1)                        ' teacher of the leaving grade goes to the new first grade
+        Dim rooms = Enumerable.Range(1, gintRoom).Select(Function(i) Trim(Room(i).strName)).ToList()
+        Assert.Equal({"1-１", "2-1", "R3", "R4"}, rooms)                   ' room 1-1 moved up, 2-1 left, a room for the new class
+    End Sub
+
+    <Fact>
+    Public Sub Part8_RenameTimetable_StoresTheNewName()
+        TestTimetable.Make()
+        AutoReportWithoutMain()
+        gstrJName = "old"
+        Dim f As New frmJName                                              ' not shown: its MDI parent is the main window
+        Invoke(f, "frmJName_Load", f, EventArgs.Empty)
+        Assert.Equal("old", f.TextName.Text)
+        f.TextName.Text = "新しい時間割"
+        Invoke(f, "ButtonOK_Click", f.ButtonOK, EventArgs.Empty)
+        Assert.Equal("新しい時間割", gstrJName)
+        Assert.Equal("新しい時間割", GetSetting("ideaAI2026T", "USER", "JNAME", ""))
+        f.Dispose()
+    End Sub
+
+
+    ' ---------------------------------------------------------------- 簡単設定
+
+    <Fact>
+    Public Sub Part8_QuickNames_FromTextFiles_ReplacesClassesRoomsSubjectsAndTeachers()
+        TestTimetable.Make()
+        AutoReportWithoutMain()
+        Dim d = TempDir()
+        Dim cf = WriteFile(d, "class.csv", "1年,1-1,1-1,11,1", "1年,1-2,1-2,12,1", "2年,2-1,2-1,21,2")
+        Dim lf = WriteFile(d, "lesson.csv", "国語", "数学")
+        Dim tf = WriteFile(d, "teach.csv", "山田,山田,山,,1,1-2", "佐藤,佐藤,佐,,2,")
+        Dim f As frmSetteiWZ
+        Using a As New Answerer(button:=DialogResult.No)
+            f = New frmSetteiWZ : f.Show()                                 ' warns: lessons already exist
+            f.OptClass(2).Checked = True : f.Checkroom.CheckState = CheckState.Unchecked
+            f.TextCSVFile(0).Text = cf
+            Invoke(f, "ComTUGI_Click", f._ComTUGI_0, EventArgs.Empty)
+            f.OptLesson(2).Checked = True : f.TextCSVFile(1).Text = lf
+            Invoke(f, "ComTUGI_Click", f._ComTUGI_1, EventArgs.Empty)
+            f.OptTeach(2).Checked = True : f.TextCSVFile(2).Text = tf
+            Invoke(f, "ComTUGI_Click", f._ComTUGI_2, EventArgs.Empty)    ' finish: applies, then asks (No, No)
+            Assert.Equal(3, a.seen.Count)                                   ' warning, 問い合わせ, 確認
+        End Using
+        Assert.Equal(3, gintClass) : Assert.Equal("2-1", Trim(Class_Renamed(3).strName)) : Assert.Equal("２", Class_Renamed(3).strZoku1)
+        Assert.Equal(3, gintRoom) : Assert.Equal("1-2", Trim(Room(2).strName))
+        Assert.Equal(2, gintLesson) : Assert.Equal("数学", Trim(Lesson(2).strName))
+        Assert.Equal(2, gintTeach) : Assert.Equal(2, Teach(1).intRoom)  ' 山田 is the homeroom teacher of 1-2
+        Assert.Equal("山田", Class_Renamed(2).strZoku3)
+    End Sub
+
+    <Fact>
+    Public Sub Part8_QuickNames_MissingTextFile_GetsTheFileMessage()
+        TestTimetable.Make()
+        Dim before = gintTeach
+        Using a As New Answerer()
+            fileinout.subTeachGet(IO.Path.Combine(TempDir(), "none.csv"))
+            Assert.Contains(a.seen, Function(s) s.EndsWith("ファイルオープンエラー"))
+        End Using
+        Assert.Equal(before, gintTeach)
+    End Sub
+
+    <Fact>
+    Public Sub Part8_QuickNames_MissingClassFile_StaysOnTheClassPage()
+        TestTimetable.Make()
+        AutoReportWithoutMain()
+        Dim f As frmSetteiWZ
+        Using a As New Answerer()
+            f = New frmSetteiWZ : f.Show()
+            f.OptClass(2).Checked = True
+            f.TextCSVFile(0).Text = IO.Path.Combine(TempDir(), "none.csv")
+            f.ActiveControl = f._ComTUGI_0                                 ' the button being clicked
+            Invoke(f, "ComTUGI_Click", f._ComTUGI_0, EventArgs.Empty)
+            Assert.Contains(a.seen, Function(s) s.EndsWith("ファイルのエラー"))
+        End Using
+        Assert.False(f.FLesson.Visible OrElse f.FTeach.Visible)
+        Assert.Equal(3, gintClass)
+        f.Hide() : f.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub Part8_QuickNamesFromExcelExport_ReadsTheCheckedFiles()
+        TestTimetable.Make()
+        AutoReportWithoutMain()
+        Dim d = TempDir()
+        Dim cf = WriteFile(d, "class.csv", "1年,1-1,1-1,11,1", "2年,2-1,2-1,21,2")
+        Dim rf = WriteFile(d, "room.csv", "特別,理科室", "特別,音楽室", "特別,体育館")
+        Dim lf = WriteFile(d, "lesson.csv", "国語", "数学", "英語")
+        Dim tf = WriteFile(d, "teach.csv", "山田,山田,山,,1,2-1")
+        Using a As New Answerer(button:=DialogResult.No)
+            Dim f As New frmSetteiWZ1a
+            f.Show() : Application.DoEvents()                               ' Shown
+            f.ChkClass.CheckState = CheckState.Checked : f.TextCSVFile(0).Text = cf
+            f.ChkRoom.CheckState = CheckState.Checked : f.TextCSVFile(3).Text = rf
+            f.ChkLesson.CheckState = CheckState.Checked : f.TextCSVFile(1).Text = lf
+            f.ChkTeach.CheckState = CheckState.Checked : f.TextCSVFile(2).Text = tf
+            f.ActiveControl = f._ComTUGI_2
+            Invoke(f, "ComTUGI_Click", f._ComTUGI_2, EventArgs.Empty)
+            Assert.True(f.IsDisposed OrElse Not f.Visible)
+        End Using
+        Assert.Equal(2, gintClass) : Assert.Equal("2-1", Trim(Class_Renamed(2).strName))
+        Assert.Equal(5, gintRoom) : Assert.Equal("体育館", Trim(Room(5).strName))  ' home rooms from the class file, then the room file
+        Assert.Equal(3, gintLesson) : Assert.Equal(1, gintTeach)
+        Assert.Equal(2, Teach(1).intRoom)
+    End Sub
+
+    ''' <summary>Runs the quick setup from a timetable file (frmSetteiWZ1b) with classes and teachers checked.</summary>
+    Private Shared Function NamesFromTimetable(ByVal file As String) As List(Of String)
+        AutoReportWithoutMain()
+        Using a As New Answerer(button:=DialogResult.No)
+            Dim f As New frmSetteiWZ1b
+            f.Show() : Application.DoEvents()
+            f.ChkClass.CheckState = CheckState.Checked : f.TextCSVFile(0).Text = file
+            f.ChkTeach.CheckState = CheckState.Checked : f.TextCSVFile(2).Text = file
+            f.ActiveControl = f._ComTUGI_2
+            Invoke(f, "ComTUGI_Click", f._ComTUGI_2, EventArgs.Empty)
+            If Not f.IsDisposed Then f.Hide() : f.Dispose()
+            Return a.seen
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub Part8_QuickNamesFromTimetable_TakesClassesAndTeachersFromTheFile()
+        TestTimetable.Make()
+        Dim fn = IO.Path.Combine(TempDir(), "src.idex")
+        Class_Renamed(2).strName = "2組" : Teach(4).strName = "先生四"
+        Assert.Equal(0, FileInOut2.funPutIdexFile(fn))
+        TestTimetable.Make()
+        NamesFromTimetable(fn)
+        Assert.Equal(3, gintClass) : Assert.Equal("2組", Trim(Class_Renamed(2).strName))
+        Assert.Equal(4, gintTeach) : Assert.Equal("先生四", Trim(Teach(4).strName))
+        Assert.Equal("L1", Trim(Lesson(1).strName))                        ' subjects not checked: kept
+    End Sub
+
+    <Fact>
+    Public Sub Part8_QuickNamesFromTimetable_NotATimetableFile_GetsTheMessage()
+        TestTimetable.Make()
+        Dim fn = WriteFile(TempDir(), "bad.ide", "1,2,3", "abc")
+        Dim seen = NamesFromTimetable(fn)
+        Assert.Contains(seen, Function(s) s.EndsWith("|エラー"))
+        Dim missing = NamesFromTimetable(IO.Path.Combine(TempDir(), "none.ide"))
+        Assert.Contains(missing, Function(s) s.EndsWith("ファイルのエラー"))
+    End Sub
+
+    Private Shared Function OpenTsuika() As frmTsuika
+        Dim f = NewChild(Of frmTsuika)(show:=False)                        ' its constructor shows the main window
+        f.Show()
+        Invoke(f, "frmTsuika_Load", f, EventArgs.Empty)
+        f.frmTsuika_Shown(f, EventArgs.Empty)                              ' answers the guide message
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub Part8_DirectInput_GridEditsAndNewRowsAreApplied()
+        TestTimetable.Make()
+        Using a As New Answerer()
+            Dim f = OpenTsuika()
+            f.DGVLesson.Rows(0).Cells(1).Value = "国語"                    ' rename L1
+            f.DGVteach.Rows.Add()
+            f.DGVteach.Rows(4).Cells(0).Value = "T5"                       ' a fifth teacher
+            Invoke(f, "BtnReplace_Click", f.BtnReplace, EventArgs.Empty)
+            Assert.Contains(a.seen, Function(s) s.EndsWith("完了"))
+            f.Hide()                                                       ' (disposing its grids fails under Mono)
+        End Using
+        Assert.Equal("国語", Trim(Lesson(1).strName)) : Assert.Equal(4, gintLesson)
+        Assert.Equal(5, gintTeach) : Assert.Equal("T5", Trim(Teach(5).strName))
+        Assert.Equal(1, JUGYO(1).CRLT(0).intL)
+    End Sub
+
+    <Fact>
+    Public Sub Part8_DirectInput_PopupCopyThenPasteIntoAnotherCell()
+        TestTimetable.Make()
+        Using a As New Answerer()
+            Dim f = OpenTsuika()
+            GetType(frmTsuika).GetField("_instance", BF).SetValue(Nothing, f)
+            Dim m = mdi2020.Instance
+            f.setTabs.SelectedIndex = 2 : Application.DoEvents()
+            Dim g = f.DGVLesson
+            g.ClearSelection() : g.Rows(0).Cells(1).Selected = True
+            RightClick(m.PopDGV, g)
+            Assert.True(m.CopyToClipB.Enabled)
+            Invoke(m, "CopyToClipB_Click", m.CopyToClipB, EventArgs.Empty)
+            g.ClearSelection() : g.CurrentCell = g.Rows(2).Cells(1) : g.Rows(2).Cells(1).Selected = True
+            RightClick(m.PopDGV, g)
+            Invoke(m, "PasteFromClipB_Click", m.PasteFromClipB, EventArgs.Empty)
+            Assert.Equal("L1", CStr(g.Rows(2).Cells(1).Value))
+            f.Hide()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Part8_DirectInput_TeachersAddedThenReplacedFromAFile()
+        TestTimetable.Make()
+        Dim tf = WriteFile(TempDir(), "teach.csv", "山田,山田,山", "佐藤,佐藤,佐")
+        Using a As New Answerer()
+            Dim f = OpenTsuika()
+            f._OptTeach_2.Checked = True : f.TextCSVFile(2).Text = tf
+            Invoke(f, "BtnTeachReplace_Click", f.BtnTeachAdd, EventArgs.Empty)
+            Assert.Equal(6, gintTeach) : Assert.Equal("佐藤", Trim(Teach(6).strName))
+            Assert.Equal("佐藤", CStr(f.DGVteach.Rows(5).Cells(0).Value))  ' the grid is reloaded
+            Invoke(f, "BtnTeachReplace_Click", f.BtnTeachReplace, EventArgs.Empty)
+            Assert.Equal(2, gintTeach) : Assert.Equal("山田", Trim(Teach(1).strName))
+            f.TextCSVFile(2).Text = IO.Path.Combine(TempDir(), "none.csv")
+            Invoke(f, "TextCSVFile_Leave", f._TextCSVFile_2, EventArgs.Empty)
+            Assert.Contains(a.seen, Function(s) s.EndsWith("ファイルのエラー"))
+            f.Hide()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Part8_Meeting_MakesAnElectiveNamedAfterItsNumberAndOpensItsName()
+        TestTimetable.Make()
+        AutoReportWithoutMain()
+        SaveSetting("ideaAI2026T", "SSIZE", "COLW00", "150")              ' (Mono refuses the default hidden width 0; .NET raises it to the minimum)
+        Dim sj = NewChild(Of frmSJyugyo)()                                 ' the electives window, built without showing the main window
+        GetType(frmSJyugyo).GetField("_instance", BF).SetValue(Nothing, sj)
+        Using a As New Answerer(own:=Sub(fm)
+                                         Dim n = CType(fm, frmSName)
+                                         n.txtName(0).Text = "職員会議"
+                                         n.ButtonOK.PerformClick()
+                                     End Sub)
+            Invoke(mdi2020.Instance, "menuKantanK_Click", Nothing, EventArgs.Empty)
+            Assert.Contains(a.seen, Function(s) s.EndsWith("|確認"))
+            Assert.Contains(a.seen, Function(s) s.StartsWith("form:"))
+        End Using
+        Assert.Equal(2, gintSJyugyo)
+        Assert.Equal("職員会議", Sentaku(2).strName)
+        Assert.Equal(1, Sentaku(2).numMAX) : Assert.Equal(30, CInt(Sentaku(2).intNKJH(1).intHOPT))
+        Assert.Equal(2, sj.ComboS.SelectedIndex)
+        sj.Hide()
+    End Sub
+
+    <Fact>
+    Public Sub Part8_DaysOff_MorningOffMakesAClassRoomSubjectAndLessonForTheTeacher()
+        TestTimetable.Make()
+        Dim f = NewChild(Of frmJyuSpecial)()
+        Dim lessons = gintJyugyo, classes = gintClass, subjects = gintLesson
+        f.DGVTeachSet.Rows(1).Cells(1).Value = "2"                         ' T2: two mornings off
+        f.DGVTeachSet.Rows(2).Cells(3).Value = "1"                         ' T3: one whole day off
+        Using a As New Answerer()
+            Invoke(f, "ButtonAdd_Click", f.ButtonAdd, EventArgs.Empty)
+            Assert.Contains(a.seen, Function(s) s.EndsWith("追加が完了しました。") OrElse s.EndsWith(f.Text))
+        End Using
+        Assert.Equal(lessons + 2, gintJyugyo)
+        Assert.Equal(classes + 2, gintClass) : Assert.Equal(subjects + 3, gintLesson)
+        Dim morning = JUGYO(lessons + 1)
+        Assert.Equal(2, morning.CRLT(0).intT) : Assert.Equal(2 * gintHiruyasumi, CInt(morning.numMAX))  ' two mornings of 4 periods
+        Assert.Equal(classes + 1, morning.CRLT(0).intC)
+        Assert.Equal(3, JUGYO(lessons + 2).CRLT(0).intT)
+        f.Hide()
+    End Sub
+
+    ' ---------------------------------------------------------------- 検索と置換
+
+    <Fact>
+    Public Sub Part8_FindAndReplace_CtrlHReplacesATeachersName_F3FindsTheNext()
+        TestTimetable.Make()
+        Teach(3).strName = "山本" : Lesson(2).strName = "山本講座"
+        AutoReportWithoutMain()
+        Dim m = mdi2020.Instance
+        Dim f = FrmCtrl_FH.Instance
+        f.Show()                                                           ' (the menu shows it owned by the main window, which would show that)
+        Invoke(m, "MenuCtrlFH_Replace_Click", Nothing, EventArgs.Empty)   ' Ctrl+H
+        Try
+            Assert.True(f.Visible) : Assert.Equal(1, f.TabControl1.SelectedIndex)
+            f.TextB_TargetTextH.Text = "山本"
+            f.TextB_ReplaceText.Text = "川本"
+            Invoke(f, "Button_ReplaceNext_Click", f.Button_ReplaceNext, EventArgs.Empty)   ' first press finds
+            Assert.Equal("山本講座", Trim(Lesson(2).strName))
+            Invoke(f, "Button_ReplaceNext_Click", f.Button_ReplaceNext, EventArgs.Empty)   ' replaces, finds the next
+            Assert.Equal("川本講座", Trim(Lesson(2).strName))
+            Assert.Equal("山本", Trim(Teach(3).strName))
+            Invoke(m, "MenuItemFindNext_Click", Nothing, EventArgs.Empty)                  ' F3
+            Invoke(f, "Button_ReplaceNext_Click", f.Button_ReplaceNext, EventArgs.Empty)
+            Assert.Equal("川本", Trim(Teach(3).strName))
+            Invoke(m, "MenuCtrlFH_Find_Click", Nothing, EventArgs.Empty)                   ' Ctrl+F: the find tab
+            Assert.Equal(0, f.TabControl1.SelectedIndex)
+        Finally
+            f.Hide()
+        End Try
+    End Sub
+
+    ' ---------------------------------------------------------------- タイル
+
+    <Fact>
+    Public Sub Part8_TileLayout_LockUnlockAndHeaderFlagsOnEveryTile()
+        TestTimetable.Make()
+        Class_Renamed(1).iLock = 1 : Teach(2).iLock = 0
+        Dim m = mdi2020.Instance
+        m.menuLock2_Click(Nothing, EventArgs.Empty)
+        Assert.Equal(11, Class_Renamed(1).iLock) : Assert.Equal(10, Teach(2).iLock)
+        m.menuZen22_Click(Nothing, EventArgs.Empty)
+        Assert.Equal(11, Teach(2).iLock) : Assert.Equal(11, Room(3).iLock)
+        m.menuUnlock2_Click(Nothing, EventArgs.Empty)
+        Assert.Equal(1, Teach(2).iLock) : Assert.Equal(1, Lesson(4).iLock)
+        m.menuZen12_Click(Nothing, EventArgs.Empty)
+        Assert.Equal(0, Class_Renamed(1).iLock)
+    End Sub
+
+End Class
