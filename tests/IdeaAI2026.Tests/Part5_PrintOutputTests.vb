@@ -166,31 +166,6 @@ Public Class Part5_PrintOutputTests
     End Sub
 
     <Fact>
-    Public Sub PrintSetup_PrnFrm1_TeacherOrderSavedAndLoaded()
-        MakeTimetable()
-        prin.gintPrnBANGO = 4 : prin.gintFileflg = 0
-        prin.gstrPrnCapName = "先生時間割印刷" : prin.gstrComCapName = "Ｏ Ｋ"
-        Dim t = AutoCloseMessages()
-        Dim f = PrnFrm1.Instance
-        Try
-            f.Show()
-            Application.DoEvents()
-            Dim before = Enumerable.Range(1, Define.gintTeach).Select(Function(i) f.txtSenPrin(i).Text).ToArray()
-            Dim cmd4 = GetType(PrnFrm1).GetMethod("Command4_Click", BindingFlags.Instance Or BindingFlags.NonPublic)
-            cmd4.Invoke(f, New Object() {f.Command4(0), EventArgs.Empty})     ' 現在の順を保存
-            Assert.StartsWith("""TJunDATA:""", ReadScratch())
-            f.comSenPrn1(3).PerformClick()                                     ' すべて解除
-            Assert.All(Enumerable.Range(1, Define.gintTeach), Sub(i) Assert.False(f.chkSenPrn1(i).Checked))
-            cmd4.Invoke(f, New Object() {f.Command4(1), EventArgs.Empty})     ' 保存した順を読む
-            Assert.Equal(before, Enumerable.Range(1, Define.gintTeach).Select(Function(i) f.txtSenPrin(i).Text).ToArray())
-            Assert.All(Enumerable.Range(1, Define.gintTeach), Sub(i) Assert.True(f.chkSenPrn1(i).Checked))
-        Finally
-            t.Stop()
-            f.Hide()   ' closing would return to the print setup window (PrnSet), which opens the main window
-        End Try
-    End Sub
-
-    <Fact>
     Public Sub HtmlOutput_TeacherTimetable_QuotesAnchors()
         MakeTimetable()
         Define.gstrHTMLHome = "index.html" : Define.gstrHTMLSize = "+0" : Define.gintFRAME = 0

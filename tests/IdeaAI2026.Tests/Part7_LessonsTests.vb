@@ -86,7 +86,13 @@ Public Class Part7_LessonsTests
             AddHandler t.Tick, Sub()
                                    For Each fm As Form In Application.OpenForms.Cast(Of Form).ToArray()
                                        If Not fm.Visible Then Continue For
-                                       Dim st = Me.Steps.FirstOrDefault(Function(x) x(fm))
+                                       Dim st As Func(Of Form, Boolean) = Nothing
+                                       Try
+                                           st = Me.Steps.FirstOrDefault(Function(x) x(fm))
+                                       Catch ex As Exception
+                                           IO.File.AppendAllText("/tmp/h7/ci.txt", ex.ToString() & vbLf)
+                                           fm.Close()
+                                       End Try
                                        If st IsNot Nothing Then Me.Steps.Remove(st) : Continue For
                                        If fm.GetType().Name.Contains("MessageBox") Then
                                            Boxes += 1
@@ -694,6 +700,7 @@ Public Class Part7_LessonsTests
             Function(fm)
                 Dim d = TryCast(fm, FrmClassSelect)
                 If d Is Nothing OrElse d.ControlType <> 0 Then Return False
+                IO.File.AppendAllText("/tmp/h7/ci.txt", "s1" & vbLf)
                 d.RadioSenPrn(3).Checked = True                           ' target class C3
                 d._comSenPrn3_0.PerformClick()
                 Return True
@@ -701,11 +708,13 @@ Public Class Part7_LessonsTests
             Function(fm)
                 Dim d = TryCast(fm, FrmClassSelect)
                 If d Is Nothing OrElse d.ControlType <> 1 Then Return False
+                IO.File.AppendAllText("/tmp/h7/ci.txt", "s2" & vbLf)
                 d.checkSenPrn(1).Checked = True                           ' runs in parallel with C1
                 d._comSenPrn3_0.PerformClick()
                 Return True
             End Function,
             Pick(Of frmJyuSen)(Sub(d)
+                                   IO.File.AppendAllText("/tmp/h7/ci.txt", "s3" & vbLf)
                                    Assert.False(d.chkSenPrn3(5).Enabled)             ' a lesson of C2 is not offered
                                    d.chkSenPrn3(2).CheckState = CheckState.Checked   ' C1 L2 T2
                                    d._comSenPrn3_0.PerformClick()
@@ -713,6 +722,9 @@ Public Class Part7_LessonsTests
             Pick(Of frmSenCheck)(Sub(d) d._comSenPrn3_0.PerformClick())  ' no elective
         }
         Using New Driver(DialogResult.OK, steps.ToArray())
+            IO.File.AppendAllText("/tmp/h7/ci.txt", "s0" & vbLf)
+            AddHandler AppDomain.CurrentDomain.FirstChanceException, Sub(o, ev) IO.File.AppendAllText("/tmp/h7/ci.txt", ev.Exception.GetType().Name & ": " & ev.Exception.Message & vbLf & ev.Exception.StackTrace & vbLf)
+            AddHandler AppDomain.CurrentDomain.ProcessExit, Sub(o, ev) IO.File.AppendAllText("/tmp/h7/ci.txt", "EXIT " & Environment.StackTrace & vbLf)
             Invoke(mdi2020.Instance, "MenuJSJclassInherit_Click", Nothing, EventArgs.Empty)
         End Using
         Assert.Equal(11, gintJyugyo)

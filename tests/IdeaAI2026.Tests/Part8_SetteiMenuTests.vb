@@ -387,31 +387,62 @@ Public Class Part8_SetteiMenuTests
     ' ---------------------------------------------------------------- 検索と置換
 
     <Fact>
-    Public Sub Part8_FindAndReplace_CtrlHReplacesATeachersName_F3FindsTheNext()
+    Public Sub Part8_FindAndReplace_MatchesAnotherWidthOfTheTextAndReplacesIt()
+        ' Ctrl+H's find opens the master window of each hit (frmShows, whose windows show the main window),
+        ' so this runs the form's match and replace routines on the hit it would stop at.
         TestTimetable.Make()
-        Teach(3).strName = "山本" : Lesson(2).strName = "山本講座"
-        AutoReportWithoutMain()
-        Dim m = mdi2020.Instance
+        Teach(3).strName = "ヤマモト先生"
         Dim f = FrmCtrl_FH.Instance
-        f.Show()                                                           ' (the menu shows it owned by the main window, which would show that)
-        Invoke(m, "MenuCtrlFH_Replace_Click", Nothing, EventArgs.Empty)   ' Ctrl+H
-        Try
-            Assert.True(f.Visible) : Assert.Equal(1, f.TabControl1.SelectedIndex)
-            f.TextB_TargetTextH.Text = "山本"
-            f.TextB_ReplaceText.Text = "川本"
-            Invoke(f, "Button_ReplaceNext_Click", f.Button_ReplaceNext, EventArgs.Empty)   ' first press finds
-            Assert.Equal("山本講座", Trim(Lesson(2).strName))
-            Invoke(f, "Button_ReplaceNext_Click", f.Button_ReplaceNext, EventArgs.Empty)   ' replaces, finds the next
-            Assert.Equal("川本講座", Trim(Lesson(2).strName))
-            Assert.Equal("山本", Trim(Teach(3).strName))
-            Invoke(m, "MenuItemFindNext_Click", Nothing, EventArgs.Empty)                  ' F3
-            Invoke(f, "Button_ReplaceNext_Click", f.Button_ReplaceNext, EventArgs.Empty)
-            Assert.Equal("川本", Trim(Teach(3).strName))
-            Invoke(m, "MenuCtrlFH_Find_Click", Nothing, EventArgs.Empty)                   ' Ctrl+F: the find tab
-            Assert.Equal(0, f.TabControl1.SelectedIndex)
-        Finally
-            f.Hide()
-        End Try
+        f.Show()
+        f.TabControl1.SelectedIndex = 1                                    ' what Ctrl+H selects
+        f.TextB_TargetTextH.Text = "ﾔﾏﾓﾄ"                                  ' typed half-width
+        f.TextB_ReplaceText.Text = "川本"
+        Assert.Equal("ﾔﾏﾓﾄ", f.TextB_TargetTextF.Text)                    ' both tabs share the search text
+        Assert.False(CBool(Invoke(f, "strcontains", Trim(Teach(2).strName), "ﾔﾏﾓﾄ")))
+        Assert.True(CBool(Invoke(f, "strcontains", Trim(Teach(3).strName), "ﾔﾏﾓﾄ")))   ' found as full-width
+        SetF(f, "currentBlock", 4) : SetF(f, "currentIndex", 3) : SetF(f, "currentCol", 1)
+        Invoke(f, "ReplaceTeach")
+        Assert.Equal("川本先生", Trim(Teach(3).strName))
+        Assert.Equal(1, gintUpdateFlg)
+        f.Hide()
+    End Sub
+
+    ' ---------------------------------------------------------------- マスター
+
+    Private Shared Function ClassList() As frmClassA
+        Dim f = NewChild(Of frmClassA)(show:=False)                        ' its constructor shows the main window
+        GetType(frmClassA).GetField("_instance", BF).SetValue(Nothing, f)
+        f.Show()
+        Invoke(f, "frmClassA_Shown", f, EventArgs.Empty)
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub Part8_ClassPopup_InsertDeleteAndCutThenInsertMovesAClass()
+        TestTimetable.Make()
+        Dim f = ClassList()
+        Dim m = mdi2020.Instance
+        popupDEF1.popCINDEX = 2 : gintCNO = 2 : popupDEF1.cutCFLG = 0
+        m.popCINS_Click(Nothing, EventArgs.Empty)                          ' 新規挿入 before C2
+        Assert.Equal(4, gintClass)
+        Assert.Equal("新規", Trim(Class_Renamed(2).strName)) : Assert.Equal("C2", Trim(Class_Renamed(3).strName))
+        Assert.Equal(3, JUGYO(5).CRLT(0).intC)                             ' C2's lessons follow it to 3
+        popupDEF1.popCINDEX = 2
+        m.popCDEL_Click(Nothing, EventArgs.Empty)                          ' 削除
+        Assert.Equal(3, gintClass) : Assert.Equal("C2", Trim(Class_Renamed(2).strName))
+        Assert.Equal(2, JUGYO(5).CRLT(0).intC)
+        popupDEF1.popCINDEX = 1
+        m.popCCUT_Click(Nothing, EventArgs.Empty)                          ' 切り取り C1
+        Assert.Equal(2, gintClass) : Assert.Equal("C2", Trim(Class_Renamed(1).strName))
+        popupDEF1.popCINDEX = 3
+        m.popCINS_Click(Nothing, EventArgs.Empty)                          ' 挿入 at the end
+        Assert.Equal(3, gintClass) : Assert.Equal("C1", Trim(Class_Renamed(3).strName))
+        popupDEF1.popCINDEX = 1
+        m.popCCOPY_Click(Nothing, EventArgs.Empty)                         ' コピー C2
+        m.popCINS_Click(Nothing, EventArgs.Empty)                          ' 挿入: a second C2
+        Assert.Equal(4, gintClass)
+        Assert.Equal("C2", Trim(Class_Renamed(1).strName)) : Assert.Equal("C2", Trim(Class_Renamed(2).strName))
+        f.Hide()
     End Sub
 
     ' ---------------------------------------------------------------- タイル

@@ -509,6 +509,7 @@ Public Class CyvibexTests
     Public Sub Cyvibex_FileOutput_ClassTeacherAndSummaryTexts()
         NewYear("2025")
         Dim f = StartProgram()
+        If NoPrinterSaysSo(f, 5) Then Exit Sub
         Dim c1 As Integer = Array.IndexOf(Cy.basFileN.strCname, "1組")
         Dim hi As Short = Cy.frmKikan3.DayIndex(New Date(2025, 4, 7))
         Cy.basFileN.ActualRecords(hi).CL(c1).Lnum(1) = CShort(Array.IndexOf(Cy.basFileN.strLname, "国語"))
@@ -579,6 +580,7 @@ Public Class CyvibexTests
     Public Sub Cyvibex_Print_CalendarClassSummaryDeviationAndTeacher()
         NewYear("2025")
         Dim f = StartProgram()
+        If NoPrinterSaysSo(f, 5) Then Exit Sub
         Dim c1 As Integer = Array.IndexOf(Cy.basFileN.strCname, "1組")
         Dim hi As Short = Cy.frmKikan3.DayIndex(New Date(2025, 4, 7))
         Cy.basFileN.ActualRecords(hi).CL(c1).Lnum(1) = CShort(Array.IndexOf(Cy.basFileN.strLname, "国語"))
@@ -635,6 +637,7 @@ Public Class CyvibexTests
     Public Sub Cyvibex_PrintSettings_OkStoresFontAndOffsets()
         NewYear("2025")
         Dim f = StartProgram()
+        If NoPrinterSaysSo(f, 4) Then Exit Sub
         f.FileItemClick(4) ' 印刷設定 (needs a printer: the CUPS PDF printer here)
         Dim ps = Cy.My.MyProject.Forms.fmdcPrnSettei
         Assert.True(ps.Visible)
@@ -753,5 +756,33 @@ Public Class CyvibexTests
         Assert.Equal("1組", Trim(Cy.basFileN.strCname(1)))
         Assert.True(Cy.My.MyProject.Forms.frmReport.Visible)
         Assert.Contains("jikanwari2.idex", Cy.My.MyProject.Forms.frmReport.lblReport.Text)
+    End Sub
+
+    ''' <summary>
+    ''' Printing and file output start from File > 印刷…, which needs an installed printer (CUPS' PDF
+    ''' printer here). Without one the program says so and stops: that is what is checked then.
+    ''' </summary>
+    Private Shared Function NoPrinterSaysSo(ByVal f As Cy.fmdiNenkan, ByVal index As Short) As Boolean
+        If Drawing.Printing.PrinterSettings.InstalledPrinters.Count > 0 Then Return False
+        Dim msg As String = ""
+        Assert.True(WithDialog(Sub() f.FileItemClick(index), AddressOf IsMessageBox, Sub(fm) msg = MessageText(fm)))
+        Assert.Contains("プリンターが正しくインストールされていません", msg)
+        Return True
+    End Function
+
+    <Fact>
+    Public Sub Cyvibex_SaveAs_AsksForTheNameAndSavesIdjAndIdjx()
+        NewYear("2025")
+        Dim f = StartProgram()
+        Dim save = Cy.My.MyProject.Forms.fmdiSt.cdlgMdiSave
+        For Each fn In {Path.Combine(Dir, "saveas2025.idj"), Path.Combine(Dir, "saveas2025.idjx")}
+            If File.Exists(fn) Then File.Delete(fn)
+            Assert.True(WithDialog(Sub() f.ToolStripMenuItem5.PerformClick(), AddressOf IsFileDialog, Sub(fm) AnswerFileDialog(save, fn))) ' 名前を付けて保存
+            Assert.True(File.Exists(fn), fn)
+            Assert.Equal(fn, Cy.basFileN.gstrNDestName)
+            Assert.Contains(Path.GetFileName(fn), f.Text)
+            Assert.Equal(fn, GetSetting(Cy.basCommonN.gconstCyviBexRegName, "Recent", "1", ""))
+        Next
+        Assert.StartsWith("2025,", File.ReadAllLines(Path.Combine(Dir, "saveas2025.idj"), Text.Encoding.GetEncoding("shift_jis"))(0))
     End Sub
 End Class
