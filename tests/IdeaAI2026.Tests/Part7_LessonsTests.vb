@@ -47,30 +47,6 @@ Public Class Part7_LessonsTests
         Return o
     End Function
 
-    ''' <summary>Answers every message box opened meanwhile with the given button (else closes it); counts them.</summary>
-    Private Class BoxAnswer
-        Implements IDisposable
-        Public Seen As Integer
-        Private ReadOnly t As New System.Windows.Forms.Timer With {.Interval = 150}
-        Public Sub New(ByVal answer As DialogResult)
-            AddHandler t.Tick, Sub()
-                                   For Each fm As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                       If Not fm.GetType().Name.Contains("MessageBox") Then Continue For
-                                       Seen += 1
-                                       Dim b As Button = AllControls(fm).OfType(Of Button).FirstOrDefault(Function(x) x.DialogResult = answer OrElse x.Text = answer.ToString())
-                                       If b IsNot Nothing Then b.PerformClick() Else fm.Close()
-                                   Next
-                               End Sub
-            t.Start()
-        End Sub
-        Private Shared Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
-            Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(AllControls(x)))
-        End Function
-        Public Sub Dispose() Implements IDisposable.Dispose
-            t.Stop()
-        End Sub
-    End Class
-
     ''' <summary>
     ''' Drives the dialogs a code path opens (ShowDialog, MessageBox, InputBox): each tick hands every open
     ''' form to the steps in turn; a step returns True when it has dealt with the form and is then dropped.
@@ -80,6 +56,7 @@ Public Class Part7_LessonsTests
         Implements IDisposable
         Public ReadOnly Steps As New List(Of Func(Of Form, Boolean))
         Public Boxes As Integer
+        Public Failure As Exception                                      ' the first exception a step threw (its dialog is then closed); Dispose throws it
         Private ReadOnly t As New System.Windows.Forms.Timer With {.Interval = 150}
         Public Sub New(ByVal answer As DialogResult, ParamArray steps() As Func(Of Form, Boolean))
             Me.Steps.AddRange(steps)
@@ -90,7 +67,7 @@ Public Class Part7_LessonsTests
                                        Try
                                            st = Me.Steps.FirstOrDefault(Function(x) x(fm))
                                        Catch ex As Exception
-                                           IO.File.AppendAllText("/tmp/h7/ci.txt", ex.ToString() & vbLf)
+                                           If Failure Is Nothing Then Failure = ex
                                            fm.Close()
                                        End Try
                                        If st IsNot Nothing Then Me.Steps.Remove(st) : Continue For
@@ -120,6 +97,7 @@ Public Class Part7_LessonsTests
         End Function
         Public Sub Dispose() Implements IDisposable.Dispose
             t.Stop()
+            If Failure IsNot Nothing Then Throw New Exception("a dialog step failed", Failure)
         End Sub
     End Class
 
@@ -189,7 +167,7 @@ Public Class Part7_LessonsTests
     Public Sub Part7_DeleteRemainingPieces_KeepsThePlacedPiece_UndoGivesTheRestBack()
         Make()
         Dim m As mdi2020 = mdi2020.Instance
-        Using New BoxAnswer(DialogResult.Yes)
+        Using New Driver(DialogResult.Yes)
             m.menuJugyoDelNokori_Click(Nothing, EventArgs.Empty)
         End Using
         Assert.Equal(1, JUGYO(1).numMAX)                                  ' the piece on Mon 1 stays
@@ -205,7 +183,7 @@ Public Class Part7_LessonsTests
     Public Sub Part7_DeleteAll_NormalOnly_ElectivesOnly_EachUndoable()
         Make()
         Dim m As mdi2020 = mdi2020.Instance
-        Using New BoxAnswer(DialogResult.Yes)
+        Using New Driver(DialogResult.Yes)
             m.menuJugyoDel_Click(Nothing, EventArgs.Empty)
             Assert.Equal(0, gintJyugyo) : Assert.Equal(0, gintSJyugyo)
             Undo()
@@ -261,7 +239,7 @@ Public Class Part7_LessonsTests
     <Fact>
     Public Sub Part7_AllTeachersUnset_ClearsEveryTeacherField_AndUnplacesThePieces()
         Make()
-        Using New BoxAnswer(DialogResult.OK)
+        Using New Driver(DialogResult.OK)
             mdi2020.Instance.menuJugyoTTDel_Click(Nothing, EventArgs.Empty)
         End Using
         Assert.True(Enumerable.Range(1, gintJyugyo).All(Function(j) JUGYO(j).CRLT(0).intT = 0))
@@ -490,6 +468,7 @@ Public Class Part7_LessonsTests
     Public Sub Part7_NormalToElective_TheCheckedLessonsBecomeOneElective()
         Make()
         Using New Driver(DialogResult.OK, Pick(Of frmJyuSen)(Sub(d)
+                                                                 For Each cb In d.chkSenPrn3.Skip(1) : cb.CheckState = CheckState.Unchecked : Next   ' (the dialog keeps the last checks)
                                                                  d.chkSenPrn3(3).CheckState = CheckState.Checked   ' C1 L3
                                                                  d.chkSenPrn3(7).CheckState = CheckState.Checked   ' C2 L3
                                                                  d.TextB_SentakuName.Text = "理科選択"
@@ -516,6 +495,7 @@ Public Class Part7_LessonsTests
     Public Sub Part7_ElectiveToNormal_EachRowBecomesALesson()
         Make()
         Using New Driver(DialogResult.OK, Pick(Of frmSenCheck)(Sub(d)
+                                                                   For Each cb In d.chkSenPrn3.Skip(1) : cb.CheckState = CheckState.Unchecked : Next
                                                                    d.chkSenPrn3(1).CheckState = CheckState.Checked
                                                                    d._comSenPrn3_0.PerformClick()
                                                                End Sub))
@@ -576,6 +556,7 @@ Public Class Part7_LessonsTests
                                                  d.ButtonOK.PerformClick()
                                              End Sub),
                          Pick(Of frmSenCheck)(Sub(d)
+                                                  For Each cb In d.chkSenPrn3.Skip(1) : cb.CheckState = CheckState.Unchecked : Next
                                                   d.chkSenPrn3(2).CheckState = CheckState.Checked   ' S2
                                                   d._comSenPrn3_0.PerformClick()
                                               End Sub))
@@ -602,6 +583,7 @@ Public Class Part7_LessonsTests
                                                       x.ButtonOK.PerformClick()
                                                   End Sub),
                               Pick(Of frmSenCheck)(Sub(x)
+                                                       For Each cb In x.chkSenPrn3.Skip(1) : cb.CheckState = CheckState.Unchecked : Next
                                                        x.chkSenPrn3(2).CheckState = CheckState.Checked
                                                        x._comSenPrn3_0.PerformClick()
                                                    End Sub))
@@ -620,12 +602,15 @@ Public Class Part7_LessonsTests
         Dim m As mdi2020 = mdi2020.Instance
         Dim f As frmSJyugyo = ElectivesWindow()
         f.ComboS.SelectedIndex = 1                                        ' S1
-        f.grdSJyu.ClearSelection() : f.grdSJyu.Item(2, 2).Selected = True ' row 2: L2/T2/R4
-        Invoke(f, "grdSJyu_CellMouseUp", f.grdSJyu, New DataGridViewCellMouseEventArgs(2, 2, 3, 3, New MouseEventArgs(MouseButtons.Right, 1, 3, 3, 0)))
-        m.PopupSJyugyo.Close()
+        Dim rightClick = Sub(row As Integer)
+                             f.grdSJyu.ClearSelection() : f.grdSJyu.Item(2, row).Selected = True
+                             Invoke(f, "grdSJyu_CellMouseUp", f.grdSJyu, New DataGridViewCellMouseEventArgs(2, row, 3, 3, New MouseEventArgs(MouseButtons.Right, 1, 3, 3, 0)))
+                             m.PopupSJyugyo.Close()
+                         End Sub
+        rightClick(2)                                                     ' row 2: L2/T2/R4
         Assert.Equal(2, popupDEF1.MultiJINDEXf)
         m.popSJCOPY_Click(Nothing, EventArgs.Empty)
-        popupDEF1.MultiJINDEXf = 1 : popupDEF1.MultiJINDEXt = 1
+        rightClick(1)
         m.popSJCINS_Click(Nothing, EventArgs.Empty)                       ' copied row goes in before row 1
         Assert.Equal(3, Sentaku(1).intCRLTMAX)
         Assert.Equal(2, Sentaku(1).CRLT(1).intL) : Assert.Equal(1, Sentaku(1).CRLT(2).intL)
@@ -700,7 +685,6 @@ Public Class Part7_LessonsTests
             Function(fm)
                 Dim d = TryCast(fm, FrmClassSelect)
                 If d Is Nothing OrElse d.ControlType <> 0 Then Return False
-                IO.File.AppendAllText("/tmp/h7/ci.txt", "s1" & vbLf)
                 d.RadioSenPrn(3).Checked = True                           ' target class C3
                 d._comSenPrn3_0.PerformClick()
                 Return True
@@ -708,23 +692,22 @@ Public Class Part7_LessonsTests
             Function(fm)
                 Dim d = TryCast(fm, FrmClassSelect)
                 If d Is Nothing OrElse d.ControlType <> 1 Then Return False
-                IO.File.AppendAllText("/tmp/h7/ci.txt", "s2" & vbLf)
-                d.checkSenPrn(1).Checked = True                           ' runs in parallel with C1
+                d.checkSenPrn(1).CheckState = CheckState.Checked          ' runs in parallel with C1
                 d._comSenPrn3_0.PerformClick()
                 Return True
             End Function,
             Pick(Of frmJyuSen)(Sub(d)
-                                   IO.File.AppendAllText("/tmp/h7/ci.txt", "s3" & vbLf)
                                    Assert.False(d.chkSenPrn3(5).Enabled)             ' a lesson of C2 is not offered
+                                   For Each cb In d.chkSenPrn3.Skip(1) : cb.CheckState = CheckState.Unchecked : Next
                                    d.chkSenPrn3(2).CheckState = CheckState.Checked   ' C1 L2 T2
                                    d._comSenPrn3_0.PerformClick()
                                End Sub),
-            Pick(Of frmSenCheck)(Sub(d) d._comSenPrn3_0.PerformClick())  ' no elective
+            Pick(Of frmSenCheck)(Sub(d)
+                                     For Each cb In d.chkSenPrn3.Skip(1) : cb.CheckState = CheckState.Unchecked : Next
+                                     d._comSenPrn3_0.PerformClick()                   ' no elective
+                                 End Sub)
         }
         Using New Driver(DialogResult.OK, steps.ToArray())
-            IO.File.AppendAllText("/tmp/h7/ci.txt", "s0" & vbLf)
-            AddHandler AppDomain.CurrentDomain.FirstChanceException, Sub(o, ev) IO.File.AppendAllText("/tmp/h7/ci.txt", ev.Exception.GetType().Name & ": " & ev.Exception.Message & vbLf & ev.Exception.StackTrace & vbLf)
-            AddHandler AppDomain.CurrentDomain.ProcessExit, Sub(o, ev) IO.File.AppendAllText("/tmp/h7/ci.txt", "EXIT " & Environment.StackTrace & vbLf)
             Invoke(mdi2020.Instance, "MenuJSJclassInherit_Click", Nothing, EventArgs.Empty)
         End Using
         Assert.Equal(11, gintJyugyo)
@@ -738,6 +721,25 @@ Public Class Part7_LessonsTests
         Undo()
         Assert.Equal(12, gintJyugyo)
         Assert.Equal(1, gintSJyugyo)
+    End Sub
+
+    <Fact>
+    Public Sub Part7_SingleRowEdit_ChangesTheTeacherOfTheRightClickedLessonRow()
+        Make()
+        Dim f As frmJyugyo = LessonsGrid()
+        RightClickRows(f, 6, 6, 2)                                        ' row 6: C2 L2 T2
+        Using New Driver(DialogResult.OK, Pick(Of frmOTeachSEL)(Sub(d)
+                                                                    Assert.Equal(2, d.cmb(3).SelectedIndex)
+                                                                    d.cmb(3).SelectedIndex = 3            ' T3
+                                                                    d.ButtonOK.PerformClick()
+                                                                End Sub))
+            mdi2020.Instance.popJEDIT_Click(Nothing, EventArgs.Empty)
+        End Using
+        Assert.Equal(3, JUGYO(6).CRLT(0).intT)
+        Assert.Equal(2, JUGYO(6).CRLT(0).intL)
+        Undo()
+        Assert.Equal(2, JUGYO(6).CRLT(0).intT)
+        f.Close()
     End Sub
 
 End Class

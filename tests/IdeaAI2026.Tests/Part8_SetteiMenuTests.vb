@@ -284,6 +284,14 @@ Public Class Part8_SetteiMenuTests
         Return f
     End Function
 
+    ''' <summary>
+    ''' Closes the form without disposing its grids: under Mono a grid raises RowsRemoved while it is
+    ''' disposed, and the form's handler then throws (Windows raises no such event).
+    ''' </summary>
+    Private Shared Sub CloseTsuika(f As frmTsuika)
+        f.Hide() : f.Controls.Clear() : f.Dispose()
+    End Sub
+
     <Fact>
     Public Sub Part8_DirectInput_GridEditsAndNewRowsAreApplied()
         TestTimetable.Make()
@@ -294,7 +302,7 @@ Public Class Part8_SetteiMenuTests
             f.DGVteach.Rows(4).Cells(0).Value = "T5"                       ' a fifth teacher
             Invoke(f, "BtnReplace_Click", f.BtnReplace, EventArgs.Empty)
             Assert.Contains(a.seen, Function(s) s.EndsWith("完了"))
-            f.Hide()                                                       ' (disposing its grids fails under Mono)
+            CloseTsuika(f)                                                       
         End Using
         Assert.Equal("国語", Trim(Lesson(1).strName)) : Assert.Equal(4, gintLesson)
         Assert.Equal(5, gintTeach) : Assert.Equal("T5", Trim(Teach(5).strName))
@@ -318,7 +326,7 @@ Public Class Part8_SetteiMenuTests
             RightClick(m.PopDGV, g)
             Invoke(m, "PasteFromClipB_Click", m.PasteFromClipB, EventArgs.Empty)
             Assert.Equal("L1", CStr(g.Rows(2).Cells(1).Value))
-            f.Hide()
+            CloseTsuika(f)
         End Using
     End Sub
 
@@ -337,7 +345,7 @@ Public Class Part8_SetteiMenuTests
             f.TextCSVFile(2).Text = IO.Path.Combine(TempDir(), "none.csv")
             Invoke(f, "TextCSVFile_Leave", f._TextCSVFile_2, EventArgs.Empty)
             Assert.Contains(a.seen, Function(s) s.EndsWith("ファイルのエラー"))
-            f.Hide()
+            CloseTsuika(f)
         End Using
     End Sub
 
@@ -410,6 +418,7 @@ Public Class Part8_SetteiMenuTests
     ' ---------------------------------------------------------------- マスター
 
     Private Shared Function ClassList() As frmClassA
+        AutoReportWithoutMain()
         Dim f = NewChild(Of frmClassA)(show:=False)                        ' its constructor shows the main window
         GetType(frmClassA).GetField("_instance", BF).SetValue(Nothing, f)
         f.Show()
@@ -424,6 +433,7 @@ Public Class Part8_SetteiMenuTests
         Dim m = mdi2020.Instance
         popupDEF1.popCINDEX = 2 : gintCNO = 2 : popupDEF1.cutCFLG = 0
         m.popCINS_Click(Nothing, EventArgs.Empty)                          ' 新規挿入 before C2
+        f.frmClassA_Paint(f)                                               ' sfrmPaintALL's repaint of the (MDI child) list
         Assert.Equal(4, gintClass)
         Assert.Equal("新規", Trim(Class_Renamed(2).strName)) : Assert.Equal("C2", Trim(Class_Renamed(3).strName))
         Assert.Equal(3, JUGYO(5).CRLT(0).intC)                             ' C2's lessons follow it to 3
@@ -436,6 +446,7 @@ Public Class Part8_SetteiMenuTests
         Assert.Equal(2, gintClass) : Assert.Equal("C2", Trim(Class_Renamed(1).strName))
         popupDEF1.popCINDEX = 3
         m.popCINS_Click(Nothing, EventArgs.Empty)                          ' 挿入 at the end
+        f.frmClassA_Paint(f)
         Assert.Equal(3, gintClass) : Assert.Equal("C1", Trim(Class_Renamed(3).strName))
         popupDEF1.popCINDEX = 1
         m.popCCOPY_Click(Nothing, EventArgs.Empty)                         ' コピー C2
@@ -443,6 +454,94 @@ Public Class Part8_SetteiMenuTests
         Assert.Equal(4, gintClass)
         Assert.Equal("C2", Trim(Class_Renamed(1).strName)) : Assert.Equal("C2", Trim(Class_Renamed(2).strName))
         f.Hide()
+    End Sub
+
+    <Fact>
+    Public Sub Part8_MasterNamesImport_AddsTeachersFromATextFile()
+        TestTimetable.Make()
+        AutoReportWithoutMain()
+        Dim tf = WriteFile(TempDir(), "teach.csv", "山田,山田,山", "佐藤,佐藤,佐")
+        Dim f As New frmMeisyoAdd
+        f.Meisyou.Text = "先生"                                           ' as frmTeachA's import button sets it
+        f.Show()
+        f._OptClass_2.Checked = True : f.TextCSVFile.Text = tf
+        Invoke(f, "ComTUGI_Click", f._ComTUGI_0, EventArgs.Empty)
+        Assert.Equal(6, gintTeach)
+        Assert.Equal("T4", Trim(Teach(4).strName)) : Assert.Equal("佐藤", Trim(Teach(6).strName))
+        Assert.True(mdi2020.Instance.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub Part8_BasicSettings_FewerPeriodsKeepsTheDataAndUnplacesTheLostPeriod()
+        TestTimetable.Make()
+        AutoReportWithoutMain()
+        JUGYO(2).intDnum(1) = 2 : JUGYO(2).intHnum(1) = 6                  ' a piece in period 6
+        sinkiMODE = 1                                                      ' menuJName: 基本設定の変更
+        Dim f = NewChild(Of frmsinki)(show:=False)
+        SetF(f, "pstrDay", New String(14) {}) : SetF(f, "pstrHour", New String(16) {}) : SetF(f, "pintKihon", New tbl1416(True))
+        f.Show() : Invoke(f, "frmsinki_Load", f, EventArgs.Empty)
+        Assert.Equal("基本設定の変更", f.Text)
+        Assert.Equal("6", f._Text2_1.Text)
+        f._Text2_1.Text = "5"
+        Invoke(f, "Text2_Leave", f._Text2_1, EventArgs.Empty)
+        SetF(f, "modeFLG", 0)                                              ' 終了 sets this and closes; the close runs
+        Invoke(f, "frmsinki_FormClosing", f, New FormClosingEventArgs(CloseReason.UserClosing, False))
+        f.Hide()
+        Assert.Equal(5, gintHour)
+        Assert.Equal(3, gintClass) : Assert.Equal(12, gintJyugyo)         ' the data stays
+        Assert.Equal(0, CInt(JUGYO(2).intHnum(1)))                         ' the piece in period 6 is unplaced
+        Assert.Equal(1, CInt(JUGYO(1).intHnum(1)))                         ' the fixed piece stays
+    End Sub
+
+    <Fact>
+    Public Sub Part8_QuickLessons_WithLessonsRegistered_DeleteChoiceClearsThemThenOpensTheWizard()
+        TestTimetable.Make()
+        Using a As New Answerer(own:=Sub(fm) fm.Close())                    ' the lesson wizard (frmSetteiWZ2) opens: close it
+            Dim f As New frmSetteiWZ2a                                      ' menuKantanJ's choice when lessons exist
+            f.Show()
+            f._Option1_0.Checked = True                                    ' 削除して登録
+            f.Command1.PerformClick()
+            Assert.Contains(a.seen, Function(s) s.EndsWith("|確認"))
+            Assert.Contains(a.seen, Function(s) s.StartsWith("form:"))
+        End Using
+        Assert.Equal(0, gintJyugyo) : Assert.Equal(0, gintSJyugyo)
+        Assert.Equal(3, gintClass)
+    End Sub
+
+    <Fact>
+    Public Sub Part8_ExamTimetable_BasicSettingsInExamModeEmptyTheLessonsAndKeepTheSource()
+        TestTimetable.Make()
+        AutoReportWithoutMain()
+        Dim tv = NewChild(Of frmTestV)(show:=False)                        ' the exam window shows the main window when it loads
+        GetType(frmTestV).GetField("_instance", BF).SetValue(Nothing, tv)
+        sinkiMODE = 2                                                      ' what menuKantanT sets before opening frmsinki
+        Dim f = NewChild(Of frmsinki)(show:=False)
+        SetF(f, "pstrDay", New String(14) {}) : SetF(f, "pstrHour", New String(16) {}) : SetF(f, "pintKihon", New tbl1416(True))
+        f.Show() : Invoke(f, "frmsinki_Load", f, EventArgs.Empty)
+        Assert.Equal("試験時間割の基本設定", f.Text)
+        SetF(f, "modeFLG", 0)
+        Invoke(f, "frmsinki_FormClosing", f, New FormClosingEventArgs(CloseReason.UserClosing, False))
+        f.Hide()
+        Assert.Equal("試験時間割.idex", gstrDataFileName)
+        Assert.Equal(0, gintJyugyo)                                        ' the lessons move aside for the exam window
+        Assert.Equal(12, HnJUGYO(0).intNum) : Assert.Equal("J2", HnJUGYO(2).strName)
+        Assert.True(tv.Visible)                                                ' then the exam window opens
+        tv.Hide()
+    End Sub
+
+    <Fact>
+    Public Sub Part8_ClassBulkDelete_RemovesTheCheckedClasses()
+        TestTimetable.Make()
+        Dim list = ClassList()
+        Dim f As New FrmCRLT_DEL With {.INT_DEL_CRLT_KIND = 1}             ' frmClassA's まとめて削除
+        f.Show()
+        Dim boxes = CType(GetF(f, "chkSenPrn3"), CheckBox())
+        boxes(2).CheckState = CheckState.Checked                            ' C2
+        f._comSenPrn3_0.PerformClick()
+        Assert.Equal(2, gintClass)
+        Assert.Equal("C1", Trim(Class_Renamed(1).strName)) : Assert.Equal("C3", Trim(Class_Renamed(2).strName))
+        Assert.Equal(2, JUGYO(9).CRLT(0).intC)                              ' C3's lessons follow it
+        list.Hide()
     End Sub
 
     ' ---------------------------------------------------------------- タイル

@@ -97,16 +97,17 @@ Public Class Part9_OptionsAdjustHelpTests
     ''' so code that sets its title runs behind the licence check.
     ''' </summary>
     Private Shared Sub InfoWindowBuilt()
-        ChildBuilt(GetType(frmAutoReport))
+        ChildBuilt(GetType(frmAutoReport), "frmAutoReport_Load")
     End Sub
 
-    Private Shared Sub ChildBuilt(t As Type)
+    Private Shared Sub ChildBuilt(t As Type, Optional load As String = Nothing)
         Dim fi = t.GetField("_instance", BindingFlags.Static Or BindingFlags.NonPublic)
         Dim cur = CType(fi.GetValue(Nothing), Form)
         If cur IsNot Nothing AndAlso Not cur.IsDisposed Then Exit Sub
         Dim o = Runtime.Serialization.FormatterServices.GetUninitializedObject(t)
         GetType(Form).GetConstructor(Type.EmptyTypes).Invoke(o, Nothing)
         t.GetMethod("InitializeComponent", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(o, Nothing)
+        If load IsNot Nothing Then Invoke(o, load, o, EventArgs.Empty)
         fi.SetValue(Nothing, o)
     End Sub
 
@@ -117,9 +118,6 @@ Public Class Part9_OptionsAdjustHelpTests
     ''' <summary>A form as its constructor and Show build it, but top-level (its constructor shows mdi2020).</summary>
     Private Shared Function NewForm(Of T As Form)() As T
         Dim o As T = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(T)), T)
-        For Each fi In GetType(T).GetFields(BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.DeclaredOnly)
-            If fi.FieldType Is GetType(Boolean) AndAlso fi.Name = "sFin" Then fi.SetValue(o, False)
-        Next
         GetType(Form).GetConstructor(Type.EmptyTypes).Invoke(o, Nothing)
         GetType(T).GetMethod("InitializeComponent", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(o, Nothing)
         o.Show()
@@ -453,6 +451,35 @@ Public Class Part9_OptionsAdjustHelpTests
         Next
         mdi2020.Instance.menuItteModosi_Click(Nothing, EventArgs.Empty)
         Assert.Equal(before, Snapshot())
+    End Sub
+
+    ''' <summary>popup10 on an unplaced piece: placement proposal (frmTEIAN), click a proposed slot, adopt.</summary>
+    <Fact>
+    Public Sub Proposal_PlacementForAnUnplacedPiece()
+        Created()
+        ChildBuilt(GetType(frmTeianV)) : InfoWindowBuilt()
+        Dim m = mdi2020.Instance
+        Dim k As Integer = 3
+        Point(1, k, 1)
+        m.pop1Hazusi_Click(Nothing, EventArgs.Empty)
+        Assert.Equal(0, CInt(JUGYO(k).intDnum(1)))
+        Point(1, k, 1)
+        gintTryLIMIT = 0 : gintTEIANV = 0
+        Assert.Equal("", Dialogs(Sub() m.pop2Koma_Click(Nothing, EventArgs.Empty)))
+        Dim f = frmTEIAN.Instance
+        Assert.True(f.Visible)
+        Dim tgt As TENAOSI.tblTEIAN = Nothing
+        For i As Integer = 1 To TENAOSI.TeNAMAX
+            Dim t = TENAOSI.TeNA(i)
+            If t.intLeveL = 1 AndAlso t.intDDD > 0 AndAlso TENAOSI.TenaARI.iNM(t.intDDD, t.intDHH) = 0 Then tgt = t : Exit For
+        Next
+        Assert.True(tgt.intDDD > 0, "no proposal")
+        Dim at = New MouseEventArgs(MouseButtons.Left, 1, CInt(CSng(GetF(f, "pXX")) * (tgt.intDDD - 0.5)), CInt(CSng(GetF(f, "pYY")) * (tgt.intDHH - 0.5)), 0)
+        Invoke(f, "Picture1_MouseDown", f.Picture1, at)
+        Invoke(f, "Picture1_MouseUp", f.Picture1, at)
+        Assert.Equal("", Dialogs(Sub() f.Command2.PerformClick()))
+        Assert.Equal(CInt(tgt.intDDD), CInt(JUGYO(k).intDnum(1)))
+        Assert.Equal(CInt(tgt.intDHH), CInt(JUGYO(k).intHnum(1)))
     End Sub
 
     Private Shared Sub Point(sj As Integer, k As Integer, j As Integer)
