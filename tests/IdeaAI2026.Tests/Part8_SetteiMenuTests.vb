@@ -485,6 +485,7 @@ Public Class Part8_SetteiMenuTests
         f._Text2_1.Text = "5"
         Invoke(f, "Text2_Leave", f._Text2_1, EventArgs.Empty)
         SetF(f, "modeFLG", 0)                                              ' 終了 sets this and closes; the close runs
+        prin.GBolTextFile = False                                          ' the removed-pieces list goes to the scratch file, no dialog
         Invoke(f, "frmsinki_FormClosing", f, New FormClosingEventArgs(CloseReason.UserClosing, False))
         f.Hide()
         Assert.Equal(5, gintHour)
