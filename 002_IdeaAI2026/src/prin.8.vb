@@ -150,6 +150,7 @@ Partial Module prin
                 Dim sr As New System.IO.StreamReader(filename, System.Text.Encoding.GetEncoding("shift_jis"),
                                                      False, 1)
                 Dim stream As String = sr.ReadToEnd()
+                sr.Close()
                 ' Stripping LF and splitting on CR handles both CRLF and bare-CR files. A file
                 ' with only LF line endings becomes a single line.
                 Dim arr As String() = stream.Replace(vbLf, "").Split(vbCr)

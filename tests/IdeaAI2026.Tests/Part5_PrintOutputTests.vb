@@ -50,6 +50,27 @@ Public Class Part5_PrintOutputTests
         Return File.ReadAllText(ScratchFile(), Encoding.Default)
     End Function
 
+    Private Const BF As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
+
+    Private Shared Function Call_(o As Object, name As String, ParamArray args() As Object) As Object
+        Return o.GetType().GetMethod(name, BF).Invoke(o, args)
+    End Function
+
+    ''' <summary>
+    ''' A form as its constructor and Show build it (InitializeComponent, then its Load handler), but
+    ''' top-level: the constructors of these forms show mdi2020, whose Load runs the licence check.
+    ''' <paramref name="fix"/> sets the field initialisers the skipped constructor would have run.
+    ''' </summary>
+    Private Shared Function Bare(Of T As Form)(load As String, Optional fix As Action(Of T) = Nothing) As T
+        Dim o As T = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(T)), T)
+        GetType(Form).GetConstructor(Type.EmptyTypes).Invoke(o, Nothing)
+        Call_(o, "InitializeComponent")
+        If fix IsNot Nothing Then fix(o)
+        o.Show()
+        Call_(o, load, o, EventArgs.Empty)
+        Return o
+    End Function
+
     ''' <summary>Closes message boxes a code path opens, so the test goes on.</summary>
     Private Shared Function AutoCloseMessages() As Windows.Forms.Timer
         Dim t As New Windows.Forms.Timer With {.Interval = 300}
@@ -140,6 +161,18 @@ Public Class Part5_PrintOutputTests
         End Try
         prin.subGetReg(0)
         Assert.Equal("part5-import", prin.gstrCMT)
+        ' The import lets go of its file: exporting to it again writes the settings there.
+        SaveSetting("ideaAI2026T", "Print" & reg, "CMTTEXT", "part5-reexport")
+        Dim ex = PrnSetExport.Instance
+        ex.CheckB_Print.Checked = True
+        t = AutoCloseMessages()
+        Try
+            GetType(PrnSetExport).GetMethod("ButtonExport_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ex, {ex, EventArgs.Empty})
+        Finally
+            t.Stop()
+            ex.Dispose()
+        End Try
+        Assert.Contains("Print" & reg & ",CMTTEXT,part5-reexport", File.ReadAllText(ScratchFile(), Sjis))
     End Sub
 
     <Fact>
@@ -175,5 +208,59 @@ Public Class Part5_PrintOutputTests
         Assert.Contains("<A NAME=""TOP""></A>", html)
         Assert.Contains("<A NAME=""T1"">", html)
         PrnSet2.Instance.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ImageOutput_PrnPICS_WritesTheAIListAsBmp()
+        MakeTimetable()
+        ' 先生別, sized by the cell: 20 x 25 pixels a cell
+        For Each kv In {({"PublishKind", "0"}), ({"PublishType", "1"}), ({"Xdiff", "20"}), ({"Ydiff", "25"}), ({"DPIYN", "0"})}
+            SaveSetting("ideaAI2026T", "BMPPublish", kv(0), kv(1))
+        Next
+        Dim f = Bare(Of PrnPICS)("PrnPICS_Load", Sub(p)
+                                                      p.GetType().GetField("MaxWidHei", BF).SetValue(p, 32767)
+                                                      p.GetType().GetField("P1FS", BF).SetValue(p, 0.1F)
+                                                  End Sub)
+        Dim target = ScratchFile()
+        File.WriteAllText(target, "x")
+        Dim t = AutoCloseMessages()
+        Try
+            Call_(f, "btnFileFind_Click", f.btnFileFind, EventArgs.Empty)   ' 画像出力＆保存
+        Finally
+            t.Stop()
+        End Try
+        Assert.Equal(target, f.txtpath.Text)
+        Using bmp As New Bitmap(New MemoryStream(File.ReadAllBytes(target)))
+            Assert.Equal(Imaging.ImageFormat.Bmp, bmp.RawFormat)
+            ' a heading column and row, 29 open periods (one of the 30 is closed) by 4 teachers
+            Assert.Equal(New Size(30 * 20, 5 * 25), bmp.Size)
+        End Using
+        f.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub TeacherOrder_PrnFrm1_SavedOrderIsLoadedAndPrinted()
+        MakeTimetable()
+        For i = 1 To Define.gintTeach : Define.Teach(i).intPRTJun = 0 : Next
+        Define.MESfmdcPrnFrm1 = 1                          ' the guide was shown already
+        prin.gintPrnBANGO = 4 : prin.gstrComCapName = "Ｏ Ｋ"
+        Dim f = Bare(Of PrnFrm1)("fmdcPrnFrm1_Load")
+        For Each i In {3, 1, 4, 2}                         ' ticked in this order: ranks 1..4
+            f.chkSenPrn1(i).CheckState = CheckState.Checked
+        Next
+        Call_(f, "Command4_Click", f._Command4_0, EventArgs.Empty)      ' 順を保存
+        Call_(f, "comSenPrn1_Click", f._comSenPrn1_3, EventArgs.Empty)  ' 全解除
+        Assert.Equal("", f.txtSenPrin(3).Text)
+        Call_(f, "Command4_Click", f._Command4_1, EventArgs.Empty)      ' 順を読込
+        Assert.Equal({"2", "4", "1", "3"}, Enumerable.Range(1, 4).Select(Function(i) f.txtSenPrin(i).Text).ToArray())
+        ' OK for the text output: FormClosing hands the order to the print code, which writes the file
+        prin.GBolPrinter = True : prin.gintFileflg = 1
+        f.GetType().GetField("closetype", BF).SetValue(f, 1)
+        Call_(f, "fmdcPrnFrm1_FormClosing", f, New FormClosingEventArgs(CloseReason.UserClosing, False))
+        f.Dispose()
+        Dim txt = ReadScratch()
+        Dim pos = {"T3", "T1", "T4", "T2"}.Select(Function(n) txt.IndexOf(n)).ToArray()
+        Assert.True(pos(0) >= 0 AndAlso pos(0) < pos(1) AndAlso pos(1) < pos(2) AndAlso pos(2) < pos(3), txt)
+        PrnSet1.Instance.Close()
     End Sub
 End Class
