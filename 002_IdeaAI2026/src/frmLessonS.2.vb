@@ -221,6 +221,8 @@ Partial Public Class frmLessonS
             Call fTuduki(0)
             gstrGoTitle = ""
             gintShiteFLG = 0
+            gintDAME = 0
+            mdi2020.Instance.MainMenu1.Enabled = True
         End If
 
         Call sJSSETALL(False)

@@ -175,6 +175,8 @@ Partial Public Class frmRoomS
             Call fTuduki(0)
             gstrGoTitle = ""
             gintShiteFLG = 0
+            gintDAME = 0
+            mdi2020.Instance.MainMenu1.Enabled = True
 
         End If
 

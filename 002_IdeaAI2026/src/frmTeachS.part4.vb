@@ -142,7 +142,7 @@ Partial Public Class frmTeachS
     End Sub
 
     ''' <summary>番号の表示が正しくないウインドウはダブルクリックで閉じる。</summary>
-    Private Sub frmTeachS_DoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.DoubleClick
+    Public Sub frmTeachS_DoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.DoubleClick
         Dim n As Integer = CInt(Val(lblTeach.Text))
         If n = 0 Or n > gintTeach Then Me.Close()
     End Sub

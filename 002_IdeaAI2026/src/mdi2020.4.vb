@@ -200,6 +200,8 @@ NXJ:    Next i
 				fTuduki(0)
 				gstrGoTitle = ""
 				gintShiteFLG = 0
+				gintDAME = 0
+				MainMenu1.Enabled = True
 			End If
 			sJSSETALL(True)
 			sfrmPaintALL()
@@ -328,6 +330,8 @@ NXS:      Next j
 				fTuduki(0)
 				gstrGoTitle = ""
 				gintShiteFLG = 0
+				gintDAME = 0
+				MainMenu1.Enabled = True
 			End If
 			sJSSETALL(True)
 			sfrmPaintALL()
@@ -605,6 +609,7 @@ NXS:      Next j
 		' gintDAME stays 1 for the whole generation run and returns to 0 only after the result
 		' dialogs.
 		gintDAME = 0
+		MainMenu1.Enabled = True
 		' 自動評価表を表示中の場合は更新
 		If bGogoWAKU = True Then
 			frmAutoReport.Instance.Show()

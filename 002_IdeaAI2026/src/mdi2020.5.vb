@@ -104,6 +104,7 @@ Partial Public Class mdi2020
 
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
         gintDAME = 0
+        MainMenu1.Enabled = True
         ' gintCHUDAN is cleared only after the messages above have read it.
         gintCHUDAN = 0
         If hnTen = True Then
@@ -228,6 +229,7 @@ Partial Public Class mdi2020
 
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
         gintDAME = 0
+        MainMenu1.Enabled = True
 
         If hnTen = True Then
             frmAutoReport.Show()
@@ -250,9 +252,9 @@ Partial Public Class mdi2020
         Try
 
 
-            frmClassA.Show()
-            frmClassA.BringToFront()
-            frmClassA.WindowState = FormWindowState.Normal
+            frmClassA.Instance.Show()
+            frmClassA.Instance.BringToFront()
+            frmClassA.Instance.WindowState = FormWindowState.Normal
 
         Catch exc As Exception
 

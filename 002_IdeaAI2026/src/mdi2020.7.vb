@@ -432,11 +432,11 @@ Partial Public Class mdi2020
             End If
 
             Dim f As Object
-            ' f is late bound, so Name and Form_DblClick are resolved at run time for each child
+            ' f is late bound, so Name and frmLessonS_DoubleClick are resolved at run time for each child
             ' form.
             For Each f In MdiChildren
                 If "frmLessonS" = f.Name Then
-                    f.Form_DblClick()
+                    f.frmLessonS_DoubleClick(f, New System.EventArgs())
                 End If
             Next
             sfrmPaintALL()

@@ -64,13 +64,13 @@ Partial Public Class mdi2020
 
 
         Dim Form As Object
-        ' Members are late-bound on Object, so every frmRoomS child must expose Form_DblClick. A
+        ' Members are late-bound on Object, so every frmRoomS child must expose frmRoomS_DoubleClick. A
         ' missing member raises an error that ends the handler at ERR1.
         For Each Form In Me.MdiChildren
 
             If Form.Name = "frmRoomS" Then
 
-                Call Form.Form_DblClick()
+                Call Form.frmRoomS_DoubleClick(Form, New System.EventArgs())
 
             End If
 

@@ -13,6 +13,16 @@ Partial Public Class PrnPICS
         If GRP Is Nothing OrElse Xdiff <= 0 OrElse Ydiff <= 0 Then Exit Sub
         Dim s As Integer = 0
         If i > 0 Then
+            ' The list windows number the periods (intNarabiD/H, Narabi) when they load; the picture
+            ' can be made before any of them has opened.
+            If Narabi = 0 Then
+                intNarabiD = New Integer(225) {} : intNarabiH = New Integer(225) {}
+                For d As Integer = 1 To gintDay
+                    For h As Integer = 1 To gintHour
+                        If gintKihon.iNM(d, h) > 0 Then Narabi += 1 : intNarabiD(Narabi) = d : intNarabiH(Narabi) = h
+                    Next
+                Next
+            End If
             s = Narabi + 1
             If i <= XMAX AndAlso WKintNarabiD IsNot Nothing Then
                 For k As Integer = 1 To Narabi

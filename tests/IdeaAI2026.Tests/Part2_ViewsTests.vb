@@ -104,4 +104,85 @@ Public Class Part2_ViewsTests
         Assert.True(seen > 100)
         Assert.Empty(missing)
     End Sub
+
+    ''' <summary>
+    ''' ウィンドウの重ねて表示とアイコンの整列（並べて表示と Ctrl+W は、Mono では隠れたメインウインドウの子を数えないので、ここでは確かめられない）
+    ''' </summary>
+    <Fact>
+    Public Sub WindowMenu_CascadeAndArrangeIcons()
+        Dim m As mdi2020 = mdi2020.Instance
+        Dim a As New Form With {.MdiParent = m, .Text = "A"}, b As New Form With {.MdiParent = m, .Text = "B"}
+        a.Show() : b.Show()
+        m._windowitem_0.PerformClick()                                   ' 重ねて表示
+        Assert.True(b.Left > a.Left AndAlso b.Top > a.Top, "cascade")
+        a.WindowState = FormWindowState.Minimized : b.WindowState = FormWindowState.Minimized
+        m._windowitem_2.PerformClick()                                   ' アイコンの整列
+        Assert.Equal(a.Top, b.Top)
+        Assert.NotEqual(a.Left, b.Left)
+        a.Close() : b.Close()
+    End Sub
+
+    ''' <summary>
+    ''' 一覧のタイル表示（先生・クラス・教室・科目, menuTAIRUT/C/R/L）：他の処理が使うのと同じウインドウ（Instance）を開き、
+    ''' その種類のすべてに表示の印（iLock の一の位 1）を付ける
+    ''' </summary>
+    <Fact>
+    Public Sub TileViews_OpenTheWindowTheOtherJobsUseWithAllItemsShown()
+        TestTimetable.Make()
+        Dim m As mdi2020 = mdi2020.Instance
+        Dim bf = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.NonPublic Or BindingFlags.Public
+        Dim bare = Function(t As Type) As Form
+                       Dim o = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(t), Form)
+                       GetType(Form).GetConstructor(Type.EmptyTypes).Invoke(o, Nothing)
+                       t.GetMethod("InitializeComponent", bf).Invoke(o, Nothing)
+                       Return o
+                   End Function
+        ' the default instance (frmClassA.Show()) stands ready too: its constructor would show the main window
+        Dim myForms = GetType(IdeaAI2026.My.MyProject).GetProperty("Forms", bf).GetValue(Nothing)
+        myForms.GetType().GetField("m_frmClassA", bf).SetValue(myForms, bare(GetType(frmClassA)))
+        Dim views As New List(Of Tuple(Of Type, Action, Func(Of Integer, Integer), Integer)) From {
+            Tuple.Create(GetType(frmTeachA), CType(Sub() m.menuTAIRUT_Click(Nothing, EventArgs.Empty), Action), CType(Function(i) Teach(i).iLock, Func(Of Integer, Integer)), gintTeach),
+            Tuple.Create(GetType(frmClassA), CType(Sub() m.menuTAIRUC_Click(Nothing, EventArgs.Empty), Action), CType(Function(i) Class_Renamed(i).iLock, Func(Of Integer, Integer)), gintClass),
+            Tuple.Create(GetType(frmRoomA), CType(Sub() m.menuTAIRUR_Click(Nothing, EventArgs.Empty), Action), CType(Function(i) Room(i).iLock, Func(Of Integer, Integer)), gintRoom),
+            Tuple.Create(GetType(frmLessonA), CType(Sub() m.menuTAIRUL_Click(Nothing, EventArgs.Empty), Action), CType(Function(i) Lesson(i).iLock, Func(Of Integer, Integer)), gintLesson)}
+        For Each v In views
+            Dim f = bare(v.Item1)
+            v.Item1.GetField("_instance", bf).SetValue(Nothing, f)
+            v.Item2.Invoke()
+            Assert.True(f.Visible, v.Item1.Name & " not shown")
+            For i As Integer = 1 To v.Item4
+                Assert.Equal(1, v.Item3(i) Mod 10)
+            Next
+            f.Close()
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' 提案の表示（frmTeianV）：提案にかかわる先生・科目・クラス・教室（TenatblV_Kanren）を1枚ずつタイルにし、拡大で大きくする
+    ''' </summary>
+    <Fact>
+    Public Sub ProposalView_ATileForEachRelatedItemAndZoom()
+        TestTimetable.Make()
+        Dim kinds = {4, 3, 1, 2}                                          ' 先生, 科目, クラス, 教室 as frmTEIAN lists them
+        ReDim TENAOSI.TenatblV_Kanren(4)
+        For s As Integer = 1 To 4
+            TENAOSI.TenatblV_Kanren(s).crltVkind = kinds(s - 1) : TENAOSI.TenatblV_Kanren(s).crltNumV = 1
+        Next
+        TENAOSI.TenatblVCnt = 4
+        Dim bf = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.NonPublic Or BindingFlags.Public
+        Dim f = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(frmTeianV)), frmTeianV)
+        GetType(Form).GetConstructor(Type.EmptyTypes).Invoke(f, Nothing)   ' its constructor shows the main window
+        GetType(frmTeianV).GetMethod("InitializeComponent", bf).Invoke(f, Nothing)
+        f.Show()
+        GetType(frmTeianV).GetMethod("frmTeianV_Load", bf).Invoke(f, {f, EventArgs.Empty})
+        Dim tiles = {f.Picture3(1), f.Picture4(1), f.Picture1(1), f.Picture2(1)}
+        Assert.All(tiles, Sub(p) Assert.True(p IsNot Nothing AndAlso f.Controls.Contains(p)))
+        Assert.Equal(4, tiles.Select(Function(p) p.Location).Distinct().Count())
+        Dim w As Integer = f.Picture3(1).Width
+        f.Comm3Click(2)                                                   ' 拡大
+        Assert.True(f.Picture3(1).Width > w)
+        f.Comm3Click(3)                                                   ' 縮小
+        Assert.Equal(w, f.Picture3(1).Width)
+        f.Close()
+    End Sub
 End Class

@@ -281,16 +281,17 @@ Public Class Part3_AIEngineTests
         Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(GetControls(x)))
     End Function
 
-    Private Shared Function AutoCloseDialogs(action As Action) As String
+    Private Shared Function AutoCloseDialogs(action As Action, Optional answer As Func(Of Form, Boolean) = Nothing) As String
         Dim seen As New System.Text.StringBuilder
         Dim tm As New System.Windows.Forms.Timer With {.Interval = 500}
         AddHandler tm.Tick, Sub()
                                 For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
                                     If Not f.Modal Then Continue For
                                     seen.Append(f.Text & ";")
+                                    If answer IsNot Nothing AndAlso answer(f) Then Continue For
                                     Dim btnNo = GetControls(f).OfType(Of Button).FirstOrDefault(Function(b) b.DialogResult = DialogResult.No)
                                     If TypeOf f Is frmCName Then
-                                        DirectCast(f, frmCName)._Command1_0.PerformClick() '詳細設定は OK
+                                        DirectCast(f, frmCName)._Command1_0.PerformClick() '詳細設定はキャンセル
                                     ElseIf btnNo IsNot Nothing Then
                                         btnNo.PerformClick() 'はい／いいえ は「いいえ」
                                     Else
@@ -372,6 +373,114 @@ Public Class Part3_AIEngineTests
             Assert.Equal("", dlg)
             Assert.Contains("多すぎるクラスや先生は見つかりませんでした", fmLOG.Instance.Text1.Text)
             Assert.Contains("授業のチェックを終了しました", fmLOG.Instance.Text1.Text)
+        End SyncLock
+    End Sub
+
+    ''' <summary>
+    ''' 指定作成（menuSHITEI6）：先生・教科・クラス・教室の一覧で選んだ授業だけを入れ、終われば次の作業ができる
+    ''' </summary>
+    <Fact>
+    Public Sub SpecifiedCreation_PlacesOnlyTheChosenLessons()
+        SyncLock lockObj
+            CreateOnce()
+            Dim m = mdi2020.Instance
+            For Each k In {2, 4}   'クラス1の L2 と L4 から1駒ずつはずす
+                AIgogo.sJOutTujyo(k, 2, 1, JUGYO(k).intDnum(2), JUGYO(k).intHnum(2))
+                JUGYO(k).intDnum(2) = 0 : JUGYO(k).intHnum(2) = 0
+            Next
+            MainAndSub.sJSSETALL(True)
+            m.menuView.Checked = False
+            gintSEIGEN = 30 : gintSINTYOK = 0
+            Dim onlyL4 As Func(Of Form, Boolean) = Function(f)
+                                                       If TypeOf f Is frmCName Then DirectCast(f, frmCName)._Command1_1.PerformClick() : Return True '開始
+                                                       If TypeOf f Is frmAIT Then
+                                                           DirectCast(f, frmAIT)._comSenPrn1_2.PerformClick() '全選択
+                                                           DirectCast(f, frmAIT)._comSenPrn1_0.PerformClick() '次へ
+                                                           Return True
+                                                       End If
+                                                       Dim c = TryCast(f, frmAISelBase)
+                                                       If c Is Nothing Then Return False
+                                                       If TypeOf f Is frmAIL Then c.comClear.PerformClick() : c.lstSel.SetItemChecked(3, True) Else c.comAll.PerformClick()
+                                                       c.comNext.PerformClick()
+                                                       Return True
+                                                   End Function
+            Dim dlg = AutoCloseDialogs(Sub() m.menuSHITEI6_Click(Nothing, EventArgs.Empty), onlyL4)
+            Assert.StartsWith("先生選択;教科選択;クラス選択;教室選択;", dlg)
+            Assert.True(JUGYO(4).intDnum(2) > 0, "L4 not placed")
+            Assert.Equal(0, CInt(JUGYO(2).intDnum(2)))          'L2 was not chosen
+            Assert.Equal(0, gintDAME)                             'the next job may start
+            Assert.True(m.MainMenu1.Enabled)
+            created = False
+        End SyncLock
+    End Sub
+
+    ''' <summary>
+    ''' 指定選択授業の作成（menuSHITEIs6）：選んだ選択授業だけを入れ直す
+    ''' </summary>
+    <Fact>
+    Public Sub SpecifiedElectiveCreation_PlacesTheChosenElectiveOnly()
+        SyncLock lockObj
+            CreateOnce()
+            Dim m = mdi2020.Instance
+            AIgogo.sJOutTujyo2(1, 2, 1, Sentaku(1).intDnum(2), Sentaku(1).intHnum(2))
+            Sentaku(1).intDnum(2) = 0 : Sentaku(1).intHnum(2) = 0
+            AIgogo.sJOutTujyo(2, 2, 1, JUGYO(2).intDnum(2), JUGYO(2).intHnum(2))
+            JUGYO(2).intDnum(2) = 0 : JUGYO(2).intHnum(2) = 0
+            MainAndSub.sJSSETALL(True)
+            m.menuView.Checked = False
+            gintSEIGEN = 30 : gintSINTYOK = 0
+            Dim pick As Func(Of Form, Boolean) = Function(f)
+                                                     If TypeOf f Is frmCName Then DirectCast(f, frmCName)._Command1_1.PerformClick() : Return True '開始
+                                                     Dim c = TryCast(f, frmSChoicee)
+                                                     If c Is Nothing Then Return False
+                                                     c.lstSel.SetItemChecked(0, True)
+                                                     c.comNext.PerformClick()
+                                                     Return True
+                                                 End Function
+            AutoCloseDialogs(Sub() m.menuSHITEIs6_Click(Nothing, EventArgs.Empty), pick)
+            Assert.True(Sentaku(1).intDnum(2) > 0, "elective not placed")
+            Assert.Equal(0, CInt(JUGYO(2).intDnum(2)))          'regular lessons are left alone
+            Assert.Equal(0, gintDAME)
+            created = False
+        End SyncLock
+    End Sub
+
+    ''' <summary>
+    ''' 学習駒入れ（MenuLearn, Ctrl+G）：frmLearnGo で決めた周回だけ入れ直し、全駒が重ならずに入る
+    ''' </summary>
+    <Fact>
+    Public Sub LearningPlacement_RefillsInRoundsAndEnds()
+        SyncLock lockObj
+            CreateOnce()
+            Dim m = mdi2020.Instance
+            Dim fi = GetType(frmTenall2).GetField("_instance", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic)
+            If fi.GetValue(Nothing) Is Nothing Then '一覧（コンストラクタが mdi2020 を表示する）は作りだけ
+                Dim o = Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(frmTenall2))
+                GetType(Form).GetConstructor(Type.EmptyTypes).Invoke(o, Nothing)
+                GetType(frmTenall2).GetMethod("InitializeComponent", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(o, Nothing)
+                fi.SetValue(Nothing, o)
+            End If
+            m.MainMenu1.Enabled = True
+            gintSEIGEN = 30 : gintLIMIT = 30 : gintSINTYOK = 0 : AI2020.GintLearnedSave = 0
+            Dim asked As Boolean
+            Dim setup As Func(Of Form, Boolean) = Function(f)
+                                                      Dim g = TryCast(f, frmLearnGo)
+                                                      If g Is Nothing Then Return False
+                                                      g.NumOptLearns.Value = 2 : g.RadioButton1.Checked = True : g.chkLearnedSave.CheckState = CheckState.Unchecked
+                                                      g._Command1_1.PerformClick() '開始（frmCName から）
+                                                      asked = True
+                                                      Return True
+                                                  End Function
+            AutoCloseDialogs(Sub() m.MenuLearn.PerformClick(), setup)
+            Assert.True(asked)
+            Assert.Contains("1周で終了しました", fmLOG.Instance.Text1.Text)   '残り駒が 0 になった周で終わる（2周まで許した）
+            Assert.Equal(35, PlacedCount())
+            Assert.Equal(1, CInt(JUGYO(1).intDnum(1)))            'the fixed piece stays
+            For Each kind As Char In "TRC"
+                Assert.True(Occupancy(kind).Values.All(Function(l) l.Distinct().Count() = l.Count), kind & " twice in a period")
+            Next
+            Assert.Equal(0, gintDAME)
+            Assert.True(m.MainMenu1.Enabled)
         End SyncLock
     End Sub
 

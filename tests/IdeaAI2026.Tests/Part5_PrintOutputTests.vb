@@ -10,7 +10,8 @@ Imports IdeaAI2026
 ''' <summary>
 ''' Part 5, print and output (issue 10): text/CSV output through PrnSet1 and prin's file branch,
 ''' HTML output through PrnSet2's caption and CDLinsatu, the
-''' settings export/import (.idptset) and printing to the CUPS-PDF printer. The tests start behind
+''' settings export/import (.idptset), printing to the CUPS-PDF printer, the image output (prnPICS), PrnFrm1's
+''' teacher order file, PrnSet's preview, the information window and the exam view. The tests start behind
 ''' the licence check: they create mdi2020.Instance and fill a small timetable in memory.
 ''' </summary>
 <Collection("IdeaAI2026 UI")>
@@ -217,9 +218,11 @@ Public Class Part5_PrintOutputTests
         For Each kv In {({"PublishKind", "0"}), ({"PublishType", "1"}), ({"Xdiff", "20"}), ({"Ydiff", "25"}), ({"DPIYN", "0"})}
             SaveSetting("ideaAI2026T", "BMPPublish", kv(0), kv(1))
         Next
+        AIgogo.Narabi = 0                                  ' no list window has numbered the periods yet
         Dim f = Bare(Of PrnPICS)("PrnPICS_Load", Sub(p)
                                                       p.GetType().GetField("MaxWidHei", BF).SetValue(p, 32767)
                                                       p.GetType().GetField("P1FS", BF).SetValue(p, 0.1F)
+                                                      p.GetType().GetField("iCTN", BF).SetValue(p, New Integer(8) {})
                                                   End Sub)
         Dim target = ScratchFile()
         File.WriteAllText(target, "x")
@@ -230,10 +233,21 @@ Public Class Part5_PrintOutputTests
             t.Stop()
         End Try
         Assert.Equal(target, f.txtpath.Text)
-        Using bmp As New Bitmap(New MemoryStream(File.ReadAllBytes(target)))
-            Assert.Equal(Imaging.ImageFormat.Bmp, bmp.RawFormat)
+        Using bmp As New Drawing.Bitmap(New MemoryStream(File.ReadAllBytes(target)))
+            Assert.Equal(Drawing.Imaging.ImageFormat.Bmp, bmp.RawFormat)
             ' a heading column and row, 29 open periods (one of the 30 is closed) by 4 teachers
-            Assert.Equal(New Size(30 * 20, 5 * 25), bmp.Size)
+            Assert.Equal(New Drawing.Size(30 * 20, 5 * 25), bmp.Size)
+            ' the heading of period 1 (月 1) and T1's fixed lesson there are drawn, not only the grid
+            For Each cell In {New Drawing.Point(1, 0), New Drawing.Point(1, 1)}
+                Dim ink = 0
+                For x = cell.X * 20 + 3 To cell.X * 20 + 16
+                    For y = cell.Y * 25 + 3 To cell.Y * 25 + 21
+                        Dim c = bmp.GetPixel(x, y)
+                        If CInt(c.R) + c.G + c.B < 300 Then ink += 1
+                    Next
+                Next
+                Assert.True(ink > 0, "nothing drawn in cell " & cell.ToString())
+            Next
         End Using
         f.Dispose()
     End Sub
@@ -248,10 +262,15 @@ Public Class Part5_PrintOutputTests
         For Each i In {3, 1, 4, 2}                         ' ticked in this order: ranks 1..4
             f.chkSenPrn1(i).CheckState = CheckState.Checked
         Next
-        Call_(f, "Command4_Click", f._Command4_0, EventArgs.Empty)      ' 順を保存
-        Call_(f, "comSenPrn1_Click", f._comSenPrn1_3, EventArgs.Empty)  ' 全解除
-        Assert.Equal("", f.txtSenPrin(3).Text)
-        Call_(f, "Command4_Click", f._Command4_1, EventArgs.Empty)      ' 順を読込
+        Dim t = AutoCloseMessages()                        ' the file errors' boxes, should they come
+        Try
+            Call_(f, "Command4_Click", f._Command4_0, EventArgs.Empty)      ' 順を保存
+            Call_(f, "comSenPrn1_Click", f._comSenPrn1_3, EventArgs.Empty)  ' 全解除
+            Assert.Equal("", f.txtSenPrin(3).Text)
+            Call_(f, "Command4_Click", f._Command4_1, EventArgs.Empty)      ' 順を読込
+        Finally
+            t.Stop()
+        End Try
         Assert.Equal({"2", "4", "1", "3"}, Enumerable.Range(1, 4).Select(Function(i) f.txtSenPrin(i).Text).ToArray())
         ' OK for the text output: FormClosing hands the order to the print code, which writes the file
         prin.GBolPrinter = True : prin.gintFileflg = 1
@@ -262,5 +281,75 @@ Public Class Part5_PrintOutputTests
         Dim pos = {"T3", "T1", "T4", "T2"}.Select(Function(n) txt.IndexOf(n)).ToArray()
         Assert.True(pos(0) >= 0 AndAlso pos(0) < pos(1) AndAlso pos(1) < pos(2) AndAlso pos(2) < pos(3), txt)
         PrnSet1.Instance.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Preview_PrnSet_ShowsTheClassTimetablePage()
+        MakeTimetable()
+        SaveSetting("ideaAI2026T", "Print" & MainAndSub.gstrPrtReg, "PrnBANGO", "5")   ' クラス時間割, chosen last time
+        Define.MESfmdcPrinSettei = 1                       ' the guide was shown already
+        Dim doc = mdi2020.Instance.pdPrinter
+        Dim t = AutoCloseMessages()
+        Dim f As PrnSet
+        Try
+            ' the print window (menuInsatuS); its Load ends by drawing the preview
+            f = Bare(Of PrnSet)("fmdcPrnSettei_Load", Sub(p) GetType(PrnSet).GetField("_instance", BindingFlags.Static Or BindingFlags.NonPublic).SetValue(Nothing, p))
+        Finally
+            t.Stop()
+        End Try
+        Assert.Equal(5, prin.gintPrnBANGO)
+        Assert.Same(doc, f.PicPreview.Document)
+        ' the pages the preview drew, as many as the page count it shows (how many classes go on a
+        ' page follows the paper and print settings)
+        Dim pages = CType(doc.PrintController, Drawing.Printing.PreviewPrintController).GetPreviewPageInfo()
+        Assert.Equal(" 1/" & pages.Length & " 頁", f.Label9.Text)
+        Using bmp As New Drawing.Bitmap(pages(0).Image)
+            Dim ink = 0
+            For x = 0 To bmp.Width - 1 Step 2
+                For y = 0 To bmp.Height - 1 Step 2
+                    If bmp.GetPixel(x, y).GetBrightness() < 0.5 Then ink += 1
+                Next
+            Next
+            Assert.True(ink > 100, "the preview page is blank")
+        End Using
+        f.Hide()
+    End Sub
+
+    <Fact>
+    Public Sub InfoWindow_frmAutoReport_WritesTheTimetableState()
+        MakeTimetable()
+        Define.gstrDataPathName = "/tmp/" : Define.gstrDataFileName = "part5.idex" : Define.gstrJName = "P5"
+        Dim f = Bare(Of frmAutoReport)("frmAutoReport_Load")
+        f.frmAutoReport_Paint(f)
+        Assert.Equal("ファイル名：/tmp/part5.idex", f._Label1_0.Text)
+        Assert.Equal("　時間割名：P5", f._Label1_1.Text)
+        Assert.Equal("クラス設定：　3 クラス", f._Label2_1.Text)
+        Assert.Equal("　先生設定：　4 人", f._Label2_4.Text)
+        Assert.StartsWith("授業駒数: ", f._Label3_0.Text)
+        f.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub ExamView_frmTestV_DrawsTheExamTimetablesOnly()
+        MakeTimetable()
+        Define.Class_Renamed(2).strName = "1年試験時間割"
+        Dim f = Bare(Of frmTestV)("frmTestV_Load")
+        Try
+            Dim pics = f.Picture1
+            Assert.False(pics(1).Visible) : Assert.False(pics(3).Visible)
+            Assert.True(pics(2).Visible)
+            Dim ink = 0
+            Using bmp As New Drawing.Bitmap(pics(2).Image)
+                For x = 0 To bmp.Width - 1
+                    For y = 0 To bmp.Height - 1
+                        If bmp.GetPixel(x, y).A > 0 Then ink += 1
+                    Next
+                Next
+            End Using
+            Assert.True(ink > 0, "nothing drawn for the exam timetable")
+        Finally
+            f.Dispose()
+            Define.GintFileState = 1                      ' what its FormClosed puts back
+        End Try
     End Sub
 End Class

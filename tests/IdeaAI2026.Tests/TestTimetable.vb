@@ -12,9 +12,14 @@ Imports IdeaAI2026.Define2
 Friend Module TestTimetable
 
     Public Sub Make()
+        ' Forms and drawings that earlier tests left are finalized here, before this test draws, not
+        ' on Mono's finalizer thread in the middle of it.
+        GC.Collect() : GC.WaitForPendingFinalizers()
         Dim m As mdi2020 = mdi2020.Instance
         GSngSysFntHRatio = 12.0F / Drawing.SystemFonts.DefaultFont.Height 'Main と同じ
         MainAndSub.subInitTBL()
+        Dim flg = ItteModosi.gintItteFLG                                 ' a new timetable starts with no undo steps
+        ItteModosi.gintItteFLG = 0 : ItteModosi.sItteCLEAR() : ItteModosi.gintItteFLG = flg
         gintDay = 5 : gintHour = 6 : gintHiruyasumi = 4
         For d As Integer = 1 To 5 : gstrDay(d) = "月火水木金".Substring(d - 1, 1) : Next
         For h As Integer = 1 To 6 : gstrHour(h) = CStr(h) : Next

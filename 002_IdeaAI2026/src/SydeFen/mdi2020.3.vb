@@ -49,11 +49,11 @@ Partial Public Class mdi2020
                 Call frmTeachA.Instance.Command3_Click(frmTeachA.Instance._Command3_1, New System.EventArgs())
             End If
 
-            ' J is untyped, so Form_DblClick is bound at run time. Only children named frmTeachS
+            ' J is untyped, so frmTeachS_DoubleClick is bound at run time. Only children named frmTeachS
             ' get the call.
             For Each J In Me.MdiChildren
                 If "frmTeachS" = J.Name Then
-                    J.Form_DblClick()
+                    J.frmTeachS_DoubleClick(J, New System.EventArgs())
                 End If
             Next
             sfrmPaintALL()

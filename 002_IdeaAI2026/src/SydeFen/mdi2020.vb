@@ -300,6 +300,7 @@ Partial Public Class mdi2020
 
         Cursor.Current = Cursors.Default
         gintDAME = 0
+        MainMenu1.Enabled = True
 
         If MFlg = True Then
             frmAutoReport.Instance().Show()
