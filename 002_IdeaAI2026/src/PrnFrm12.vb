@@ -16,18 +16,8 @@ Public Class PrnFrm12
     Private Sub PrnFrm12_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ReDim Preserve gintPrnOptClass(gintClass + 1)
         ReDim Preserve gintPrnOptTeach(gintTeach + 1)
-        Dim names As New List(Of String), checks As New List(Of Boolean)
-        For i As Integer = 1 To gintClass
-            names.Add(Trim(Class_Renamed(i).strName))
-            checks.Add(gintPrnOptClass(i).FLG = 1)
-        Next
-        AddList("クラス", names, checks)
-        names = New List(Of String) : checks = New List(Of Boolean)
-        For i As Integer = 1 To gintTeach
-            names.Add(Trim(Teach(i).strName))
-            checks.Add(gintPrnOptTeach(i).FLG = 1)
-        Next
-        AddList("先生", names, checks)
+        AddList("クラス", gintClass, Function(i) Class_Renamed(i).strName, Function(i) gintPrnOptClass(i).FLG = 1)
+        AddList("先生", gintTeach, Function(i) Teach(i).strName, Function(i) gintPrnOptTeach(i).FLG = 1)
         LayoutButtons()
     End Sub
 

@@ -15,12 +15,7 @@ Public Class PrnFrm3
 
     Private Sub PrnFrm3_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ReDim Preserve gintPrnOptSentaku(gintSJyugyo + 1)
-        Dim names As New List(Of String), checks As New List(Of Boolean)
-        For i As Integer = 1 To gintSJyugyo
-            names.Add(Trim(Sentaku(i).strName))
-            checks.Add(gintPrnOptSentaku(i) = 1)
-        Next
-        AddList("選択授業", names, checks)
+        AddList("選択授業", gintSJyugyo, Function(i) Sentaku(i).strName, Function(i) gintPrnOptSentaku(i) = 1)
         LayoutButtons()
     End Sub
 

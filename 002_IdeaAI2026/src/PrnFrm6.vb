@@ -15,12 +15,7 @@ Public Class PrnFrm6
 
     Private Sub PrnFrm6_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ReDim Preserve gintPrnOptLesson(gintLesson + 1)
-        Dim names As New List(Of String), checks As New List(Of Boolean)
-        For i As Integer = 1 To gintLesson
-            names.Add(Trim(Lesson(i).strName))
-            checks.Add(gintPrnOptLesson(i).FLG = 1)
-        Next
-        AddList("科目", names, checks)
+        AddList("科目", gintLesson, Function(i) Lesson(i).strName, Function(i) gintPrnOptLesson(i).FLG = 1)
         LayoutButtons()
     End Sub
 

@@ -27,12 +27,12 @@ Public Class PrnFrmSel
         Me.ClientSize = New Size(200, 120)
     End Sub
 
-    ''' <summary>Adds one list of names (1-based) with the given checks.</summary>
-    Protected Sub AddList(title As String, names As IList(Of String), checks As IList(Of Boolean))
+    ''' <summary>Adds one list of the items 1 to count: the name of item i and whether it is checked.</summary>
+    Protected Sub AddList(title As String, count As Integer, name As Func(Of Integer, String), isChecked As Func(Of Integer, Boolean))
         Dim lbl As New Label With {.Text = title, .AutoSize = True, .Left = 8 + Lists.Count * 210, .Top = 8}
         Dim lst As New CheckedListBox With {.Left = lbl.Left, .Top = 28, .Width = 200, .Height = 320, .CheckOnClick = True}
-        For i As Integer = 0 To names.Count - 1
-            lst.Items.Add(names(i), checks(i))
+        For i As Integer = 1 To count
+            lst.Items.Add(Trim(name(i)), isChecked(i))
         Next
         Me.Controls.Add(lbl)
         Me.Controls.Add(lst)

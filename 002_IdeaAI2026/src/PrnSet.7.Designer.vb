@@ -508,166 +508,45 @@ Partial Class PrnSet
         Me._comPrnSetOK_0.Tag = 0
         Me._comPrnSetOK_0.Text = "閉じる"
         Me._comPrnSetOK_0.SetBounds(346, 556, 60, 28)
-        '_chkCls_2
-        Me._chkCls_2.Name = "_chkCls_2"
-        Me._chkCls_2.Tag = 2
-        Me._chkCls_2.Text = "授業名"
-        Me._chkCls_2.SetBounds(24, 48, 70, 16)
-        '_chkCls_1
-        Me._chkCls_1.Name = "_chkCls_1"
-        Me._chkCls_1.Tag = 1
-        Me._chkCls_1.Text = "先生"
-        Me._chkCls_1.SetBounds(24, 32, 70, 16)
-        '_chkCls_0
-        Me._chkCls_0.Name = "_chkCls_0"
-        Me._chkCls_0.Tag = 0
-        Me._chkCls_0.Text = "科目"
-        Me._chkCls_0.SetBounds(24, 16, 70, 16)
-        '_chkCls_3
-        Me._chkCls_3.Name = "_chkCls_3"
-        Me._chkCls_3.Tag = 3
-        Me._chkCls_3.Text = "教室"
-        Me._chkCls_3.SetBounds(24, 64, 70, 16)
-        '_txtCls_0
-        Me._txtCls_0.Name = "_txtCls_0"
-        Me._txtCls_0.Tag = 0
-        Me._txtCls_0.SetBounds(6, 16, 16, 14)
-        '_txtCls_1
-        Me._txtCls_1.Name = "_txtCls_1"
-        Me._txtCls_1.Tag = 1
-        Me._txtCls_1.SetBounds(6, 32, 16, 14)
-        '_txtCls_2
-        Me._txtCls_2.Name = "_txtCls_2"
-        Me._txtCls_2.Tag = 2
-        Me._txtCls_2.SetBounds(6, 48, 16, 14)
-        '_txtCls_3
-        Me._txtCls_3.Name = "_txtCls_3"
-        Me._txtCls_3.Tag = 3
-        Me._txtCls_3.SetBounds(6, 64, 16, 14)
-        'Frame5
-        Me.Frame5.Name = "Frame5"
-        Me.Frame5.Text = "クラス"
-        Me.Frame5.SetBounds(6, 16, 104, 90)
-        '_chkTea_2
-        Me._chkTea_2.Name = "_chkTea_2"
-        Me._chkTea_2.Tag = 2
-        Me._chkTea_2.Text = "授業名"
-        Me._chkTea_2.SetBounds(24, 48, 70, 16)
-        '_chkTea_1
-        Me._chkTea_1.Name = "_chkTea_1"
-        Me._chkTea_1.Tag = 1
-        Me._chkTea_1.Text = "クラス"
-        Me._chkTea_1.SetBounds(24, 32, 70, 16)
-        '_chkTea_0
-        Me._chkTea_0.Name = "_chkTea_0"
-        Me._chkTea_0.Tag = 0
-        Me._chkTea_0.Text = "科目"
-        Me._chkTea_0.SetBounds(24, 16, 70, 16)
-        '_chkTea_3
-        Me._chkTea_3.Name = "_chkTea_3"
-        Me._chkTea_3.Tag = 3
-        Me._chkTea_3.Text = "教室"
-        Me._chkTea_3.SetBounds(24, 64, 70, 16)
-        '_txtTea_0
-        Me._txtTea_0.Name = "_txtTea_0"
-        Me._txtTea_0.Tag = 0
-        Me._txtTea_0.SetBounds(6, 16, 16, 14)
-        '_txtTea_1
-        Me._txtTea_1.Name = "_txtTea_1"
-        Me._txtTea_1.Tag = 1
-        Me._txtTea_1.SetBounds(6, 32, 16, 14)
-        '_txtTea_2
-        Me._txtTea_2.Name = "_txtTea_2"
-        Me._txtTea_2.Tag = 2
-        Me._txtTea_2.SetBounds(6, 48, 16, 14)
-        '_txtTea_3
-        Me._txtTea_3.Name = "_txtTea_3"
-        Me._txtTea_3.Tag = 3
-        Me._txtTea_3.SetBounds(6, 64, 16, 14)
-        'Frame4
-        Me.Frame4.Name = "Frame4"
-        Me.Frame4.Text = "先生"
-        Me.Frame4.SetBounds(112, 16, 104, 90)
-        '_chkRom_0
-        Me._chkRom_0.Name = "_chkRom_0"
-        Me._chkRom_0.Tag = 0
-        Me._chkRom_0.Text = "科目"
-        Me._chkRom_0.SetBounds(24, 16, 70, 16)
-        '_chkRom_1
-        Me._chkRom_1.Name = "_chkRom_1"
-        Me._chkRom_1.Tag = 1
-        Me._chkRom_1.Text = "クラス"
-        Me._chkRom_1.SetBounds(24, 32, 70, 16)
-        '_chkRom_2
-        Me._chkRom_2.Name = "_chkRom_2"
-        Me._chkRom_2.Tag = 2
-        Me._chkRom_2.Text = "授業名"
-        Me._chkRom_2.SetBounds(24, 48, 70, 16)
-        '_chkRom_3
-        Me._chkRom_3.Name = "_chkRom_3"
-        Me._chkRom_3.Tag = 3
-        Me._chkRom_3.Text = "先生"
-        Me._chkRom_3.SetBounds(24, 64, 70, 16)
-        '_txtRom_0
-        Me._txtRom_0.Name = "_txtRom_0"
-        Me._txtRom_0.Tag = 0
-        Me._txtRom_0.SetBounds(6, 16, 16, 14)
-        '_txtRom_1
-        Me._txtRom_1.Name = "_txtRom_1"
-        Me._txtRom_1.Tag = 1
-        Me._txtRom_1.SetBounds(6, 32, 16, 14)
-        '_txtRom_2
-        Me._txtRom_2.Name = "_txtRom_2"
-        Me._txtRom_2.Tag = 2
-        Me._txtRom_2.SetBounds(6, 48, 16, 14)
-        '_txtRom_3
-        Me._txtRom_3.Name = "_txtRom_3"
-        Me._txtRom_3.Tag = 3
-        Me._txtRom_3.SetBounds(6, 64, 16, 14)
-        'Frame8
-        Me.Frame8.Name = "Frame8"
-        Me.Frame8.Text = "教室"
-        Me.Frame8.SetBounds(218, 16, 104, 90)
-        '_chkLsn_3
-        Me._chkLsn_3.Name = "_chkLsn_3"
-        Me._chkLsn_3.Tag = 3
-        Me._chkLsn_3.Text = "教室"
-        Me._chkLsn_3.SetBounds(24, 64, 70, 16)
-        '_chkLsn_2
-        Me._chkLsn_2.Name = "_chkLsn_2"
-        Me._chkLsn_2.Tag = 2
-        Me._chkLsn_2.Text = "授業名"
-        Me._chkLsn_2.SetBounds(24, 48, 70, 16)
-        '_chkLsn_1
-        Me._chkLsn_1.Name = "_chkLsn_1"
-        Me._chkLsn_1.Tag = 1
-        Me._chkLsn_1.Text = "先生"
-        Me._chkLsn_1.SetBounds(24, 32, 70, 16)
-        '_chkLsn_0
-        Me._chkLsn_0.Name = "_chkLsn_0"
-        Me._chkLsn_0.Tag = 0
-        Me._chkLsn_0.Text = "クラス"
-        Me._chkLsn_0.SetBounds(24, 16, 70, 16)
-        '_txtLsn_0
-        Me._txtLsn_0.Name = "_txtLsn_0"
-        Me._txtLsn_0.Tag = 0
-        Me._txtLsn_0.SetBounds(6, 16, 16, 14)
-        '_txtLsn_1
-        Me._txtLsn_1.Name = "_txtLsn_1"
-        Me._txtLsn_1.Tag = 1
-        Me._txtLsn_1.SetBounds(6, 32, 16, 14)
-        '_txtLsn_2
-        Me._txtLsn_2.Name = "_txtLsn_2"
-        Me._txtLsn_2.Tag = 2
-        Me._txtLsn_2.SetBounds(6, 48, 16, 14)
-        '_txtLsn_3
-        Me._txtLsn_3.Name = "_txtLsn_3"
-        Me._txtLsn_3.Tag = 3
-        Me._txtLsn_3.SetBounds(6, 64, 16, 14)
-        'Frame9
-        Me.Frame9.Name = "Frame9"
-        Me.Frame9.Text = "科目"
-        Me.Frame9.SetBounds(324, 16, 104, 90)
+        ' 表示する行: one group a kind (Frame5 class, Frame4 teacher, Frame8 room, Frame9 subject), each
+        ' with the same four rows k (Tag k): the check of what the row shows, and left of it the label
+        ' of its line number.
+        Dim rowKinds() As String = {"Cls", "Tea", "Rom", "Lsn"}
+        Dim rowGroups() As System.Windows.Forms.GroupBox = {Me.Frame5, Me.Frame4, Me.Frame8, Me.Frame9}
+        Dim rowGroupNames() As String = {"Frame5", "Frame4", "Frame8", "Frame9"}
+        Dim rowTitles() As String = {"クラス", "先生", "教室", "科目"}
+        Dim rowChecks()() As System.Windows.Forms.CheckBox = {
+            New System.Windows.Forms.CheckBox() {Me._chkCls_0, Me._chkCls_1, Me._chkCls_2, Me._chkCls_3},
+            New System.Windows.Forms.CheckBox() {Me._chkTea_0, Me._chkTea_1, Me._chkTea_2, Me._chkTea_3},
+            New System.Windows.Forms.CheckBox() {Me._chkRom_0, Me._chkRom_1, Me._chkRom_2, Me._chkRom_3},
+            New System.Windows.Forms.CheckBox() {Me._chkLsn_0, Me._chkLsn_1, Me._chkLsn_2, Me._chkLsn_3}}
+        Dim rowLabels()() As System.Windows.Forms.Label = {
+            New System.Windows.Forms.Label() {Me._txtCls_0, Me._txtCls_1, Me._txtCls_2, Me._txtCls_3},
+            New System.Windows.Forms.Label() {Me._txtTea_0, Me._txtTea_1, Me._txtTea_2, Me._txtTea_3},
+            New System.Windows.Forms.Label() {Me._txtRom_0, Me._txtRom_1, Me._txtRom_2, Me._txtRom_3},
+            New System.Windows.Forms.Label() {Me._txtLsn_0, Me._txtLsn_1, Me._txtLsn_2, Me._txtLsn_3}}
+        Dim rowTexts()() As String = {
+            New String() {"科目", "先生", "授業名", "教室"},
+            New String() {"科目", "クラス", "授業名", "教室"},
+            New String() {"科目", "クラス", "授業名", "先生"},
+            New String() {"クラス", "先生", "授業名", "教室"}}
+        For g As Integer = 0 To 3
+            For k As Integer = 0 To 3
+                rowChecks(g)(k).Name = "_chk" & rowKinds(g) & "_" & k
+                rowChecks(g)(k).Tag = k
+                rowChecks(g)(k).Text = rowTexts(g)(k)
+                rowChecks(g)(k).SetBounds(24, 16 + 16 * k, 70, 16)
+                rowLabels(g)(k).Name = "_txt" & rowKinds(g) & "_" & k
+                rowLabels(g)(k).Tag = k
+                rowLabels(g)(k).SetBounds(6, 16 + 16 * k, 16, 14)
+                rowGroups(g).Controls.Add(rowChecks(g)(k))
+                rowGroups(g).Controls.Add(rowLabels(g)(k))
+            Next
+            rowGroups(g).Name = rowGroupNames(g)
+            rowGroups(g).Text = rowTitles(g)
+            rowGroups(g).SetBounds(6 + 106 * g, 16, 104, 90)
+            Me.Frame11.Controls.Add(rowGroups(g))
+        Next
         'Frame11
         Me.Frame11.Name = "Frame11"
         Me.Frame11.Text = "表示する行"
@@ -834,42 +713,6 @@ Partial Class PrnSet
         Me.Frame1.Controls.Add(Me.Label1)
         Me.Frame1.Controls.Add(Me._lblFontSET_0)
         Me.Frame1.Controls.Add(Me._lblFontSET_3)
-        Me.Frame5.Controls.Add(Me._chkCls_2)
-        Me.Frame5.Controls.Add(Me._chkCls_1)
-        Me.Frame5.Controls.Add(Me._chkCls_0)
-        Me.Frame5.Controls.Add(Me._chkCls_3)
-        Me.Frame5.Controls.Add(Me._txtCls_0)
-        Me.Frame5.Controls.Add(Me._txtCls_1)
-        Me.Frame5.Controls.Add(Me._txtCls_2)
-        Me.Frame5.Controls.Add(Me._txtCls_3)
-        Me.Frame11.Controls.Add(Me.Frame5)
-        Me.Frame4.Controls.Add(Me._chkTea_2)
-        Me.Frame4.Controls.Add(Me._chkTea_1)
-        Me.Frame4.Controls.Add(Me._chkTea_0)
-        Me.Frame4.Controls.Add(Me._chkTea_3)
-        Me.Frame4.Controls.Add(Me._txtTea_0)
-        Me.Frame4.Controls.Add(Me._txtTea_1)
-        Me.Frame4.Controls.Add(Me._txtTea_2)
-        Me.Frame4.Controls.Add(Me._txtTea_3)
-        Me.Frame11.Controls.Add(Me.Frame4)
-        Me.Frame8.Controls.Add(Me._chkRom_0)
-        Me.Frame8.Controls.Add(Me._chkRom_1)
-        Me.Frame8.Controls.Add(Me._chkRom_2)
-        Me.Frame8.Controls.Add(Me._chkRom_3)
-        Me.Frame8.Controls.Add(Me._txtRom_0)
-        Me.Frame8.Controls.Add(Me._txtRom_1)
-        Me.Frame8.Controls.Add(Me._txtRom_2)
-        Me.Frame8.Controls.Add(Me._txtRom_3)
-        Me.Frame11.Controls.Add(Me.Frame8)
-        Me.Frame9.Controls.Add(Me._chkLsn_3)
-        Me.Frame9.Controls.Add(Me._chkLsn_2)
-        Me.Frame9.Controls.Add(Me._chkLsn_1)
-        Me.Frame9.Controls.Add(Me._chkLsn_0)
-        Me.Frame9.Controls.Add(Me._txtLsn_0)
-        Me.Frame9.Controls.Add(Me._txtLsn_1)
-        Me.Frame9.Controls.Add(Me._txtLsn_2)
-        Me.Frame9.Controls.Add(Me._txtLsn_3)
-        Me.Frame11.Controls.Add(Me.Frame9)
         Me.Frame12.Controls.Add(Me._Command1_6)
         Me.Frame12.Controls.Add(Me._Command2_1)
         Me.Frame12.Controls.Add(Me._Command2_2)
@@ -908,10 +751,6 @@ Partial Class PrnSet
         Me.Controls.Add(Me.CheckB_ChangeHn)
         Me.Controls.Add(Me.CheckB_ExpandVH)
         Me.Controls.Add(Me.CheckB_LegacyMode)
-        Me.Frame11.Controls.Add(Me.Frame5)
-        Me.Frame11.Controls.Add(Me.Frame4)
-        Me.Frame11.Controls.Add(Me.Frame8)
-        Me.Frame11.Controls.Add(Me.Frame9)
         Me.LineScontrol3.SendToBack()
         Me.LineSControl2.SendToBack()
         Me.LineSControl1.SendToBack()

@@ -7,7 +7,7 @@ Option Explicit On
 ''' pages. The CSV options are the "CSVOUT" settings that subGetReg reads and subSetPrinterReg saves.
 ''' </summary>
 Public Class PrnSet1
-    Inherits System.Windows.Forms.Form
+    Inherits PrnSetOut
 
     ' Output number (gintPrnBANGO) and its label, in the order shown.
     Private Shared ReadOnly Outputs(,) As Object = {
@@ -17,7 +17,6 @@ Public Class PrnSet1
         {32, "クラス名出力"}, {33, "教室名出力"}, {34, "科目名出力"}, {35, "先生名出力"},
         {36, "授業簡単設定(.idx)"}, {37, "時間割data.txt"}}
 
-    Private optOut() As RadioButton
     Private WithEvents ChkTate As New CheckBox With {.Text = "縦向きに出力", .AutoSize = True}
     Private WithEvents ChkALL As New CheckBox With {.Text = "全体を１つの表で出力", .AutoSize = True}
     Private WithEvents CmbRyaku As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .Width = 110}
@@ -25,7 +24,6 @@ Public Class PrnSet1
     Private WithEvents ChkMoji As New CheckBox With {.Text = "各欄の先頭に付ける文字", .AutoSize = True}
     Private WithEvents TextMoji As New REMOVEcrlfTextBox With {.Width = 60}
     Private WithEvents ComOut As New Button With {.Text = "出力", .Width = 90, .Height = 28}
-    Private WithEvents ComClose As New Button With {.Text = "閉じる", .Width = 90, .Height = 28}
 
     ''' <summary>
     ''' The File menu opens the default instance (PrnSet1.Show()); Instance hands out the same
@@ -38,20 +36,8 @@ Public Class PrnSet1
     End Property
 
     Public Sub New()
-        MyBase.New()
-        Me.Text = "テキスト出力設定"
-        Me.MdiParent = mdi2020.Instance
-        Me.FormBorderStyle = FormBorderStyle.FixedSingle
-        Me.MaximizeBox = False
-        Dim grp As New GroupBox With {.Text = "出力する内容", .Left = 8, .Top = 8, .Width = 390}
-        ReDim optOut(Outputs.GetUpperBound(0))
-        For i As Integer = 0 To optOut.Length - 1
-            optOut(i) = New RadioButton With {.Text = CStr(Outputs(i, 1)), .Tag = Outputs(i, 0), .AutoSize = True,
-                                              .Left = 10 + (i Mod 2) * 190, .Top = 20 + (i \ 2) * 24}
-            grp.Controls.Add(optOut(i))
-        Next
-        grp.Height = 30 + ((optOut.Length + 1) \ 2) * 24
-        Controls.Add(grp)
+        MyBase.New("テキスト出力設定")
+        Dim grp As GroupBox = AddOutputs("出力する内容", Outputs, 2, 390)
         Dim y As Integer = grp.Bottom + 8
         CmbRyaku.Items.AddRange(New Object() {"正式名", "略称１", "略称２"})
         Dim row = Sub(c As Control(), yy As Integer)
@@ -90,8 +76,7 @@ Public Class PrnSet1
         If Not found Then optOut(0).Checked = True
     End Sub
 
-    ''' <summary>Takes the settings from the controls and saves them.</summary>
-    Private Sub TakeSettings()
+    Protected Overrides Sub TakeSettings()
         gintCSVTateFlg = If(ChkTate.Checked, 1, 0)
         gintCSVALLFLG = If(ChkALL.Checked, 1, 0)
         If CmbRyaku.SelectedIndex >= 0 Then gintCSVRYAKU = CmbRyaku.SelectedIndex
@@ -115,31 +100,7 @@ Public Class PrnSet1
     ''' then CDLinsatu's file branch.
     ''' </summary>
     Public Sub OutputFile(ByVal intBango As Integer)
-        GBolPrinter = True
-        gintFileflg = 1
-        gintPrnBANGO = intBango
-        gstrComCapName = "出力"
-        gstrPrnCapName = "テキスト出力" & ChrW(&H3000) & "（対象を選択）"
-        Me.Hide()
-        Select Case intBango
-            Case 1, 4, 7
-                PrnFrm1.Instance.ShowDialog(mdi2020.Instance)
-            Case 2, 5, 8
-                PrnFrm2.Instance.ShowDialog(mdi2020.Instance)
-            Case 10, 11
-                PrnFrm5.Instance.ShowDialog(mdi2020.Instance)
-            Case 3
-                PrnFrm3.Instance.ShowDialog(mdi2020.Instance)
-            Case 12
-                PrnFrm6.Instance.ShowDialog(mdi2020.Instance)
-            Case Else
-                Call CDLinsatu()
-        End Select
-    End Sub
-
-    Private Sub ComClose_Click(sender As Object, e As EventArgs) Handles ComClose.Click
-        TakeSettings()
-        Me.Close()
+        StartOutput(intBango, 1, "出力", "テキスト出力")
     End Sub
 
     Private Sub PrnSet1_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed

@@ -8,15 +8,13 @@ Option Explicit On
 ''' 14 or 20) and shows this form again.
 ''' </summary>
 Public Class PrnSet2
-    Inherits System.Windows.Forms.Form
+    Inherits PrnSetOut
 
     Private Shared _instance As PrnSet2
-    Private optOut() As RadioButton
     Private WithEvents ChkFrame As New CheckBox With {.Text = "フレーム付きで出力", .AutoSize = True}
     Private WithEvents CmbSize As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .Width = 60}
     Private WithEvents TextHome As New REMOVEcrlfTextBox With {.Width = 200}
     Private WithEvents ComOut As New Button With {.Text = "HTML出力", .Width = 90, .Height = 28}
-    Private WithEvents ComClose As New Button With {.Text = "閉じる", .Width = 90, .Height = 28}
 
     Public Shared ReadOnly Property Instance As PrnSet2
         Get
@@ -26,20 +24,9 @@ Public Class PrnSet2
     End Property
 
     Public Sub New()
-        MyBase.New()
-        Me.Text = "HTML出力設定"
-        Me.MdiParent = mdi2020.Instance
-        Me.FormBorderStyle = FormBorderStyle.FixedSingle
-        Me.MaximizeBox = False
-        Dim grp As New GroupBox With {.Text = "出力する時間割", .Left = 8, .Top = 8, .Width = 330, .Height = 100}
-        Dim items(,) As Object = {{15, "クラス時間割 (ClassJikan.html)"}, {14, "先生時間割 (TeachJikan.html)"}, {20, "教室時間割 (RoomJikan.html)"}}
-        ReDim optOut(2)
-        For i As Integer = 0 To 2
-            optOut(i) = New RadioButton With {.Text = CStr(items(i, 1)), .Tag = items(i, 0), .AutoSize = True, .Left = 12, .Top = 20 + i * 24}
-            grp.Controls.Add(optOut(i))
-        Next
+        MyBase.New("HTML出力設定")
+        AddOutputs("出力する時間割", {{15, "クラス時間割 (ClassJikan.html)"}, {14, "先生時間割 (TeachJikan.html)"}, {20, "教室時間割 (RoomJikan.html)"}}, 1, 330)
         optOut(0).Checked = True
-        Controls.Add(grp)
         CmbSize.Items.AddRange(New Object() {"-2", "-1", "+0", "+1", "+2", "+3"})
         Controls.Add(ChkFrame) : ChkFrame.SetBounds(12, 116, 200, 22)
         Controls.Add(New Label With {.Text = "文字の大きさ", .AutoSize = True, .Left = 12, .Top = 146})
@@ -58,7 +45,7 @@ Public Class PrnSet2
         TextHome.Text = gstrHTMLHome
     End Sub
 
-    Private Sub TakeSettings()
+    Protected Overrides Sub TakeSettings()
         gintFRAME = If(ChkFrame.Checked, 1, 0)
         If CmbSize.SelectedItem IsNot Nothing Then gstrHTMLSize = CStr(CmbSize.SelectedItem)
         gstrHTMLHome = Trim(TextHome.Text)
@@ -76,25 +63,7 @@ Public Class PrnSet2
 
     ''' <summary>Opens the target dialog of HTML output intBango (15 class, 14 teacher, 20 room).</summary>
     Public Sub OutputHtml(ByVal intBango As Integer)
-        GBolPrinter = True
-        gintFileflg = 0
-        gintPrnBANGO = intBango
-        gstrComCapName = "HTMLへ"
-        gstrPrnCapName = "HTML出力" & ChrW(&H3000) & "（対象を選択）"
-        Me.Hide()
-        Select Case intBango
-            Case 15
-                PrnFrm2.Instance.ShowDialog(mdi2020.Instance)
-            Case 14
-                PrnFrm1.Instance.ShowDialog(mdi2020.Instance)
-            Case 20
-                PrnFrm5.Instance.ShowDialog(mdi2020.Instance)
-        End Select
-    End Sub
-
-    Private Sub ComClose_Click(sender As Object, e As EventArgs) Handles ComClose.Click
-        TakeSettings()
-        Me.Close()
+        StartOutput(intBango, 0, "HTMLへ", "HTML出力")
     End Sub
 
     Private Sub PrnSet2_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed

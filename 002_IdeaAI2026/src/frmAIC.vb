@@ -16,8 +16,7 @@ Public Class frmAIC
     End Property
 
     Public Sub New()
-        MyBase.New()
-        Text = "クラス選択"
+        MyBase.New("クラス")
     End Sub
 
     Friend Overrides Property SelArray As prin.tprnTBL()
@@ -43,20 +42,6 @@ Public Class frmAIC
     ''' 授業（JUGYO の CRLT(0)、選択授業の CRLT(1..)）で使われているクラスか
     ''' </summary>
     Protected Overrides Function ItemUsed(ByVal i As Integer) As Boolean
-        For j As Integer = 1 To gintJyugyo
-            If JUGYO(j).CRLT(0).intC = i Then Return True
-        Next
-        For j As Integer = 1 To gintSJyugyo
-            For k As Integer = 1 To Sentaku(j).intCRLTMAX
-                If Sentaku(j).CRLT(k).intC = i Then Return True
-            Next
-        Next
-        Return False
+        Return UsedInJugyo(i, Function(c) c.intC)
     End Function
-
-    Protected Overrides ReadOnly Property NoneMessage As String
-        Get
-            Return "何も選択されていません。対象のチェックボックスをクリックして選択してください。" & vbCrLf & vbCrLf & "クラスを指定しないときは、全クラスにチェックをつけてください。"
-        End Get
-    End Property
 End Class

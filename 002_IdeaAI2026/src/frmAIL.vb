@@ -16,8 +16,7 @@ Public Class frmAIL
     End Property
 
     Public Sub New()
-        MyBase.New()
-        Text = "教科選択"
+        MyBase.New("教科")
     End Sub
 
     Friend Overrides Property SelArray As prin.tprnTBL()
@@ -43,20 +42,6 @@ Public Class frmAIL
     ''' 授業（JUGYO の CRLT(0)、選択授業の CRLT(1..)）で使われている科目か
     ''' </summary>
     Protected Overrides Function ItemUsed(ByVal i As Integer) As Boolean
-        For j As Integer = 1 To gintJyugyo
-            If JUGYO(j).CRLT(0).intL = i Then Return True
-        Next
-        For j As Integer = 1 To gintSJyugyo
-            For k As Integer = 1 To Sentaku(j).intCRLTMAX
-                If Sentaku(j).CRLT(k).intL = i Then Return True
-            Next
-        Next
-        Return False
+        Return UsedInJugyo(i, Function(c) c.intL)
     End Function
-
-    Protected Overrides ReadOnly Property NoneMessage As String
-        Get
-            Return "何も選択されていません。対象のチェックボックスをクリックして選択してください。" & vbCrLf & vbCrLf & "教科を指定しないときは、全教科にチェックをつけてください。"
-        End Get
-    End Property
 End Class

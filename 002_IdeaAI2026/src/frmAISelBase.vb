@@ -19,6 +19,11 @@ Public Class frmAISelBase
     ''' </summary>
     Private closetype As Integer = 2
 
+    ''' <summary>
+    ''' 選ぶもの（クラス・教科・教室）。空でなければ、何も選ばなかったときの説明に全部を選ぶ案内を添える
+    ''' </summary>
+    Private ReadOnly itemKind As String = ""
+
     Public Sub New()
         lstSel = New System.Windows.Forms.CheckedListBox()
         comNext = New System.Windows.Forms.Button()
@@ -53,6 +58,15 @@ Public Class frmAISelBase
         ResumeLayout(False)
     End Sub
 
+    ''' <summary>
+    ''' what（クラス・教科・教室）を選ぶダイアログ。題は「what選択」
+    ''' </summary>
+    Protected Sub New(ByVal what As String)
+        Me.New()
+        itemKind = what
+        Text = what & "選択"
+    End Sub
+
     ''' <summary>選択を書く表（prin.gintSEL... や gintPrnOptSen）</summary>
     Friend Overridable Property SelArray As prin.tprnTBL()
         Get
@@ -81,9 +95,27 @@ Public Class frmAISelBase
     ''' <summary>何も選ばずに「次へ」を押したときの説明</summary>
     Protected Overridable ReadOnly Property NoneMessage As String
         Get
-            Return "何も選択されていません。対象のチェックボックスをクリックして選択してください。"
+            Dim strMes As String = "何も選択されていません。対象のチェックボックスをクリックして選択してください。"
+            If itemKind <> "" Then strMes &= vbCrLf & vbCrLf & itemKind & "を指定しないときは、全" & itemKind & "にチェックをつけてください。"
+            Return strMes
         End Get
     End Property
+
+    ''' <summary>
+    ''' 番号 i が授業（JUGYO の CRLT(0)、選択授業の CRLT(1..)）で使われているか。
+    ''' part は組のどの番号を見るか（クラス intC、教科 intL、教室 intR）
+    ''' </summary>
+    Friend Shared Function UsedInJugyo(ByVal i As Integer, ByVal part As Func(Of Define2.tblCRLT, Integer)) As Boolean
+        For j As Integer = 1 To gintJyugyo
+            If part(JUGYO(j).CRLT(0)) = i Then Return True
+        Next
+        For j As Integer = 1 To gintSJyugyo
+            For k As Integer = 1 To Sentaku(j).intCRLTMAX
+                If part(Sentaku(j).CRLT(k)) = i Then Return True
+            Next
+        Next
+        Return False
+    End Function
 
     ''' <summary>
     ''' 開くたびに（同じインスタンスを ShowDialog し直しても）表を読み直す

@@ -130,24 +130,17 @@ Public Class Part2_ViewsTests
     Public Sub TileViews_OpenTheWindowTheOtherJobsUseWithAllItemsShown()
         TestTimetable.Make()
         Dim m As mdi2020 = mdi2020.Instance
-        Dim bf = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.NonPublic Or BindingFlags.Public
-        Dim bare = Function(t As Type) As Form
-                       Dim o = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(t), Form)
-                       GetType(Form).GetConstructor(Type.EmptyTypes).Invoke(o, Nothing)
-                       t.GetMethod("InitializeComponent", bf).Invoke(o, Nothing)
-                       Return o
-                   End Function
         ' the default instance (frmClassA.Show()) stands ready too: its constructor would show the main window
-        Dim myForms = GetType(IdeaAI2026.My.MyProject).GetProperty("Forms", bf).GetValue(Nothing)
-        myForms.GetType().GetField("m_frmClassA", bf).SetValue(myForms, bare(GetType(frmClassA)))
+        Dim myForms = GetType(IdeaAI2026.My.MyProject).GetProperty("Forms", BF).GetValue(Nothing)
+        SetF(myForms, "m_frmClassA", Bare(GetType(frmClassA)))
         Dim views As New List(Of Tuple(Of Type, Action, Func(Of Integer, Integer), Integer)) From {
             Tuple.Create(GetType(frmTeachA), CType(Sub() m.menuTAIRUT_Click(Nothing, EventArgs.Empty), Action), CType(Function(i) Teach(i).iLock, Func(Of Integer, Integer)), gintTeach),
             Tuple.Create(GetType(frmClassA), CType(Sub() m.menuTAIRUC_Click(Nothing, EventArgs.Empty), Action), CType(Function(i) Class_Renamed(i).iLock, Func(Of Integer, Integer)), gintClass),
             Tuple.Create(GetType(frmRoomA), CType(Sub() m.menuTAIRUR_Click(Nothing, EventArgs.Empty), Action), CType(Function(i) Room(i).iLock, Func(Of Integer, Integer)), gintRoom),
             Tuple.Create(GetType(frmLessonA), CType(Sub() m.menuTAIRUL_Click(Nothing, EventArgs.Empty), Action), CType(Function(i) Lesson(i).iLock, Func(Of Integer, Integer)), gintLesson)}
         For Each v In views
-            Dim f = bare(v.Item1)
-            v.Item1.GetField("_instance", bf).SetValue(Nothing, f)
+            Dim f = Bare(v.Item1)
+            SetInstance(f)
             v.Item2.Invoke()
             Assert.True(f.Visible, v.Item1.Name & " not shown")
             For i As Integer = 1 To v.Item4
@@ -169,12 +162,7 @@ Public Class Part2_ViewsTests
             TENAOSI.TenatblV_Kanren(s).crltVkind = kinds(s - 1) : TENAOSI.TenatblV_Kanren(s).crltNumV = 1
         Next
         TENAOSI.TenatblVCnt = 4
-        Dim bf = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.NonPublic Or BindingFlags.Public
-        Dim f = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(frmTeianV)), frmTeianV)
-        GetType(Form).GetConstructor(Type.EmptyTypes).Invoke(f, Nothing)   ' its constructor shows the main window
-        GetType(frmTeianV).GetMethod("InitializeComponent", bf).Invoke(f, Nothing)
-        f.Show()
-        GetType(frmTeianV).GetMethod("frmTeianV_Load", bf).Invoke(f, {f, EventArgs.Empty})
+        Dim f = NewChild(Of frmTeianV)()                                  ' its constructor shows the main window
         Dim tiles = {f.Picture3(1), f.Picture4(1), f.Picture1(1), f.Picture2(1)}
         Assert.All(tiles, Sub(p) Assert.True(p IsNot Nothing AndAlso f.Controls.Contains(p)))
         Assert.Equal(4, tiles.Select(Function(p) p.Location).Distinct().Count())

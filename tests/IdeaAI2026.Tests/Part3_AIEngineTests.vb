@@ -16,22 +16,11 @@ Public Class Part3_AIEngineTests
     Private Shared ReadOnly lockObj As New Object()
     Private Shared created As Boolean
 
-    Private Shared Sub MakeTimetable()
-        TestTimetable.Make()
-    End Sub
-
-    ''' <summary>
-    ''' 作成（続き）：駒入れの本体 fTuduki2020 を、時間の制限を付けて実行する
-    ''' </summary>
     Private Shared Sub CreateOnce()
         SyncLock lockObj
             If created Then Exit Sub
-            MakeTimetable()
-            gintSEIGEN = 60 : gintLIMIT = 60 : gintSIKO = 3 : GintOptLearnStand = 3
-            gintShiteFLG = 0
-            TENAOSI.TenaTBLMake()
-            AI2020.fChkSRT(False)
-            AI2020.fTuduki2020(0, True)
+            TestTimetable.Make()
+            TestTimetable.Create()
             MainAndSub.sJSSETALL(True)
             created = True
         End SyncLock
@@ -69,21 +58,6 @@ Public Class Part3_AIEngineTests
             Next
         Next
         Return occ
-    End Function
-
-    Private Shared Function PlacedCount() As Integer
-        Dim n As Integer
-        For k As Integer = 1 To gintJyugyo
-            For j As Integer = 1 To JUGYO(k).numMAX
-                If JUGYO(k).intDnum(j) > 0 Then n += 1
-            Next
-        Next
-        For s As Integer = 1 To gintSJyugyo
-            For j As Integer = 1 To Sentaku(s).numMAX
-                If Sentaku(s).intDnum(j) > 0 Then n += 1
-            Next
-        Next
-        Return n
     End Function
 
     <Fact>
@@ -170,7 +144,7 @@ Public Class Part3_AIEngineTests
 
     <Fact>
     Public Sub BandSlideOptions_AreStoredUnderTheNamesStartUpReads()
-        Dim keep = {"Day", "Hour", "FD1", "FH1", "FJ1"}.ToDictionary(Function(k) k, Function(k) GetSetting("ideaAI2026T", "OBI", k, Nothing))
+        Dim keep As New KeptSettings("OBI", "Day", "Hour", "FD1", "FH1", "FJ1")
         Dim f As New frmObiOption()
         f.Show()
         f.numDay.Value = 3 : f.numHour.Value = 4 : f.numFD(1).Value = 2 : f.numFH(1).Value = 3 : f.txtFL(1).Text = "朝会"
@@ -178,14 +152,12 @@ Public Class Part3_AIEngineTests
         Assert.Equal(3, CInt(ketugou.gintObiDay))
         Assert.Equal("4", GetSetting("ideaAI2026T", "OBI", "Hour", ""))
         Assert.Equal("朝会", GetSetting("ideaAI2026T", "OBI", "FJ1", ""))
-        For Each kv In keep
-            If kv.Value Is Nothing Then DeleteSetting("ideaAI2026T", "OBI", kv.Key) Else SaveSetting("ideaAI2026T", "OBI", kv.Key, kv.Value)
-        Next
+        keep.PutBack()
     End Sub
 
     <Fact>
     Public Sub MergeOptions_AreStoredUnderTheNamesStartUpReads()
-        Dim keep = {"OPTMC", "OPTMR", "OPTML", "OPTMT", "OPTMAdd", "OPTMSAdd", "OPTMdbl", "OPTDbl"}.ToDictionary(Function(k) k, Function(k) GetSetting("ideaAI2026T", "OPTION", k, Nothing))
+        Dim keep As New KeptSettings("OPTION", "OPTMC", "OPTMR", "OPTML", "OPTMT", "OPTMAdd", "OPTMSAdd", "OPTMdbl", "OPTDbl")
         Dim f As New frmMerOption()
         f.Show()
         f.chkMC.Checked = False : f.chkMdbl.Checked = True : f.optDblUwagaki.Checked = True
@@ -194,9 +166,7 @@ Public Class Part3_AIEngineTests
         Assert.Equal(0, CInt(ketugou.gintOPTDbl))
         Assert.Equal("0", GetSetting("ideaAI2026T", "OPTION", "OPTMC", ""))
         Assert.Equal("1", GetSetting("ideaAI2026T", "OPTION", "OPTMdbl", ""))
-        For Each kv In keep
-            If kv.Value Is Nothing Then DeleteSetting("ideaAI2026T", "OPTION", kv.Key) Else SaveSetting("ideaAI2026T", "OPTION", kv.Key, kv.Value)
-        Next
+        keep.PutBack()
     End Sub
 
     ''' <summary>
@@ -258,18 +228,7 @@ Public Class Part3_AIEngineTests
             MainAndSub.sJSSETALL(False)
             Assert.Equal(10, gintDay)
             Assert.Equal(3, gintClass)
-            Dim late As Integer = 0
-            For k As Integer = 1 To gintJyugyo
-                For j As Integer = 1 To JUGYO(k).numMAX
-                    If JUGYO(k).intDnum(j) > 5 Then late += 1
-                Next
-            Next
-            For s As Integer = 1 To gintSJyugyo
-                For j As Integer = 1 To Sentaku(s).numMAX
-                    If Sentaku(s).intDnum(j) > 5 Then late += 1
-                Next
-            Next
-            Assert.Equal(placed, late)
+            Assert.Equal(placed, PlacedCount(5))
             created = False
         End SyncLock
     End Sub
@@ -277,35 +236,23 @@ Public Class Part3_AIEngineTests
     ''' <summary>
     ''' 実行中に出たモーダルのダイアログを閉じ、その題名を返す（出なければ ""）
     ''' </summary>
-    Private Shared Function GetControls(c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(GetControls(x)))
-    End Function
-
     Private Shared Function AutoCloseDialogs(action As Action, Optional answer As Func(Of Form, Boolean) = Nothing) As String
         Dim seen As New System.Text.StringBuilder
-        Dim tm As New System.Windows.Forms.Timer With {.Interval = 500}
-        AddHandler tm.Tick, Sub()
-                                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                    If Not f.Modal Then Continue For
-                                    seen.Append(f.Text & ";")
-                                    If answer IsNot Nothing AndAlso answer(f) Then Continue For
-                                    Dim btnNo = GetControls(f).OfType(Of Button).FirstOrDefault(Function(b) b.DialogResult = DialogResult.No)
-                                    If TypeOf f Is frmCName Then
-                                        DirectCast(f, frmCName)._Command1_0.PerformClick() '詳細設定はキャンセル
-                                    ElseIf btnNo IsNot Nothing Then
-                                        btnNo.PerformClick() 'はい／いいえ は「いいえ」
-                                    Else
-                                        f.Close()
-                                    End If
-                                Next
-                            End Sub
-        tm.Start()
-        Try
+        Using New FormWatch(500, Sub(f)
+                                     If Not f.Modal Then Exit Sub
+                                     seen.Append(f.Text & ";")
+                                     If answer IsNot Nothing AndAlso answer(f) Then Exit Sub
+                                     Dim btnNo = AllControls(f).OfType(Of Button).FirstOrDefault(Function(b) b.DialogResult = DialogResult.No)
+                                     If TypeOf f Is frmCName Then
+                                         DirectCast(f, frmCName)._Command1_0.PerformClick() '詳細設定はキャンセル
+                                     ElseIf btnNo IsNot Nothing Then
+                                         btnNo.PerformClick() 'はい／いいえ は「いいえ」
+                                     Else
+                                         f.Close()
+                                     End If
+                                 End Sub)
             action()
-        Finally
-            tm.Stop()
-            tm.Dispose()
-        End Try
+        End Using
         Return seen.ToString()
     End Function
 
@@ -393,16 +340,7 @@ Public Class Part3_AIEngineTests
             gintSEIGEN = 30 : gintSINTYOK = 0
             Dim onlyL4 As Func(Of Form, Boolean) = Function(f)
                                                        If TypeOf f Is frmCName Then DirectCast(f, frmCName)._Command1_1.PerformClick() : Return True '開始
-                                                       If TypeOf f Is frmAIT Then
-                                                           DirectCast(f, frmAIT)._comSenPrn1_2.PerformClick() '全選択
-                                                           DirectCast(f, frmAIT)._comSenPrn1_0.PerformClick() '次へ
-                                                           Return True
-                                                       End If
-                                                       Dim c = TryCast(f, frmAISelBase)
-                                                       If c Is Nothing Then Return False
-                                                       If TypeOf f Is frmAIL Then c.comClear.PerformClick() : c.lstSel.SetItemChecked(3, True) Else c.comAll.PerformClick()
-                                                       c.comNext.PerformClick()
-                                                       Return True
+                                                       Return ChooseL4(f)
                                                    End Function
             Dim dlg = AutoCloseDialogs(Sub() m.menuSHITEI6_Click(Nothing, EventArgs.Empty), onlyL4)
             Assert.StartsWith("先生選択;教科選択;クラス選択;教室選択;", dlg)
@@ -453,13 +391,7 @@ Public Class Part3_AIEngineTests
         SyncLock lockObj
             CreateOnce()
             Dim m = mdi2020.Instance
-            Dim fi = GetType(frmTenall2).GetField("_instance", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic)
-            If fi.GetValue(Nothing) Is Nothing Then '一覧（コンストラクタが mdi2020 を表示する）は作りだけ
-                Dim o = Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(frmTenall2))
-                GetType(Form).GetConstructor(Type.EmptyTypes).Invoke(o, Nothing)
-                GetType(frmTenall2).GetMethod("InitializeComponent", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(o, Nothing)
-                fi.SetValue(Nothing, o)
-            End If
+            InstanceBuilt(GetType(frmTenall2))                    '一覧（コンストラクタが mdi2020 を表示する）は作りだけ
             m.MainMenu1.Enabled = True
             gintSEIGEN = 30 : gintLIMIT = 30 : gintSINTYOK = 0 : AI2020.GintLearnedSave = 0
             Dim asked As Boolean

@@ -1,8 +1,6 @@
 Option Strict Off
 Option Explicit On
 
-Imports System.Reflection
-
 ''' <summary>
 ''' Part 4: setting forms (details of lessons/teachers, new timetable, sort, quick lesson setup,
 ''' elective choice, lessons grid). Behind the licence check: each test builds a timetable in
@@ -16,10 +14,7 @@ Public Class Part4_SettingFormsTests
         Dim f = mdi2020.Instance
         subInitTBL()
         gintDAME = 0 : gintItteFLG = 0 : GSngSysFntHRatio = 1
-        ' What Main sets up after the licence check: the piece mark pictures.
-        For i = 0 To 63
-            If ClsO(i) Is Nothing Then ClsO(i) = If(CType(IdeaAI2026.My.Resources.ResourceManager.GetObject("New_Mark_" & i), System.Drawing.Bitmap), New System.Drawing.Bitmap(16, 16))
-        Next
+        LoadMarks()
         gintDay = 5 : gintHour = 6
         For i = 1 To 5 : gstrDay(i) = "月火水木金".Substring(i - 1, 1) : Next
         For i = 1 To 6 : gstrHour(i) = CStr(i) : Next
@@ -59,43 +54,6 @@ Public Class Part4_SettingFormsTests
         sJSSETALL(False)
     End Sub
 
-    Private Shared Sub Invoke(ByVal o As Object, ByVal name As String, ParamArray args() As Object)
-        o.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(o, args)
-    End Sub
-
-    ''' <summary>
-    ''' Builds and shows a detail window as its constructor and Show do (InitializeComponent, Load) but as a
-    ''' top-level window, without the constructor's MdiParent and mdi2020.Instance.Show(): showing the main window runs
-    ''' Sub Main and its licence check, and the tests start behind that check.
-    ''' </summary>
-    Private Shared Function NewChild(Of T As Form)(Optional fix As Action(Of T) = Nothing, Optional show As Boolean = True) As T
-        Dim o As T = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(T)), T)
-        GetType(Form).GetConstructor(Type.EmptyTypes).Invoke(o, Nothing)
-        GetType(T).GetMethod("InitializeComponent", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(o, Nothing)
-        If fix IsNot Nothing Then fix(o)
-        If Not show Then Return o
-        o.Show()
-        ' The constructor also joins the form's own Load handler (Handles MyBase.Load); run it as Show would.
-        Invoke(o, GetType(T).Name & "_Load", o, EventArgs.Empty)
-        Return o
-    End Function
-
-    Private Shared Sub SetField(ByVal o As Object, ByVal name As String, ByVal v As Object)
-        o.GetType().GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).SetValue(o, v)
-    End Sub
-
-    ''' <summary>Closes the message boxes a code path opens, so a test never blocks on one.</summary>
-    Private Shared Function CloseMessageBoxes() As System.Windows.Forms.Timer
-        Dim t As New System.Windows.Forms.Timer With {.Interval = 200}
-        AddHandler t.Tick, Sub()
-                               For Each fm As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                   If fm.GetType().Name.Contains("MessageBox") Then fm.Close()
-                               Next
-                           End Sub
-        t.Start()
-        Return t
-    End Function
-
     <Fact>
     Public Sub Part4_LessonDetail_AllForbid_CopyToNextLesson_AndClear()
         MakeTimetable()
@@ -130,7 +88,7 @@ Public Class Part4_SettingFormsTests
         MakeTimetable()
         Teach(1).optMAX = 3
         gintTNO = 1 : MESfrmTeachS = 1
-        Dim f As frmTeachS = NewChild(Of frmTeachS)(Sub(x) SetField(x, "tNOKORI", New AIgogo.tblNOKORI(32) {}))
+        Dim f As frmTeachS = NewChild(Of frmTeachS)(Sub(x) SetF(x, "tNOKORI", New AIgogo.tblNOKORI(32) {}))
         f.TextDAY.Text = "４"
         Invoke(f, "TextDAYs_Leave", f.TextDAY, EventArgs.Empty)
         Assert.Equal(4, Teach(1).optMAX)
@@ -143,11 +101,7 @@ Public Class Part4_SettingFormsTests
     Public Sub Part4_NewTimetable_DayNamesEditAndBandCheck()
         MakeTimetable()
         sinkiMODE = 0 : gintOBIFLG = -4
-        Dim f As frmsinki = NewChild(Of frmsinki)(Sub(x)
-                                                     SetField(x, "pstrDay", New String(14) {})
-                                                     SetField(x, "pstrHour", New String(16) {})
-                                                     SetField(x, "pintKihon", New tbl1416(True))
-                                                 End Sub)
+        Dim f As frmsinki = NewSinki()
         Assert.Equal("5", f._Text2_0.Text)
         f._Command2_0.PerformClick()                                      ' 曜日と時限の設定変更
         Assert.True(f.Picture3.Visible)
@@ -199,12 +153,9 @@ Public Class Part4_SettingFormsTests
         f.Show()
         f.grdjyu.Rows.Clear()
         f.grdjyu.Rows.Add("１年", "数学", Nothing, "4", "", "1")
-        Dim t = CloseMessageBoxes()
-        Try
+        Using New BoxCloser()
             f.ButtonOK.PerformClick()
-        Finally
-            t.Stop()
-        End Try
+        End Using
         Assert.Equal(1, gintJyugyo)
         Assert.True(f.Visible)
         f.Close()
@@ -246,12 +197,9 @@ Public Class Part4_SettingFormsTests
         f.Show()
         f.TextName.Text = "文化祭"
         f.NumTani.Value = 2
-        Dim t = CloseMessageBoxes()
-        Try
+        Using New BoxCloser()
             f.ButtonOK.PerformClick()
-        Finally
-            t.Stop()
-        End Try
+        End Using
         Assert.Equal(1, gintSJyugyo)
         Assert.Equal("行事", Sentaku(1).JName(0))
         Assert.Equal(2, Sentaku(1).intCRLTMAX)
@@ -281,28 +229,14 @@ Public Class Part4_SettingFormsTests
         IO.Directory.CreateDirectory(good)
         SaveSetting("ideaAI2026T", "OPTION", "SAVEPATH", IO.Path.Combine(good, "bk.ide"))
         Dim f As frmOption = NewChild(Of frmOption)(show:=False)
-        Dim seen As Boolean = False
-        Dim t As New System.Windows.Forms.Timer With {.Interval = 200}
-        AddHandler t.Tick, Sub()
-                               For Each fm As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                   If fm.GetType().Name.Contains("MessageBox") Then seen = True : fm.Close()
-                               Next
-                           End Sub
-        t.Start()
-        Try
+        Using b As New BoxCloser()
             f.filechk(IO.Path.Combine(good, "no_such_folder", "bk.ide"))   ' a folder that cannot be written
-        Finally
-            t.Stop()
-        End Try
-        Assert.True(seen)                                                 ' the new folder was probed, not the stored one
-        seen = False
-        t.Start()
-        Try
+            Assert.True(b.Count > 0)                                      ' the new folder was probed, not the stored one
+        End Using
+        Using b As New BoxCloser()
             f.filechk(IO.Path.Combine(good, "bk2.ide"))
-        Finally
-            t.Stop()
-        End Try
-        Assert.False(seen)
+            Assert.False(b.Count > 0)
+        End Using
         Assert.False(IO.File.Exists(IO.Path.Combine(good, "bk2.ideaaaa")))
     End Sub
 End Class

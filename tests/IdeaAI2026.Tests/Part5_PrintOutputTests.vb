@@ -2,7 +2,6 @@ Option Strict Off
 Option Explicit On
 
 Imports System.IO
-Imports System.Reflection
 Imports System.Text
 Imports Xunit
 Imports IdeaAI2026
@@ -49,39 +48,6 @@ Public Class Part5_PrintOutputTests
     ''' <summary>The writers use FileOpen, which writes in the system code page.</summary>
     Private Shared Function ReadScratch() As String
         Return File.ReadAllText(ScratchFile(), Encoding.Default)
-    End Function
-
-    Private Const BF As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
-
-    Private Shared Function Call_(o As Object, name As String, ParamArray args() As Object) As Object
-        Return o.GetType().GetMethod(name, BF).Invoke(o, args)
-    End Function
-
-    ''' <summary>
-    ''' A form as its constructor and Show build it (InitializeComponent, then its Load handler), but
-    ''' top-level: the constructors of these forms show mdi2020, whose Load runs the licence check.
-    ''' <paramref name="fix"/> sets the field initialisers the skipped constructor would have run.
-    ''' </summary>
-    Private Shared Function Bare(Of T As Form)(load As String, Optional fix As Action(Of T) = Nothing) As T
-        Dim o As T = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(T)), T)
-        GetType(Form).GetConstructor(Type.EmptyTypes).Invoke(o, Nothing)
-        Call_(o, "InitializeComponent")
-        If fix IsNot Nothing Then fix(o)
-        o.Show()
-        Call_(o, load, o, EventArgs.Empty)
-        Return o
-    End Function
-
-    ''' <summary>Closes message boxes a code path opens, so the test goes on.</summary>
-    Private Shared Function AutoCloseMessages() As Windows.Forms.Timer
-        Dim t As New Windows.Forms.Timer With {.Interval = 300}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                   If f.GetType().Name.Contains("MessageBox") Then f.Close()
-                               Next
-                           End Sub
-        t.Start()
-        Return t
     End Function
 
     <Fact>
@@ -154,25 +120,17 @@ Public Class Part5_PrintOutputTests
         MakeTimetable()
         Dim reg = MainAndSub.gstrPrtReg
         File.WriteAllText(ScratchFile(), "Print" & reg & ",CMTTEXT,part5-import" & vbCrLf, Sjis)
-        Dim t = AutoCloseMessages()
-        Try
+        Using New BoxCloser()
             prin.GetRegFromString_PrintCSVOUT()
-        Finally
-            t.Stop()
-        End Try
+        End Using
         prin.subGetReg(0)
         Assert.Equal("part5-import", prin.gstrCMT)
         ' The import lets go of its file: exporting to it again writes the settings there.
         SaveSetting("ideaAI2026T", "Print" & reg, "CMTTEXT", "part5-reexport")
-        Dim ex = PrnSetExport.Instance
-        ex.CheckB_Print.Checked = True
-        t = AutoCloseMessages()
-        Try
-            GetType(PrnSetExport).GetMethod("ButtonExport_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ex, {ex, EventArgs.Empty})
-        Finally
-            t.Stop()
-            ex.Dispose()
-        End Try
+        Using ex = PrnSetExport.Instance, b As New BoxCloser()
+            ex.CheckB_Print.Checked = True
+            Invoke(ex, "ButtonExport_Click", ex, EventArgs.Empty)
+        End Using
         Assert.Contains("Print" & reg & ",CMTTEXT,part5-reexport", File.ReadAllText(ScratchFile(), Sjis))
     End Sub
 
@@ -186,12 +144,9 @@ Public Class Part5_PrintOutputTests
         Assert.True(doc.PrinterSettings.IsValid, "the CUPS-PDF printer 'PDF' is not installed")
         prin.GBolPrinter = True : prin.gintFileflg = 0 : prin.gintPrnBANGO = 4
         prin.gintViewPage = 1 : prin.gintPrintRange = Drawing.Printing.PrintRange.AllPages
-        Dim t = AutoCloseMessages()   ' 印刷が終了しました
-        Try
+        Using New BoxCloser()   ' 印刷が終了しました
             prin.sINSATU(0)
-        Finally
-            t.Stop()
-        End Try
+        End Using
         Dim deadline = Now.AddSeconds(30)
         Do While Now < deadline AndAlso (Not Directory.Exists(pdfDir) OrElse Directory.GetFiles(pdfDir, "*.pdf").Length <= before)
             Threading.Thread.Sleep(500)
@@ -219,19 +174,16 @@ Public Class Part5_PrintOutputTests
             SaveSetting("ideaAI2026T", "BMPPublish", kv(0), kv(1))
         Next
         AIgogo.Narabi = 0                                  ' no list window has numbered the periods yet
-        Dim f = Bare(Of PrnPICS)("PrnPICS_Load", Sub(p)
-                                                      p.GetType().GetField("MaxWidHei", BF).SetValue(p, 32767)
-                                                      p.GetType().GetField("P1FS", BF).SetValue(p, 0.1F)
-                                                      p.GetType().GetField("iCTN", BF).SetValue(p, New Integer(8) {})
-                                                  End Sub)
+        Dim f = NewChild(Of PrnPICS)(Sub(p)
+                                         SetF(p, "MaxWidHei", 32767)
+                                         SetF(p, "P1FS", 0.1F)
+                                         SetF(p, "iCTN", New Integer(8) {})
+                                     End Sub)
         Dim target = ScratchFile()
         File.WriteAllText(target, "x")
-        Dim t = AutoCloseMessages()
-        Try
-            Call_(f, "btnFileFind_Click", f.btnFileFind, EventArgs.Empty)   ' 画像出力＆保存
-        Finally
-            t.Stop()
-        End Try
+        Using New BoxCloser()
+            Invoke(f, "btnFileFind_Click", f.btnFileFind, EventArgs.Empty)   ' 画像出力＆保存
+        End Using
         Assert.Equal(target, f.txtpath.Text)
         Using bmp As New Drawing.Bitmap(New MemoryStream(File.ReadAllBytes(target)))
             Assert.Equal(Drawing.Imaging.ImageFormat.Bmp, bmp.RawFormat)
@@ -258,24 +210,21 @@ Public Class Part5_PrintOutputTests
         For i = 1 To Define.gintTeach : Define.Teach(i).intPRTJun = 0 : Next
         Define.MESfmdcPrnFrm1 = 1                          ' the guide was shown already
         prin.gintPrnBANGO = 4 : prin.gstrComCapName = "Ｏ Ｋ"
-        Dim f = Bare(Of PrnFrm1)("fmdcPrnFrm1_Load")
+        Dim f = NewChild(Of PrnFrm1)(load:="fmdcPrnFrm1_Load")
         For Each i In {3, 1, 4, 2}                         ' ticked in this order: ranks 1..4
             f.chkSenPrn1(i).CheckState = CheckState.Checked
         Next
-        Dim t = AutoCloseMessages()                        ' the file errors' boxes, should they come
-        Try
-            Call_(f, "Command4_Click", f._Command4_0, EventArgs.Empty)      ' 順を保存
-            Call_(f, "comSenPrn1_Click", f._comSenPrn1_3, EventArgs.Empty)  ' 全解除
+        Using New BoxCloser()                        ' the file errors' boxes, should they come
+            Invoke(f, "Command4_Click", f._Command4_0, EventArgs.Empty)      ' 順を保存
+            Invoke(f, "comSenPrn1_Click", f._comSenPrn1_3, EventArgs.Empty)  ' 全解除
             Assert.Equal("", f.txtSenPrin(3).Text)
-            Call_(f, "Command4_Click", f._Command4_1, EventArgs.Empty)      ' 順を読込
-        Finally
-            t.Stop()
-        End Try
+            Invoke(f, "Command4_Click", f._Command4_1, EventArgs.Empty)      ' 順を読込
+        End Using
         Assert.Equal({"2", "4", "1", "3"}, Enumerable.Range(1, 4).Select(Function(i) f.txtSenPrin(i).Text).ToArray())
         ' OK for the text output: FormClosing hands the order to the print code, which writes the file
         prin.GBolPrinter = True : prin.gintFileflg = 1
-        f.GetType().GetField("closetype", BF).SetValue(f, 1)
-        Call_(f, "fmdcPrnFrm1_FormClosing", f, New FormClosingEventArgs(CloseReason.UserClosing, False))
+        SetF(f, "closetype", 1)
+        Invoke(f, "fmdcPrnFrm1_FormClosing", f, New FormClosingEventArgs(CloseReason.UserClosing, False))
         f.Dispose()
         Dim txt = ReadScratch()
         Dim pos = {"T3", "T1", "T4", "T2"}.Select(Function(n) txt.IndexOf(n)).ToArray()
@@ -289,14 +238,11 @@ Public Class Part5_PrintOutputTests
         SaveSetting("ideaAI2026T", "Print" & MainAndSub.gstrPrtReg, "PrnBANGO", "5")   ' クラス時間割, chosen last time
         Define.MESfmdcPrinSettei = 1                       ' the guide was shown already
         Dim doc = mdi2020.Instance.pdPrinter
-        Dim t = AutoCloseMessages()
         Dim f As PrnSet
-        Try
+        Using New BoxCloser()
             ' the print window (menuInsatuS); its Load ends by drawing the preview
-            f = Bare(Of PrnSet)("fmdcPrnSettei_Load", Sub(p) GetType(PrnSet).GetField("_instance", BindingFlags.Static Or BindingFlags.NonPublic).SetValue(Nothing, p))
-        Finally
-            t.Stop()
-        End Try
+            f = NewChild(Of PrnSet)(load:="fmdcPrnSettei_Load", instance:=True)
+        End Using
         Assert.Equal(5, prin.gintPrnBANGO)
         Assert.Same(doc, f.PicPreview.Document)
         ' the pages the preview drew, as many as the page count it shows (how many classes go on a
@@ -319,7 +265,7 @@ Public Class Part5_PrintOutputTests
     Public Sub InfoWindow_frmAutoReport_WritesTheTimetableState()
         MakeTimetable()
         Define.gstrDataPathName = "/tmp/" : Define.gstrDataFileName = "part5.idex" : Define.gstrJName = "P5"
-        Dim f = Bare(Of frmAutoReport)("frmAutoReport_Load")
+        Dim f = NewChild(Of frmAutoReport)()
         f.frmAutoReport_Paint(f)
         Assert.Equal("ファイル名：/tmp/part5.idex", f._Label1_0.Text)
         Assert.Equal("　時間割名：P5", f._Label1_1.Text)
@@ -333,7 +279,7 @@ Public Class Part5_PrintOutputTests
     Public Sub ExamView_frmTestV_DrawsTheExamTimetablesOnly()
         MakeTimetable()
         Define.Class_Renamed(2).strName = "1年試験時間割"
-        Dim f = Bare(Of frmTestV)("frmTestV_Load")
+        Dim f = NewChild(Of frmTestV)()
         Try
             Dim pics = f.Picture1
             Assert.False(pics(1).Visible) : Assert.False(pics(3).Visible)

@@ -1,7 +1,6 @@
 Option Strict Off
 Option Explicit On
 
-Imports System.Reflection
 Imports IdeaAI2026.Define
 Imports IdeaAI2026.Define2
 
@@ -14,37 +13,14 @@ Imports IdeaAI2026.Define2
 <Collection("IdeaAI2026 UI")>
 Public Class Part6_MastersTests
 
-    Private Const BF As BindingFlags = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.NonPublic Or BindingFlags.Public
-
-    Private Shared Function Invoke(ByVal o As Object, ByVal name As String, ParamArray args() As Object) As Object
-        Return o.GetType().GetMethod(name, BF).Invoke(o, args)
-    End Function
-
-    Private Shared Function Uninit(Of T As Form)() As T
-        Dim o As T = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(T)), T)
-        GetType(Form).GetConstructor(Type.EmptyTypes).Invoke(o, Nothing)
-        Invoke(o, "InitializeComponent")
-        Return o
-    End Function
-
-    ''' <summary>The information window as its designer builds it (its constructor shows the main window).</summary>
-    Private Shared Sub AutoReportWithoutMain()
-        Dim fi = GetType(frmAutoReport).GetField("_instance", BF)
-        Dim cur = CType(fi.GetValue(Nothing), frmAutoReport)
-        If cur IsNot Nothing AndAlso Not cur.IsDisposed Then Exit Sub
-        Dim o = Uninit(Of frmAutoReport)()
-        Invoke(o, "frmAutoReport_Load", o, EventArgs.Empty)
-        fi.SetValue(Nothing, o)
-    End Sub
-
     ''' <summary>
     ''' Opens a master list window through its menu handler: the form is put in place as Instance, the
     ''' menu shows it, and its Load and Shown run as the constructor would have joined them.
     ''' </summary>
     Private Shared Function OpenList(Of T As Form)(ByVal menu As Action) As T
         AutoReportWithoutMain()
-        Dim f = Uninit(Of T)()
-        GetType(T).GetField("_instance", BF).SetValue(Nothing, f)
+        Dim f = Bare(Of T)()
+        SetInstance(f)
         menu()
         Dim load = GetType(T).GetMethod(GetType(T).Name & "_Load", BF)
         If load IsNot Nothing Then load.Invoke(f, {f, EventArgs.Empty})
@@ -54,37 +30,10 @@ Public Class Part6_MastersTests
 
     ''' <summary>A right click on a tile, as the user does to open the popup (the popup is then closed again).</summary>
     Private Shared Sub RightClickTile(ByVal f As Form, ByVal index As Integer, ByVal popup As ContextMenuStrip)
-        Dim pics = CType(f.GetType().GetField("Picture1", BF).GetValue(f), PictureBox())
+        Dim pics = CType(GetF(f, "Picture1"), PictureBox())
         Invoke(f, "Picture1_MouseUp", pics(index), New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0))
         popup.Close()
     End Sub
-
-    ''' <summary>Runs <paramref name="own"/> on each modal form of the program that opens, and closes message boxes.</summary>
-    Private Class Answerer
-        Implements IDisposable
-        Public seen As New List(Of String)
-        Private t As New System.Windows.Forms.Timer With {.Interval = 150}
-        Public Sub New(ByVal own As Action(Of Form))
-            Dim skip As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form)())
-            AddHandler t.Tick, Sub()
-                                   For Each fm As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                       If skip.Contains(fm) OrElse Not fm.Visible Then Continue For
-                                       If fm.GetType().Name.Contains("MessageBox") Then
-                                           seen.Add(String.Join("|", fm.Controls.Cast(Of Control).Select(Function(c) c.Text)) & "|" & fm.Text)
-                                           fm.DialogResult = DialogResult.Yes
-                                           fm.Close()
-                                       ElseIf fm.Modal Then
-                                           seen.Add("form:" & fm.Text) : skip.Add(fm)
-                                           own(fm)
-                                       End If
-                                   Next
-                               End Sub
-            t.Start()
-        End Sub
-        Public Sub Dispose() Implements IDisposable.Dispose
-            t.Stop() : t.Dispose()
-        End Sub
-    End Class
 
     <Fact>
     Public Sub Part6_RoomPopup_InsertThenCutAndInsertMovesARoomWithItsLessons()
@@ -157,20 +106,16 @@ Public Class Part6_MastersTests
     ''' <summary>A details window as 詳細 opens it after setting gintRNO/gintLNO/gintTNO (its constructor shows the main window).</summary>
     Private Shared Function Details(Of T As Form)(Optional fix As Action(Of T) = Nothing) As T
         MESfrmRoomS = 1 : MESfrmLessonS = 1 : MESfrmTeachS = 1              ' the guide was shown already
-        For i = 0 To 63                                                    ' the piece marks Main loads after the check
-            If ClsO(i) Is Nothing Then ClsO(i) = CType(IdeaAI2026.My.Resources.ResourceManager.GetObject("New_Mark_" & i), Drawing.Bitmap)
-        Next
-        Dim f = Uninit(Of T)()
-        If fix IsNot Nothing Then fix(f)
-        f.MdiParent = mdi2020.Instance
-        f.Show()
-        Invoke(f, GetType(T).Name & "_Load", f, EventArgs.Empty)
-        Return f
+        LoadMarks()
+        Return NewChild(Of T)(Sub(f)
+                                  fix?.Invoke(f)
+                                  f.MdiParent = mdi2020.Instance
+                              End Sub)
     End Function
 
     Private Shared Function TeacherDetails(ByVal n As Integer) As frmTeachS
         gintTNO = n
-        Return Details(Of frmTeachS)(Sub(f) f.GetType().GetField("tNOKORI", BF).SetValue(f, New AIgogo.tblNOKORI(32) {}))
+        Return Details(Of frmTeachS)(Sub(f) SetF(f, "tNOKORI", New AIgogo.tblNOKORI(32) {}))
     End Function
 
     <Fact>
@@ -196,15 +141,12 @@ Public Class Part6_MastersTests
     ''' </summary>
     Private Shared Function BulkTeacherOption(ByVal choose As Action(Of frmTeachOPTSel), ByVal edit As Action(Of frmTeachOPTSet)) As List(Of String)
         AutoReportWithoutMain()
-        Dim sel = Uninit(Of frmTeachOPTSel)()                              ' its constructor shows the main window
-        GetType(frmTeachOPTSel).GetField("_instance", BF).SetValue(Nothing, sel)
-        sel.Show()
-        Invoke(sel, "frmTeachOPTSel_Load", sel, EventArgs.Empty)
+        Dim sel = NewChild(Of frmTeachOPTSel)(instance:=True)               ' its constructor shows the main window
         choose(sel)
-        Using a As New Answerer(Sub(fm)
-                                    edit(CType(fm, frmTeachOPTSet))
-                                    CType(fm, frmTeachOPTSet)._comSenPrn1_0.PerformClick()   ' 設定
-                                End Sub)
+        Using a As New Answerer(button:=DialogResult.Yes, own:=Sub(fm)
+                                                                   edit(CType(fm, frmTeachOPTSet))
+                                                                   CType(fm, frmTeachOPTSet)._comSenPrn1_0.PerformClick()   ' 設定
+                                                               End Sub)
             sel._comKekaNokori_0.PerformClick()                            ' ＯＫ
             Return a.seen
         End Using

@@ -12,40 +12,14 @@ Imports IdeaAI2026.Define
 <Collection("IdeaAI2026 UI")>
 Public Class Part7_LessonsTests
 
-    Private Const BF As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
-
     Private Shared Sub Make()
         TestTimetable.Make()
         gintDAME = 0 : gintItteFLG = 0
         gstrNEN(1) = "1年" : gstrNEN(2) = "2年"
         ItteModosi.gintItteFLG = 0 : ItteModosi.sItteCLEAR()             ' a fresh undo history (sItteCLEAR clears only while the flag is 0)
         ItteModosi.gintItteFLG = 1
-        For i = 0 To 63
-            If ClsO(i) Is Nothing Then ClsO(i) = If(CType(IdeaAI2026.My.Resources.ResourceManager.GetObject("New_Mark_" & i), System.Drawing.Bitmap), New System.Drawing.Bitmap(16, 16))
-        Next
+        LoadMarks()
     End Sub
-
-    Private Shared Function Invoke(ByVal o As Object, ByVal name As String, ParamArray args() As Object) As Object
-        Dim t As Type = o.GetType()
-        Do While t IsNot Nothing
-            Dim m As MethodInfo = t.GetMethod(name, BF Or BindingFlags.DeclaredOnly)
-            If m IsNot Nothing Then Return m.Invoke(o, args)
-            t = t.BaseType
-        Loop
-        Throw New MissingMethodException(name)
-    End Function
-
-    Private Shared Sub SetField(ByVal o As Object, ByVal name As String, ByVal v As Object)
-        o.GetType().GetField(name, BF).SetValue(o, v)
-    End Sub
-
-    ''' <summary>A form built as its constructor does, without the constructor's MdiParent and mdi2020.Instance.Show().</summary>
-    Private Shared Function Bare(Of T As Form)() As T
-        Dim o As T = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(T)), T)
-        GetType(Form).GetConstructor(Type.EmptyTypes).Invoke(o, Nothing)
-        GetType(T).GetMethod("InitializeComponent", BF).Invoke(o, Nothing)
-        Return o
-    End Function
 
     ''' <summary>
     ''' Drives the dialogs a code path opens (ShowDialog, MessageBox, InputBox): each tick hands every open
@@ -53,36 +27,32 @@ Public Class Part7_LessonsTests
     ''' Message boxes no step takes are answered with the given button.
     ''' </summary>
     Private Class Driver
-        Implements IDisposable
+        Inherits FormWatch
         Public ReadOnly Steps As New List(Of Func(Of Form, Boolean))
         Public Boxes As Integer
         Public Failure As Exception                                      ' the first exception a step threw (its dialog is then closed); Dispose throws it
-        Private ReadOnly t As New System.Windows.Forms.Timer With {.Interval = 150}
+        Private ReadOnly button As DialogResult
         Public Sub New(ByVal answer As DialogResult, ParamArray steps() As Func(Of Form, Boolean))
+            MyBase.New(150)
+            button = answer
             Me.Steps.AddRange(steps)
-            AddHandler t.Tick, Sub()
-                                   For Each fm As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                       If Not fm.Visible Then Continue For
-                                       Dim st As Func(Of Form, Boolean) = Nothing
-                                       Try
-                                           st = Me.Steps.FirstOrDefault(Function(x) x(fm))
-                                       Catch ex As Exception
-                                           If Failure Is Nothing Then Failure = ex
-                                           fm.Close()
-                                       End Try
-                                       If st IsNot Nothing Then Me.Steps.Remove(st) : Continue For
-                                       If fm.GetType().Name.Contains("MessageBox") Then
-                                           Boxes += 1
-                                           Dim b As Button = AllControls(fm).OfType(Of Button).FirstOrDefault(Function(x) x.DialogResult = answer OrElse x.Text = answer.ToString())
-                                           If b IsNot Nothing Then b.PerformClick() Else fm.Close()
-                                       End If
-                                   Next
-                               End Sub
-            t.Start()
         End Sub
-        Public Shared Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
-            Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(AllControls(x)))
-        End Function
+        Protected Overrides Sub Answer(ByVal fm As Form)
+            If Not fm.Visible Then Exit Sub
+            Dim st As Func(Of Form, Boolean) = Nothing
+            Try
+                st = Steps.FirstOrDefault(Function(x) x(fm))
+            Catch ex As Exception
+                If Failure Is Nothing Then Failure = ex
+                fm.Close()
+            End Try
+            If st IsNot Nothing Then Steps.Remove(st) : Exit Sub
+            If IsMessageBox(fm) Then
+                Boxes += 1
+                Dim b As Button = AllControls(fm).OfType(Of Button).FirstOrDefault(Function(x) x.DialogResult = button OrElse x.Text = button.ToString())
+                If b IsNot Nothing Then b.PerformClick() Else fm.Close()
+            End If
+        End Sub
         ''' <summary>A step answering an input box (a form with one text box and an OK button) with the text.</summary>
         Public Shared Function Input(ByVal text As String) As Func(Of Form, Boolean)
             Return Function(fm)
@@ -95,8 +65,8 @@ Public Class Part7_LessonsTests
                        Return True
                    End Function
         End Function
-        Public Sub Dispose() Implements IDisposable.Dispose
-            t.Stop()
+        Public Overrides Sub Dispose()
+            MyBase.Dispose()
             If Failure IsNot Nothing Then Throw New Exception("a dialog step failed", Failure)
         End Sub
     End Class
@@ -121,9 +91,7 @@ Public Class Part7_LessonsTests
     Public Sub Part7_RoomDetail_Command2_SwitchesToRepairModeAndStoresIt()
         Make()
         gintRNO = 2 : MESfrmRoomS = 1                                     ' 1: the guide (frmAutoReport) was shown already
-        Dim f As frmRoomS = Bare(Of frmRoomS)()
-        f.Show()
-        Invoke(f, "frmRoomS_Load", f, EventArgs.Empty)
+        Dim f As frmRoomS = NewChild(Of frmRoomS)()
         Room(2).iLock = 0
         f.Command2.PerformClick()                                         ' 手直しへ
         Assert.Equal(1, Room(2).iLock)
@@ -139,7 +107,7 @@ Public Class Part7_LessonsTests
         CloseClassWindows()
         Dim f As frmTenall2 = Bare(Of frmTenall2)()
         f._Option1_0.Checked = True                                      ' 先生の一覧: Pic2 shows a class
-        SetField(f, "Pic2ID", 2)
+        SetF(f, "Pic2ID", 2)
         Raise(f.Pic2, "OnDoubleClick", EventArgs.Empty)
         Assert.NotNull(OpenClassWindow("2"))
         CloseClassWindows()
@@ -221,8 +189,8 @@ Public Class Part7_LessonsTests
         Make()
         Dim f As frmJDHDel = frmJDHDel.Instance
         f.Show()
-        Dim xo As Single = CSng(f.GetType().GetField("XOsize", BF).GetValue(f))
-        Dim yo As Single = CSng(f.GetType().GetField("YOsize", BF).GetValue(f))
+        Dim xo As Single = CSng(GetF(f, "XOsize"))
+        Dim yo As Single = CSng(GetF(f, "YOsize"))
         Raise(f.Picture1, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, CInt(xo / 2), CInt(yo / 2), 0))   ' Mon 1
         f.Command4.PerformClick()
         Assert.Equal(2, JUGYO(1).numMAX)
@@ -295,11 +263,7 @@ Public Class Part7_LessonsTests
     ''' <summary>frmJyugyo as mdi2020's menu opens it (frmJyugyo.Instance), built without showing the main window.</summary>
     Private Shared Function LessonsGrid() As frmJyugyo
         MESfrmJyugyo = 1
-        Dim f As frmJyugyo = Bare(Of frmJyugyo)()
-        GetType(frmJyugyo).GetField("_instance", BindingFlags.Static Or BindingFlags.NonPublic).SetValue(Nothing, f)
-        f.Show()
-        Invoke(f, "frmJyugyo_Load", f, EventArgs.Empty)
-        Return f
+        Return NewChild(Of frmJyugyo)(instance:=True)
     End Function
 
     ''' <summary>Selects rows r1..r2 of the grid and right-clicks on r2 (the grid's CellMouseUp sets the popup's rows).</summary>
@@ -424,9 +388,7 @@ Public Class Part7_LessonsTests
     Public Sub Part7_ClassHoursTable_ShowsEachClassTotalAndItsLessonHours()
         Make()
         MESfrmClassJSA = 1
-        Dim f As frmClassJSA = Bare(Of frmClassJSA)()
-        f.Show()
-        Invoke(f, "frmClassJSA_Load", f, EventArgs.Empty)
+        Dim f As frmClassJSA = NewChild(Of frmClassJSA)()
         Assert.Equal("C1", CStr(f.grdJyu.Item(0, 1).Value))
         Assert.Equal("L4", CStr(f.grdJyu.Item(5, 0).Value))
         Assert.Equal("11", CStr(f.grdJyu.Item(1, 1).Value))               ' 3+3+2+3
@@ -440,13 +402,10 @@ Public Class Part7_LessonsTests
     Public Sub Part7_CheckWindows_OneTilePerClassRoomSubjectAndTeacher()
         Make()
         MESfrmClassJA = 1 : MESfrmRoomJA = 1 : MESfrmLessonJA = 1 : MESfrmTeachJA = 1
-        Dim c As frmClassJA = Bare(Of frmClassJA)() : c.Show() : Invoke(c, "frmClassJA_Load", c, EventArgs.Empty)
-        Dim r As frmRoomJA = Bare(Of frmRoomJA)() : r.Show() : Invoke(r, "frmRoomJA_Load", r, EventArgs.Empty)
-        Dim l As frmLessonJA = Bare(Of frmLessonJA)() : l.Show() : Invoke(l, "frmLessonJA_Load", l, EventArgs.Empty)
-        Dim t As frmTeachJA = Bare(Of frmTeachJA)() : t.Show() : Invoke(t, "frmTeachJA_Load", t, EventArgs.Empty)
+        Dim c = NewChild(Of frmClassJA)(), r = NewChild(Of frmRoomJA)(), l = NewChild(Of frmLessonJA)(), t = NewChild(Of frmTeachJA)()
         Invoke(l, "frmLessonJA_Shown", l, EventArgs.Empty)                 ' Shown: frmLessonJA lays its tiles out there
         For Each x In New Object() {c, r, l, t}
-            Dim pics() As PictureBox = CType(x.GetType().GetField("Picture1", BF).GetValue(x), PictureBox())
+            Dim pics() As PictureBox = CType(GetF(x, "Picture1"), PictureBox())
             Dim n As Integer = If(x Is c, gintClass, If(x Is r, gintRoom, If(x Is l, gintLesson, gintTeach)))
             Assert.Equal(n, pics.Length - 1)
             Assert.True(pics.Skip(1).All(Function(p) p.Visible AndAlso p.Image IsNot Nothing), x.GetType().Name)
@@ -462,6 +421,15 @@ Public Class Part7_LessonsTests
                    act(CType(fm, T))
                    Return True
                End Function
+    End Function
+
+    ''' <summary>A step answering frmSenCheck with only these rows checked (the dialog keeps the last checks).</summary>
+    Private Shared Function SenCheck(ParamArray rows() As Integer) As Func(Of Form, Boolean)
+        Return Pick(Of frmSenCheck)(Sub(d)
+                                        For Each cb In d.chkSenPrn3.Skip(1) : cb.CheckState = CheckState.Unchecked : Next
+                                        For Each r In rows : d.chkSenPrn3(r).CheckState = CheckState.Checked : Next
+                                        d._comSenPrn3_0.PerformClick()
+                                    End Sub)
     End Function
 
     <Fact>
@@ -494,11 +462,7 @@ Public Class Part7_LessonsTests
     <Fact>
     Public Sub Part7_ElectiveToNormal_EachRowBecomesALesson()
         Make()
-        Using New Driver(DialogResult.OK, Pick(Of frmSenCheck)(Sub(d)
-                                                                   For Each cb In d.chkSenPrn3.Skip(1) : cb.CheckState = CheckState.Unchecked : Next
-                                                                   d.chkSenPrn3(1).CheckState = CheckState.Checked
-                                                                   d._comSenPrn3_0.PerformClick()
-                                                               End Sub))
+        Using New Driver(DialogResult.OK, SenCheck(1))
             Invoke(mdi2020.Instance, "MenuJSJconvertStoJ_Click", Nothing, EventArgs.Empty)
         End Using
         Assert.Equal(0, gintSJyugyo)
@@ -527,11 +491,7 @@ Public Class Part7_LessonsTests
     Private Shared Function ElectivesWindow() As frmSJyugyo
         MESfrmSJyugyo = 1
         SaveSetting("ideaAI2026T", "SSIZE", "COLW00", "150")              ' Mono refuses the hidden default width 0
-        Dim f As frmSJyugyo = Bare(Of frmSJyugyo)()
-        GetType(frmSJyugyo).GetField("_instance", BindingFlags.Static Or BindingFlags.NonPublic).SetValue(Nothing, f)
-        f.Show()
-        Invoke(f, "frmSJyugyo_Load", f, EventArgs.Empty)
-        Return f
+        Return NewChild(Of frmSJyugyo)(instance:=True)
     End Function
 
     ''' <summary>A second elective S2 for class C1 (two rows), copied from S1 the way the loader leaves one.</summary>
@@ -545,23 +505,25 @@ Public Class Part7_LessonsTests
         MainAndSub.sJSSETALL(True)
     End Sub
 
+    ''' <summary>MenuJSJmergeSS with the electives window open: S2 (checked in frmSenCheck) into S1 (chosen in frmSSelect); returns the message boxes' count.</summary>
+    Private Shared Function MergeS2IntoS1() As Integer
+        ElectivesWindow()
+        Using d As New Driver(DialogResult.OK,
+                              Pick(Of frmSSelect)(Sub(x)
+                                                      x.ListPick.SetItemChecked(0, True)   ' into S1
+                                                      x.ButtonOK.PerformClick()
+                                                  End Sub),
+                              SenCheck(2))
+            Invoke(mdi2020.Instance, "MenuJSJmergeSS_Click", Nothing, EventArgs.Empty)
+            Return d.Boxes
+        End Using
+    End Function
+
     <Fact>
     Public Sub Part7_MergeElectives_TheCheckedOneJoinsTheChosenOne()
         Make()
         AddSecondElective()
-        ElectivesWindow()
-        Using New Driver(DialogResult.OK,
-                         Pick(Of frmSSelect)(Sub(d)
-                                                 d.ListPick.SetItemChecked(0, True)        ' into S1
-                                                 d.ButtonOK.PerformClick()
-                                             End Sub),
-                         Pick(Of frmSenCheck)(Sub(d)
-                                                  For Each cb In d.chkSenPrn3.Skip(1) : cb.CheckState = CheckState.Unchecked : Next
-                                                  d.chkSenPrn3(2).CheckState = CheckState.Checked   ' S2
-                                                  d._comSenPrn3_0.PerformClick()
-                                              End Sub))
-            Invoke(mdi2020.Instance, "MenuJSJmergeSS_Click", Nothing, EventArgs.Empty)
-        End Using
+        MergeS2IntoS1()
         Assert.Equal(1, gintSJyugyo)
         Assert.Equal(4, Sentaku(1).intCRLTMAX)
         Assert.Equal(1, Sentaku(1).CRLT(3).intC)
@@ -576,20 +538,7 @@ Public Class Part7_LessonsTests
         Make()
         AddSecondElective()
         Sentaku(2).intCRLTMAX = 49                                        ' 2 + 49 rows
-        ElectivesWindow()
-        Using d As New Driver(DialogResult.OK,
-                              Pick(Of frmSSelect)(Sub(x)
-                                                      x.ListPick.SetItemChecked(0, True)
-                                                      x.ButtonOK.PerformClick()
-                                                  End Sub),
-                              Pick(Of frmSenCheck)(Sub(x)
-                                                       For Each cb In x.chkSenPrn3.Skip(1) : cb.CheckState = CheckState.Unchecked : Next
-                                                       x.chkSenPrn3(2).CheckState = CheckState.Checked
-                                                       x._comSenPrn3_0.PerformClick()
-                                                   End Sub))
-            Invoke(mdi2020.Instance, "MenuJSJmergeSS_Click", Nothing, EventArgs.Empty)
-            Assert.Equal(1, d.Boxes)                                      ' 50行以内になるように
-        End Using
+        Assert.Equal(1, MergeS2IntoS1())                                  ' 50行以内になるように
         Assert.Equal(2, gintSJyugyo)
         Assert.Equal(2, Sentaku(1).intCRLTMAX)
     End Sub
@@ -702,10 +651,7 @@ Public Class Part7_LessonsTests
                                    d.chkSenPrn3(2).CheckState = CheckState.Checked   ' C1 L2 T2
                                    d._comSenPrn3_0.PerformClick()
                                End Sub),
-            Pick(Of frmSenCheck)(Sub(d)
-                                     For Each cb In d.chkSenPrn3.Skip(1) : cb.CheckState = CheckState.Unchecked : Next
-                                     d._comSenPrn3_0.PerformClick()                   ' no elective
-                                 End Sub)
+            SenCheck()                                                    ' no elective
         }
         Using New Driver(DialogResult.OK, steps.ToArray())
             Invoke(mdi2020.Instance, "MenuJSJclassInherit_Click", Nothing, EventArgs.Empty)

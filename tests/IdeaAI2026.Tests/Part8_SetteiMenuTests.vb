@@ -1,7 +1,6 @@
 Option Strict Off
 Option Explicit On
 
-Imports System.Reflection
 Imports IdeaAI2026.Define
 Imports IdeaAI2026.Define2
 
@@ -12,88 +11,6 @@ Imports IdeaAI2026.Define2
 ''' </summary>
 <Collection("IdeaAI2026 UI")>
 Public Class Part8_SetteiMenuTests
-
-    Private Const BF As BindingFlags = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.NonPublic Or BindingFlags.Public
-
-    Private Shared Function Invoke(ByVal o As Object, ByVal name As String, ParamArray args() As Object) As Object
-        Return o.GetType().GetMethod(name, BF).Invoke(o, args)
-    End Function
-
-    Private Shared Function GetF(ByVal o As Object, ByVal name As String) As Object
-        Return o.GetType().GetField(name, BF).GetValue(o)
-    End Function
-
-    Private Shared Sub SetF(ByVal o As Object, ByVal name As String, ByVal v As Object)
-        o.GetType().GetField(name, BF).SetValue(o, v)
-    End Sub
-
-    ''' <summary>The information window as its designer builds it, without the constructor that shows mdi2020.</summary>
-    Private Shared Sub AutoReportWithoutMain()
-        Dim fi = GetType(frmAutoReport).GetField("_instance", BF)
-        Dim cur = CType(fi.GetValue(Nothing), frmAutoReport)
-        If cur IsNot Nothing AndAlso Not cur.IsDisposed Then Exit Sub
-        Dim o = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(frmAutoReport)), frmAutoReport)
-        GetType(Form).GetConstructor(Type.EmptyTypes).Invoke(o, Nothing)
-        Invoke(o, "InitializeComponent")
-        Invoke(o, "frmAutoReport_Load", o, EventArgs.Empty)
-        fi.SetValue(Nothing, o)
-    End Sub
-
-    ''' <summary>A form built as its constructor does (InitializeComponent) but without MdiParent, then Load run as Show would.</summary>
-    Private Shared Function NewChild(Of T As Form)(Optional show As Boolean = True) As T
-        Dim o As T = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(T)), T)
-        GetType(Form).GetConstructor(Type.EmptyTypes).Invoke(o, Nothing)
-        Invoke(o, "InitializeComponent")
-        If show Then
-            o.Show()
-            Invoke(o, GetType(T).Name & "_Load", o, EventArgs.Empty)
-        End If
-        Return o
-    End Function
-
-    ''' <summary>
-    ''' Answers the dialogs a code path opens: message boxes get <paramref name="button"/> (recorded in seen),
-    ''' an input box gets <paramref name="answer"/> and OK.
-    ''' </summary>
-    Private Class Answerer
-        Implements IDisposable
-        Public seen As New List(Of String)
-        Private t As New System.Windows.Forms.Timer With {.Interval = 150}
-        Public Sub New(Optional answer As String = Nothing, Optional button As DialogResult = DialogResult.OK, Optional own As Action(Of Form) = Nothing)
-            Dim skip As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form)())
-            AddHandler t.Tick, Sub()
-                                   For Each fm As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                       If skip.Contains(fm) OrElse Not fm.Visible Then Continue For
-                                       If fm.GetType().Name.Contains("MessageBox") Then
-                                           seen.Add(String.Join("|", fm.Controls.Cast(Of Control).Select(Function(c) c.Text)) & "|" & fm.Text)
-                                           fm.DialogResult = button
-                                           fm.Close()
-                                       ElseIf fm.Modal AndAlso own IsNot Nothing AndAlso fm.GetType().Assembly Is GetType(mdi2020).Assembly Then
-                                           seen.Add("form:" & fm.Text) : skip.Add(fm)
-                                           own(fm)
-                                       ElseIf fm.GetType().Assembly IsNot GetType(mdi2020).Assembly Then
-                                           Dim tb = AllControls(fm).OfType(Of TextBox).FirstOrDefault()
-                                           If tb IsNot Nothing AndAlso answer IsNot Nothing Then tb.Text = answer
-                                           seen.Add("input:" & fm.Text)
-                                           fm.DialogResult = If(answer Is Nothing, DialogResult.Cancel, DialogResult.OK)
-                                           Dim ok = AllControls(fm).OfType(Of Button).FirstOrDefault(Function(b) b.DialogResult = DialogResult.OK OrElse b.Text.Contains("OK"))
-                                           If ok IsNot Nothing AndAlso answer IsNot Nothing Then ok.PerformClick() Else fm.Close()
-                                       End If
-                                   Next
-                               End Sub
-            t.Start()
-        End Sub
-        Public Sub Dispose() Implements IDisposable.Dispose
-            t.Stop() : t.Dispose()
-        End Sub
-    End Class
-
-    Private Shared Iterator Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
-        For Each x As Control In c.Controls
-            Yield x
-            For Each y In AllControls(x) : Yield y : Next
-        Next
-    End Function
 
     ''' <summary>What a right click on the control does to its popup (Mono's Show(control, point) leaves SourceControl unset).</summary>
     Private Shared Sub RightClick(ByVal menu As ContextMenuStrip, ByVal c As Control)
@@ -277,9 +194,7 @@ Public Class Part8_SetteiMenuTests
     End Sub
 
     Private Shared Function OpenTsuika() As frmTsuika
-        Dim f = NewChild(Of frmTsuika)(show:=False)                        ' its constructor shows the main window
-        f.Show()
-        Invoke(f, "frmTsuika_Load", f, EventArgs.Empty)
+        Dim f = NewChild(Of frmTsuika)()                                   ' its constructor shows the main window
         f.frmTsuika_Shown(f, EventArgs.Empty)                              ' answers the guide message
         Return f
     End Function
@@ -314,7 +229,7 @@ Public Class Part8_SetteiMenuTests
         TestTimetable.Make()
         Using a As New Answerer()
             Dim f = OpenTsuika()
-            GetType(frmTsuika).GetField("_instance", BF).SetValue(Nothing, f)
+            SetInstance(f)
             Dim m = mdi2020.Instance
             f.setTabs.SelectedIndex = 2 : Application.DoEvents()
             Dim g = f.DGVLesson
@@ -354,8 +269,7 @@ Public Class Part8_SetteiMenuTests
         TestTimetable.Make()
         AutoReportWithoutMain()
         SaveSetting("ideaAI2026T", "SSIZE", "COLW00", "150")              ' (Mono refuses the default hidden width 0; .NET raises it to the minimum)
-        Dim sj = NewChild(Of frmSJyugyo)()                                 ' the electives window, built without showing the main window
-        GetType(frmSJyugyo).GetField("_instance", BF).SetValue(Nothing, sj)
+        Dim sj = NewChild(Of frmSJyugyo)(instance:=True)                   ' the electives window, built without showing the main window
         Using a As New Answerer(own:=Sub(fm)
                                          Dim n = CType(fm, frmSName)
                                          n.txtName(0).Text = "職員会議"
@@ -419,8 +333,7 @@ Public Class Part8_SetteiMenuTests
 
     Private Shared Function ClassList() As frmClassA
         AutoReportWithoutMain()
-        Dim f = NewChild(Of frmClassA)(show:=False)                        ' its constructor shows the main window
-        GetType(frmClassA).GetField("_instance", BF).SetValue(Nothing, f)
+        Dim f = NewChild(Of frmClassA)(show:=False, instance:=True)        ' its constructor shows the main window
         f.Show()
         Invoke(f, "frmClassA_Shown", f, EventArgs.Empty)
         Return f
@@ -477,9 +390,7 @@ Public Class Part8_SetteiMenuTests
         AutoReportWithoutMain()
         JUGYO(2).intDnum(1) = 2 : JUGYO(2).intHnum(1) = 6                  ' a piece in period 6
         sinkiMODE = 1                                                      ' menuJName: 基本設定の変更
-        Dim f = NewChild(Of frmsinki)(show:=False)
-        SetF(f, "pstrDay", New String(14) {}) : SetF(f, "pstrHour", New String(16) {}) : SetF(f, "pintKihon", New tbl1416(True))
-        f.Show() : Invoke(f, "frmsinki_Load", f, EventArgs.Empty)
+        Dim f = NewSinki()
         Assert.Equal("基本設定の変更", f.Text)
         Assert.Equal("6", f._Text2_1.Text)
         f._Text2_1.Text = "5"
@@ -513,12 +424,9 @@ Public Class Part8_SetteiMenuTests
     Public Sub Part8_ExamTimetable_BasicSettingsInExamModeEmptyTheLessonsAndKeepTheSource()
         TestTimetable.Make()
         AutoReportWithoutMain()
-        Dim tv = NewChild(Of frmTestV)(show:=False)                        ' the exam window shows the main window when it loads
-        GetType(frmTestV).GetField("_instance", BF).SetValue(Nothing, tv)
+        Dim tv = NewChild(Of frmTestV)(show:=False, instance:=True)        ' the exam window shows the main window when it loads
         sinkiMODE = 2                                                      ' what menuKantanT sets before opening frmsinki
-        Dim f = NewChild(Of frmsinki)(show:=False)
-        SetF(f, "pstrDay", New String(14) {}) : SetF(f, "pstrHour", New String(16) {}) : SetF(f, "pintKihon", New tbl1416(True))
-        f.Show() : Invoke(f, "frmsinki_Load", f, EventArgs.Empty)
+        Dim f = NewSinki()
         Assert.Equal("試験時間割の基本設定", f.Text)
         SetF(f, "modeFLG", 0)
         Invoke(f, "frmsinki_FormClosing", f, New FormClosingEventArgs(CloseReason.UserClosing, False))

@@ -18,35 +18,15 @@ Public Class Part9_OptionsAdjustHelpTests
     ''' <summary>The small timetable, created by the AI as the creation menu does.</summary>
     Private Shared Sub Created()
         TestTimetable.Make()
-        For i = 0 To 63 'Main が用意する駒の印
-            If ClsO(i) Is Nothing Then ClsO(i) = If(CType(IdeaAI2026.My.Resources.ResourceManager.GetObject("New_Mark_" & i), System.Drawing.Bitmap), New System.Drawing.Bitmap(16, 16))
-        Next
-        gintSEIGEN = 60 : gintLIMIT = 60 : gintSIKO = 3 : GintOptLearnStand = 3
-        gintShiteFLG = 0 : gintDAME = 0
+        LoadMarks()
+        gintDAME = 0
         gintMASK = fstriNMExpand("0") : gintTeachMASK = 0 : gintClassMASK = 0 : gintLessonMASK = 0
         ItteModosi.gintItteFLG = 1 : ItteModosi.TesuCNT = 0 : ItteModosi.ItteCount = 0
         ItteModosi.sItteCLEAR()
-        TENAOSI.TenaTBLMake()
-        AI2020.fChkSRT(False)
-        AI2020.fTuduki2020(0, True)
+        TestTimetable.Create()
         gintDAME = 0
         MainAndSub.sJSSETALL(True)
     End Sub
-
-    Private Shared Function Placed() As Integer
-        Dim n As Integer
-        For k As Integer = 1 To gintJyugyo
-            For j As Integer = 1 To JUGYO(k).numMAX
-                If JUGYO(k).intDnum(j) > 0 Then n += 1
-            Next
-        Next
-        For s As Integer = 1 To gintSJyugyo
-            For j As Integer = 1 To Sentaku(s).numMAX
-                If Sentaku(s).intDnum(j) > 0 Then n += 1
-            Next
-        Next
-        Return n
-    End Function
 
     Private Shared Function Snapshot() As String
         Dim sb As New System.Text.StringBuilder
@@ -66,63 +46,19 @@ Public Class Part9_OptionsAdjustHelpTests
     ''' <summary>Runs action; every modal window it opens is answered (OK / first button) and its text recorded.</summary>
     Private Shared Function Dialogs(action As Action, Optional answer As Action(Of Form) = Nothing) As String
         Dim seen As New System.Text.StringBuilder
-        Dim tm As New System.Windows.Forms.Timer With {.Interval = 300}
-        AddHandler tm.Tick, Sub()
-                                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                    If Not f.Modal Then Continue For
-                                    Dim fi = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
-                                    seen.Append(f.Text & ":" & If(fi Is Nothing, "", CStr(fi.GetValue(f))) & ";")
-                                    Try
-                                        If answer IsNot Nothing AndAlso fi Is Nothing Then answer(f) Else f.Close()
-                                    Catch ex As Exception
-                                        seen.Append("!" & ex.Message & ";") : f.Close()
-                                    End Try
-                                Next
-                            End Sub
-        tm.Start()
-        Try
+        Using New FormWatch(300, Sub(f)
+                                     If Not f.Modal Then Exit Sub
+                                     Dim fi = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+                                     seen.Append(f.Text & ":" & If(fi Is Nothing, "", CStr(fi.GetValue(f))) & ";")
+                                     Try
+                                         If answer IsNot Nothing AndAlso fi Is Nothing Then answer(f) Else f.Close()
+                                     Catch ex As Exception
+                                         seen.Append("!" & ex.Message & ";") : f.Close()
+                                     End Try
+                                 End Sub)
             action()
-        Finally
-            tm.Stop() : tm.Dispose()
-        End Try
+        End Using
         Return seen.ToString()
-    End Function
-
-    Private Shared Sub Invoke(o As Object, name As String, ParamArray args() As Object)
-        o.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(o, args)
-    End Sub
-
-    ''' <summary>
-    ''' The information window (frmAutoReport) as its constructor builds it but without showing mdi2020,
-    ''' so code that sets its title runs behind the licence check.
-    ''' </summary>
-    Private Shared Sub InfoWindowBuilt()
-        ChildBuilt(GetType(frmAutoReport), "frmAutoReport_Load")
-    End Sub
-
-    Private Shared Sub ChildBuilt(t As Type, Optional load As String = Nothing)
-        Dim fi = t.GetField("_instance", BindingFlags.Static Or BindingFlags.NonPublic)
-        Dim cur = CType(fi.GetValue(Nothing), Form)
-        If cur IsNot Nothing AndAlso Not cur.IsDisposed Then Exit Sub
-        Dim o = Runtime.Serialization.FormatterServices.GetUninitializedObject(t)
-        GetType(Form).GetConstructor(Type.EmptyTypes).Invoke(o, Nothing)
-        t.GetMethod("InitializeComponent", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(o, Nothing)
-        If load IsNot Nothing Then Invoke(o, load, o, EventArgs.Empty)
-        fi.SetValue(Nothing, o)
-    End Sub
-
-    Private Shared Function GetF(o As Object, name As String) As Object
-        Return o.GetType().GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(o)
-    End Function
-
-    ''' <summary>A form as its constructor and Show build it, but top-level (its constructor shows mdi2020).</summary>
-    Private Shared Function NewForm(Of T As Form)() As T
-        Dim o As T = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(T)), T)
-        GetType(Form).GetConstructor(Type.EmptyTypes).Invoke(o, Nothing)
-        GetType(T).GetMethod("InitializeComponent", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(o, Nothing)
-        o.Show()
-        Invoke(o, GetType(T).Name & "_Load", o, EventArgs.Empty)
-        Return o
     End Function
 
     ' ---------------------------------------------------------------- issue 8: options
@@ -134,15 +70,13 @@ Public Class Part9_OptionsAdjustHelpTests
     <Fact>
     Public Sub Options_ChangeUnderAProfileIsReadBackAtTheNextStart()
         TestTimetable.Make()
-        Dim keep = {"OPTMAX", "DoNotShowREDYELLOW"}.ToDictionary(Function(k) k, Function(k) GetSetting("ideaAI2026T", "OPTION1", k, Nothing))
-        Dim keepBase = {"OPTMAX", "DoNotShowREDYELLOW"}.ToDictionary(Function(k) k, Function(k) GetSetting("ideaAI2026T", "OPTION", k, Nothing))
-        Dim keepReg = GetSetting("ideaAI2026T", "USER", "gstrOptReg", Nothing)
+        Dim keep = {New KeptSettings("OPTION1", "OPTMAX", "DoNotShowREDYELLOW"), New KeptSettings("OPTION", "OPTMAX", "DoNotShowREDYELLOW"), New KeptSettings("USER", "gstrOptReg")}
         Try
             SaveSetting("ideaAI2026T", "USER", "gstrOptReg", "1")
             gstrOptReg = "1" : gintOPTMAX = -5 : GInt_DoNotShowRedYellow = 0
-            InfoWindowBuilt()
+            AutoReportWithoutMain()
             Dim f As frmOption = Nothing
-            Dialogs(Sub() f = NewForm(Of frmOption)())
+            Dialogs(Sub() f = NewChild(Of frmOption)())
             f.CheckJIKAN.CheckState = CheckState.Checked
             f.CheckSINT_NoRedYellowChofuku.CheckState = CheckState.Checked
             Assert.Equal(5, gintOPTMAX)
@@ -153,13 +87,7 @@ Public Class Part9_OptionsAdjustHelpTests
             Assert.Equal("5", GetSetting("ideaAI2026T", "OPTION" & gstrOptReg, "OPTMAX", ""))
             Assert.Equal("1", GetSetting("ideaAI2026T", "OPTION" & gstrOptReg, "DoNotShowREDYELLOW", "0"))
         Finally
-            For Each kv In keep
-                If kv.Value Is Nothing Then DeleteSetting("ideaAI2026T", "OPTION1", kv.Key) Else SaveSetting("ideaAI2026T", "OPTION1", kv.Key, kv.Value)
-            Next
-            For Each kv In keepBase
-                If kv.Value Is Nothing Then DeleteSetting("ideaAI2026T", "OPTION", kv.Key) Else SaveSetting("ideaAI2026T", "OPTION", kv.Key, kv.Value)
-            Next
-            If keepReg Is Nothing Then DeleteSetting("ideaAI2026T", "USER", "gstrOptReg") Else SaveSetting("ideaAI2026T", "USER", "gstrOptReg", keepReg)
+            For Each k In keep : k.PutBack() : Next
             gstrOptReg = "0"
         End Try
     End Sub
@@ -168,7 +96,7 @@ Public Class Part9_OptionsAdjustHelpTests
     <Fact>
     Public Sub OptionsDblC_CheckIsStoredUnderTheKeyStartReads()
         Dim key = "DBLC_SENT1_2"
-        Dim keep = GetSetting("ideaAI2026T", "OPTVIEW", key, Nothing)
+        Dim keep As New KeptSettings("OPTVIEW", key)
         Try
             Dim f As New FrmOptionDblC()
             f.Show()
@@ -181,7 +109,7 @@ Public Class Part9_OptionsAdjustHelpTests
             Next
             f.Close()
         Finally
-            If keep Is Nothing Then DeleteSetting("ideaAI2026T", "OPTVIEW", key) Else SaveSetting("ideaAI2026T", "OPTVIEW", key, keep)
+            keep.PutBack()
         End Try
     End Sub
 
@@ -200,7 +128,7 @@ Public Class Part9_OptionsAdjustHelpTests
     End Sub
 
     Private Shared Sub UndoSteps(m As mdi2020)
-        Dim keep = GetSetting("ideaAI2026T", "USER", "ITTE", Nothing)
+        Dim keep As New KeptSettings("USER", "ITTE")
         Try
             Dim before = Snapshot()
             m.menuHAZUSHIT_Click(Nothing, EventArgs.Empty)   '単駒はずし（1手）
@@ -241,7 +169,7 @@ Public Class Part9_OptionsAdjustHelpTests
             m.menuItteModosi_Click(Nothing, EventArgs.Empty)
             Assert.Equal(released, Snapshot())
         Finally
-            If keep Is Nothing Then DeleteSetting("ideaAI2026T", "USER", "ITTE") Else SaveSetting("ideaAI2026T", "USER", "ITTE", keep)
+            keep.PutBack()
             ItteModosi.gintItteFLG = 1
         End Try
     End Sub
@@ -279,13 +207,13 @@ Public Class Part9_OptionsAdjustHelpTests
         Dim msg = Dialogs(Sub() m.menuHAZUSHIT_Click(Nothing, EventArgs.Empty))
         Assert.Contains("単駒の授業のみ駒はずししました", msg)
         Assert.Equal(1, CInt(JUGYO(1).intDnum(1)))                  '確定駒は残る
-        Assert.Equal(1 + 2, Placed())                               '確定1 + 選択授業2
+        Assert.Equal(1 + 2, PlacedCount())                               '確定1 + 選択授業2
         Created()
         msg = Dialogs(Sub() m.menuHAZUSHIZ_Click(Nothing, EventArgs.Empty))
         Assert.Contains("確定授業は駒はずしできませんでした", msg)
-        Assert.Equal(1, Placed())
+        Assert.Equal(1, PlacedCount())
         Created()
-        Dim onDay2 As Integer = 0, total As Integer = Placed()
+        Dim onDay2 As Integer = 0, total As Integer = PlacedCount()
         For k As Integer = 1 To gintJyugyo
             For j As Integer = 1 To JUGYO(k).numMAX
                 If JUGYO(k).intDnum(j) = 2 Then onDay2 += 1
@@ -302,7 +230,7 @@ Public Class Part9_OptionsAdjustHelpTests
                     j.Command4.PerformClick()
                 End Sub)
         Assert.True(m.Enabled)
-        Assert.Equal(total - onDay2, Placed())
+        Assert.Equal(total - onDay2, PlacedCount())
         For k As Integer = 1 To gintJyugyo
             For j As Integer = 1 To JUGYO(k).numMAX
                 Assert.NotEqual(2, CInt(JUGYO(k).intDnum(j)))
@@ -324,25 +252,14 @@ Public Class Part9_OptionsAdjustHelpTests
         Assert.Equal(40, CInt(Sentaku(1).intNKJH(1).intHOPT))
         Dialogs(Sub() m.menuSHITEIs4_Click(Nothing, EventArgs.Empty), pick)
         Assert.Equal(30, CInt(Sentaku(1).intNKJH(1).intHOPT))
-        Dim before = Placed()
+        Dim before = PlacedCount()
         Dialogs(Sub() m.menuSHITEIs5_Click(Nothing, EventArgs.Empty), pick)
         Assert.Equal(0, CInt(Sentaku(1).intDnum(1)))
         Assert.Equal(0, CInt(Sentaku(1).intDnum(2)))
-        Assert.Equal(before - 2, Placed())
+        Assert.Equal(before - 2, PlacedCount())
         '指定授業（先生→科目→クラス→教室の順に選ぶ）：科目 L4 だけを確定、解除、駒はずし
         Dim onlyL4 As Action(Of Form) = Sub(f)
-                                            If TypeOf f Is frmAIT Then
-                                                DirectCast(f, frmAIT)._comSenPrn1_2.PerformClick() '全選択
-                                                DirectCast(f, frmAIT)._comSenPrn1_0.PerformClick() '次へ
-                                                Exit Sub
-                                            End If
-                                            Dim c = DirectCast(f, frmAISelBase)
-                                            If TypeOf f Is frmAIL Then
-                                                c.comClear.PerformClick() : c.lstSel.SetItemChecked(3, True)
-                                            Else
-                                                c.comAll.PerformClick()
-                                            End If
-                                            c.comNext.PerformClick()
+                                            If Not ChooseL4(f) Then Throw New InvalidCastException(f.Text)
                                         End Sub
         Dim l4 = Function() Enumerable.Range(1, gintJyugyo).Where(Function(k) JUGYO(k).CRLT(0).intL = 4).ToList()
         Dim dbg = Dialogs(Sub() m.menuSHITEI3_Click(Nothing, EventArgs.Empty), onlyL4)
@@ -356,10 +273,10 @@ Public Class Part9_OptionsAdjustHelpTests
         dbg = Dialogs(Sub() m.menuSHITEI4_Click(Nothing, EventArgs.Empty), onlyL4)
         Assert.DoesNotContain("!", dbg)
         Assert.True(10 = JUGYO(l4()(0)).intNKJH(1).intHOPT, "L4 not released: " & Snapshot())
-        before = Placed()
+        before = PlacedCount()
         Dialogs(Sub() m.menuSHITEI5_Click(Nothing, EventArgs.Empty), onlyL4)
         Assert.True(l4().All(Function(k) Enumerable.Range(1, JUGYO(k).numMAX).All(Function(j) JUGYO(k).intDnum(j) = 0)))
-        Assert.Equal(before - 9, Placed())
+        Assert.Equal(before - 9, PlacedCount())
     End Sub
 
     ' ---------------------------------------------------------------- issue 9: the AI list popups
@@ -398,7 +315,7 @@ Public Class Part9_OptionsAdjustHelpTests
     <Fact>
     Public Sub Proposal_SelectNextPreviousStoreRecallAdopt()
         Created()
-        ChildBuilt(GetType(frmTeianV)) : InfoWindowBuilt()
+        InstanceBuilt(GetType(frmTeianV)) : AutoReportWithoutMain()
         Dim k As Integer = 2
         Dim before = Snapshot()
         TENAOSI.TeachTeNaMode = 1 : TENAOSI.TenaSJ = 1 : TENAOSI.tenaNUM = k : TENAOSI.tenaJnum = 1
@@ -409,16 +326,7 @@ Public Class Part9_OptionsAdjustHelpTests
         Dim msg = Dialogs(Sub() f.Show(Nothing))
         Assert.Equal("", msg)
         Assert.True(TENAOSI.TeNAMAX > 0, "no proposal")
-        Dim tgt As TENAOSI.tblTEIAN = Nothing
-        For i As Integer = 1 To TENAOSI.TeNAMAX
-            Dim t = TENAOSI.TeNA(i)
-            If t.intLeveL = 1 AndAlso t.intDDD > 0 AndAlso TENAOSI.TenaARI.iNM(t.intDDD, t.intDHH) = 0 Then tgt = t : Exit For
-        Next
-        Assert.True(tgt.intDDD > 0, "no slot to click")
-        Dim pxx = CSng(GetF(f, "pXX")), pyy = CSng(GetF(f, "pYY"))
-        Dim at = New MouseEventArgs(MouseButtons.Left, 1, CInt(pxx * (tgt.intDDD - 0.5)), CInt(pyy * (tgt.intDHH - 0.5)), 0)
-        Invoke(f, "Picture1_MouseDown", f.Picture1, at)
-        Invoke(f, "Picture1_MouseUp", f.Picture1, at)
+        Dim tgt = ClickFreeProposal(f, "no slot to click")
         Assert.Equal(CInt(tgt.intDDD), CInt(GetF(f, "selDD")))
         Assert.Equal(CInt(tgt.intDHH), CInt(GetF(f, "selHH")))
         Dim max = CInt(GetF(f, "selMAX"))
@@ -457,7 +365,7 @@ Public Class Part9_OptionsAdjustHelpTests
     <Fact>
     Public Sub Proposal_PlacementForAnUnplacedPiece()
         Created()
-        ChildBuilt(GetType(frmTeianV)) : InfoWindowBuilt()
+        InstanceBuilt(GetType(frmTeianV)) : AutoReportWithoutMain()
         Dim m = mdi2020.Instance
         Dim k As Integer = 3
         Point(1, k, 1)
@@ -468,19 +376,25 @@ Public Class Part9_OptionsAdjustHelpTests
         Assert.Equal("", Dialogs(Sub() m.pop2Koma_Click(Nothing, EventArgs.Empty)))
         Dim f = frmTEIAN.Instance
         Assert.True(f.Visible)
+        Dim tgt = ClickFreeProposal(f, "no proposal")
+        Assert.Equal("", Dialogs(Sub() f.Command2.PerformClick()))
+        Assert.Equal(CInt(tgt.intDDD), CInt(JUGYO(k).intDnum(1)))
+        Assert.Equal(CInt(tgt.intDHH), CInt(JUGYO(k).intHnum(1)))
+    End Sub
+
+    ''' <summary>Clicks frmTEIAN's first level-1 proposal on a free slot and returns it.</summary>
+    Private Shared Function ClickFreeProposal(f As frmTEIAN, none As String) As TENAOSI.tblTEIAN
         Dim tgt As TENAOSI.tblTEIAN = Nothing
         For i As Integer = 1 To TENAOSI.TeNAMAX
             Dim t = TENAOSI.TeNA(i)
             If t.intLeveL = 1 AndAlso t.intDDD > 0 AndAlso TENAOSI.TenaARI.iNM(t.intDDD, t.intDHH) = 0 Then tgt = t : Exit For
         Next
-        Assert.True(tgt.intDDD > 0, "no proposal")
+        Assert.True(tgt.intDDD > 0, none)
         Dim at = New MouseEventArgs(MouseButtons.Left, 1, CInt(CSng(GetF(f, "pXX")) * (tgt.intDDD - 0.5)), CInt(CSng(GetF(f, "pYY")) * (tgt.intDHH - 0.5)), 0)
         Invoke(f, "Picture1_MouseDown", f.Picture1, at)
         Invoke(f, "Picture1_MouseUp", f.Picture1, at)
-        Assert.Equal("", Dialogs(Sub() f.Command2.PerformClick()))
-        Assert.Equal(CInt(tgt.intDDD), CInt(JUGYO(k).intDnum(1)))
-        Assert.Equal(CInt(tgt.intDHH), CInt(JUGYO(k).intHnum(1)))
-    End Sub
+        Return tgt
+    End Function
 
     Private Shared Sub Point(sj As Integer, k As Integer, j As Integer)
         Dim t = If(sj = 1, JUGYO(k), Sentaku(k))
@@ -500,11 +414,11 @@ Public Class Part9_OptionsAdjustHelpTests
     Public Sub ListPopup_DeleteAndAddPieces()
         Created()
         Dim m = mdi2020.Instance
-        Dim k As Integer = 4, n As Integer = JUGYO(k).numMAX, total As Integer = Placed()
+        Dim k As Integer = 4, n As Integer = JUGYO(k).numMAX, total As Integer = PlacedCount()
         Point(1, k, n)
         Invoke(m, "Pop1komaDel_Click", Nothing, EventArgs.Empty)
         Assert.Equal(n - 1, CInt(JUGYO(k).numMAX))
-        Assert.Equal(total - 1, Placed())
+        Assert.Equal(total - 1, PlacedCount())
         Assert.Equal(New String("○"c, n - 1), New String(JUGYO(k).CRLT(0).jFlg).Substring(0, n).Replace("　", "").Trim())
         Point(1, k, 1)
         Invoke(m, "Pop1komaAdd_Click", Nothing, EventArgs.Empty)
@@ -545,7 +459,7 @@ Public Class Part9_OptionsAdjustHelpTests
                    End Sub
         Dim msg = Dialogs(Sub() cell(1, 1, True),
                           Sub(d)
-                              Dim cb = GetControls(d).OfType(Of CheckBox).First(Function(c) c.Text = "C2")
+                              Dim cb = AllControls(d).OfType(Of CheckBox).First(Function(c) c.Text = "C2")
                               cb.CheckState = CheckState.Checked
                               DirectCast(d, FrmShiteiCRLT).ButtonApply.PerformClick()
                           End Sub)
@@ -557,9 +471,9 @@ Public Class Part9_OptionsAdjustHelpTests
         '一覧表示（列5が開く窓）：その行の情報を描く
         TENAOSI.TenatblV_Kanren = CType(TENAOSI.TenatblV_Shitei(1).Clone(), TENAOSI.TenaTBL())
         TENAOSI.TenatblVCnt = 1
-        InfoWindowBuilt()
+        AutoReportWithoutMain()
         Dim v As frmTenav3 = Nothing
-        msg = Dialogs(Sub() v = NewForm(Of frmTenav3)())
+        msg = Dialogs(Sub() v = NewChild(Of frmTenav3)())
         Assert.Equal("", msg)
         v.IndexOfShitei = 1
         Assert.Equal("", Dialogs(Sub() v.frmTenav3_Paint(v)))
@@ -568,10 +482,6 @@ Public Class Part9_OptionsAdjustHelpTests
         Assert.DoesNotContain("C2", CStr(f.DGVShitei.Item(1, 1).Value))
         v.Close() : f.Close()
     End Sub
-
-    Private Shared Function GetControls(c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(GetControls(x)))
-    End Function
 
     ' ---------------------------------------------------------------- issue 11: help
 

@@ -107,4 +107,36 @@ Friend Module TestTimetable
         MainAndSub.sJSSETNOKORI()
     End Sub
 
+    ''' <summary>作成（続き）：駒入れの本体 fTuduki2020 を、時間の制限を付けて実行する</summary>
+    Public Sub Create()
+        gintSEIGEN = 60 : gintLIMIT = 60 : gintSIKO = 3 : GintOptLearnStand = 3
+        gintShiteFLG = 0
+        TENAOSI.TenaTBLMake()
+        AI2020.fChkSRT(False)
+        AI2020.fTuduki2020(0, True)
+    End Sub
+
+    ''' <summary>The pieces placed on a day after <paramref name="afterDay"/> (all placed pieces by default).</summary>
+    Public Function PlacedCount(Optional afterDay As Integer = 0) As Integer
+        Dim n As Integer
+        For k As Integer = 1 To gintJyugyo
+            For j As Integer = 1 To JUGYO(k).numMAX
+                If JUGYO(k).intDnum(j) > afterDay Then n += 1
+            Next
+        Next
+        For s As Integer = 1 To gintSJyugyo
+            For j As Integer = 1 To Sentaku(s).numMAX
+                If Sentaku(s).intDnum(j) > afterDay Then n += 1
+            Next
+        Next
+        Return n
+    End Function
+
+    ''' <summary>The piece mark pictures Main loads after the licence check.</summary>
+    Public Sub LoadMarks()
+        For i = 0 To 63
+            If ClsO(i) Is Nothing Then ClsO(i) = If(CType(IdeaAI2026.My.Resources.ResourceManager.GetObject("New_Mark_" & i), System.Drawing.Bitmap), New System.Drawing.Bitmap(16, 16))
+        Next
+    End Sub
+
 End Module
