@@ -151,18 +151,8 @@ Module basCommonN
         Next i
         If ClassCLTR Is Nothing Then ReDim ClassCLTR(600)
         ClassCLTR(0).strOPT = fstrAstrMake("")
-        Dim intNumFreeObi As Short = 0
-        For i = 1 To 96
-            gintNumobi(i) = 0
-            If Mid(ClassCLTR(0).strOPT, i, 1) = "1" Then
-                intNumFreeObi = intNumFreeObi + 1       '空いている 帯の数
-                gintobiNum(i) = intNumFreeObi
-                gintNumobi(intNumFreeObi) = i
-            Else
-                gintobiNum(i) = 0
-            End If
-        Next i
-        obiMAX = intNumFreeObi
+        ' 帯の表はテキスト形式の読込と同じ手続き（fileout.subObiSET）で作る
+        fileout.subObiSET()
         ' 授業時刻の表を新しい曜日数・時限数に合わせる（年間ファイルの読込と同じ）
         InitDateTimeKihon()
         Return 1

@@ -457,6 +457,28 @@ PathERR:
         subStarChg()
         FileClose(intWk)
 
+        subObiSET()
+        GC.Collect()
+        Exit Sub
+ReadERR:
+        Err.Clear()    ' エラー情報をクリア
+        frmMsg.Hide()
+        MsgBox("データファイルが読み込めません．時間割データ以外のファイルを指定したか、ファイルの内容が壊れています", MsgBoxStyle.Critical, "時間割ファイル読み込みエラー")
+        ' Resume leaves the handler so the cleanup runs. The emptied gstrDESTPATH tells callers
+        ' the load failed.
+        Resume L1
+L1:
+        gstrDESTPATH = ""
+        FileClose(intWk)
+    End Sub
+
+    ''' <summary>
+    ''' Builds the free-slot (帯) tables gintobiNum, gintNumobi and obiMAX from room 0's strOPT.
+    ''' </summary>
+    Public Sub subObiSET()
+        Dim i As Short
+        Dim intNumFreeObi As Short
+
         intNumFreeObi = 0
 
         ' The 96 slots are 12 days × 8 periods. gintobiNum maps a slot to its rank among the slots
@@ -475,18 +497,6 @@ PathERR:
         Next i
 
         obiMAX = intNumFreeObi
-        GC.Collect()
-        Exit Sub
-ReadERR:
-        Err.Clear()    ' エラー情報をクリア
-        frmMsg.Hide()
-        MsgBox("データファイルが読み込めません．時間割データ以外のファイルを指定したか、ファイルの内容が壊れています", MsgBoxStyle.Critical, "時間割ファイル読み込みエラー")
-        ' Resume leaves the handler so the cleanup runs. The emptied gstrDESTPATH tells callers
-        ' the load failed.
-        Resume L1
-L1:
-        gstrDESTPATH = ""
-        FileClose(intWk)
     End Sub
 
     Function gfstrChangeChr(ByRef strINString As String, ByRef strSrc As String, ByRef strDest As String) As String

@@ -1760,10 +1760,8 @@ Partial Friend Class frmCalChilSet2
         Dim ri, ci, clIdx, j As Integer
         Dim strV As String
         For Each cel As DataGridViewCell In Grid1.SelectedCells
+            clIdx = PastedClass(cel) : If clIdx = 0 Then Continue For
             ri = cel.RowIndex : ci = cel.ColumnIndex
-            If ri < 1 OrElse ci < 1 OrElse ci > gintHMAX Then Continue For
-            clIdx = CInt(Int((ri + 1) / 2))
-            If clIdx > ClassCount Then Continue For
             strV = Trim(CStr(If(cel.Value, "")))
             If ri Mod 2 = 1 Then
                 basFileN.WorkNnTBL(workNenIndex).CL(clIdx).Lnum(ci) = 0
@@ -1790,10 +1788,8 @@ Partial Friend Class frmCalChilSet2
         Dim ri, ci, clIdx As Integer
         Dim dt As DateTime
         For Each cel As DataGridViewCell In DGV_Times.SelectedCells
+            clIdx = PastedClass(cel) : If clIdx = 0 Then Continue For
             ri = cel.RowIndex : ci = cel.ColumnIndex
-            If ri < 1 OrElse ci < 1 OrElse ci > gintHMAX Then Continue For
-            clIdx = CInt(Int((ri + 1) / 2))
-            If clIdx > ClassCount Then Continue For
             If Not DateTime.TryParse(Trim(CStr(If(cel.Value, ""))), dt) Then dt = Date.MinValue
             If ri Mod 2 = 1 Then
                 basFileN.WorkNnTBL(workNenIndex).CL(clIdx).DateJigenFromTo(ci).DateFrom = dt
@@ -1805,5 +1801,16 @@ Partial Friend Class frmCalChilSet2
         If SFin Then UpdateFlg = 1
         AllDELflg = 0
     End Sub
+
+    ''' <summary>
+    ''' 貼り付けたセルのクラス（行 1・2 がクラス 1、3・4 がクラス 2 …）。見出しの行と列、時限数や
+    ''' クラス数の外は 0。
+    ''' </summary>
+    Private Function PastedClass(ByVal cel As DataGridViewCell) As Integer
+        If cel.RowIndex < 1 OrElse cel.ColumnIndex < 1 OrElse cel.ColumnIndex > gintHMAX Then Return 0
+        Dim clIdx As Integer = CInt(Int((cel.RowIndex + 1) / 2))
+        If clIdx > ClassCount Then Return 0
+        Return clIdx
+    End Function
 
 End Class

@@ -16,8 +16,18 @@ Public Class frmJSBase
     Friend WithEvents Command1 As New Button
     ''' <summary>2 教室、3 科目、4 先生。</summary>
     Protected Kind As Integer
+    Private ReadOnly _caption As String
+    Private ReadOnly _count As Func(Of Integer)
+    Private ReadOnly _name As Func(Of Integer, String)
+    Private ReadOnly _startNo As Func(Of Integer)
 
-    Public Sub New()
+    ''' <summary>
+    ''' kind は 2 教室・3 科目・4 先生、formName はウインドウの名前、caption は題名。count は件数、name は番号 n の名前、
+    ''' startNo は開いたときに見せる番号。
+    ''' </summary>
+    Public Sub New(ByVal kind As Integer, ByVal formName As String, ByVal caption As String, ByVal count As Func(Of Integer), ByVal name As Func(Of Integer, String), ByVal startNo As Func(Of Integer))
+        Me.Kind = kind : Me.Name = formName
+        _caption = caption : _count = count : _name = name : _startNo = startNo
         MdiParent = mdi2020.Instance
         Me.ClientSize = New Size(520, 360)
         lblNo.SetBounds(6, 8, 40, 22) : lblNo.Visible = False
@@ -37,17 +47,8 @@ Public Class frmJSBase
         Me.Controls.AddRange(New Control() {lblNo, Command5, Command4, Command1, grdJyu})
     End Sub
 
-    Protected Overridable Function Count() As Integer
-        Return 0
-    End Function
-    Protected Overridable Function EntityName(ByVal n As Integer) As String
-        Return ""
-    End Function
-    Protected Overridable Function StartNo() As Integer
-        Return 1
-    End Function
-    Protected Overridable Function Caption() As String
-        Return ""
+    Private Function Count() As Integer
+        Return _count()
     End Function
 
     Private Function Has(ByVal t As Define2.tblCRLT, ByVal n As Integer) As Boolean
@@ -76,7 +77,7 @@ Public Class frmJSBase
         Dim n As Integer = CInt(Val(lblNo.Text))
         grdJyu.Rows.Clear()
         If n < 1 OrElse n > Count() Then Exit Sub
-        Me.Text = Caption() & "（" & EntityName(n) & "）"
+        Me.Text = _caption & "（" & Trim(_name(n)) & "）"
         For j As Integer = 1 To gintJyugyo
             If Has(JUGYO(j).CRLT(0), n) Then AddRow(JUGYO(j).CRLT(0), JUGYO(j).numMAX, "")
         Next
@@ -90,21 +91,21 @@ Public Class frmJSBase
     End Sub
 
     Private Sub frmJSBase_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        lblNo.Text = CStr(StartNo())
+        lblNo.Text = CStr(_startNo())
         JSPaint()
     End Sub
 
-    Private Sub Command4_Click(sender As Object, e As EventArgs) Handles Command4.Click
-        Dim n As Integer = CInt(Val(lblNo.Text))
+    ''' <summary>n 番（最後の次は最初、最初の前は最後）を見せる。</summary>
+    Private Sub ShowNo(ByVal n As Integer)
         If Count() <= 0 Then Exit Sub
-        lblNo.Text = CStr(If(n >= Count(), 1, n + 1))
+        lblNo.Text = CStr(If(n > Count(), 1, If(n < 1, Count(), n)))
         JSPaint()
     End Sub
+    Private Sub Command4_Click(sender As Object, e As EventArgs) Handles Command4.Click
+        ShowNo(CInt(Val(lblNo.Text)) + 1)
+    End Sub
     Private Sub Command5_Click(sender As Object, e As EventArgs) Handles Command5.Click
-        Dim n As Integer = CInt(Val(lblNo.Text))
-        If Count() <= 0 Then Exit Sub
-        lblNo.Text = CStr(If(n <= 1, Count(), n - 1))
-        JSPaint()
+        ShowNo(CInt(Val(lblNo.Text)) - 1)
     End Sub
     Private Sub Command1_Click(sender As Object, e As EventArgs) Handles Command1.Click
         Me.Close()
@@ -119,25 +120,13 @@ End Class
 Public Class frmRoomJS
     Inherits frmJSBase
     Public Sub New()
-        MyBase.New() : Kind = 2 : Me.Name = "frmRoomJS"
+        MyBase.New(2, "frmRoomJS", "教室の授業一覧", Function() gintRoom, Function(n) Room(n).strName, Function() gintRNO)
     End Sub
     Public ReadOnly Property lblRoom As Label
         Get
             Return lblNo
         End Get
     End Property
-    Protected Overrides Function Count() As Integer
-        Return gintRoom
-    End Function
-    Protected Overrides Function EntityName(n As Integer) As String
-        Return Trim(Room(n).strName)
-    End Function
-    Protected Overrides Function StartNo() As Integer
-        Return gintRNO
-    End Function
-    Protected Overrides Function Caption() As String
-        Return "教室の授業一覧"
-    End Function
     Public Sub frmRoomJS_Paint(ByVal eventSender As Object)
         JSPaint()
     End Sub
@@ -146,25 +135,13 @@ End Class
 Public Class frmLessonJS
     Inherits frmJSBase
     Public Sub New()
-        MyBase.New() : Kind = 3 : Me.Name = "frmLessonJS"
+        MyBase.New(3, "frmLessonJS", "科目の授業一覧", Function() gintLesson, Function(n) Lesson(n).strName, Function() gintLNO)
     End Sub
     Public ReadOnly Property lblLesson As Label
         Get
             Return lblNo
         End Get
     End Property
-    Protected Overrides Function Count() As Integer
-        Return gintLesson
-    End Function
-    Protected Overrides Function EntityName(n As Integer) As String
-        Return Trim(Lesson(n).strName)
-    End Function
-    Protected Overrides Function StartNo() As Integer
-        Return gintLNO
-    End Function
-    Protected Overrides Function Caption() As String
-        Return "科目の授業一覧"
-    End Function
     Public Sub frmLessonJS_Paint(ByVal eventSender As Object)
         JSPaint()
     End Sub
@@ -173,25 +150,13 @@ End Class
 Public Class frmTeachJS
     Inherits frmJSBase
     Public Sub New()
-        MyBase.New() : Kind = 4 : Me.Name = "frmTeachJS"
+        MyBase.New(4, "frmTeachJS", "先生の授業一覧", Function() gintTeach, Function(n) Teach(n).strName, Function() gintTNO)
     End Sub
     Public ReadOnly Property lblTeach As Label
         Get
             Return lblNo
         End Get
     End Property
-    Protected Overrides Function Count() As Integer
-        Return gintTeach
-    End Function
-    Protected Overrides Function EntityName(n As Integer) As String
-        Return Trim(Teach(n).strName)
-    End Function
-    Protected Overrides Function StartNo() As Integer
-        Return gintTNO
-    End Function
-    Protected Overrides Function Caption() As String
-        Return "先生の授業一覧"
-    End Function
     Public Sub frmTeachJS_Paint(ByVal eventSender As Object)
         JSPaint()
     End Sub

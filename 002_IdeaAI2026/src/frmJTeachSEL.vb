@@ -60,8 +60,8 @@ Public Class frmJTeachSEL
         NumTani.Value = Math.Max(1, Math.Min(32, If(gintJTANI > 0, gintJTANI, 3)))
     End Sub
 
-    ''' <summary>チェックした順を覚える。</summary>
-    Private Shared Sub TrackOrder(ByVal order As List(Of Integer), ByVal e As ItemCheckEventArgs)
+    ''' <summary>チェックした順を覚える（一覧の行 k は番号 k + 1）。</summary>
+    Friend Shared Sub TrackOrder(ByVal order As List(Of Integer), ByVal e As ItemCheckEventArgs)
         If e.NewValue = CheckState.Checked Then
             If Not order.Contains(e.Index + 1) Then order.Add(e.Index + 1)
         Else
@@ -90,20 +90,25 @@ Public Class frmJTeachSEL
         Return t
     End Function
 
+    ''' <summary>選んだ科目 lessons を順番の表に入れ、その時数を tani にする。クラスの表は次の段で選ぶので空にする。</summary>
+    Friend Shared Sub SetLessonsTani(ByVal lessons As List(Of Integer), ByVal tani As Integer)
+        prin.WKintPrnOptLesson = ToTable(lessons, gintLesson)
+        ReDim prin.WKintPrnOptClass(gintClass + 1)
+        ReDim Preserve gintKTANI(gintLesson + 1)
+        gintJTANI = tani
+        For Each l As Integer In lessons
+            gintKTANI(l) = gintJTANI
+        Next
+    End Sub
+
     Private Sub ButtonNext_Click(sender As Object, e As EventArgs) Handles ButtonNext.Click
         If OrderT.Count = 0 OrElse OrderL.Count = 0 Then
             MessageBox.Show(Me, "先生と科目をそれぞれ一つ以上選んでください", "授業の追加登録", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Exit Sub
         End If
         prin.WKintPrnOptTeach = ToTable(OrderT, gintTeach)
-        prin.WKintPrnOptLesson = ToTable(OrderL, gintLesson)
         prin.WKintPrnOptRoom = ToTable(OrderR, gintRoom)
-        ReDim prin.WKintPrnOptClass(gintClass + 1)
-        ReDim Preserve gintKTANI(gintLesson + 1)
-        gintJTANI = CInt(NumTani.Value)
-        For Each l As Integer In OrderL
-            gintKTANI(l) = gintJTANI
-        Next
+        SetLessonsTani(OrderL, CInt(NumTani.Value))
         Me.Hide()
         frmJClassSEL.Instance.ShowDialog(mdi2020.Instance)
         Me.DialogResult = DialogResult.OK
@@ -189,18 +194,7 @@ Public Class frmJTLessonSEL
     Protected Overrides Function Commit() As Boolean
         Dim p = PickedNos()
         If p.Count = 0 Then Return True
-        Dim t(gintLesson + 1) As prin.tprnTBL
-        t(0).iNum = p.Count
-        For k As Integer = 0 To p.Count - 1
-            t(k + 1).iNum = p(k) : t(k + 1).iJUN = k + 1 : t(k + 1).FLG = 1
-        Next
-        prin.WKintPrnOptLesson = t
-        ReDim prin.WKintPrnOptClass(gintClass + 1)
-        ReDim Preserve gintKTANI(gintLesson + 1)
-        gintJTANI = CInt(NumTani.Value)
-        For Each l As Integer In p
-            gintKTANI(l) = gintJTANI
-        Next
+        frmJTeachSEL.SetLessonsTani(p, CInt(NumTani.Value))
         Me.Hide()
         frmJTClassSEL.Instance.ShowDialog(mdi2020.Instance)
         Return True
@@ -232,12 +226,7 @@ Public Class frmTTeachSEL
         FillList(gintTeach, Function(i) Trim(Teach(i).strName), Function(i) False)
     End Sub
     Private Sub ListPick_Order(sender As Object, e As ItemCheckEventArgs) Handles ListPick.ItemCheck
-        Dim t As Integer = ItemNo(e.Index)
-        If e.NewValue = CheckState.Checked Then
-            If Not order.Contains(t) Then order.Add(t)
-        Else
-            order.Remove(t)
-        End If
+        frmJTeachSEL.TrackOrder(order, e)
     End Sub
     Protected Overrides Function Commit() As Boolean
         If order.Count = 0 Then

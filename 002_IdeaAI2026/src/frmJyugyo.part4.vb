@@ -15,6 +15,12 @@ Partial Public Class frmJyugyo
         Return -1
     End Function
 
+    ''' <summary>名前 v の番号をコンボ c で選び、その Leave の処理 leave で授業に入れる（一致する名前がなければ何もしない）。</summary>
+    Private Sub PickByName(ByVal v As Object, ByVal n As Integer, ByVal getName As Func(Of Integer, String), ByVal c As ComboBox, ByVal leave As EventHandler)
+        Dim k As Integer = NameToNo(v, n, getName)
+        If k >= 0 AndAlso k < c.Items.Count Then c.SelectedIndex = k : leave(c, New EventArgs())
+    End Sub
+
     ''' <summary>
     ''' 表のセル一つの値を、そのセルを手で入れたときと同じ処理（各入力欄の Leave）で授業に入れる。
     ''' 列 1 授業ID（名前）、2 先生、3 科目、4 クラス、5 教室、6 単位数。
@@ -22,23 +28,14 @@ Partial Public Class frmJyugyo
     Private Sub ApplyCell(ByVal col As Integer, ByVal row As Integer, ByVal v As Object)
         If row < 1 OrElse row > gintJyugyo Then Exit Sub
         JNO = row
-        Dim k As Integer
         Select Case col
             Case 1
                 TextName.Text = Trim(CStr(If(v, "")))
                 TextName_Leave(TextName, New EventArgs())
-            Case 2
-                k = NameToNo(v, gintTeach, Function(i) Teach(i).strName)
-                If k >= 0 AndAlso k < comboT.Items.Count Then comboT.SelectedIndex = k : comboT_Leave(comboT, New EventArgs())
-            Case 3
-                k = NameToNo(v, gintLesson, Function(i) Lesson(i).strName)
-                If k >= 0 AndAlso k < comboL.Items.Count Then comboL.SelectedIndex = k : ComboL_Leave(comboL, New EventArgs())
-            Case 4
-                k = NameToNo(v, gintClass, Function(i) Class_Renamed(i).strName)
-                If k >= 0 AndAlso k < comboC.Items.Count Then comboC.SelectedIndex = k : comboC_Leave(comboC, New EventArgs())
-            Case 5
-                k = NameToNo(v, gintRoom, Function(i) Room(i).strName)
-                If k >= 0 AndAlso k < comboR.Items.Count Then comboR.SelectedIndex = k : comboR_Leave(comboR, New EventArgs())
+            Case 2 : PickByName(v, gintTeach, Function(i) Teach(i).strName, comboT, AddressOf comboT_Leave)
+            Case 3 : PickByName(v, gintLesson, Function(i) Lesson(i).strName, comboL, AddressOf ComboL_Leave)
+            Case 4 : PickByName(v, gintClass, Function(i) Class_Renamed(i).strName, comboC, AddressOf comboC_Leave)
+            Case 5 : PickByName(v, gintRoom, Function(i) Room(i).strName, comboR, AddressOf comboR_Leave)
             Case 6
                 Dim s As String = Trim(CStr(If(v, "")))
                 If s <> "" Then

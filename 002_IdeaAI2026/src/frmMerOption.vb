@@ -6,7 +6,7 @@ Option Explicit On
 ''' MainAndSub が起動時に読む "OPTION" の値として保存する。
 ''' </summary>
 Public Class frmMerOption
-    Inherits System.Windows.Forms.Form
+    Inherits frmOptionDialogBase
 
     Friend WithEvents chkMC As New System.Windows.Forms.CheckBox()
     Friend WithEvents chkMR As New System.Windows.Forms.CheckBox()
@@ -17,8 +17,6 @@ Public Class frmMerOption
     Friend WithEvents chkMdbl As New System.Windows.Forms.CheckBox()
     Friend WithEvents optDblNokori As New System.Windows.Forms.RadioButton()
     Friend WithEvents optDblUwagaki As New System.Windows.Forms.RadioButton()
-    Friend WithEvents comOK As New System.Windows.Forms.Button()
-    Friend WithEvents comCancel As New System.Windows.Forms.Button()
 
     Public Sub New()
         SuspendLayout()
@@ -38,19 +36,8 @@ Public Class frmMerOption
         Next
         optDblNokori.SetBounds(36, y, 436, 24) : y += 28
         optDblUwagaki.SetBounds(36, y, 436, 24) : y += 36
-        comOK.Text = "OK"
-        comCancel.Text = "ｷｬﾝｾﾙ"
-        comOK.SetBounds(270, y, 96, 30)
-        comCancel.SetBounds(376, y, 96, 30)
-        ClientSize = New System.Drawing.Size(484, y + 42)
-        Controls.AddRange(New System.Windows.Forms.Control() {chkMC, chkMR, chkML, chkMT, chkMAdd, chkMSAdd, chkMdbl, optDblNokori, optDblUwagaki, comOK, comCancel})
-        AcceptButton = comOK
-        CancelButton = comCancel
-        FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
-        MaximizeBox = False
-        MinimizeBox = False
-        StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
-        Text = "結合処理のオプション"
+        Controls.AddRange(New System.Windows.Forms.Control() {chkMC, chkMR, chkML, chkMT, chkMAdd, chkMSAdd, chkMdbl, optDblNokori, optDblUwagaki})
+        FinishLayout("結合処理のオプション", 484, y)
         ResumeLayout(False)
     End Sub
 
@@ -79,7 +66,7 @@ Public Class frmMerOption
     ''' <summary>
     ''' 設定を ketugou に入れて保存する（MainAndSub が読むキーと同じ "OPTION" の OPTM*）
     ''' </summary>
-    Friend Sub sSaveOption()
+    Friend Overrides Sub sSaveOption()
         gintOPTMC = CShort(If(chkMC.Checked, 1, 0))
         gintOPTMR = CShort(If(chkMR.Checked, 1, 0))
         gintOPTML = CShort(If(chkML.Checked, 1, 0))
@@ -96,14 +83,5 @@ Public Class frmMerOption
         SaveSetting("ideaAI2026T", "OPTION", "OPTMSAdd", CStr(gintOPTMSAdd))
         SaveSetting("ideaAI2026T", "OPTION", "OPTMdbl", CStr(gintOPTMdbl))
         SaveSetting("ideaAI2026T", "OPTION", "OPTDbl", CStr(gintOPTDbl))
-    End Sub
-
-    Private Sub comOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles comOK.Click
-        sSaveOption()
-        Close()
-    End Sub
-
-    Private Sub comCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles comCancel.Click
-        Close()
     End Sub
 End Class

@@ -7,11 +7,7 @@ Option Explicit On
 ''' [OK] で元の組み合わせに書き戻す（一手戻しは呼び出し側が記録済み）。
 ''' </summary>
 Public Class frmOTeachSEL
-    Inherits System.Windows.Forms.Form
-
-    Friend cmb(3) As ComboBox
-    Friend WithEvents ButtonOK As New Button
-    Friend WithEvents ButtonCancel As New Button
+    Inherits frmCRLTComboBase
 
     Private Shared _instance As frmOTeachSEL
     Public Shared ReadOnly Property Instance As frmOTeachSEL
@@ -22,25 +18,7 @@ Public Class frmOTeachSEL
     End Property
 
     Public Sub New()
-        Me.Text = "授業の編集"
-        Me.FormBorderStyle = FormBorderStyle.FixedDialog
-        Me.MaximizeBox = False : Me.MinimizeBox = False
-        Me.StartPosition = FormStartPosition.CenterParent
-        Me.ShowInTaskbar = False
-        Me.ClientSize = New Size(330, 190)
-        Dim caps() As String = {"クラス", "教室", "科目", "先生"}
-        For i As Integer = 0 To 3
-            Dim lb As New Label With {.Text = caps(i)}
-            lb.SetBounds(10, 14 + i * 32, 60, 22)
-            cmb(i) = New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList}
-            cmb(i).SetBounds(75, 10 + i * 32, 240, 24)
-            Me.Controls.Add(lb) : Me.Controls.Add(cmb(i))
-        Next
-        ButtonOK.SetBounds(110, 152, 100, 28) : ButtonOK.Text = "OK"
-        ButtonCancel.SetBounds(215, 152, 100, 28) : ButtonCancel.Text = "キャンセル"
-        ButtonCancel.DialogResult = DialogResult.Cancel
-        Me.AcceptButton = ButtonOK : Me.CancelButton = ButtonCancel
-        Me.Controls.AddRange(New Control() {ButtonOK, ButtonCancel})
+        MyBase.New("授業の編集")
     End Sub
 
     ''' <summary>添字 0 は「なし」、1 からは番号。</summary>
@@ -81,32 +59,10 @@ End Class
 ''' sJchange（授業）または sSchange（選択授業の TeDDS.JNO の行）で書き換え、駒を置き直す。
 ''' </summary>
 Public Class frmKMKakikae
-    Inherits System.Windows.Forms.Form
-
-    Friend cmb(3) As ComboBox
-    Friend WithEvents ButtonOK As New Button
-    Friend WithEvents ButtonCancel As New Button
+    Inherits frmCRLTComboBase
 
     Public Sub New()
-        Me.Text = "駒の書き換え"
-        Me.FormBorderStyle = FormBorderStyle.FixedDialog
-        Me.MaximizeBox = False : Me.MinimizeBox = False
-        Me.StartPosition = FormStartPosition.CenterParent
-        Me.ShowInTaskbar = False
-        Me.ClientSize = New Size(330, 190)
-        Dim caps() As String = {"クラス", "教室", "科目", "先生"}
-        For i As Integer = 0 To 3
-            Dim lb As New Label With {.Text = caps(i)}
-            lb.SetBounds(10, 14 + i * 32, 60, 22)
-            cmb(i) = New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList}
-            cmb(i).SetBounds(75, 10 + i * 32, 240, 24)
-            Me.Controls.Add(lb) : Me.Controls.Add(cmb(i))
-        Next
-        ButtonOK.SetBounds(110, 152, 100, 28) : ButtonOK.Text = "OK"
-        ButtonCancel.SetBounds(215, 152, 100, 28) : ButtonCancel.Text = "キャンセル"
-        ButtonCancel.DialogResult = DialogResult.Cancel
-        Me.AcceptButton = ButtonOK : Me.CancelButton = ButtonCancel
-        Me.Controls.AddRange(New Control() {ButtonOK, ButtonCancel})
+        MyBase.New("駒の書き換え")
     End Sub
 
     Private Shared Sub FillCombo(ByVal c As ComboBox, ByVal n As Integer, ByVal getName As Func(Of Integer, String), ByVal sel As Integer)
@@ -148,5 +104,36 @@ Public Class frmKMKakikae
         End If
         Me.DialogResult = DialogResult.OK
         Me.Close()
+    End Sub
+End Class
+
+''' <summary>クラス・教室・科目・先生の四つのコンボ cmb(0..3) と [OK]・[キャンセル] を並べたダイアログの共通部分。</summary>
+Public Class frmCRLTComboBase
+    Inherits System.Windows.Forms.Form
+
+    Friend cmb(3) As ComboBox
+    Friend WithEvents ButtonOK As New Button
+    Friend WithEvents ButtonCancel As New Button
+
+    Public Sub New(ByVal title As String)
+        Me.Text = title
+        Me.FormBorderStyle = FormBorderStyle.FixedDialog
+        Me.MaximizeBox = False : Me.MinimizeBox = False
+        Me.StartPosition = FormStartPosition.CenterParent
+        Me.ShowInTaskbar = False
+        Me.ClientSize = New Size(330, 190)
+        Dim caps() As String = {"クラス", "教室", "科目", "先生"}
+        For i As Integer = 0 To 3
+            Dim lb As New Label With {.Text = caps(i)}
+            lb.SetBounds(10, 14 + i * 32, 60, 22)
+            cmb(i) = New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList}
+            cmb(i).SetBounds(75, 10 + i * 32, 240, 24)
+            Me.Controls.Add(lb) : Me.Controls.Add(cmb(i))
+        Next
+        ButtonOK.SetBounds(110, 152, 100, 28) : ButtonOK.Text = "OK"
+        ButtonCancel.SetBounds(215, 152, 100, 28) : ButtonCancel.Text = "キャンセル"
+        ButtonCancel.DialogResult = DialogResult.Cancel
+        Me.AcceptButton = ButtonOK : Me.CancelButton = ButtonCancel
+        Me.Controls.AddRange(New Control() {ButtonOK, ButtonCancel})
     End Sub
 End Class

@@ -7,7 +7,7 @@ Option Explicit On
 ''' "OBI" の値として保存する。frmObisasikae（帯スライドの実行）がこれを使う。
 ''' </summary>
 Public Class frmObiOption
-    Inherits System.Windows.Forms.Form
+    Inherits frmOptionDialogBase
 
     Friend WithEvents numStart As New System.Windows.Forms.NumericUpDown()
     Friend WithEvents numDay As New System.Windows.Forms.NumericUpDown()
@@ -17,8 +17,6 @@ Public Class frmObiOption
     Friend txtFL(6) As System.Windows.Forms.TextBox
     Friend numGD(6) As System.Windows.Forms.NumericUpDown
     Friend txtGL(6) As System.Windows.Forms.TextBox
-    Friend WithEvents comOK As New System.Windows.Forms.Button()
-    Friend WithEvents comCancel As New System.Windows.Forms.Button()
 
     Private Function NewLabel(ByVal s As String, ByVal x As Integer, ByVal y As Integer, ByVal w As Integer) As System.Windows.Forms.Label
         Dim l As New System.Windows.Forms.Label()
@@ -69,20 +67,7 @@ Public Class frmObiOption
             Controls.Add(txtGL(i))
         Next
         y += 40
-        comOK.Text = "OK"
-        comCancel.Text = "ｷｬﾝｾﾙ"
-        comOK.SetBounds(236, y, 96, 30)
-        comCancel.SetBounds(342, y, 96, 30)
-        Controls.Add(comOK)
-        Controls.Add(comCancel)
-        ClientSize = New System.Drawing.Size(450, y + 42)
-        AcceptButton = comOK
-        CancelButton = comCancel
-        FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
-        MaximizeBox = False
-        MinimizeBox = False
-        StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
-        Text = "帯スライドの設定"
+        FinishLayout("帯スライドの設定", 450, y)
         ResumeLayout(False)
     End Sub
 
@@ -106,7 +91,7 @@ Public Class frmObiOption
     ''' <summary>
     ''' 設定を ketugou に入れて保存する（MainAndSub が読む "OBI" のキー）
     ''' </summary>
-    Friend Sub sSaveOption()
+    Friend Overrides Sub sSaveOption()
         gintObiStart = CShort(numStart.Value)
         gintObiDay = CShort(numDay.Value)
         gintObiHour = CShort(numHour.Value)
@@ -125,14 +110,5 @@ Public Class frmObiOption
             SaveSetting("ideaAI2026T", "OBI", "GD" & i, CStr(gintObiGD(i)))
             SaveSetting("ideaAI2026T", "OBI", "GJ" & i, gstrObiGL(i))
         Next
-    End Sub
-
-    Private Sub comOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles comOK.Click
-        sSaveOption()
-        Close()
-    End Sub
-
-    Private Sub comCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles comCancel.Click
-        Close()
     End Sub
 End Class

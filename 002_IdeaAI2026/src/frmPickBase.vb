@@ -100,9 +100,38 @@ Public Class frmPickBase
     End Sub
 End Class
 
+''' <summary>
+''' AI の再作成で対象にするもの（optMASK = 1）を選ぶ一覧の共通部分。noun は「先生」などの呼び名、count は件数、
+''' name は番号 i の名前、mask・setMask は番号 i の optMASK を読む・書く。
+''' </summary>
+Public Class frmMaskPickBase
+    Inherits frmPickBase
+    Private ReadOnly _count As Func(Of Integer)
+    Private ReadOnly _name As Func(Of Integer, String)
+    Private ReadOnly _mask As Func(Of Integer, Integer)
+    Private ReadOnly _setMask As Action(Of Integer, Integer)
+    Public Sub New(ByVal noun As String, ByVal count As Func(Of Integer), ByVal name As Func(Of Integer, String), ByVal mask As Func(Of Integer, Integer), ByVal setMask As Action(Of Integer, Integer))
+        MyBase.New(True)
+        _count = count : _name = name : _mask = mask : _setMask = setMask
+        Me.Text = "対象の" & noun & "の指定"
+        LabelDescription.Text = "作成の対象にする" & noun & "にチェックをつけてください"
+    End Sub
+    Private Sub Me_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        FillList(_count(), Function(i) Trim(_name(i)), Function(i) _mask(i) = 1)
+    End Sub
+    Protected Overrides Function Commit() As Boolean
+        Dim p = PickedNos()
+        For i As Integer = 1 To _count()
+            _setMask(i, If(p.Contains(i), 1, 0))
+        Next
+        gintUpdateFlg = 1
+        Return True
+    End Function
+End Class
+
 ''' <summary>AI の再作成で対象にする先生（optMASK = 1）を選ぶ。</summary>
 Public Class frmMASKTeachSEL
-    Inherits frmPickBase
+    Inherits frmMaskPickBase
     Private Shared _instance As frmMASKTeachSEL
     Public Shared ReadOnly Property Instance As frmMASKTeachSEL
         Get
@@ -111,26 +140,13 @@ Public Class frmMASKTeachSEL
         End Get
     End Property
     Public Sub New()
-        MyBase.New(True)
-        Me.Text = "対象の先生の指定"
-        LabelDescription.Text = "作成の対象にする先生にチェックをつけてください"
+        MyBase.New("先生", Function() gintTeach, Function(i) Teach(i).strName, Function(i) Teach(i).optMASK, Sub(i, v) Teach(i).optMASK = v)
     End Sub
-    Private Sub Me_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        FillList(gintTeach, Function(i) Trim(Teach(i).strName), Function(i) Teach(i).optMASK = 1)
-    End Sub
-    Protected Overrides Function Commit() As Boolean
-        Dim p = PickedNos()
-        For i As Integer = 1 To gintTeach
-            Teach(i).optMASK = If(p.Contains(i), 1, 0)
-        Next
-        gintUpdateFlg = 1
-        Return True
-    End Function
 End Class
 
 ''' <summary>AI の再作成で対象にするクラス（optMASK = 1）を選ぶ。</summary>
 Public Class frmMASKClassSEL
-    Inherits frmPickBase
+    Inherits frmMaskPickBase
     Private Shared _instance As frmMASKClassSEL
     Public Shared ReadOnly Property Instance As frmMASKClassSEL
         Get
@@ -139,26 +155,13 @@ Public Class frmMASKClassSEL
         End Get
     End Property
     Public Sub New()
-        MyBase.New(True)
-        Me.Text = "対象のクラスの指定"
-        LabelDescription.Text = "作成の対象にするクラスにチェックをつけてください"
+        MyBase.New("クラス", Function() gintClass, Function(i) Class_Renamed(i).strName, Function(i) Class_Renamed(i).optMASK, Sub(i, v) Class_Renamed(i).optMASK = v)
     End Sub
-    Private Sub Me_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        FillList(gintClass, Function(i) Trim(Class_Renamed(i).strName), Function(i) Class_Renamed(i).optMASK = 1)
-    End Sub
-    Protected Overrides Function Commit() As Boolean
-        Dim p = PickedNos()
-        For i As Integer = 1 To gintClass
-            Class_Renamed(i).optMASK = If(p.Contains(i), 1, 0)
-        Next
-        gintUpdateFlg = 1
-        Return True
-    End Function
 End Class
 
 ''' <summary>AI の再作成で対象にする科目（optMASK = 1）を選ぶ。</summary>
 Public Class frmMASKLessonSEL
-    Inherits frmPickBase
+    Inherits frmMaskPickBase
     Private Shared _instance As frmMASKLessonSEL
     Public Shared ReadOnly Property Instance As frmMASKLessonSEL
         Get
@@ -167,21 +170,8 @@ Public Class frmMASKLessonSEL
         End Get
     End Property
     Public Sub New()
-        MyBase.New(True)
-        Me.Text = "対象の科目の指定"
-        LabelDescription.Text = "作成の対象にする科目にチェックをつけてください"
+        MyBase.New("科目", Function() gintLesson, Function(i) Lesson(i).strName, Function(i) Lesson(i).optMASK, Sub(i, v) Lesson(i).optMASK = v)
     End Sub
-    Private Sub Me_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        FillList(gintLesson, Function(i) Trim(Lesson(i).strName), Function(i) Lesson(i).optMASK = 1)
-    End Sub
-    Protected Overrides Function Commit() As Boolean
-        Dim p = PickedNos()
-        For i As Integer = 1 To gintLesson
-            Lesson(i).optMASK = If(p.Contains(i), 1, 0)
-        Next
-        gintUpdateFlg = 1
-        Return True
-    End Function
 End Class
 
 ''' <summary>連駒（科目指定）の作成で使う科目を選ぶ。選ばずに閉じると gintKamokuLL = 0（中止）。</summary>

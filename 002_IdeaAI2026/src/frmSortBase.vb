@@ -17,8 +17,17 @@ Public Class frmSortBase
     Friend WithEvents ButtonCancel As New Button
     ''' <summary>一覧の行ごとの元の番号（1 から）。</summary>
     Protected OrderNo As New List(Of Integer)
+    Private ReadOnly _count As Func(Of Integer)
+    Private ReadOnly _name As Func(Of Integer, String)
+    Private ReadOnly _apply As Action(Of Integer())
 
-    Public Sub New()
+    ''' <summary>
+    ''' title は題名、count は並べる件数、name は番号 i（1 から）の名前。apply は [OK] で新しい順番を受け取る:
+    ''' newOrder(k) は新しい k 番目（1 から）に来る元の番号（添字 0 は使わない）。
+    ''' </summary>
+    Public Sub New(ByVal title As String, ByVal count As Func(Of Integer), ByVal name As Func(Of Integer, String), ByVal apply As Action(Of Integer()))
+        Me.Text = title
+        _count = count : _name = name : _apply = apply
         Me.FormBorderStyle = FormBorderStyle.FixedDialog
         Me.MaximizeBox = False : Me.MinimizeBox = False
         Me.StartPosition = FormStartPosition.CenterParent
@@ -37,24 +46,12 @@ Public Class frmSortBase
         Me.Controls.AddRange(New Control() {ListSort, ButtonUp, ButtonDown, ButtonName, ButtonOK, ButtonCancel})
     End Sub
 
-    ''' <summary>並べる件数。</summary>
-    Protected Overridable Function ItemCount() As Integer
-        Return 0
-    End Function
-    ''' <summary>番号 i（1 から）の名前。</summary>
-    Protected Overridable Function ItemName(ByVal i As Integer) As String
-        Return CStr(i)
-    End Function
-    ''' <summary>newOrder(k) は新しい k 番目（1 から）に来る元の番号。添字 0 は使わない。</summary>
-    Protected Overridable Sub ApplyOrder(ByVal newOrder() As Integer)
-    End Sub
-
     Private Sub frmSortBase_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         OrderNo.Clear()
         ListSort.Items.Clear()
-        For i As Integer = 1 To ItemCount()
+        For i As Integer = 1 To _count()
             OrderNo.Add(i)
-            ListSort.Items.Add(ItemName(i))
+            ListSort.Items.Add(Trim(_name(i)))
         Next
         If ListSort.Items.Count > 0 Then ListSort.SelectedIndex = 0
     End Sub
@@ -97,17 +94,21 @@ Public Class frmSortBase
         For k As Integer = 0 To OrderNo.Count - 1
             newOrder(k + 1) = OrderNo(k)
         Next
-        ApplyOrder(newOrder)
+        _apply(newOrder)
         Me.DialogResult = DialogResult.OK
         Me.Close()
     End Sub
 
-    ''' <summary>配列の 1..n を newOrder の順に並べ替え、各要素の元の番号を setNum で残す。</summary>
-    Protected Shared Sub Reorder(Of T)(ByVal arr() As T, ByVal newOrder() As Integer, ByVal setNum As Func(Of T, Integer, T))
+    ''' <summary>配列の 1..n を newOrder の順に並べ替え、各要素の intNum に元の番号を残す。</summary>
+    Protected Shared Sub Reorder(Of T)(ByVal arr() As T, ByVal newOrder() As Integer)
+        Dim num As Reflection.FieldInfo = GetType(T).GetField("intNum")
         Dim n As Integer = UBound(newOrder)
         Dim old(n) As T
         For i As Integer = 1 To n
-            old(i) = setNum(arr(i), i)
+            ' 要素は構造体なので、箱に入れた写しの intNum を書いて取り出す。
+            Dim box As Object = arr(i)
+            num.SetValue(box, i)
+            old(i) = CType(box, T)
         Next
         For k As Integer = 1 To n
             arr(k) = old(newOrder(k))
@@ -126,19 +127,7 @@ Public Class frmCSort
         End Get
     End Property
     Public Sub New()
-        MyBase.New() : Me.Text = "クラスの順序"
-    End Sub
-    Protected Overrides Function ItemCount() As Integer
-        Return gintClass
-    End Function
-    Protected Overrides Function ItemName(i As Integer) As String
-        Return Trim(Class_Renamed(i).strName)
-    End Function
-    Protected Overrides Sub ApplyOrder(newOrder() As Integer)
-        Reorder(Class_Renamed, newOrder, Function(x As tblClass, i As Integer)
-                                             x.intNum = i
-                                             Return x
-                                         End Function)
+        MyBase.New("クラスの順序", Function() gintClass, Function(i) Class_Renamed(i).strName, Sub(o) Reorder(Class_Renamed, o))
     End Sub
 End Class
 
@@ -153,19 +142,7 @@ Public Class frmRSort
         End Get
     End Property
     Public Sub New()
-        MyBase.New() : Me.Text = "教室の順序"
-    End Sub
-    Protected Overrides Function ItemCount() As Integer
-        Return gintRoom
-    End Function
-    Protected Overrides Function ItemName(i As Integer) As String
-        Return Trim(Room(i).strName)
-    End Function
-    Protected Overrides Sub ApplyOrder(newOrder() As Integer)
-        Reorder(Room, newOrder, Function(x As tblClass, i As Integer)
-                                    x.intNum = i
-                                    Return x
-                                End Function)
+        MyBase.New("教室の順序", Function() gintRoom, Function(i) Room(i).strName, Sub(o) Reorder(Room, o))
     End Sub
 End Class
 
@@ -180,19 +157,7 @@ Public Class frmLSort
         End Get
     End Property
     Public Sub New()
-        MyBase.New() : Me.Text = "科目の順序"
-    End Sub
-    Protected Overrides Function ItemCount() As Integer
-        Return gintLesson
-    End Function
-    Protected Overrides Function ItemName(i As Integer) As String
-        Return Trim(Lesson(i).strName)
-    End Function
-    Protected Overrides Sub ApplyOrder(newOrder() As Integer)
-        Reorder(Lesson, newOrder, Function(x As tblLesson, i As Integer)
-                                      x.intNum = i
-                                      Return x
-                                  End Function)
+        MyBase.New("科目の順序", Function() gintLesson, Function(i) Lesson(i).strName, Sub(o) Reorder(Lesson, o))
     End Sub
 End Class
 
@@ -207,19 +172,7 @@ Public Class frmTSort
         End Get
     End Property
     Public Sub New()
-        MyBase.New() : Me.Text = "先生の順序"
-    End Sub
-    Protected Overrides Function ItemCount() As Integer
-        Return gintTeach
-    End Function
-    Protected Overrides Function ItemName(i As Integer) As String
-        Return Trim(Teach(i).strName)
-    End Function
-    Protected Overrides Sub ApplyOrder(newOrder() As Integer)
-        Reorder(Teach, newOrder, Function(x As tblTeach, i As Integer)
-                                     x.intNum = i
-                                     Return x
-                                 End Function)
+        MyBase.New("先生の順序", Function() gintTeach, Function(i) Teach(i).strName, Sub(o) Reorder(Teach, o))
     End Sub
 End Class
 
@@ -234,18 +187,6 @@ Public Class frmSSort
         End Get
     End Property
     Public Sub New()
-        MyBase.New() : Me.Text = "選択合同展開ＴＴ授業の順序"
-    End Sub
-    Protected Overrides Function ItemCount() As Integer
-        Return gintSJyugyo
-    End Function
-    Protected Overrides Function ItemName(i As Integer) As String
-        Return Trim(Sentaku(i).strName)
-    End Function
-    Protected Overrides Sub ApplyOrder(newOrder() As Integer)
-        Reorder(Sentaku, newOrder, Function(x As Define2.TblAllJYUGYO, i As Integer)
-                                       x.intNum = i
-                                       Return x
-                                   End Function)
+        MyBase.New("選択合同展開ＴＴ授業の順序", Function() gintSJyugyo, Function(i) Sentaku(i).strName, Sub(o) Reorder(Sentaku, o))
     End Sub
 End Class

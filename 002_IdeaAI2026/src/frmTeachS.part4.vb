@@ -31,42 +31,42 @@ Partial Public Class frmTeachS
         If TextDAY_Kousoku.Focused Then TextDAY_Kousoku.ForceLeave()
     End Sub
 
+    ''' <summary>一手戻しの記録を取る（この先生を変える前に呼ぶ）。</summary>
+    Private Sub ItteRecord()
+        Call ItteNext(Sub() sItteT(tNO))
+    End Sub
+
+    ''' <summary>一手戻しの記録を取ってから change でこの先生の設定を変え、ウインドウを描き直す。</summary>
+    Private Sub ChangeTeach(ByVal change As Action)
+        Call ItteRecord()
+        change()
+        Call sfrmPaintALL()
+        Me.BringToFront()
+    End Sub
+
     ''' <summary>禁制表の 複写(0)・貼付(1)・全禁制(2)・全解除(3)。Tag が番号。</summary>
     Private Sub Command3_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
         If Lockflg = 1 Then Exit Sub
-        Dim Index As Integer = CInt(Val(eventSender.Tag))
         Dim inT As Define2.TblIN2020 = Nothing
         If InTeach2020 IsNot Nothing AndAlso tNO <= UBound(InTeach2020) Then inT = InTeach2020(tNO)
-        If KinseiEdit.KinseiCommand(Index, Teach(tNO).iOPT, inT,
-                                    Sub()
-                                        TesuCNT = TesuCNT + 1
-                                        ItteCount = ItteCount + 1
-                                        Call sItteT(tNO)
-                                    End Sub) Then
-            Call sfrmPaintALL()
-        End If
+        If KinseiEdit.KinseiCommand(CInt(Val(eventSender.Tag)), Teach(tNO).iOPT, inT, AddressOf ItteRecord) Then Call sfrmPaintALL()
+    End Sub
+
+    ''' <summary>この窓の先生を gintTNO から読み込み直す。読み込みの間は変更の処理を止める（読み込みの最後に戻る）。</summary>
+    Private Sub ReloadTeach()
+        sFin = False
+        frmTeachS_Load(Me, New System.EventArgs())
+        frmTeachS_Paint(Me)
     End Sub
 
     ''' <summary>次の先生（最後の次は最初）をこのウインドウに読み込む。</summary>
     Private Sub Command4_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command4.Click
-        If gintTeach <= 0 Then Exit Sub
-        Call AllLeave()
-        gintTNO = If(tNO >= gintTeach, 1, tNO + 1)
-        ' 読み込みの間は変更の処理を止める（読み込みの最後に戻る）。
-        sFin = False
-        frmTeachS_Load(Me, New System.EventArgs())
-        frmTeachS_Paint(Me)
+        StepTo(tNO + 1, gintTeach, gintTNO, AddressOf AllLeave, AddressOf ReloadTeach)
     End Sub
 
     ''' <summary>前の先生（最初の前は最後）をこのウインドウに読み込む。</summary>
     Private Sub Command5_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command5.Click
-        If gintTeach <= 0 Then Exit Sub
-        Call AllLeave()
-        gintTNO = If(tNO <= 1, gintTeach, tNO - 1)
-        ' 読み込みの間は変更の処理を止める（読み込みの最後に戻る）。
-        sFin = False
-        frmTeachS_Load(Me, New System.EventArgs())
-        frmTeachS_Paint(Me)
+        StepTo(tNO - 1, gintTeach, gintTNO, AddressOf AllLeave, AddressOf ReloadTeach)
     End Sub
 
     Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command1.Click
@@ -80,64 +80,34 @@ Partial Public Class frmTeachS
         Teach(tNO).iLock = Lockflg * 10 + JyuFLG
         ' 読み込み直しは gintTNO の先生を開くので、この窓の先生にしておく。
         gintTNO = tNO
-        ' 読み込みの間は変更の処理を止める（読み込みの最後に戻る）。
-        sFin = False
-        frmTeachS_Load(Me, New System.EventArgs())
-        frmTeachS_Paint(Me)
+        Call ReloadTeach()
     End Sub
 
     ''' <summary>一手戻し。</summary>
     Private Sub Command6_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command6.Click
-        Static CSelFlg As Boolean
-        If CSelFlg = True Then Exit Sub
-        If gintDAME > 0 Then Exit Sub
-        CSelFlg = True
-        Call sItteModosi(True)
-        CSelFlg = False
+        Call ItteStep(False)
     End Sub
 
-    ''' <summary>先生の色。キャンセルなら変えない。</summary>
+    ''' <summary>先生の色。キャンセルなら変えない。名前の欄と色見本は sfrmPaintALL（frmTeachS_Paint）が描き直す。</summary>
     Private Sub Command7_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command7.Click
         Dim lngC As Integer = Teach(tNO).lngColor
         Call comColorSetl(lngC)
         If lngC <> Teach(tNO).lngColor Then
-            TesuCNT = TesuCNT + 1
-            ItteCount = ItteCount + 1
-            Call sItteT(tNO)
+            Call ItteRecord()
             Teach(tNO).lngColor = lngC
-        End If
-        _txtName_0.ForeColor = System.Drawing.ColorTranslator.FromOle(Teach(tNO).lngColor)
-        _txtName_1.ForeColor = System.Drawing.ColorTranslator.FromOle(Teach(tNO).lngColor)
-        _txtName_2.ForeColor = System.Drawing.ColorTranslator.FromOle(Teach(tNO).lngColor)
-        If Teach(tNO).lngColor = 0 Then
-            Picture3.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
-        Else
-            Picture3.BackColor = System.Drawing.ColorTranslator.FromOle(Teach(tNO).lngColor)
         End If
         Call sfrmPaintALL()
     End Sub
 
     ''' <summary>一手戻しを取り消す（やり直し）。</summary>
     Private Sub Command8_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command8.Click
-        Static CSelFlg As Boolean
-        If CSelFlg = True Then Exit Sub
-        If gintDAME > 0 Then Exit Sub
-        CSelFlg = True
-        Call sItteModosiUndo(True)
-        CSelFlg = False
+        Call ItteStep(True)
     End Sub
 
-    ''' <summary>上部（設定のタブ）を隠す／全て表示。</summary>
+    ''' <summary>上部（設定のタブ）を隠す／全て表示。ボタンの文字とタブは frmTeachS_Paint が Lockflg に合わせる。</summary>
     Private Sub comMODE_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles comMODE.Click
         Lockflg = If(Lockflg = 0, 1, 0)
         Teach(tNO).iLock = Lockflg * 10 + JyuFLG
-        If Lockflg = 1 Then
-            comMODE.Text = "全て表示"
-            TabControl1.Visible = False
-        Else
-            comMODE.Text = "上部を隠す"
-            TabControl1.Visible = True
-        End If
         frmTeachS_Paint(Me)
     End Sub
 
@@ -151,24 +121,14 @@ Partial Public Class frmTeachS
     Private Sub Combo1_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Combo1.SelectedIndexChanged
         If sFin = False OrElse Combo1.Enabled = False OrElse Combo1.SelectedIndex < 0 OrElse gintClass <= 0 Then Exit Sub
         If Teach(tNO).intRoom = Combo1.SelectedIndex Then Exit Sub
-        TesuCNT = TesuCNT + 1
-        ItteCount = ItteCount + 1
-        sItteT(tNO)
-        Teach(tNO).intRoom = Combo1.SelectedIndex
-        Call sfrmPaintALL()
-        Me.BringToFront()
+        ChangeTeach(Sub() Teach(tNO).intRoom = Combo1.SelectedIndex)
     End Sub
 
     ''' <summary>学年。</summary>
     Private Sub Combo2_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Combo2.SelectedIndexChanged
         If sFin = False OrElse Combo2.Enabled = False OrElse Combo2.SelectedIndex < 0 Then Exit Sub
         If Trim(Teach(tNO).strZoku1) = Combo2.Text Then Exit Sub
-        TesuCNT = TesuCNT + 1
-        ItteCount = ItteCount + 1
-        sItteT(tNO)
-        Teach(tNO).strZoku1 = Combo2.Text
-        Call sfrmPaintALL()
-        Me.BringToFront()
+        ChangeTeach(Sub() Teach(tNO).strZoku1 = Combo2.Text)
     End Sub
 
     Private Sub Combo2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Combo2.KeyPress
@@ -197,29 +157,22 @@ Partial Public Class frmTeachS
             Call Text_Sel(tb)
             Exit Sub
         End If
-        Dim cur As Integer
         If tb Is TextDAY Then
-            cur = Teach(tNO).optMAX
+            Call SetDayLimit(Teach(tNO).optMAX, v)
         ElseIf tb Is TextDAY_AM Then
-            cur = Teach(tNO).optMAXAM
+            Call SetDayLimit(Teach(tNO).optMAXAM, v)
         ElseIf tb Is TextDAY_PM Then
-            cur = Teach(tNO).optMAXPM
+            Call SetDayLimit(Teach(tNO).optMAXPM, v)
         Else
-            cur = Teach(tNO).optMAXKousoku
+            Call SetDayLimit(Teach(tNO).optMAXKousoku, v)
         End If
-        If cur = v Then Exit Sub
-        ItteModosi.TesuCNT += 1
-        ItteModosi.ItteCount += 1
-        Call ItteModosi.sItteT(tNO)
-        If tb Is TextDAY Then
-            Teach(tNO).optMAX = v
-        ElseIf tb Is TextDAY_AM Then
-            Teach(tNO).optMAXAM = v
-        ElseIf tb Is TextDAY_PM Then
-            Teach(tNO).optMAXPM = v
-        Else
-            Teach(tNO).optMAXKousoku = v
-        End If
+    End Sub
+
+    ''' <summary>この先生の上限時数 limit を v にする。同じなら何もしない。</summary>
+    Private Sub SetDayLimit(ByRef limit As Integer, ByVal v As Integer)
+        If limit = v Then Exit Sub
+        Call ItteRecord()
+        limit = v
         If Me.Visible = True Then
             Call sfrmPaintALL()
             Me.BringToFront()

@@ -390,11 +390,8 @@ Public Class CyvibexTests
         Dim f = StartProgram()
         Dim c1 As Integer = Array.IndexOf(Cy.basFileN.strCname, "1組")
         ' a record: 1組 国語 先生1 in period 1 on 4/7 and 4/14
-        For Each d In {New Date(2025, 4, 7), New Date(2025, 4, 14)}
-            Dim hi As Short = Cy.frmKikan3.DayIndex(d)
-            Cy.basFileN.ActualRecords(hi).CL(c1).Lnum(1) = CShort(Array.IndexOf(Cy.basFileN.strLname, "国語"))
-            Cy.basFileN.ActualRecords(hi).CL(c1).Tnum(1) = CShort(Array.IndexOf(Cy.basFileN.strTname, "先生1"))
-        Next
+        RecordALesson(New Date(2025, 4, 7))
+        RecordALesson(New Date(2025, 4, 14))
         ' 計算期間の指定: April only
         Assert.True(WithDialog(Sub() f.ToolStripMenuItem20.PerformClick(), Function(fm) TypeOf fm Is Cy.frmKikan,
                                Sub(fm)
@@ -462,6 +459,39 @@ Public Class CyvibexTests
         Assert.True(otherAfter, "next page shown after the switch")
     End Sub
 
+    ''' <summary>Records 1組's 国語 with 先生1 in period 1 of day d.</summary>
+    Private Shared Sub RecordALesson(ByVal d As Date)
+        Dim c1 As Integer = Array.IndexOf(Cy.basFileN.strCname, "1組")
+        Dim hi As Short = Cy.frmKikan3.DayIndex(d)
+        Cy.basFileN.ActualRecords(hi).CL(c1).Lnum(1) = CShort(Array.IndexOf(Cy.basFileN.strLname, "国語"))
+        Cy.basFileN.ActualRecords(hi).CL(c1).Tnum(1) = CShort(Array.IndexOf(Cy.basFileN.strTname, "先生1"))
+    End Sub
+
+    ''' <summary>File > 印刷＆ファイル出力 with item intBango chosen in frmSenPrn1 (not yet confirmed).</summary>
+    Private Shared Function ChooseOutput(ByVal f As Cy.fmdiNenkan, ByVal intBango As Short) As Cy.frmSenPrn1
+        f.FileItemClick(5) ' needs a printer: the CUPS PDF printer here
+        Dim sp = Cy.My.MyProject.Forms.frmSenPrn1
+        sp.optItem(Array.IndexOf(sp.optItem.Select(Function(o) CShort(o.Tag)).ToArray(), intBango)).Checked = True
+        Return sp
+    End Function
+
+    ''' <summary>
+    ''' After frmSenPrn1's OK for item intBango: every teacher (12, 13) or class in the picker, OK, and
+    ''' for the summary tables (4, 5, 14, 15) OK in the lesson choice too. The calendar (1) has no picker.
+    ''' </summary>
+    Private Shared Sub PickAll(ByVal intBango As Short)
+        Select Case intBango
+            Case 1
+            Case 12, 13
+                Dim tp = Cy.My.MyProject.Forms.TeacherPrintForm
+                tp._comSen_2.PerformClick() : tp._comSen_0.PerformClick()
+            Case Else
+                Dim cp = Cy.My.MyProject.Forms.fmdcPrnFrm2
+                cp._comSen_2.PerformClick() : cp._comSen_0.PerformClick()
+                If intBango = 4 OrElse intBango = 5 OrElse intBango = 14 OrElse intBango = 15 Then Cy.My.MyProject.Forms.fmdcPrnFrm6.cmdOK.PerformClick()
+        End Select
+    End Sub
+
     ''' <summary>Types a file name into the program's open/save dialog (fmdiSt's) and presses its Save/Open button.</summary>
     Private Shared Sub AnswerFileDialog(ByVal dlg As FileDialog, ByVal fn As String)
         Dim bf = BindingFlags.Instance Or BindingFlags.NonPublic
@@ -477,31 +507,11 @@ Public Class CyvibexTests
     ''' <summary>File > 印刷＆ファイル出力: picks item intBango in frmSenPrn1, all classes (or teachers) in the picker, and the file fn.</summary>
     Private Shared Sub FileOutput(ByVal f As Cy.fmdiNenkan, ByVal intBango As Short, ByVal fn As String)
         If File.Exists(fn) Then File.Delete(fn)
-        f.FileItemClick(5) ' needs a printer: the CUPS PDF printer here
-        Dim sp = Cy.My.MyProject.Forms.frmSenPrn1
+        Dim sp = ChooseOutput(f, intBango)
         Assert.True(sp.Visible)
-        sp.optItem(Array.IndexOf(sp.optItem.Select(Function(o) CShort(o.Tag)).ToArray(), intBango)).Checked = True
         sp.cmdOK.PerformClick()
         Dim save = Cy.My.MyProject.Forms.fmdiSt.cdlgMdiSave
-        Dim pick As Action
-        If intBango = 13 Then
-            Dim tp = Cy.My.MyProject.Forms.TeacherPrintForm
-            pick = Sub()
-                       tp._comSen_2.PerformClick() : tp._comSen_0.PerformClick()
-                   End Sub
-        ElseIf intBango = 5 OrElse intBango = 15 Then
-            Dim cp = Cy.My.MyProject.Forms.fmdcPrnFrm2
-            pick = Sub()
-                       cp._comSen_2.PerformClick() : cp._comSen_0.PerformClick()
-                       Cy.My.MyProject.Forms.fmdcPrnFrm6.cmdOK.PerformClick()
-                   End Sub
-        Else
-            Dim cp = Cy.My.MyProject.Forms.fmdcPrnFrm2
-            pick = Sub()
-                       cp._comSen_2.PerformClick() : cp._comSen_0.PerformClick()
-                   End Sub
-        End If
-        Assert.True(WithDialog(pick, AddressOf IsFileDialog, Sub(fm) AnswerFileDialog(save, fn)), "file dialog")
+        Assert.True(WithDialog(Sub() PickAll(intBango), AddressOf IsFileDialog, Sub(fm) AnswerFileDialog(save, fn)), "file dialog")
         Assert.True(File.Exists(fn), fn)
     End Sub
 
@@ -510,10 +520,7 @@ Public Class CyvibexTests
         NewYear("2025")
         Dim f = StartProgram()
         If NoPrinterSaysSo(f, 5) Then Exit Sub
-        Dim c1 As Integer = Array.IndexOf(Cy.basFileN.strCname, "1組")
-        Dim hi As Short = Cy.frmKikan3.DayIndex(New Date(2025, 4, 7))
-        Cy.basFileN.ActualRecords(hi).CL(c1).Lnum(1) = CShort(Array.IndexOf(Cy.basFileN.strLname, "国語"))
-        Cy.basFileN.ActualRecords(hi).CL(c1).Tnum(1) = CShort(Array.IndexOf(Cy.basFileN.strTname, "先生1"))
+        RecordALesson(New Date(2025, 4, 7))
         Dim names As New Dictionary(Of Short, String) From {{3, "クラスの時数.txt"}, {5, "時数集計一覧表.txt"}, {15, "時数集計一覧表(偏差).txt"}, {13, "先生の時数.txt"}}
         For Each kv In names
             Dim fn As String = Path.Combine(Dir, kv.Value)
@@ -526,47 +533,24 @@ Public Class CyvibexTests
 
     Private Shared ReadOnly PdfDir As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
 
-    Private Shared Function PdfCount() As Integer
-        If Not Directory.Exists(PdfDir) Then Return 0
-        Return Directory.GetFiles(PdfDir, "*.pdf").Length
+    Private Shared Function PdfFiles() As String()
+        If Not Directory.Exists(PdfDir) Then Return New String() {}
+        Return Directory.GetFiles(PdfDir, "*.pdf")
     End Function
 
     ''' <summary>File > 印刷＆ファイル出力 to the printer (CUPS' PDF printer here): item intBango, every class or teacher, OK in the print dialog. Returns the new PDF.</summary>
     Private Shared Function PrintOut(ByVal f As Cy.fmdiNenkan, ByVal intBango As Short) As String
-        Dim before = If(Directory.Exists(PdfDir), Directory.GetFiles(PdfDir, "*.pdf"), New String() {})
-        f.FileItemClick(5)
-        Dim sp = Cy.My.MyProject.Forms.frmSenPrn1
-        sp.optItem(Array.IndexOf(sp.optItem.Select(Function(o) CShort(o.Tag)).ToArray(), intBango)).Checked = True
-        Dim pick As Action
-        Select Case intBango
-            Case 1
-                pick = Sub() sp.cmdOK.PerformClick()
-            Case 12
-                pick = Sub()
-                           sp.cmdOK.PerformClick()
-                           Dim tp = Cy.My.MyProject.Forms.TeacherPrintForm
-                           tp._comSen_2.PerformClick() : tp._comSen_0.PerformClick()
-                       End Sub
-            Case 4, 14
-                pick = Sub()
-                           sp.cmdOK.PerformClick()
-                           Dim cp = Cy.My.MyProject.Forms.fmdcPrnFrm2
-                           cp._comSen_2.PerformClick() : cp._comSen_0.PerformClick()
-                           Cy.My.MyProject.Forms.fmdcPrnFrm6.cmdOK.PerformClick()
-                       End Sub
-            Case Else
-                pick = Sub()
-                           sp.cmdOK.PerformClick()
-                           Dim cp = Cy.My.MyProject.Forms.fmdcPrnFrm2
-                           cp._comSen_2.PerformClick() : cp._comSen_0.PerformClick()
-                       End Sub
-        End Select
+        Dim before = PdfFiles()
+        Dim sp = ChooseOutput(f, intBango)
+        Dim pick As Action = Sub()
+                                 sp.cmdOK.PerformClick()
+                                 PickAll(intBango)
+                             End Sub
         Dim pd = f.PrintDialog1
         Assert.True(WithDialog(pick, AddressOf IsFileDialog,
                                Sub(fm) CType(GetType(PrintDialog).GetField("accept_button", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(pd), Button).PerformClick()), "print dialog")
         For i = 1 To 100
-            Dim now = If(Directory.Exists(PdfDir), Directory.GetFiles(PdfDir, "*.pdf"), New String() {})
-            Dim added = now.Except(before).ToArray()
+            Dim added = PdfFiles().Except(before).ToArray()
             If added.Length > 0 AndAlso New FileInfo(added(0)).Length > 0 Then
                 Threading.Thread.Sleep(500)
                 Return added(0)
@@ -581,10 +565,7 @@ Public Class CyvibexTests
         NewYear("2025")
         Dim f = StartProgram()
         If NoPrinterSaysSo(f, 5) Then Exit Sub
-        Dim c1 As Integer = Array.IndexOf(Cy.basFileN.strCname, "1組")
-        Dim hi As Short = Cy.frmKikan3.DayIndex(New Date(2025, 4, 7))
-        Cy.basFileN.ActualRecords(hi).CL(c1).Lnum(1) = CShort(Array.IndexOf(Cy.basFileN.strLname, "国語"))
-        Cy.basFileN.ActualRecords(hi).CL(c1).Tnum(1) = CShort(Array.IndexOf(Cy.basFileN.strTname, "先生1"))
+        RecordALesson(New Date(2025, 4, 7))
         For Each bango As Short In {1, 2, 4, 14, 12}
             Dim pdf = PrintOut(f, bango)
             Assert.True(New FileInfo(pdf).Length > 1000, pdf)
@@ -697,18 +678,13 @@ Public Class CyvibexTests
                                Sub(fm)
                                    Dim d = DirectCast(fm, Cy.frmCalChilSet2)
                                    d._Command1_0.PerformClick() ' 時間割の取込
-                                   File.AppendAllText("/tmp/h6/progress.txt", "imported" & vbLf)
                                    d._Command1_1.PerformClick() ' 取込み全削除
-                                   File.AppendAllText("/tmp/h6/progress.txt", "cleared" & vbLf)
                                    Clipboard.SetText("数学" & vbCrLf & "先生2")
-                                   File.AppendAllText("/tmp/h6/progress.txt", "clip" & vbLf)
                                    d.Grid1.ClearSelection()
                                    d.Grid1.CurrentCell = d.Grid1(2, 2 * c1 - 1)
                                    d.Grid1(2, 2 * c1 - 1).Selected = True
                                    d.Grid1.PasteData(d.Grid1.COPY_PASTE_MODE)
-                                   File.AppendAllText("/tmp/h6/progress.txt", "pasted" & vbLf)
                                    d._ComOkCancel_0.PerformClick()
-                                   File.AppendAllText("/tmp/h6/progress.txt", "ok" & vbLf)
                                End Sub))
         cal._ComOkCancel_0.PerformClick()
         Assert.Equal(0, Cy.basFileN.ActualRecords(hi).CL(c1).Lnum(1))
