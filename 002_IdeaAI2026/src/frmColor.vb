@@ -72,22 +72,15 @@ Public Class frmColor
 
     ''' <summary>色を使う種類の全件に、番号順に色表の 1～32 を割り当てる（33 件目からまた 1）。</summary>
     Friend Sub AutoColor()
-        Dim i As Integer
-        If gintTColorFlg <> 0 Then
-            For i = 1 To gintTeach : Teach(i).lngColor = glngColorTBL(((i - 1) Mod 32) + 1) : Next
-        End If
-        If gintCColorFlg <> 0 Then
-            For i = 1 To gintClass : Class_Renamed(i).lngColor = glngColorTBL(((i - 1) Mod 32) + 1) : Next
-        End If
-        If gintRColorFlg <> 0 Then
-            For i = 1 To gintRoom : Room(i).lngColor = glngColorTBL(((i - 1) Mod 32) + 1) : Next
-        End If
-        If gintLColorFlg <> 0 Then
-            For i = 1 To gintLesson : Lesson(i).lngColor = glngColorTBL(((i - 1) Mod 32) + 1) : Next
-        End If
-        If gintSColorFlg <> 0 Then
-            For i = 1 To gintSJyugyo : Sentaku(i).lngColor = glngColorTBL(((i - 1) Mod 32) + 1) : Next
-        End If
+        Dim n As Integer = Math.Max(Math.Max(gintTeach, gintClass), Math.Max(Math.Max(gintRoom, gintLesson), gintSJyugyo))
+        For i As Integer = 1 To n
+            Dim c As Integer = glngColorTBL(((i - 1) Mod 32) + 1)
+            If gintTColorFlg <> 0 AndAlso i <= gintTeach Then Teach(i).lngColor = c
+            If gintCColorFlg <> 0 AndAlso i <= gintClass Then Class_Renamed(i).lngColor = c
+            If gintRColorFlg <> 0 AndAlso i <= gintRoom Then Room(i).lngColor = c
+            If gintLColorFlg <> 0 AndAlso i <= gintLesson Then Lesson(i).lngColor = c
+            If gintSColorFlg <> 0 AndAlso i <= gintSJyugyo Then Sentaku(i).lngColor = c
+        Next
         gintUpdateFlg = 1
     End Sub
 

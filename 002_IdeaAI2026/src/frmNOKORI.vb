@@ -78,8 +78,15 @@ Public Class frmNOKORI
 
     Private Sub grdNokori_CellDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles grdNokori.CellDoubleClick
         If e.RowIndex < 0 OrElse gintDAME > 0 Then Exit Sub
-        Dim i As Integer = e.RowIndex + 1
-        If NOKORI Is Nothing OrElse i > NOKORI(0).intNum Then Exit Sub
+        ShowPieceWindows(e.RowIndex + 1)
+    End Sub
+
+    ''' <summary>
+    ''' 残り駒 NOKORI(i) の先生（gintRENDO = 1 ならクラスと教室も）の画面を開く。残り駒の表と
+    ''' 一覧表示の残り駒（frmTenall2.Pic3）のダブルクリックが使う。
+    ''' </summary>
+    Friend Shared Sub ShowPieceWindows(ByVal i As Integer)
+        If NOKORI Is Nothing OrElse i < 1 OrElse i > NOKORI(0).intNum Then Exit Sub
         If NOKORI(i).intT > 0 AndAlso NOKORI(i).intT <= gintTeach Then
             Teach(NOKORI(i).intT).iLock = 1
             frmShows.TeaShow(CStr(NOKORI(i).intT))

@@ -30,28 +30,9 @@ Partial Public Class frmTenall2
     ''' </summary>
     Friend Sub Disp1(ByVal i As Integer, ByVal j As Integer, ByVal rmgNum As Integer, ByVal GRP As Graphics)
         If GRP Is Nothing OrElse Xdiff <= 0 OrElse Ydiff <= 0 Then Exit Sub
-        Dim kind As Integer = ListKind()
-        Dim s As Integer = If(i = 0, 0, i + Xstart - 1)
-        Dim ent As Integer = If(j = 0, 0, j + Ystart - 1)
-        Dim entMax As Integer
-        Select Case kind
-            Case 0 : entMax = gintTeach
-            Case 1 : entMax = gintClass
-            Case Else : entMax = If(vRoomNo Is Nothing, 0, vRoomNo(0, 0))
-        End Select
-        If ent > entMax Then ent = -1
-        iXdiff = i * Xdiff
-        jYdiff = j * Ydiff
-        If SplitFlg Then
-            iXdiff = 0
-            jYdiff = 0
-        End If
-        If ent = -1 AndAlso i = 0 Then
-            GRP.FillRectangle(SystemBrushes.Control, iXdiff, jYdiff, Xdiff, Ydiff)
-            Exit Sub
-        End If
-        Dim bSel As Boolean = (i = 0 AndAlso j > 0 AndAlso j = HeaderOFGy) OrElse (j = 0 AndAlso i > 0 AndAlso i = HeaderOfGx)
-        TenaListCell.DrawListCell(GRP, s, kind, ent, vRoomNo, iXdiff, jYdiff, Xdiff, Ydiff, aida, ListChecks(), Pic1Font, bSel, rmgNum)
+        iXdiff = If(SplitFlg, 0, i * Xdiff)
+        jYdiff = If(SplitFlg, 0, j * Ydiff)
+        TenaListCell.DrawViewCell(GRP, i, j, ListKind(), Xstart, Ystart, HeaderOfGx, HeaderOFGy, vRoomNo, iXdiff, jYdiff, Xdiff, Ydiff, aida, ListChecks(), Pic1Font, rmgNum)
     End Sub
 
     ''' <summary>
@@ -61,8 +42,7 @@ Partial Public Class frmTenall2
     Friend Sub Disp2(ByVal X As Integer, ByVal ID As Integer, ByVal GRP As Graphics)
         If GRP Is Nothing OrElse Xdiff <= 0 OrElse Pic2.Height <= 0 Then Exit Sub
         Dim kind As Integer = If(ListKind() = 0, 1, 0)
-        Dim entMax As Integer = If(kind = 1, gintClass, gintTeach)
-        If ID < 1 OrElse ID > entMax Then Exit Sub
+        If ID < 1 OrElse ID > TenaListCell.ListRowCount(kind, vRoomNo) Then Exit Sub
         Pic2ID = ID
         Dim s As Integer = If(X = 0, 0, X + Xstart - 1)
         ' 見出し列はクラス名か先生名、ほかは１行の高さ一杯のセル
@@ -162,16 +142,7 @@ Partial Public Class frmTenall2
     ''' </summary>
     Private Sub Pic3_DoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Pic3.MouseDoubleClick
         If gintDAME > 0 OrElse gintNOKORI = 0 Then Exit Sub
-        Dim iC As Integer = curOptLesxN + Nstart
-        If iC < 1 OrElse iC > NOKORI(0).intNum Then Exit Sub
-        If NOKORI(iC).intT > 0 AndAlso NOKORI(iC).intT <= gintTeach Then
-            Teach(NOKORI(iC).intT).iLock = 1
-            frmShows.TeaShow(CStr(NOKORI(iC).intT))
-        End If
-        If gintRENDO = 1 Then
-            If NOKORI(iC).intC > 0 AndAlso NOKORI(iC).intC <= gintClass Then frmShows.ClsShow(CStr(NOKORI(iC).intC))
-            If NOKORI(iC).intR > 0 AndAlso NOKORI(iC).intR <= gintRoom Then frmShows.RomShow(CStr(NOKORI(iC).intR))
-        End If
+        frmNOKORI.ShowPieceWindows(curOptLesxN + Nstart)
     End Sub
     ''' <summary>
     ''' 一覧のダブルクリック: 置かれた駒なら関連画面（オプションのダブルクリック設定、一覧１）を開き、
@@ -179,26 +150,8 @@ Partial Public Class frmTenall2
     ''' </summary>
     Private Sub Pic1_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Pic1.MouseDoubleClick
         If gintDAME > 0 OrElse Xdiff <= 0 OrElse Ydiff <= 0 Then Exit Sub
-        Dim nkjh As TblNKJH
-        Dim kind As Integer = ListKind()
-        Dim ent As Integer = ListCellAt(e.X, e.Y, nkjh)
-        If ent <= 0 Then Exit Sub
-        If Int(e.X / Xdiff) = 0 Then
-            TenaListCell.ShowRowWindow(kind, ent, vRoomNo)
-        ElseIf nkjh.intHOPT > 0 Then
-            frmShows.KanrenFrmsS_Show(nkjh, 1, kind)
-        End If
+        TenaListCell.OpenCellWindow(ListKind(), e.X, e.Y, Xstart, Ystart, Xdiff, Ydiff, vRoomNo, 1)
     End Sub
-
-    ''' <summary>画素 (x, y) のセルの行番号（範囲外は 0）と、その時限の駒 nkjh。</summary>
-    Private Function ListCellAt(ByVal x As Single, ByVal y As Single, ByRef nkjh As TblNKJH) As Integer
-        Dim i As Integer = Int(x / Xdiff)
-        Dim j As Integer = Int(y / Ydiff)
-        If j < 1 Then Return 0
-        Dim ent As Integer = j + Ystart - 1
-        Dim s As Integer = If(i = 0, 0, i + Xstart - 1)
-        Return TenaListCell.ListEntry(ListKind(), ent, s, vRoomNo, nkjh)
-    End Function
 
     ''' <summary>補助表示のダブルクリック: 表示中のクラス（先生の一覧のとき）か先生の画面を開く。</summary>
     Private Sub Pic2_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Pic2.DoubleClick

@@ -58,6 +58,27 @@ Friend Module TenaListCell
     End Function
 
     ''' <summary>
+    ''' 先生（what 0）・クラス（1）・教室（2）の n 番の名前。その種類の色を使う設定なら fc をその色にする。
+    ''' 範囲外は空文字で fc はそのまま。
+    ''' </summary>
+    Private Function NameAndColor(ByVal what As Integer, ByVal n As Integer, ByRef fc As Color) As String
+        Select Case what
+            Case 0
+                If n < 1 OrElse n > gintTeach Then Return ""
+                If gintTColorFlg <> 0 Then fc = ColorTranslator.FromOle(Teach(n).lngColor)
+                Return Trim(Teach(n).strName)
+            Case 1
+                If n < 1 OrElse n > gintClass Then Return ""
+                If gintCColorFlg <> 0 Then fc = ColorTranslator.FromOle(Class_Renamed(n).lngColor)
+                Return Trim(Class_Renamed(n).strName)
+            Case Else
+                If n < 1 OrElse n > gintRoom Then Return ""
+                If gintRColorFlg <> 0 Then fc = ColorTranslator.FromOle(Room(n).lngColor)
+                Return Trim(Room(n).strName)
+        End Select
+    End Function
+
+    ''' <summary>
     ''' １コマを描く。x, y, w, h はセルの位置と大きさ、chk(0～3) は表示項目のチェック
     ''' （先生名またはクラス名、科目(選択)名、授業ID、教室名またはクラス名）。
     ''' rmgNum が正のときは同時展開のガイド色をセルの右下に重ねる。
@@ -104,15 +125,8 @@ Friend Module TenaListCell
                     Dim strN As String = ListRowName(kind, ent, vRoomNo)
                     If strN = "" Then Exit Sub
                     Dim hc As Color = Color.Black
-                    Select Case kind
-                        Case 0
-                            If gintTColorFlg <> 0 Then hc = ColorTranslator.FromOle(Teach(ent).lngColor)
-                            If gintTeachMASK > 0 AndAlso Teach(ent).optMASK = 1 Then POLNMaker(GRP, x + w, y, x, y + h, RGB(255, 0, 0), bsh)
-                        Case 1
-                            If gintCColorFlg <> 0 Then hc = ColorTranslator.FromOle(Class_Renamed(ent).lngColor)
-                        Case Else
-                            If gintRColorFlg <> 0 Then hc = ColorTranslator.FromOle(Room(vRoomNo(1, ent)).lngColor)
-                    End Select
+                    NameAndColor(kind, If(kind = 2, vRoomNo(1, ent), ent), hc)
+                    If kind = 0 AndAlso gintTeachMASK > 0 AndAlso Teach(ent).optMASK = 1 Then POLNMaker(GRP, x + w, y, x, y + h, RGB(255, 0, 0), bsh)
                     Dim sz As SizeF = GRP.MeasureString(strN, hFont)
                     If sz.Width > w - aida * 2 AndAlso sz.Width > 0 Then
                         hFont = NFontSize(hFont, hFont.SizeInPoints * (w - aida * 2) / sz.Width)
@@ -218,15 +232,7 @@ Friend Module TenaListCell
                 fc = Color.Black
                 Select Case ln
                     Case 0 '先生の行ではクラス名、ほかは先生名
-                        If kind = 0 Then
-                            If iCC > 0 AndAlso iCC <= gintClass Then
-                                strL = Trim(Class_Renamed(iCC).strName)
-                                If gintCColorFlg <> 0 Then fc = ColorTranslator.FromOle(Class_Renamed(iCC).lngColor)
-                            End If
-                        ElseIf iTT > 0 AndAlso iTT <= gintTeach Then
-                            strL = Trim(Teach(iTT).strName)
-                            If gintTColorFlg <> 0 Then fc = ColorTranslator.FromOle(Teach(iTT).lngColor)
-                        End If
+                        strL = If(kind = 0, NameAndColor(1, iCC, fc), NameAndColor(0, iTT, fc))
                     Case 1 '科目(選択)名
                         If iSJ = 2 Then
                             strL = fstrSSName(iSS, intJnum, If(kind = 0, iTT, 0), If(kind = 1, iCC, 0), If(kind = 2, iRR, 0))
@@ -242,15 +248,7 @@ Friend Module TenaListCell
                             strL = Trim(JUGYO(iJJ).strName)
                         End If
                     Case 3 '教室の行ではクラス名、ほかは教室名
-                        If kind = 2 Then
-                            If iCC > 0 AndAlso iCC <= gintClass Then
-                                strL = Trim(Class_Renamed(iCC).strName)
-                                If gintCColorFlg <> 0 Then fc = ColorTranslator.FromOle(Class_Renamed(iCC).lngColor)
-                            End If
-                        ElseIf iRR > 0 AndAlso iRR <= gintRoom Then
-                            strL = Trim(Room(iRR).strName)
-                            If gintRColorFlg <> 0 Then fc = ColorTranslator.FromOle(Room(iRR).lngColor)
-                        End If
+                        strL = If(kind = 2, NameAndColor(1, iCC, fc), NameAndColor(2, iRR, fc))
                 End Select
                 If strL <> "" Then
                     Dim lf As Font = tFont
@@ -306,5 +304,54 @@ Friend Module TenaListCell
             Case 1 : frmShows.ClsShow(CStr(ent))
             Case Else : frmShows.RomShow(CStr(vRoomNo(1, ent)))
         End Select
+    End Sub
+
+    ''' <summary>一覧の行の数（kind: 0 先生、1 クラス、2 教室の vRoomNo の列）。</summary>
+    Friend Function ListRowCount(ByVal kind As Integer, ByVal vRoomNo(,) As Integer) As Integer
+        Select Case kind
+            Case 0 : Return gintTeach
+            Case 1 : Return gintClass
+            Case Else : Return If(vRoomNo Is Nothing, 0, vRoomNo(0, 0))
+        End Select
+    End Function
+
+    ''' <summary>
+    ''' 一覧の画面（frmTenall2、frmTenav2 の Pic1）の列 i、行 j（0 は見出しの列と行）のセルを (x, y) に
+    ''' 大きさ w, h で描く。Xstart, Ystart は左端と上端に出ている列と行の番号、HeaderOfGx, HeaderOFGy は
+    ''' 選ばれている見出しの列と行。一覧の行を越えた見出し列は地の色で塗るだけ。
+    ''' </summary>
+    Friend Sub DrawViewCell(ByVal GRP As Graphics, ByVal i As Integer, ByVal j As Integer, ByVal kind As Integer,
+                            ByVal Xstart As Integer, ByVal Ystart As Integer, ByVal HeaderOfGx As Integer, ByVal HeaderOFGy As Integer,
+                            ByVal vRoomNo(,) As Integer, ByVal x As Single, ByVal y As Single, ByVal w As Single, ByVal h As Single,
+                            ByVal aida As Single, ByVal chk() As Boolean, ByVal baseFont As Font, ByVal rmgNum As Integer)
+        Dim s As Integer = If(i = 0, 0, i + Xstart - 1)
+        Dim ent As Integer = If(j = 0, 0, j + Ystart - 1)
+        If ent > ListRowCount(kind, vRoomNo) Then ent = -1
+        If ent = -1 AndAlso i = 0 Then
+            GRP.FillRectangle(SystemBrushes.Control, x, y, w, h)
+            Exit Sub
+        End If
+        Dim bSel As Boolean = (i = 0 AndAlso j > 0 AndAlso j = HeaderOFGy) OrElse (j = 0 AndAlso i > 0 AndAlso i = HeaderOfGx)
+        DrawListCell(GRP, s, kind, ent, vRoomNo, x, y, w, h, aida, chk, baseFont, bSel, rmgNum)
+    End Sub
+
+    ''' <summary>
+    ''' 一覧の画面の画素 (px, py) のダブルクリック: 見出し列なら行の先生・クラス・教室の画面を開き、
+    ''' 置かれた駒なら関連画面（オプションのダブルクリック設定、IntIchiIndex は一覧１か２）を開く。
+    ''' Xdiff, Ydiff はセルの大きさ（0 より大きいこと）。
+    ''' </summary>
+    Friend Sub OpenCellWindow(ByVal kind As Integer, ByVal px As Single, ByVal py As Single, ByVal Xstart As Integer, ByVal Ystart As Integer,
+                              ByVal Xdiff As Single, ByVal Ydiff As Single, ByVal vRoomNo(,) As Integer, ByVal IntIchiIndex As Integer)
+        Dim i As Integer = Int(px / Xdiff)
+        Dim j As Integer = Int(py / Ydiff)
+        If j < 1 Then Exit Sub
+        Dim nkjh As TblNKJH
+        Dim ent As Integer = ListEntry(kind, j + Ystart - 1, If(i = 0, 0, i + Xstart - 1), vRoomNo, nkjh)
+        If ent <= 0 Then Exit Sub
+        If i = 0 Then
+            ShowRowWindow(kind, ent, vRoomNo)
+        ElseIf nkjh.intHOPT > 0 Then
+            frmShows.KanrenFrmsS_Show(nkjh, IntIchiIndex, kind)
+        End If
     End Sub
 End Module

@@ -11,37 +11,16 @@ Partial Public Class frmTenav2
     ''' </summary>
     Friend Sub Disp1(ByVal i As Integer, ByVal j As Integer, ByVal rmgNum As Integer, ByVal GRP As Graphics)
         If GRP Is Nothing OrElse Xdiff <= 0 OrElse Ydiff <= 0 Then Exit Sub
-        Dim kind As Integer
-        If _Option1_0.Checked Then
-            kind = 0
-        ElseIf _Option1_1.Checked Then
-            kind = 1
-        Else
-            kind = 2
-        End If
-        Dim s As Integer = If(i = 0, 0, i + Xstart - 1)
-        Dim ent As Integer = If(j = 0, 0, j + Ystart - 1)
-        Dim entMax As Integer
-        Select Case kind
-            Case 0 : entMax = gintTeach
-            Case 1 : entMax = gintClass
-            Case Else : entMax = If(vRoomNo Is Nothing, 0, vRoomNo(0, 0))
-        End Select
-        If ent > entMax Then ent = -1
-        iXdiff = i * Xdiff
-        jYdiff = j * Ydiff
-        If SplitFlg Then
-            iXdiff = 0
-            jYdiff = 0
-        End If
-        If ent = -1 AndAlso i = 0 Then
-            GRP.FillRectangle(SystemBrushes.Control, iXdiff, jYdiff, Xdiff, Ydiff)
-            Exit Sub
-        End If
+        iXdiff = If(SplitFlg, 0, i * Xdiff)
+        jYdiff = If(SplitFlg, 0, j * Ydiff)
         Dim chk() As Boolean = {_Check1_0.Checked, _Check1_1.Checked, _Check1_2.Checked, _Check1_3.Checked}
-        Dim bSel As Boolean = (i = 0 AndAlso j > 0 AndAlso j = HeaderOFGy) OrElse (j = 0 AndAlso i > 0 AndAlso i = HeaderOfGx)
-        TenaListCell.DrawListCell(GRP, s, kind, ent, vRoomNo, iXdiff, jYdiff, Xdiff, Ydiff, aida, chk, Pic1.Font, bSel, rmgNum)
+        TenaListCell.DrawViewCell(GRP, i, j, ListKind(), Xstart, Ystart, HeaderOfGx, HeaderOFGy, vRoomNo, iXdiff, jYdiff, Xdiff, Ydiff, aida, chk, Pic1.Font, rmgNum)
     End Sub
+
+    Private Function ListKind() As Integer
+        Return If(_Option1_0.Checked, 0, If(_Option1_1.Checked, 1, 2))
+    End Function
+
     Private lastDblTick As Integer
 
     ''' <summary>
@@ -55,17 +34,6 @@ Partial Public Class frmTenav2
         If gintDAME > 0 OrElse Xdiff <= 0 OrElse Ydiff <= 0 Then Exit Sub
         Dim p As Point = Pic1.PointToClient(Cursor.Position)
         If TypeOf e Is MouseEventArgs Then p = CType(e, MouseEventArgs).Location
-        Dim kind As Integer = If(_Option1_0.Checked, 0, If(_Option1_1.Checked, 1, 2))
-        Dim i As Integer = Int(p.X / Xdiff)
-        Dim j As Integer = Int(p.Y / Ydiff)
-        If j < 1 Then Exit Sub
-        Dim nkjh As Define2.TblNKJH
-        Dim ent As Integer = TenaListCell.ListEntry(kind, j + Ystart - 1, If(i = 0, 0, i + Xstart - 1), vRoomNo, nkjh)
-        If ent <= 0 Then Exit Sub
-        If i = 0 Then
-            TenaListCell.ShowRowWindow(kind, ent, vRoomNo)
-        ElseIf nkjh.intHOPT > 0 Then
-            frmShows.KanrenFrmsS_Show(nkjh, 2, kind)
-        End If
+        TenaListCell.OpenCellWindow(ListKind(), p.X, p.Y, Xstart, Ystart, Xdiff, Ydiff, vRoomNo, 2)
     End Sub
 End Class

@@ -30,14 +30,8 @@ Partial Public Class PrnPICS
                 Next
             End If
         End If
-        Dim entMax As Integer
-        Select Case indexofOption1
-            Case 0 : entMax = gintTeach
-            Case 1 : entMax = gintClass
-            Case Else : entMax = If(vRoomNo Is Nothing, 0, vRoomNo(0, 0))
-        End Select
         Dim ent As Integer = If(j = 0, 0, j + Ystart - 1)
-        If ent > entMax Then ent = -1
+        If ent > TenaListCell.ListRowCount(indexofOption1, vRoomNo) Then ent = -1
         iXdiff = i * Xdiff
         jYdiff = j * Ydiff
         Dim chk() As Boolean = {_Check1_0.Checked, _Check1_1.Checked, _Check1_2.Checked, _Check1_3.Checked}

@@ -355,7 +355,7 @@ Public Class Part7_LessonsTests
     Public Sub Part7_LessonIdTable_AddWriteClearAndReadBack()
         Make()
         prin.GBolTextFile = False                                         ' no file dialog: the program's scratch file
-        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "Part7_jid.txt")
+        Dim file As String = IO.Path.GetTempFileName()                    ' a scratch file of its own, as the program makes one
         IO.File.WriteAllText(file, "")
         SaveSetting("ideaAI2026T", "OPTION", "TEMPPATH", file)
         giJIDJS = 0 : giJIDJJ = 1 : MESfrmJID = 1                          ' 1: the guide (frmAutoReport) was shown already
