@@ -409,6 +409,8 @@ Partial Public Class frmsinki
                         ClsP(PicJigen)
                         '校時
                         ClsP(PicJ)
+                        ' ClsP disposed the images gj and gu were taken from: draw on the new ones.
+                        gj = System.Drawing.Graphics.FromImage(PicJ.Image) : gu = System.Drawing.Graphics.FromImage(PicJigen.Image)
                         ' Example: PicJ height 320 and 8 periods give 320 * 15 / 8 / 20 = 30. This
                         ' is then capped at three quarters of the width.
                         work_Height = (PicJ.Height * 15 / Val(_Text2_1.Text)) / 20

@@ -12,9 +12,6 @@ Imports IdeaAI2026.Define2
 Friend Module TestTimetable
 
     Public Sub Make()
-        ' Forms and drawings that earlier tests left are finalized here, before this test draws, not
-        ' on Mono's finalizer thread in the middle of it.
-        GC.Collect() : GC.WaitForPendingFinalizers()
         Dim m As mdi2020 = mdi2020.Instance
         GSngSysFntHRatio = 12.0F / Drawing.SystemFonts.DefaultFont.Height 'Main と同じ
         MainAndSub.subInitTBL()
