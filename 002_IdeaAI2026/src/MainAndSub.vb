@@ -245,11 +245,15 @@ Partial Module MainAndSub
                         End If
                     Else
                         If fileinout.subGetiddFILE(gstrDESTPATH, "HCLTSJ") = 0 Then
-                            ' The last character of the name becomes "e", so "name.xyz" becomes
-                            ' "name.xye". A later save then writes the new format.
-                            Mid(gstrDataFileName, Len(gstrDataFileName), 1) = "e"
+                            ' The ending becomes ".ide": "name.idd" and "name.xyz" become "name.ide".
+                            ' A later save then writes the new format.
+                            gstrDataFileName = Path.ChangeExtension(gstrDataFileName, "ide")
                             mdi2020.Instance.Text = "イデアのＡＩ時間割 2026 Pro 体験版　" & gstrDataFileName
                             MessageBox.Show(mdi2020.Instance, "このデータを新たに保存する際には、新しいファイル形式で保存されます。", "確認")
+                        Else
+                            ' A damaged file is named as a failed .ide load is, and no data file is kept.
+                            mdi2020.Instance.Text = "イデアのＡＩ時間割 2026 Pro 体験版　" & gstrDataFileName & "（エラー）"
+                            gstrDESTPATH = ""
                         End If
                         ' The data is marked changed even if reading failed.
                         gintUpdateFlg = 1

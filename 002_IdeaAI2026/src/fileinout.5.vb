@@ -38,8 +38,7 @@ Partial Module fileinout
         Dim Teach_DMAX As Integer
         Dim Sentaku_SMAX As Integer
 
-        ' This is the only assignment, so the function always returns 0; failures surface as
-        ' raised errors.
+        ' 0 on success; a damaged file returns the error number (see ERR_subGetiddFILE).
         subGetiddFILE = 0
         ReadH = FreeFile()
         FileOpen(ReadH, file, OpenMode.Input)
@@ -56,7 +55,7 @@ Partial Module fileinout
         Teach_DMAX = gintTeach
         Sentaku_SMAX = gintSJyugyo
 
-        On Error GoTo 0
+        On Error GoTo ERR_subGetiddFILE
 
         ' The header order is fixed: six integers, a tag string, the counts for C, L, T, D, S and
         ' J, and then JNum. Reordering breaks every later read.
@@ -823,6 +822,12 @@ Partial Module fileinout
         Call sJSSETALL(True)
 
         FileClose(ReadH)
+        Exit Function
+ERR_subGetiddFILE:
+        ' A damaged file is closed and its error number returned, as funGetIdeFile2 does.
+        subGetiddFILE = Err.Number
+        FileClose(ReadH)
+        MessageBox.Show(mdi2020.Instance, "時間割データが壊れています。正しく読み込めませんでした。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
     End Function ' fileinout
 
 End Module

@@ -280,11 +280,10 @@ Partial Public Class mdi2020
             If subGetiddFILE(DestFileName, "HCLTSJ") = 0 Then
                 subPutRecentFiles(gstrDataPathName & gstrDataFileName)
                 ' After a successful conversion the name is changed to .ide, so the next save does
-                ' not overwrite the old-format file. For example, "plan.idd" becomes "plan.ide"
-                ' (the first "idd" anywhere in the name is replaced), "plan.txt" becomes
-                ' "plan.ide", and "plan" becomes "plan.ide".
-                If InStr(1, gstrDataFileName, "idd", CompareMethod.Text) > 0 Then
-                    Mid(gstrDataFileName, InStr(1, gstrDataFileName, "idd", CompareMethod.Text), 3) = "ide"
+                ' not overwrite the old-format file. For example, "middle.idd" becomes "middle.ide",
+                ' "plan.txt" becomes "plan.ide", and "plan" becomes "plan.ide".
+                If LCase(Strings.Right(gstrDataFileName, 4)) = ".idd" Then
+                    Mid(gstrDataFileName, Len(gstrDataFileName) - 2, 3) = "ide"
                 ElseIf InStr(1, gstrDataFileName, ".", CompareMethod.Text) > 0 Then
                     gstrDataFileName = Strings.Left(gstrDataFileName, InStr(1, gstrDataFileName, ".", CompareMethod.Text)) & "ide"
                 Else
@@ -292,8 +291,15 @@ Partial Public Class mdi2020
                 End If
                 Me.Text = "ミライのＡＩ時間割 2026 Pro 体験版　" & gstrDataFileName
                 MessageBox.Show(Instance, "このデータを新たに保存する際には、新しいファイル形式で保存されます。", "確認")
+            Else
+                ' A damaged file ends as a failed .ide load does.
+                Me.Text = "ミライのＡＩ時間割 2026 Pro 体験版　" & "(エラー)"
+                xf = False
+                gintModeFLG = 0
+                Call subMenuSET()
+                Exit Sub
             End If
-            ' Converted or failed legacy loads are marked unsaved either way.
+            ' Converted legacy loads are marked unsaved.
             gintUpdateFlg = 1
         End If
 

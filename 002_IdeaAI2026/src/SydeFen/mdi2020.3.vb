@@ -366,11 +366,11 @@ Partial Public Class mdi2020
                 End If
             Else
                 If subGetiddFILE(strNewPath, "HCLTSJ") = 0 Then
-                    ' The name is rewritten so the next save uses the ide format. The first "idd"
-                    ' is replaced in place. Otherwise everything after the first dot is replaced:
+                    ' The name is rewritten so the next save uses the ide format. An ".idd" ending
+                    ' becomes ".ide". Otherwise everything after the first dot is replaced:
                     ' "a.b.txt" becomes "a.ide". A name without a dot gets ".ide" added.
-                    If InStr(1, gstrDataFileName, "idd", CompareMethod.Text) > 0 Then
-                        Mid(gstrDataFileName, InStr(1, gstrDataFileName, "idd", CompareMethod.Text), 3) = "ide"
+                    If LCase(Microsoft.VisualBasic.Right(gstrDataFileName, 4)) = ".idd" Then
+                        Mid(gstrDataFileName, Len(gstrDataFileName) - 2, 3) = "ide"
                     ElseIf InStr(1, gstrDataFileName, ".", CompareMethod.Text) > 0 Then
                         gstrDataFileName = Microsoft.VisualBasic.Left(gstrDataFileName, InStr(1, gstrDataFileName, ".", CompareMethod.Text)) & "ide"
                     Else
@@ -378,6 +378,13 @@ Partial Public Class mdi2020
                     End If
                     Text = "サクラのＡＩ時間割 2026 Pro 体験版　" & gstrDataFileName
                     MessageBox.Show(Instance, "このデータを新たに保存する際には、新しいファイル形式で保存されます。", "確認")
+                Else
+                    ' A damaged file ends as a failed .ide load does.
+                    Text = "サクラのＡＩ時間割 2026 Pro 体験版　(エラー)"
+                    bolOpening = False
+                    gintModeFLG = 0
+                    Call subMenuSET()
+                    Exit Sub
                 End If
 
                 ' A file in the older format is always marked as changed.
