@@ -71,12 +71,15 @@ Friend Module TestForms
 
     ''' <summary>frmsinki (new timetable, basic settings) as its menus open it, with the fields its constructor sets.</summary>
     Public Function NewSinki() As frmsinki
-        Return NewChild(Of frmsinki)(Sub(x)
-                                         SetF(x, "pstrDay", New String(14) {})
-                                         SetF(x, "pstrHour", New String(16) {})
-                                         SetF(x, "pintKihon", New tbl1416(True))
-                                     End Sub)
+        Return NewChild(Of frmsinki)(AddressOf SinkiFields)
     End Function
+
+    ''' <summary>The fields frmsinki's constructor sets.</summary>
+    Public Sub SinkiFields(ByVal x As frmsinki)
+        SetF(x, "pstrDay", New String(14) {})
+        SetF(x, "pstrHour", New String(16) {})
+        SetF(x, "pintKihon", New tbl1416(True))
+    End Sub
 
     ''' <summary>Builds the type's Instance (and runs its Load handler, if named) where there is none or it was disposed.</summary>
     Public Sub InstanceBuilt(ByVal t As Type, Optional ByVal load As String = Nothing)
