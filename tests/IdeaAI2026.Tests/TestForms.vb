@@ -109,6 +109,45 @@ Friend Module TestForms
         Return True
     End Function
 
+    ''' <summary>
+    ''' The main window shown as a user meets it, behind the licence check: its Load handler (which runs Main and the
+    ''' check) is taken off, then Load's steps before Main, Main's steps after fiRegCheck (the trial edition, gintUsers = 1,
+    ''' with the settings the tests need at fiRegCheck's defaults), Visible = True and Load's steps after Main run in order.
+    ''' </summary>
+    Public Function MainShown() As mdi2020
+        Dim f As mdi2020 = mdi2020.Instance
+        If f.Visible Then Return f
+        Dim ev = CType(GetType(ComponentModel.Component).GetProperty("Events", BF).GetValue(f), ComponentModel.EventHandlerList)
+        Dim key = GetType(Form).GetField("LoadEvent", BF)
+        If key IsNot Nothing Then ev.RemoveHandler(key.GetValue(Nothing), ev(key.GetValue(Nothing)))
+        For Each it As ToolStripItem In {f.menuBar, f.menuBar2, f.menuBar3, f.menuBar4, f.menuBar5, f.menuBar6, f.menuBar7, f.menuBar8, f.menuBar9, f.menuKoma, f.menuKOMA1, f.menuKoma2, f.menuKOMA3, f.menuMakebar}
+            it.Enabled = False
+        Next
+        Invoke(f, "HandlerofMenu")
+        f.CmnDialogSave.Reset()
+        EncodeofSJis = Text.Encoding.GetEncoding("shift-jis")
+        ' Main after fiRegCheck
+        GSngSysFntHRatio = 12.0F / Drawing.SystemFonts.DefaultFont.Height
+        gintResolution = Screen.PrimaryScreen.Bounds.Width
+        gintUsers = 1 : gintAIRENDO = 1 : gintItteFLG = 1 : gintSIKO = 4 : gintSEIGEN = 300 : gintTEIANV = 1 : gintSINTYOK = 1
+        subInitTBL() : TestTimetable.LoadMarks()
+        PictIcnMou = Cursors.Default
+        TENAOSI.RefreshTenatblV_Shitei() : TENAOSI.TenaAflg = 0
+        prin.GBolPrinter = True
+        prin.subGetReg(0)
+        For Each it As ToolStripItem In {f.menuOptionSP, f.menuSjyugyoA, f.menuShiteiITIRAN, f.menuShiteiNo1, f.menuShiteiNo2, f.menuShiteiNo3, f.menuShiteiNo4, f.menuHAZUSHIDH, f.pop1Kakikae, f.pop2Kakikae, f.menuKantanG, f.pop2komaDel, f.Pop1komaDel, f.Pop1komaAdd, f.Pop2komaAdd, f.menuJSJs, f.ToolsTohgoh, f.MenuHanZen, f.pop1HuriSeigen, f.pop1HuriSeigenK}
+            it.Visible = False
+        Next
+        f.Visible = True
+        ' Load after Main
+        f.menuClassJM = Enumerable.Range(0, 11).Select(Function(i) New ToolStripMenuItem).ToArray()
+        Invoke(f, "HNDmake")
+        subGetRecentFiles()
+        subMenuSET()
+        Application.DoEvents()
+        Return f
+    End Function
+
     Public Function IsMessageBox(ByVal f As Form) As Boolean
         Return f.GetType().Name.Contains("MessageBox")
     End Function
