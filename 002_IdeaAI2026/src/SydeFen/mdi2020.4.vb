@@ -350,7 +350,7 @@ Partial Public Class mdi2020
         Else
             MessageBox.Show(Instance, "この形式のデータは結合処理できません。ルミナのＡＩ時間割形式のファイルを指定してください。", "確認")
             Me.Enabled = True
-            Exit Sub
+            fl = False : Exit Sub
         End If
         Me.Enabled = True
 
@@ -397,24 +397,22 @@ Partial Public Class mdi2020
             TesuCNT += 1 : ItteModosi.ItteCount += 1
             gintUpdateFlg = 1
             sItteK() : sItteO() : sItteS(0) : sItteJ(0) : sItteC(0) : sItteR(0) : sItteL(0) : sItteT(0)
-            If InStr(1, Microsoft.VisualBasic.Right(tmpFile, 3), "ide", CompareMethod.Text) > 0 AndAlso funGetIdeFileM(tmpFile) = 0 Then
-                FunJoinFile(tmpFile)
+            If InStr(1, Microsoft.VisualBasic.Right(tmpFile, 3), "ide", CompareMethod.Text) > 0 AndAlso funGetIdeFileM(tmpFile) = 0 AndAlso FunJoinFile(tmpFile) = 0 Then
                 Me.Text = Me.Text & " ＋ " & gstrMDataFileName
                 gstrReport = "を連結"
                 gintUpdateFlg = 1
-            ElseIf InStr(1, Microsoft.VisualBasic.Right(tmpFile, 4), "idex", CompareMethod.Text) > 0 AndAlso funGetIdexFileM(tmpFile) = 0 Then
-                FunJoinFile(tmpFile)
+            ElseIf InStr(1, Microsoft.VisualBasic.Right(tmpFile, 4), "idex", CompareMethod.Text) > 0 AndAlso funGetIdexFileM(tmpFile) = 0 AndAlso FunJoinFile(tmpFile) = 0 Then
                 Me.Text = Me.Text & " ＋ " & gstrMDataFileName
                 gstrReport = "を連結"
                 gintUpdateFlg = 1
             Else
-                ' Neither loader returned 0, so the title and report text stay unchanged.
+                ' Neither loader returned 0 or the join was refused, so the title and report text stay unchanged.
                 gstrMDataFileName = MDataFileNametmp
             End If
         Else
             MessageBox.Show(Instance, "この形式のデータは結合処理できません。ルミナのＡＩ時間割 の形式のファイルを指定してください。", "確認")
             Me.Enabled = True
-            Exit Sub
+            fl = False : Exit Sub
         End If
         Me.Enabled = True
 
