@@ -178,6 +178,7 @@ Partial Class ClassResultsForm
         '
         'ClassGrid
         '
+        Me.ClassGrid.AllowUserToAddRows = False
         Me.ClassGrid.CausedByMouse = False
         Me.ClassGrid.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.ClassGrid.ColumnHeadersVisible = False

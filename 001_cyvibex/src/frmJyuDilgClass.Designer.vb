@@ -188,6 +188,7 @@ Partial Class frmJyuDilgClass
         '
         'grdJyuCls1
         '
+        Me.grdJyuCls1.AllowUserToAddRows = False
         Me.grdJyuCls1.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.grdJyuCls1.ColumnHeadersVisible = False
         Me.grdJyuCls1.Dock = System.Windows.Forms.DockStyle.Fill

@@ -175,6 +175,7 @@ Partial Class frmJyuDilgTea
         '
         'grdJyuTea1
         '
+        Me.grdJyuTea1.AllowUserToAddRows = False
         Me.grdJyuTea1.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.grdJyuTea1.ColumnHeadersVisible = False
         Me.grdJyuTea1.Dock = System.Windows.Forms.DockStyle.Fill

@@ -107,6 +107,7 @@ Partial Class frmJyuDilgTeaA
 		'
 		'grdJyuTea1
 		'
+		Me.grdJyuTea1.AllowUserToAddRows = False
 		Me.grdJyuTea1.CausedByMouse = False
 		Me.grdJyuTea1.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
 		Me.grdJyuTea1.ColumnHeadersVisible = False

@@ -428,6 +428,25 @@ Public Class CyvibexTests
     End Sub
 
     <Fact>
+    Public Sub Cyvibex_SummaryWindows_ShowTheLastRow()
+        NewYear("2025")
+        Dim f = StartProgram()
+        RecordALesson(New Date(2025, 4, 7))
+        Dim lastRow = Function(g As DataGridView, c As Integer) Trim(CStr(g(c, g.RowCount - 1).Value))
+        f.ToolStripMenuItem21.PerformClick() ' クラスの授業実績の集計: 1組's only row, 国語 1 period
+        Dim g1 = Cy.My.MyProject.Forms.frmJyuDilgClass.grdJyuCls1
+        Assert.Equal("国語", lastRow(g1, 1))
+        Assert.Equal("1.0", lastRow(g1, 3))
+        f.ToolStripMenuItem22.PerformClick() ' クラスの授業実績一覧: the last class
+        Assert.Equal("2組", lastRow(Cy.My.MyProject.Forms.ClassResultsForm.ClassGrid, 0))
+        f.ToolStripMenuItem23.PerformClick() ' 先生の授業実績の集計: 先生1's only row
+        Assert.Equal("国語", lastRow(Cy.My.MyProject.Forms.frmJyuDilgTea.grdJyuTea1, 1))
+        f.ToolStripMenuItem24.PerformClick() ' 先生の授業実績一覧: the last teacher
+        Assert.Equal("先生2", lastRow(Cy.My.MyProject.Forms.frmJyuDilgTeaA.grdJyuTea1, 0))
+        f.MdiUnAll()
+    End Sub
+
+    <Fact>
     Public Sub Cyvibex_SelectClasses_PageSwitchShowsTheNextPage()
         NewYear("2025")
         StartProgram()
