@@ -371,8 +371,8 @@ ErrorHandler:
 
     Public Sub Main()
         ' Form sizes are divided by this ratio, so it must be set before frmMsg is sized. For
-        ' example, a default font height of 15 gives 0.8, and a width of 298 becomes 372.5.
-        GSngSysFntHRatio = 12 / SystemFonts.DefaultFont.Height
+        ' example, a line height (as drawn) of 15 gives 0.8, and a width of 298 becomes 372.5.
+        GSngSysFntHRatio = 12 / TextRenderer.MeasureText("0あ", SystemFonts.DefaultFont).Height
 
         ' This value is read under gconstRegName, not gconstCyviBexRegName. The trailing backslash
         ' lets file names be appended directly.

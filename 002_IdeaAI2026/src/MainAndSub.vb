@@ -177,9 +177,9 @@ Partial Module MainAndSub
             ' frequency keeps whatever was read before the failure.
             GIntRealCPUCores = Environment.ProcessorCount
         End Try
-        ' The ratio scales drawing to a 12-pixel font. For example, a default font height of 16
-        ' gives 0.75.
-        GSngSysFntHRatio = 12.0F / SystemFonts.DefaultFont.Height
+        ' The ratio scales drawing to a 12-pixel font line, as drawn (under Mono a line of Latin and
+        ' Japanese text is taller than Font.Height). For example, a line height of 16 gives 0.75.
+        GSngSysFntHRatio = 12.0F / TextRenderer.MeasureText("0あ", SystemFonts.DefaultFont).Height
         gintResolution = Screen.PrimaryScreen.Bounds.Width
         If fiRegCheck() = 0 Then
             MessageBox.Show(mdi2020.Instance, "ユーザー登録が正しく行われていません。再度ｾｯﾄｱｯﾌﾟを行ってください。", "エラーメッセージ", MessageBoxButtons.OK, MessageBoxIcon.Hand)

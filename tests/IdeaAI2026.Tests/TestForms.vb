@@ -127,7 +127,7 @@ Friend Module TestForms
         f.CmnDialogSave.Reset()
         EncodeofSJis = Text.Encoding.GetEncoding("shift-jis")
         ' Main after fiRegCheck
-        GSngSysFntHRatio = 12.0F / Drawing.SystemFonts.DefaultFont.Height
+        GSngSysFntHRatio = 12.0F / TextRenderer.MeasureText("0あ", Drawing.SystemFonts.DefaultFont).Height
         gintResolution = Screen.PrimaryScreen.Bounds.Width
         gintUsers = 1 : gintAIRENDO = 1 : gintItteFLG = 1 : gintSIKO = 4 : gintSEIGEN = 300 : gintTEIANV = 1 : gintSINTYOK = 1
         subInitTBL() : TestTimetable.LoadMarks()

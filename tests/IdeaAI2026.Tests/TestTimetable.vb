@@ -13,7 +13,7 @@ Friend Module TestTimetable
 
     Public Sub Make()
         Dim m As mdi2020 = mdi2020.Instance
-        GSngSysFntHRatio = 12.0F / Drawing.SystemFonts.DefaultFont.Height 'Main と同じ
+        GSngSysFntHRatio = 12.0F / TextRenderer.MeasureText("0あ", Drawing.SystemFonts.DefaultFont).Height 'Main と同じ
         MainAndSub.subInitTBL()
         Dim flg = ItteModosi.gintItteFLG                                 ' a new timetable starts with no undo steps
         ItteModosi.gintItteFLG = 0 : ItteModosi.sItteCLEAR() : ItteModosi.gintItteFLG = flg

@@ -761,4 +761,23 @@ Public Class CyvibexTests
         Next
         Assert.StartsWith("2025,", File.ReadAllLines(Path.Combine(Dir, "saveas2025.idj"), Text.Encoding.GetEncoding("shift_jis"))(0))
     End Sub
+
+    ''' <summary>クラスの授業実績一覧 draws its cell texts: Mono leaves out a line taller than the row, so the rows follow the line as drawn.</summary>
+    <Fact>
+    Public Sub Cyvibex_ClassResults_CellTextsAreDrawn()
+        NewYear("2025")
+        Dim f = StartProgram()
+        RecordALesson(New Date(2025, 4, 7))
+        f.ToolStripMenuItem22.PerformClick()
+        Dim g = Cy.My.MyProject.Forms.ClassResultsForm.ClassGrid
+        Using bmp As New Drawing.Bitmap(g.Width, g.Height)
+            g.DrawToBitmap(bmp, New Drawing.Rectangle(0, 0, g.Width, g.Height))
+            For Each cell In {g(0, 0), g(1, 0), g(0, 1), g(1, 1)}  ' クラス, 合計, 1組, its total
+                Dim rc = g.GetCellDisplayRectangle(cell.ColumnIndex, cell.RowIndex, False)
+                Dim inked = Enumerable.Range(rc.Left + 1, rc.Width - 2).Any(Function(x) Enumerable.Range(rc.Top + 1, rc.Height - 2).Any(Function(y) bmp.GetPixel(x, y).R < 80 AndAlso bmp.GetPixel(x, y).B < 80))
+                Assert.True(inked, $"{cell.Value} (row {cell.RowIndex}) is not drawn")
+            Next
+        End Using
+        f.MdiUnAll()
+    End Sub
 End Class
