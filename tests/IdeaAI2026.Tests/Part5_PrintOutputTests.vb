@@ -261,6 +261,60 @@ Public Class Part5_PrintOutputTests
         f.Hide()
     End Sub
 
+    ''' <summary>
+    ''' The print path a user takes (issue 20): 印刷設定 ＆ プレビュー ＆ 印刷, クラス時間割, 対象の選択とプレビュー＆印刷,
+    ''' all classes and 印刷 in PrnFrm2; the preview counts the 3 class pages and 次頁 turns to the next; its 印刷 and OK
+    ''' in the print dialog send the pages through CUPS to the PDF printer.
+    ''' </summary>
+    <Fact>
+    Public Sub PrintPath_PrnSet_PreviewPagesThenPrintToCupsPdf()
+        Dim m = MainShown()
+        MakeTimetable()
+        Define.Class_Renamed(2).strName = "印刷組"                    ' finds this printout among others in the PDF folder
+        Define.gintModeFLG = 2 : MainAndSub.subMenuSET()             ' the menus as an opened timetable leaves them
+        m.Enabled = True : m.MainMenu1.Enabled = True                ' no job running (other tests may leave them off)
+        Define.MESfmdcPrinSettei = 1                                 ' the guide was shown already
+        ' cups-pdf writes to the PDF folder in the job owner's home (from the user database, not $HOME)
+        Dim pdfDir = Path.Combine(File.ReadAllLines("/etc/passwd").Select(Function(l) l.Split(":"c)).First(Function(u) u(0) = Environment.UserName)(5), "PDF")
+        Dim before = If(Directory.Exists(pdfDir), Directory.GetFiles(pdfDir, "*.pdf"), {})
+        Try
+            Dim answered As New HashSet(Of Form)
+            Using New FormWatch(200, Sub(fm)
+                                         If Not fm.Visible OrElse Not fm.Modal OrElse Not answered.Add(fm) Then Exit Sub
+                                         Dim p2 = TryCast(fm, PrnFrm2)
+                                         If p2 IsNot Nothing Then p2._comSenPrn2_2.PerformClick()   ' 全選択, then 印刷
+                                         Dim ok = If(p2 IsNot Nothing, p2._comSenPrn2_0, AllControls(fm).OfType(Of Button).First(Function(b) b.Text = "OK"))
+                                         fm.BeginInvoke(New MethodInvoker(AddressOf ok.PerformClick))  ' the print dialog and 印刷終了: OK
+                                     End Sub)
+                m.menuInsatuS.PerformClick()
+                PrnSet.Instance._optSenakuPrn1_5.PerformClick()         ' クラス時間割
+                PrnSet.Instance._comPrnSetOK_1.PerformClick()           ' 対象の選択とプレビュー＆印刷
+                Dim pv = frmPreView.Instance
+                Assert.Equal(" 1/3 頁", pv.LabelPage.Text)
+                pv.ButtonNext.PerformClick()
+                Assert.Equal(" 2/3 頁", pv.LabelPage.Text)
+                Assert.Equal(1, pv.PicPreview.StartPage)
+                pv.ButtonPrint.PerformClick()
+            End Using
+            Dim txt = ""
+            Dim deadline = Now.AddSeconds(60)
+            Do Until txt.Contains("印刷組") OrElse Now > deadline
+                Threading.Thread.Sleep(500)
+                For Each f In If(Directory.Exists(pdfDir), Directory.GetFiles(pdfDir, "*.pdf").Except(before), {})
+                    Using p = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("pdftotext", """" & f & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                        Dim t = p.StandardOutput.ReadToEnd()
+                        If t.Contains("印刷組") Then txt = t
+                    End Using
+                Next
+            Loop
+            Assert.True(txt <> "", "no PDF of the class timetables came out of CUPS")
+            Assert.Contains("C1", txt) : Assert.Contains("C3", txt) : Assert.Contains("L1", txt)
+        Finally
+            For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) TypeOf x Is PrnSet OrElse TypeOf x Is frmPreView).ToArray() : f.Close() : Next
+            m.Dispose()                                             ' the other tests start from a main window never shown
+        End Try
+    End Sub
+
     <Fact>
     Public Sub InfoWindow_frmAutoReport_WritesTheTimetableState()
         MakeTimetable()
