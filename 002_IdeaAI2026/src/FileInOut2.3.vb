@@ -16,7 +16,7 @@ Partial Public Module FileInOut2
         ' Loads a timetable file section by section, in a fixed order: header, school, term, days
         ' and hours, options, classes, rooms, lessons, teachers, joint lessons, single lessons,
         ' then per-slot placements. Returns 0 on success, 1 when a load is already running, 55
-        ' when a retry is declined, or the VB error number.
+        ' when the file is missing or a retry is declined, or the VB error number.
         Dim k, i, j, m, o, s, x, y As Integer
         Dim strAa, strAb As String
         Dim aryBuff() As String
@@ -74,6 +74,7 @@ RETRY:
             If (TypeOf ex Is FileNotFoundException) Then
                 gstrDESTPATH = gstrDataFileName     '「名前を付けて保存」のデフォルト名を元に戻す
                 MessageBox.Show(mdi2020.Instance, "指定されたファイルが見つかりません。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                funGetIdexFile = 55
                 Exit Function
             ElseIf (TypeOf ex Is DirectoryNotFoundException) Then
                 If MessageBox.Show(mdi2020.Instance, "フォルダが見つかりません。" & vbCrLf & "再試行しますか？", "ファイルアクセスエラー", MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = DialogResult.Yes Then

@@ -92,6 +92,7 @@ SKIP:
         For Each ALLform As Form In Application.OpenForms
             If mdi2020.Instance IsNot ALLform Then
                 If ALLform.Visible = True Then
+                    ALLform.Enabled = True ' Mono: Close() does nothing on a disabled form
                     ALLform.Close()
                     ' Lets the pending close messages run before the collection is scanned again.
                     System.Windows.Forms.Application.DoEvents()

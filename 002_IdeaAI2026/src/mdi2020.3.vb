@@ -136,7 +136,7 @@ Partial Public Class mdi2020
             ' Set before the unload, so the undo and redo items do nothing from here on.
             Define.gintDAME = 1 ' ＯＢシートがある場合
 
-            frmAutoReport.Instance.Hide()
+            frmAutoReport.Instance.Close()
 
             Call MainAndSub.subUNLoadAll() 'main2004 を終了する
             ' Goes on only if this window is the last one open. If any other form survived the
@@ -156,7 +156,7 @@ Partial Public Class mdi2020
         Try
             Define.gintDAME = 1 ' ＯＢシートがある場合
 
-            frmAutoReport.Instance.Hide()
+            frmAutoReport.Instance.Close()
 
             Call MainAndSub.subUNLoadAll() 'main2004 を終了する
             If System.Windows.Forms.Application.OpenForms.Count <> 1 Then Exit Sub
