@@ -121,8 +121,8 @@ Partial Module MainAndSub
         popInClass = InClass2020(popCINDEX).Clones()
         mdi2020.Instance.popCCUT.Enabled = True
         mdi2020.Instance.popCINS.Text = "挿入"
-        ' cutCFLG=1 marks a class held for pasting; DELClass resets it to 0.
-        cutCFLG = 1
+        ' cutCFLG=2 marks a copied class held for pasting; DELClass resets it to 0.
+        cutCFLG = 2
 
         If RemoveSJ Then
         End If

@@ -9,7 +9,7 @@ Option Explicit On
 Public Class frmClassS
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents lblClass As New Label
+    Public WithEvents lblClass As New Label
     Friend txtName(2) As REMOVEcrlfTextBox
     Friend WithEvents Combo2 As New ComboBox
     Friend WithEvents Picture1 As New PictureBox

@@ -108,8 +108,8 @@ Partial Public Class mdi2020
         ' gintCHUDAN is cleared only after the messages above have read it.
         gintCHUDAN = 0
         If hnTen = True Then
-            frmAutoReport.Show()
-            frmAutoReport.frmAutoReport_Paint((frmAutoReport))
+            frmAutoReport.Instance.Show()
+            frmAutoReport.Instance.frmAutoReport_Paint(frmAutoReport.Instance)
         End If
 
         ' MessageBox.Show with no button argument returns OK (1), so the list also opens after the
@@ -232,8 +232,8 @@ Partial Public Class mdi2020
         MainMenu1.Enabled = True
 
         If hnTen = True Then
-            frmAutoReport.Show()
-            frmAutoReport.frmAutoReport_Paint((frmAutoReport))
+            frmAutoReport.Instance.Show()
+            frmAutoReport.Instance.frmAutoReport_Paint(frmAutoReport.Instance)
         End If
 
         ' As in menuSMake_Click, an OK-only message also opens the list.
@@ -372,12 +372,12 @@ Partial Public Class mdi2020
             If menuView.Checked = True Then
                 menuView.Checked = False
                 frmAutoReportFLG = False
-                frmAutoReport.Close()
+                frmAutoReport.Instance.Close()
             Else
                 menuView.Checked = True
                 frmAutoReportFLG = True
-                frmAutoReport.Show()
-                frmAutoReport.frmAutoReport_Paint((frmAutoReport))
+                frmAutoReport.Instance.Show()
+                frmAutoReport.Instance.frmAutoReport_Paint(frmAutoReport.Instance)
             End If
         Catch ex As Exception
         End Try

@@ -29,7 +29,7 @@ Partial Public Class mdi2020
             End If
             ' With a held class, insert places it with its InClass2020 data; otherwise a blank
             ' class numbered with the new count is made.
-            If cutCFLG = 1 Then
+            If cutCFLG <> 0 Then
                 Class_Renamed(popCINDEX) = popClass.Clones
                 InClass2020(popCINDEX) = popInClass.Clones
                 cutCFLG = 0
@@ -76,7 +76,7 @@ Partial Public Class mdi2020
         Class_Renamed(popCINDEX) = popClass.Clones
         ' A copy keeps the slot's number, marks the name with "(複写)" and starts with empty
         ' InClass2020 data; a cut keeps the source's number and its InClass2020 data.
-        If cutCFLG = 0 Then
+        If cutCFLG <> 1 Then
             Class_Renamed(popCINDEX).intNum = intNO
             Class_Renamed(popCINDEX).strName = Trim(Class_Renamed(popCINDEX).strName) + "(複写)"
             InClass2020(popCINDEX) = New TblIN2020(True)
@@ -392,9 +392,9 @@ Partial Public Class mdi2020
         popInLesson = InLesson2020(popLINDEX).Clones
         popLCUT.Enabled = True
         popLINS.Text = "挿入"
-        ' Setting cutLFLG to 1 on a copy makes the next insert place the held lesson rather than a
-        ' blank one, and the next paste keep its number and data.
-        cutLFLG = 1
+        ' Setting cutLFLG to 2 on a copy makes the next insert place the held lesson rather than a
+        ' blank one, and the next paste a copy of it.
+        cutLFLG = 2
     End Sub
     Public Sub popLCUT_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles popLCUT.Click
         Dim intCNT As Integer
@@ -506,7 +506,7 @@ Partial Public Class mdi2020
             End If
             ' With a held lesson, insert places it with its InLesson2020 data; otherwise a blank
             ' lesson numbered with the new count is made.
-            If cutLFLG = 1 Then
+            If cutLFLG <> 0 Then
                 Lesson(popLINDEX) = popLesson.Clones
                 InLesson2020(popLINDEX) = popInLesson.Clones     '挿入　2020/06/20
                 cutLFLG = 0
@@ -545,7 +545,7 @@ Partial Public Class mdi2020
         sItteL(popLINDEX)
         intNO = Lesson(popLINDEX).intNum
         Lesson(popLINDEX) = popLesson.Clones
-        If cutLFLG = 0 Then
+        If cutLFLG <> 1 Then
             Lesson(popLINDEX).intNum = intNO
             Lesson(popLINDEX).strName = Trim(Lesson(popLINDEX).strName) + "(複写)"
             InLesson2020(popLINDEX) = New TblIN2020(True)
@@ -570,8 +570,8 @@ Partial Public Class mdi2020
         popInROOM = InRoom2020(popRINDEX).Clones
         popRCUT.Enabled = True
         popRINS.Text = "挿入"
-        ' Same as the lesson copy: cutRFLG = 1 makes the next insert or paste use the held room.
-        cutRFLG = 1
+        ' Same as the lesson copy: cutRFLG = 2 makes the next insert or paste use the held room.
+        cutRFLG = 2
     End Sub
 
 End Class

@@ -160,9 +160,9 @@ ERR1:
             Next
         End If
 
-        ' cutRFLG is 1 only after popRCUT. Otherwise a blank classroom is created, numbered with
-        ' the new count gintRoom.
-        If cutRFLG = 1 Then
+        ' cutRFLG is 1 after popRCUT and 2 after popRCOPY. Otherwise a blank classroom is created,
+        ' numbered with the new count gintRoom.
+        If cutRFLG <> 0 Then
             Room(popRINDEX) = popROOM.Clones()
             InRoom2020(popRINDEX) = popInROOM.Clones()
             cutRFLG = 0
@@ -217,9 +217,10 @@ ERR1:
 
         Room(popRINDEX) = popROOM.Clones()
 
-        ' With cutRFLG 0 the target keeps its own number, its name is marked as a copy, and its
-        ' InRoom2020 data start empty. After a cut the saved InRoom2020 data move along with it.
-        If cutRFLG = 0 Then
+        ' Unless cutRFLG is 1 (a cut) the target keeps its own number, its name is marked as a
+        ' copy, and its InRoom2020 data start empty. After a cut the saved InRoom2020 data move
+        ' along with it.
+        If cutRFLG <> 1 Then
             Room(popRINDEX).intNum = tempNum
             Room(popRINDEX).strName = Trim(Room(popRINDEX).strName) & "(複写)"
             InRoom2020(popRINDEX) = New TblIN2020(True)
@@ -757,7 +758,7 @@ ERR1:
 
         popTCUT.Enabled = True
         popTINS.Text = "挿入"
-        cutTFLG = 1
+        cutTFLG = 2
 
     End Sub
 

@@ -18,7 +18,7 @@ Module popupDEF1
     ''' <summary>
     ''' Integer fields start at 0, so before any cut this and the other cut flags read as paste.
     ''' </summary>
-    Public cutCFLG As Integer  '1:cut 0:paste
+    Public cutCFLG As Integer  '1:cut 2:copy 0:paste
     Public pC1416FLG As Integer   '1:あり　0:なし　＊pcline*64を設定する　Lineの時２のとき変更可
 
 
@@ -31,7 +31,7 @@ Module popupDEF1
     '個別データ
     Public pR1416 As Define.tbl1416 = New Define.tbl1416(True)
     Public popRINDEX As Integer
-    Public cutRFLG As Integer  '1:cut 0:paste
+    Public cutRFLG As Integer  '1:cut 2:copy 0:paste
     Public pR1416FLG As Integer   '1:あり　0:なし　＊pcline*64を設定する　Lineの時２のとき変更可
 
     ' ==============================================================================================================
@@ -43,7 +43,7 @@ Module popupDEF1
     '個別データ
     Public pL1416 As Define.tbl1416 = New Define.tbl1416(True)
     Public popLINDEX As Integer
-    Public cutLFLG As Integer  '1:cut 0:paste
+    Public cutLFLG As Integer  '1:cut 2:copy 0:paste
     Public pL1416FLG As Integer   '1:あり　0:なし　＊pcline*64を設定する　Lineの時２のとき変更可
 
     ' ==============================================================================================================
@@ -55,7 +55,7 @@ Module popupDEF1
     '個別データ
     Public pT1416 As Define.tbl1416 = New Define.tbl1416(True)
     Public popTINDEX As Integer
-    Public cutTFLG As Integer  '1:cut 0:paste
+    Public cutTFLG As Integer  '1:cut 2:copy 0:paste
     Public pT1416FLG As Integer   '1:あり　0:なし　＊pcline*64を設定する　Lineの時２のとき変更可
 
     ' ==============================================================================================================

@@ -170,4 +170,73 @@ Public Class Part6_MastersTests
         Assert.Equal(1, CInt(Teach(2).optRENZOK))
     End Sub
 
+    ''' <summary>
+    ''' The list window as its menu opens it in the shown main window on a timetable just made (a window of
+    ''' the type left by an earlier test goes first, as the windows of the last timetable do); the class
+    ''' list's colour question is answered No.
+    ''' </summary>
+    Private Shared Function ShownList(Of T As Form)(ByVal menu As ToolStripItem) As T
+        CType(GetType(T).GetField("_instance", BF).GetValue(Nothing), Form)?.Dispose()
+        Using New Answerer(button:=DialogResult.No)
+            menu.PerformClick()
+            For i = 1 To 10 : Application.DoEvents() : Threading.Thread.Sleep(20) : Next   ' its Shown lays the tiles out
+        End Using
+        Return CType(GetType(T).GetProperty("Instance").GetValue(Nothing), T)
+    End Function
+
+    <Fact>
+    Public Sub Part6_ListPopups_CopyThenPastePastesACopyAndTheLessonsStayWithTheirOwn()
+        Dim m = MainShown()
+        TestTimetable.Make()
+        Dim lists = {(CType(ShownList(Of frmClassA)(m.menuClass), Form), m.PopupClass, m.popCCOPY, m.popCPASTE),
+                     (ShownList(Of frmRoomA)(m.menuRoom), m.PopupRoom, m.popRCOPY, m.popRPASTE),
+                     (ShownList(Of frmLessonA)(m.menuLesson), m.PopupLesson, m.popLCOPY, m.popLPASTE),
+                     (ShownList(Of frmTeachA)(m.menuTeach), m.PopupTeach, m.popTCOPY, m.popTPASTE)}
+        For Each l In lists
+            RightClickTile(l.Item1, 1, l.Item2) : l.Item3.PerformClick()     ' 複写 the first
+            RightClickTile(l.Item1, 2, l.Item2) : l.Item4.PerformClick()     ' 貼り付け onto the second
+        Next
+        Assert.Equal({"C1(複写)", "R1(複写)", "L1(複写)", "T1(複写)"}, {Trim(Class_Renamed(2).strName), Trim(Room(2).strName), Trim(Lesson(2).strName), Trim(Teach(2).strName)})
+        Assert.Equal({2, 2, 2, 2}, {Class_Renamed(2).intNum, Room(2).intNum, Lesson(2).intNum, Teach(2).intNum})
+        With JUGYO(1).CRLT(0) : Assert.Equal({1, 1, 1, 1}, {.intC, .intR, .intL, .intT}) : End With   ' C1 L1 R1 T1 keeps its lesson
+        With JUGYO(6).CRLT(0) : Assert.Equal({2, 2, 2, 2}, {.intC, .intR, .intL, .intT}) : End With   ' C2 L2 R2 T2 keeps its own
+        RightClickTile(lists(0).Item1, 3, m.PopupClass) : m.popCCUT.PerformClick()     ' 切り取り C3
+        RightClickTile(lists(0).Item1, 1, m.PopupClass) : m.popCPASTE.PerformClick()   ' 貼り付け onto C1: the cut class itself
+        Assert.Equal("C3", Trim(Class_Renamed(1).strName))
+        For Each l In lists : l.Item1.Close() : Next
+        m.Hide()                                                           ' out of sight again for the tests that build windows without it
+    End Sub
+
+    <Fact>
+    Public Sub Part6_ClassDetails_ASecondWindowAndPopupEditsWorkWhileAClassWindowIsOpen()
+        Dim m = MainShown()
+        TestTimetable.Make()
+        Dim f = ShownList(Of frmClassA)(m.menuClass)
+        Dim pics = CType(GetF(f, "Picture1"), PictureBox())
+        f.Picture1_DoubleClick(pics(2), EventArgs.Empty)                   ' C2's details
+        f.Picture1_DoubleClick(pics(3), EventArgs.Empty)                   ' C3's details, a second window
+        Dim details = m.MdiChildren.OfType(Of frmClassS)().ToArray()
+        Assert.Equal({"2", "3"}, details.Select(Function(d) d.lblClass.Text).OrderBy(Function(t) t))
+        RightClickTile(f, 1, m.PopupClass) : m.popCDEL.PerformClick()      ' 削除 C1: the windows follow their classes
+        Assert.Equal({"1", "2"}, details.Select(Function(d) d.lblClass.Text).OrderBy(Function(t) t))
+        Assert.Equal(0, gintDAME)                                          ' saving and undo are not blocked
+        Assert.Equal(2, gintClass) : Assert.Equal("C2", Trim(Class_Renamed(1).strName))
+        For Each d In details : d.Close() : Next
+        f.Close() : m.Hide()
+    End Sub
+
+    <Fact>
+    Public Sub Part6_InfoView_TheMenuClosesAndOpensTheOneInformationWindow()
+        Dim m = MainShown()
+        TestTimetable.Make()
+        Dim shown = Function() Application.OpenForms.OfType(Of frmAutoReport)().Where(Function(x) x.Visible).ToArray()
+        If Not m.menuView.Checked Then m.menuView.PerformClick()
+        Assert.Equal({frmAutoReport.Instance}, shown())
+        m.menuView.PerformClick()                                          ' 情報表示 off
+        Assert.False(m.menuView.Checked) : Assert.Empty(shown())
+        m.menuView.PerformClick()                                          ' 情報表示 on
+        Assert.True(m.menuView.Checked) : Assert.Equal({frmAutoReport.Instance}, shown())
+        m.Hide()
+    End Sub
+
 End Class

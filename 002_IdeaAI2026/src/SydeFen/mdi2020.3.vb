@@ -123,9 +123,9 @@ Partial Public Class mdi2020
 
                 Next
             End If
-            ' When cutTFLG is 1, the cut entry goes back with its InTeach2020 data. Otherwise a
+            ' When cutTFLG is set, the held entry goes back with its InTeach2020 data. Otherwise a
             ' new entry with default values is made, and ReNumTeach below corrects intNum.
-            If cutTFLG = 1 Then
+            If cutTFLG <> 0 Then
                 Teach(popTINDEX) = popTeach.Clones
                 InTeach2020(popTINDEX) = popInTeach.Clones
                 cutTFLG = 0
@@ -167,7 +167,7 @@ Partial Public Class mdi2020
         Teach(popTINDEX) = popTeach.Clones
         ' A copy gets the "(複写)" suffix and empty InTeach2020 data. A cut keeps its own
         ' InTeach2020 data.
-        If cutTFLG = 0 Then
+        If cutTFLG <> 1 Then
             Teach(popTINDEX).intNum = s
             Teach(popTINDEX).strName = Trim(Teach(popTINDEX).strName) & "(複写)"
             InTeach2020(popTINDEX) = New TblIN2020(True)
