@@ -109,6 +109,8 @@ Friend Module TestForms
         Return True
     End Function
 
+    Private shownMain As mdi2020
+
     ''' <summary>
     ''' The main window shown as a user meets it, behind the licence check: its Load handler (which runs Main and the
     ''' check) is taken off, then Load's steps before Main, Main's steps after fiRegCheck (the trial edition, gintUsers = 1,
@@ -116,7 +118,9 @@ Friend Module TestForms
     ''' </summary>
     Public Function MainShown() As mdi2020
         Dim f As mdi2020 = mdi2020.Instance
-        If f.Visible Then Return f
+        f.Enabled = True : f.MainMenu1.Enabled = True : gintDAME = 0   ' no job running (earlier tests may leave them off)
+        If f Is shownMain Then f.Visible = True : Return f
+        shownMain = f
         Dim ev = CType(GetType(ComponentModel.Component).GetProperty("Events", BF).GetValue(f), ComponentModel.EventHandlerList)
         Dim key = GetType(Form).GetField("LoadEvent", BF)
         If key IsNot Nothing Then ev.RemoveHandler(key.GetValue(Nothing), ev(key.GetValue(Nothing)))
