@@ -89,12 +89,12 @@ Public Class frmKMKakikae
             ItteModosi.TesuCNT += 1
             ItteModosi.ItteCount += 1
             gintUpdateFlg = 1
-            If d.sSJ = 0 Then ItteModosi.sItteJ(d.sJJ) Else ItteModosi.sItteS(d.sJJ)
+            If d.sSJ = 1 Then ItteModosi.sItteJ(d.sJJ) Else ItteModosi.sItteS(d.sJJ)
             For i As Integer = 0 To 3
                 Dim nw As Integer = cmb(i).SelectedIndex + 1
                 If cmb(i).SelectedIndex < 0 OrElse nw = olds(i) Then Continue For
                 Dim jj As Integer = d.sJJ, code As Integer = i + 1, so As Integer = olds(i)
-                If d.sSJ = 0 Then
+                If d.sSJ = 1 Then
                     TENAOSI.sJchange(jj, code, so, nw)
                 Else
                     TENAOSI.sSchange(jj, code, so, nw, d.JNO)

@@ -40,7 +40,7 @@ Partial Public Class frmTenall2
         If curOptLesxMS < 0 Then curOptLesxMS = 0
         curOptLesyMS = Int(Y / Ydiff)
 
-        DispIcn = New Bitmap(Cursor.Size.Width, Cursor.Size.Height)
+        DispIcn = New Bitmap(SystemInformation.CursorSize.Width, SystemInformation.CursorSize.Height)
         GRPICN = Graphics.FromImage(DispIcn)
         SplitFlg = True
         GRPICN.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
@@ -49,7 +49,7 @@ Partial Public Class frmTenall2
         ' these two lines.
         Dim O_Xdf, O_Ydf, O_P1FS As Single
         O_Xdf = Xdiff : O_Ydf = Ydiff : O_P1FS = P1FS
-        Xdiff = Cursor.Size.Width : Ydiff = Cursor.Size.Height
+        Xdiff = SystemInformation.CursorSize.Width : Ydiff = SystemInformation.CursorSize.Height
         ' Font scaled to the cursor height, e.g. P1FS 12, cell height 40, cursor height 32 gives
         ' 9.6.
         P1FS = P1FS * Ydiff / O_Ydf

@@ -388,7 +388,7 @@ Partial Public Class frmTenav2
             End If
         End If
         ' The drag icon is drawn at cursor size, so Disp1 renders a single cell into this bitmap.
-        DispIcn = New Bitmap(Me.Cursor.Size.Width, Me.Cursor.Size.Height)
+        DispIcn = New Bitmap(SystemInformation.CursorSize.Width, SystemInformation.CursorSize.Height)
         GRPICN = Graphics.FromImage(DispIcn)
         SplitFlg = True
         GRPICN.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
@@ -398,8 +398,8 @@ Partial Public Class frmTenav2
 
         ' Cell size is temporarily set to the cursor size, and the font is scaled by the same
         ' ratio. For example, Ydiff 40, a 32-pixel cursor and P1FS 10 give a font size of 8.
-        Xdiff = Me.Cursor.Size.Width
-        Ydiff = Me.Cursor.Size.Height
+        Xdiff = SystemInformation.CursorSize.Width
+        Ydiff = SystemInformation.CursorSize.Height
         P1FS = P1FS * Ydiff / WYdiff
 
         Call Disp1(curOptLesxMS, curOptLesyMS, 0, GRPICN)

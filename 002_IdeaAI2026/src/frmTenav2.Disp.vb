@@ -14,7 +14,7 @@ Partial Public Class frmTenav2
         iXdiff = If(SplitFlg, 0, i * Xdiff)
         jYdiff = If(SplitFlg, 0, j * Ydiff)
         Dim chk() As Boolean = {_Check1_0.Checked, _Check1_1.Checked, _Check1_2.Checked, _Check1_3.Checked}
-        TenaListCell.DrawViewCell(GRP, i, j, ListKind(), Xstart, Ystart, HeaderOfGx, HeaderOFGy, vRoomNo, iXdiff, jYdiff, Xdiff, Ydiff, aida, chk, Pic1.Font, rmgNum)
+        TenaListCell.DrawViewCell(GRP, i, j, ListKind(), Xstart, Ystart, HeaderOfGx, HeaderOFGy, vRoomNo, iXdiff, jYdiff, Xdiff, Ydiff, aida, chk, NFontSize(Pic1.Font, P1FS), rmgNum)
     End Sub
 
     Private Function ListKind() As Integer

@@ -269,9 +269,9 @@ Partial Public Class mdi2020
         Else
             Me.pop1Kinsei.Enabled = False
         End If
-        ' This assumes the menu was opened over a control. A null SourceControl would throw here.
-        PopITIRAN.SourceControl.FindForm.BringToFront()
-        PopITIRAN.SourceControl.FindForm.Focus()
+        ' The list clicked is the active child (a click activates it); Mono leaves SourceControl Nothing when the menu is shown by code.
+        ActiveMdiChild.BringToFront()
+        ActiveMdiChild.Focus()
 
     End Sub
     Private Sub popITIRANN_Opening(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles PopITIRANN.Opening
@@ -286,8 +286,8 @@ Partial Public Class mdi2020
             Me.pop2Koma.Enabled = True
             Me.pop2Kanren.Enabled = True
         End If
-        PopITIRANN.SourceControl.FindForm.BringToFront()
-        PopITIRANN.SourceControl.FindForm.Focus()
+        ActiveMdiChild.BringToFront()
+        ActiveMdiChild.Focus()
     End Sub
 
     Private Sub Pop1komaDel_Click(sender As Object, e As EventArgs) Handles Pop1komaDel.Click

@@ -173,4 +173,77 @@ Public Class Part2_ViewsTests
         Assert.Equal(w, f.Picture3(1).Width)
         f.Close()
     End Sub
+
+    Private Shared Sub RightClick(ByVal c As Control, ByVal x As Integer, ByVal y As Integer)
+        Dim e As New MouseEventArgs(MouseButtons.Right, 1, x, y, 0)
+        Invoke(c, "OnMouseDown", e) : Invoke(c, "OnMouseUp", e)
+    End Sub
+
+    ''' <summary>作った時間割でＡＩ一覧表示（先生の一覧）を開き、先生 t の授業 jj の置かれた駒（確定でない）を右クリックする</summary>
+    Private Shared Function RightClickPiece(ByVal t As Integer, ByVal jj As Integer) As frmTenall2
+        Dim m As mdi2020 = MainShown()
+        TestTimetable.Make() : TestTimetable.Create()
+        gintModeFLG = 2 : subMenuSET() : m.MainMenu1.Enabled = True      ' the menus as a made timetable leaves them
+        frmTenall2.Instance.Dispose()                                     ' the list opens anew (other tests leave a bare one)
+        m.menuITIRAN0.PerformClick()                                      ' ＡＩ一覧表示
+        Dim f As frmTenall2 = frmTenall2.Instance
+        f._Option1_0.PerformClick()                                       ' 先生
+        Application.DoEvents()
+        For n As Integer = 1 To Narabi
+            Dim c = InTeach2020(t).DDHH(intNarabiD(n))(intNarabiH(n)).IntNKJH_AR(1)
+            If c.intNum = jj AndAlso c.intHOPT = 10 Then
+                RightClick(f.Pic1, CInt((n - f.Xstart + 1.5) * f.Xdiff), CInt((t - f.Ystart + 1.5) * f.Ydiff))
+                Return f
+            End If
+        Next
+        Throw New InvalidOperationException("no placed piece")
+    End Function
+
+    ''' <summary>
+    ''' 置かれた駒の右クリック：ＡＩ一覧表示でも補助一覧表示（Command11）でも駒のメニュー（PopITIRAN）が開き、その項目（確定-通常）が効く
+    ''' </summary>
+    <Fact>
+    Public Sub ListViews_RightClickOnAPlacedPiece_OpensThePieceMenu()
+        Dim m As mdi2020 = mdi2020.Instance
+        Dim f = RightClickPiece(2, 2)
+        Assert.True(m.PopITIRAN.Visible)
+        Dim k = TENAOSI.TeMigi.sKnum
+        m.pop1TuKaku.PerformClick()                                       ' 確定-通常
+        Assert.Equal(20, CInt(JUGYO(2).intNKJH(k).intHOPT))
+        Invoke(f, "Command11_Click", f.Command11, EventArgs.Empty)        ' 補助一覧表示（製品版のボタン）
+        Dim v As frmTenav2 = frmTenav2.Instance
+        Assert.True(v.Visible AndAlso v.Xdiff > 0)
+        v._Option1_0.PerformClick()                                       ' 先生
+        Dim t = v.Ystart                                                  ' the first teacher row shown
+        Dim p = Enumerable.Range(v.Xstart, v.XMAX).First(Function(n) InTeach2020(t).DDHH(intNarabiD(n))(intNarabiH(n)).IntNKJH_AR(1).intHOPT = 10)
+        RightClick(v.Pic1, CInt((p - v.Xstart + 1.5) * v.Xdiff), CInt(1.5 * v.Ydiff))
+        Assert.True(m.PopITIRAN.Visible)
+        Assert.Equal(t, TENAOSI.TeMigi.sTT)
+        m.PopITIRAN.Close()
+        v.Close() : f.Close()
+        m.Visible = False                                                 ' the other tests start with the main window hidden
+    End Sub
+
+    ''' <summary>
+    ''' 駒書き換え（製品版の右クリック項目 pop1Kakikae）：通常授業の駒では、その授業（JUGYO）の教室と先生が変わる
+    ''' </summary>
+    <Fact>
+    Public Sub RewritePiece_OnALesson_ChangesThatLessonsRoomAndTeacher()
+        Dim m As mdi2020 = mdi2020.Instance
+        Dim f = RightClickPiece(1, 1)
+        m.PopITIRAN.Close(ToolStripDropDownCloseReason.ItemClicked)
+        Using New FormWatch(150, Sub(x)
+                                     Dim k = TryCast(x, frmKMKakikae)
+                                     If k Is Nothing OrElse Not k.Visible Then Exit Sub
+                                     k.cmb(1).SelectedIndex = 1 : k.cmb(3).SelectedIndex = 2   ' R2, T3
+                                     k.ButtonOK.PerformClick()
+                                 End Sub)
+            m.pop1Kakikae_Click(m.pop1Kakikae, EventArgs.Empty)
+        End Using
+        Assert.Equal(2, JUGYO(1).CRLT(0).intR)
+        Assert.Equal(3, JUGYO(1).CRLT(0).intT)
+        Assert.Equal(3, Sentaku(1).CRLT(1).intR)                          ' the elective keeps its room
+        f.Close()
+        m.Visible = False                                                 ' the other tests start with the main window hidden
+    End Sub
 End Class
