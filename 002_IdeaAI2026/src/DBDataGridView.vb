@@ -1071,7 +1071,7 @@ JJJ:
         Me.SuspendLayout()
 
         GTXT = DOBJ.GetText
-        Dim WORKSTR() As String = GTXT.Replace(vbLf, "").Split(vbCr)
+        Dim WORKSTR() As String = GTXT.Replace(vbCr, "").Split(vbLf)
         Dim WORKX()() As String = Array.ConvertAll(WORKSTR, Function(WWSTR As String) WWSTR.Split(vbTab))
 
         ' The origin is the top-left of the selection. Each selected cell maps into WORKX by its

@@ -52,9 +52,11 @@ Partial Public Class frmJyugyo
         If gintDAME > 0 Then Exit Sub
         Dim cells As New List(Of DataGridViewCell)
         For Each c As DataGridViewCell In grdJyu.SelectedCells : cells.Add(c) : Next
-        For Each c As DataGridViewCell In cells.OrderBy(Function(x) x.RowIndex).ThenBy(Function(x) x.ColumnIndex)
+        ' 値は先に読む（クラスを入れると教室のセルも書き換わる）。
+        For Each c In cells.OrderBy(Function(x) x.RowIndex).ThenBy(Function(x) x.ColumnIndex).Select(Function(x) New With {x.ColumnIndex, x.RowIndex, x.Value}).ToList()
             ApplyCell(c.ColumnIndex, c.RowIndex, c.Value)
         Next
+        grdJyu.Pasting = False                                         ' 貼り付け中は描き直さないので、ここで終える
         Call sJSSETALL(False)
         Call sfrmPaintALL()
     End Sub

@@ -368,7 +368,6 @@ Partial Public Class frmSJyugyo
         Me.Height = 1 / 15 * CSng(GetSetting("ideaAI2026T", "SSIZE", "MeH", CStr(15 * Me.Height))) / GSngSysFntHRatio
         If 15 * Me.Height < 4000 / GSngSysFntHRatio Then Me.Height = 380.0 / GSngSysFntHRatio
 
-        grdSJyu.Columns(0).Width = 1 / 15 * CSng(GetSetting("ideaAI2026T", "SSIZE", "COLW00", CStr(0))) / GSngSysFntHRatio
         grdSJyu.Columns(0).Visible = False
         grdSJyu.Columns(1).Width = 1 / 15 * CSng(GetSetting("ideaAI2026T", "SSIZE", "COLW01", CStr(980))) / GSngSysFntHRatio
         grdSJyu.Columns(2).Width = 1 / 15 * CSng(GetSetting("ideaAI2026T", "SSIZE", "COLW02", CStr(1080))) / GSngSysFntHRatio

@@ -160,6 +160,7 @@ Public Class frmSetteiWZ2
         For Each i As Integer In SelectedRowIndexes()
             clipRows.Add(RowValues(i))
         Next
+        cutJFLG = If(clipRows.Count > 0, 1, 0)                 ' PopupKmenu の貼り付け・複写行挿入を使えるようにする
     End Sub
 
     ''' <summary>覚えた行を今の行から上書きで貼る（足りない行は足す）。</summary>

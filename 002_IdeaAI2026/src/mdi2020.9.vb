@@ -144,21 +144,25 @@ Partial Public Class mdi2020
     End Sub
     Private Sub CopyToClipB_Click(sender As Object, e As EventArgs) Handles CopyToClipB.Click
         ' sender is the menu item, and Owner is its ContextMenuStrip. SourceControl is the grid
-        ' that was right-clicked. The member lookup is resolved at run time.
-        If TypeOf sender.Owner.SourceControl Is DBDataGridView Then
-            Dim DGV As DBDataGridView = sender.Owner.SourceControl
+        ' that was right-clicked. The member lookup is resolved at run time. Mono leaves SourceControl
+        ' Nothing for a popup shown by code (Show(control, x, y)); the right-clicked grid then has
+        ' the focus in the active window.
+        Dim src As Object = If(sender.Owner.SourceControl, ActiveMdiChild.ActiveControl)
+        If TypeOf src Is DBDataGridView Then
+            Dim DGV As DBDataGridView = src
             If DGV.SelectedCells IsNot Nothing AndAlso DGV.SelectedCells.Count > 0 Then
                 Clipboard.SetDataObject(DGV.GetClipboardContent())
             End If
         End If
     End Sub
     Private Sub PasteFromClipB_Click(sender As Object, e As EventArgs) Handles PasteFromClipB.Click
-        If sender.Owner.SourceControl IsNot Nothing Then
-            If TypeOf sender.Owner.SourceControl Is DBDataGridView Then
-                Dim DGV As DBDataGridView = sender.Owner.SourceControl
+        Dim src As Object = If(sender.Owner.SourceControl, ActiveMdiChild.ActiveControl)
+        If src IsNot Nothing Then
+            If TypeOf src Is DBDataGridView Then
+                Dim DGV As DBDataGridView = src
                 ' On frmTsuika, SFin is False only while PasteData runs. It is set back to True
                 ' before AllComboCheck runs over the pasted values.
-                If sender.Owner.SourceControl.FindForm Is frmTsuika.Instance Then
+                If src.FindForm Is frmTsuika.Instance Then
                     frmTsuika.Instance.SFin = False
                     DGV.PasteData(DGV.COPY_PASTE_MODE)
                     frmTsuika.Instance.SFin = True

@@ -7,10 +7,23 @@ Imports IdeaAI2026.Define
 ''' <summary>
 ''' Helper 7: the joined events of frmRoomS, frmTenall2 and frmTenav2, and the lesson jobs of the
 ''' 授業 menus (lessons grid, electives, checks, deleting, changing pieces, special operations).
-''' Everything runs behind the licence check on TestTimetable.Make(), without showing mdi2020.
+''' Everything runs behind the licence check on TestTimetable.Make(), without showing mdi2020, except the
+''' issue-19 tests, which open the timetable in the shown main window (OpenedTimetable).
 ''' </summary>
 <Collection("IdeaAI2026 UI")>
 Public Class Part7_LessonsTests
+    Implements IDisposable
+
+    ''' <summary>
+    ''' After a test in the shown main window: its windows and the main window hidden again and the main window
+    ''' taken out of Application.OpenForms, as the other tests expect it (they never show it).
+    ''' </summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Dim m As mdi2020 = mdi2020.Instance
+        If Not m.Visible Then Exit Sub
+        For Each x As Form In Application.OpenForms.Cast(Of Form).Where(Function(w) w.Visible).ToArray() : x.Visible = False : Next
+        GetType(FormCollection).GetMethod("Remove", BF).Invoke(Application.OpenForms, {m})
+    End Sub
 
     Private Shared Sub Make()
         TestTimetable.Make()
@@ -19,6 +32,34 @@ Public Class Part7_LessonsTests
         ItteModosi.gintItteFLG = 0 : ItteModosi.sItteCLEAR()             ' a fresh undo history (sItteCLEAR clears only while the flag is 0)
         ItteModosi.gintItteFLG = 1
         LoadMarks()
+    End Sub
+
+    ''' <summary>
+    ''' The main window shown (MainShown) with TestTimetable.Make()'s timetable written to a file and opened
+    ''' through ファイル > 開く, its file dialog answered as a user would.
+    ''' </summary>
+    Friend Shared Sub OpenedTimetable()
+        Dim m As mdi2020 = MainShown()
+        Make()
+        Dim fn As String = IO.Path.ChangeExtension(IO.Path.GetTempFileName(), ".idex")
+        Assert.Equal(0, FileInOut2.funPutIdexFile(fn))
+        gintUpdateFlg = 0 : prin.GBolTextFile = True                     ' nothing to save; Open asks for the file (its default)
+        m.MainMenu1.Enabled = True : gintModeFLG = 0 : subMenuSET()       ' the menus as the start leaves them (a run before may have left them off)
+        For Each x As Form In Application.OpenForms.Cast(Of Form).Where(Function(w) w IsNot m AndAlso w.Visible).ToArray()
+            x.Visible = False                                             ' windows other tests left, shown with the main window: Open's closing would disable them, and Mono closes no disabled window
+        Next
+        Using New Driver(DialogResult.OK, Function(fm)                        ' Mono's file dialog: type the name, press Open; the guides get OK
+                                              If Not fm.GetType().Name.Contains("DialogForm") Then Return False
+                                              fm.BeginInvoke(New MethodInvoker(Sub()
+                                                                                   AllControls(fm).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = fn
+                                                                                   AllControls(fm).OfType(Of Button).First(Function(b) b.Text = "Open").PerformClick()
+                                                                               End Sub))
+                                              Return True
+                                          End Function)
+            m.menuOpen.PerformClick()
+        End Using
+        Assert.EndsWith(IO.Path.GetFileName(fn), m.Text)
+        ItteModosi.gintItteFLG = 1
     End Sub
 
     ''' <summary>
@@ -490,7 +531,6 @@ Public Class Part7_LessonsTests
     ''' <summary>frmSJyugyo as its menu opens it (frmSJyugyo.Instance), built without showing the main window.</summary>
     Private Shared Function ElectivesWindow() As frmSJyugyo
         MESfrmSJyugyo = 1
-        SaveSetting("ideaAI2026T", "SSIZE", "COLW00", "150")              ' Mono refuses the hidden default width 0
         Return NewChild(Of frmSJyugyo)(instance:=True)
     End Function
 
@@ -686,6 +726,109 @@ Public Class Part7_LessonsTests
         Undo()
         Assert.Equal(2, JUGYO(6).CRLT(0).intT)
         f.Close()
+    End Sub
+
+    ' ---------------- issue 19: electives window on empty settings, lesson grid paste and copy, wizard paste ----------------
+
+    <Fact>
+    Public Sub Part7_ElectivesMenu_OnANewMachinesSettings_OpensTheWholeWindowEachTime()
+        Dim kept As New KeptSettings("SSIZE", "COLW00")
+        Try
+            OpenedTimetable()
+            SaveSetting("ideaAI2026T", "SSIZE", "COLW00", "0")             ' what closing the window stores (and the default when unset)
+            MESfrmSJyugyo = 1
+            For i As Integer = 1 To 2                                      ' the second time after closing it
+                mdi2020.Instance.menuSjyugyo.PerformClick()                ' 選択・合同・展開･TT授業
+                Dim f As frmSJyugyo = frmSJyugyo.Instance
+                Assert.True(f.Visible AndAlso f.Enabled)                   ' Load ran to its end (it disables the window at its start)
+                Assert.Equal("T1", CStr(f.grdSJyu.Item(2, 1).Value))       ' S1's first row
+                f.Close()
+                Assert.True(f.IsDisposed)
+            Next
+        Finally
+            kept.PutBack()
+        End Try
+    End Sub
+
+    ''' <summary>The lessons grid as 設定と表示 > 授業 opens it in the shown main window.</summary>
+    Private Shared Function LessonsGridShown() As frmJyugyo
+        OpenedTimetable()
+        MESfrmJyugyo = 1
+        mdi2020.Instance.menuJyugyo.PerformClick()
+        Return frmJyugyo.Instance
+    End Function
+
+    Private Shared Sub SelectCells(ByVal g As DataGridView, ByVal row As Integer, ByVal c1 As Integer, ByVal c2 As Integer)
+        g.ClearSelection()
+        For c As Integer = c1 To c2 : g.Item(c, row).Selected = True : Next
+    End Sub
+
+    <Fact>
+    Public Sub Part7_LessonsGrid_CtrlV_EveryPastedCellLands_GridAndLessonAgree()
+        Dim f As frmJyugyo = LessonsGridShown()
+        Dim g As DBDataGridView = f.grdJyu
+        SelectCells(g, 2, 4, 5)                                            ' row 2: C1 L2 R1 T2; class and room
+        Clipboard.SetText("C2" & vbTab & "R3")
+        Raise(g, "OnKeyUp", New KeyEventArgs(Keys.Control Or Keys.V))
+        Assert.Equal(2, JUGYO(2).CRLT(0).intC)
+        Assert.Equal(3, JUGYO(2).CRLT(0).intR)                             ' the pasted room, not the one that follows the class
+        Assert.Equal("C2,R3", CStr(g.Item(4, 2).Value) & "," & CStr(g.Item(5, 2).Value))
+        SelectCells(g, 3, 2, 2)                                            ' row 3: C1 L3 R4 T3; a teacher that does not exist
+        Clipboard.SetText("X9")
+        Raise(g, "OnKeyUp", New KeyEventArgs(Keys.Control Or Keys.V))
+        Assert.Equal(3, JUGYO(3).CRLT(0).intT)
+        Assert.Equal("T3", CStr(g.Item(2, 3).Value))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Part7_LessonsPopup_CellCopyAndPasteOfTwoRows_BothRowsLand()
+        Dim f As frmJyugyo = LessonsGridShown()
+        Dim m As mdi2020 = mdi2020.Instance
+        Dim g As DBDataGridView = f.grdJyu
+        Dim rightClick = Sub(row As Integer)
+                             For r As Integer = row To row + 1 : For c As Integer = 2 To 5 : g.Item(c, r).Selected = True : Next : Next
+                             g.Focus()                                     ' a click gives the grid the focus
+                             Invoke(f, "grdJyu_CellMouseUp", g, New DataGridViewCellMouseEventArgs(5, row + 1, 3, 3, New MouseEventArgs(MouseButtons.Right, 1, 3, 3, 0)))
+                             m.PopupJyugyo.Close()
+                         End Sub
+        g.ClearSelection()
+        rightClick(2)                                                      ' rows 2-3: T2 L2 C1 R1 / T3 L3 C1 R4
+        m.POPJCelCOPY.PerformClick()                                       ' 選択したセルのコピー
+        g.ClearSelection()
+        rightClick(9)                                                      ' rows 9-10: T1 L1 C3 R3 / T2 L2 C3 R3
+        m.POPJCelPASTE.PerformClick()                                      ' 選択したセルに貼り付け
+        With JUGYO(9).CRLT(0) : Assert.Equal("2,2,1,1", String.Join(",", .intT, .intL, .intC, .intR)) : End With
+        With JUGYO(10).CRLT(0) : Assert.Equal("3,3,1,4", String.Join(",", .intT, .intL, .intC, .intR)) : End With
+        Assert.Equal(3, JUGYO(9).numMAX)                                   ' nothing spilled into 単位数
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Part7_LessonWizard_AfterCopy_PasteAndInsertCopiedRowAreOfferedAndWork()
+        OpenedTimetable()
+        Dim m As mdi2020 = mdi2020.Instance
+        Dim offered As Boolean, rows As New List(Of String)
+        Using New Driver(DialogResult.OK, Pick(Of frmSetteiWZ2)(Sub(d)
+                                                                    Dim g As DataGridView = d.grdjyu
+                                                                    Dim rightClick = Sub(row As Integer)
+                                                                                         Invoke(d, "grdjyu_CellMouseUp", g, New DataGridViewCellMouseEventArgs(3, row, 3, 3, New MouseEventArgs(MouseButtons.Right, 1, 3, 3, 0)))
+                                                                                         m.PopupKmenu.Close()
+                                                                                     End Sub
+                                                                    g.Rows.Add(Nothing, Nothing, Nothing, "3", "G", "1,2")
+                                                                    g.Rows.Add(Nothing, Nothing, Nothing, "2", "", "3")
+                                                                    rightClick(0)
+                                                                    m.popKCOPY.PerformClick()                     ' コピー
+                                                                    rightClick(1)
+                                                                    offered = m.popKPASTE.Enabled AndAlso m.popKCINS.Enabled
+                                                                    m.popKCINS.PerformClick()                     ' 複写行挿入
+                                                                    For r As Integer = 0 To g.RowCount - 2 : rows.Add(CStr(g.Item(3, r).Value) & CStr(g.Item(5, r).Value)) : Next
+                                                                    d.ButtonCancel.PerformClick()
+                                                                End Sub))
+            frmSetteiWZ2.Instance.ShowDialog(m)                               ' as 簡単授業登録 opens it
+        End Using
+        Assert.True(offered)
+        Assert.Equal({"31,2", "31,2", "23"}, rows)
     End Sub
 
 End Class
