@@ -15,14 +15,12 @@ Public Class Part7_LessonsTests
     Implements IDisposable
 
     ''' <summary>
-    ''' After a test in the shown main window: its windows and the main window hidden again and the main window
-    ''' taken out of Application.OpenForms, as the other tests expect it (they never show it).
+    ''' After a test in the shown main window: its windows and the main window hidden again, as the other tests expect it.
     ''' </summary>
     Public Sub Dispose() Implements IDisposable.Dispose
         Dim m As mdi2020 = mdi2020.Instance
         If Not m.Visible Then Exit Sub
         For Each x As Form In Application.OpenForms.Cast(Of Form).Where(Function(w) w.Visible).ToArray() : x.Visible = False : Next
-        GetType(FormCollection).GetMethod("Remove", BF).Invoke(Application.OpenForms, {m})
     End Sub
 
     Private Shared Sub Make()
