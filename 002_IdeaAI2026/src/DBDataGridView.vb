@@ -83,6 +83,14 @@ Public Class DBDataGridView
         End If
     End Sub
 
+    Protected Overrides Sub OnMouseDown(ByVal e As System.Windows.Forms.MouseEventArgs)
+        ' Mono: a right-click on a selected cell leaves that cell alone selected (Windows keeps the range for the popup)
+        Dim kept = If(e.Button = MouseButtons.Right, SelectedCells.Cast(Of DataGridViewCell).ToList(), Nothing)
+        MyBase.OnMouseDown(e)
+        Dim h = HitTest(e.X, e.Y)
+        If kept IsNot Nothing AndAlso kept.Exists(Function(c) c.RowIndex = h.RowIndex AndAlso c.ColumnIndex = h.ColumnIndex) Then kept.ForEach(Sub(c) c.Selected = True)
+    End Sub
+
     Protected Overrides Sub OnMouseWheel(ByVal e As System.Windows.Forms.MouseEventArgs)
 
         If (Control.ModifierKeys And Keys.Control) = Keys.Control AndAlso (Control.ModifierKeys And Keys.Alt) = Keys.Alt Then

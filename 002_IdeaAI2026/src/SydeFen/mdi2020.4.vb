@@ -13,9 +13,10 @@ Partial Public Class mdi2020
 #Region "メニュー・右クリックメニューの設定"
 #Region "右クリックメニューイベント"
     Private Sub popITIRANK_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles PopITIRANK.Opening
-        ' The form that owns the clicked control is brought forward before the menu appears.
-        PopITIRANK.SourceControl.FindForm.BringToFront()
-        PopITIRANK.SourceControl.FindForm.Focus()
+        ' The window clicked (the active child: a click activates it) is brought forward before the menu appears;
+        ' Mono leaves SourceControl Nothing when the menu is shown by code.
+        ActiveMdiChild.BringToFront()
+        ActiveMdiChild.Focus()
         '教科書の場合は、コマの配置に関連した操作は不可
         If TENAOSI.TeDDS.sCRLT = 3 Then
             pop1HazusiK.Enabled = False
