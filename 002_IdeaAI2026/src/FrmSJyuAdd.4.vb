@@ -186,7 +186,7 @@ Partial Public Class FrmSJyuAdd
                     grdSJyu.Item(2, iRow).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFC0FF)
                     wkSENTAKU.CRLT(iRow).intT = 0
                 Else
-                    grdSJyu.Item(2, iRow).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+                    grdSJyu.Item(2, iRow).Style.BackColor = System.Drawing.SystemColors.Window
                 End If
                 If gintTColorFlg > 0 Then
                     grdSJyu.Item(2, iRow).Style.ForeColor = System.Drawing.ColorTranslator.FromOle(TEACH(wkSENTAKU.CRLT(iRow).intT).lngColor)
@@ -200,7 +200,7 @@ Partial Public Class FrmSJyuAdd
                     grdSJyu.Item(3, iRow).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFC0FF)
                     wkSENTAKU.CRLT(iRow).intL = 0
                 Else
-                    grdSJyu.Item(3, iRow).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+                    grdSJyu.Item(3, iRow).Style.BackColor = System.Drawing.SystemColors.Window
                 End If
                 If gintLColorFlg > 0 Then
                     grdSJyu.Item(3, iRow).Style.ForeColor = System.Drawing.ColorTranslator.FromOle(LESSON(wkSENTAKU.CRLT(iRow).intL).lngColor)
@@ -213,7 +213,7 @@ Partial Public Class FrmSJyuAdd
                     grdSJyu.Item(4, iRow).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFC0FF)
                     wkSENTAKU.CRLT(iRow).intC = 0
                 Else
-                    grdSJyu.Item(4, iRow).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+                    grdSJyu.Item(4, iRow).Style.BackColor = System.Drawing.SystemColors.Window
                 End If
                 If gintCColorFlg > 0 Then
                     grdSJyu.Item(4, iRow).Style.ForeColor = System.Drawing.ColorTranslator.FromOle(CLASS_Renamed(wkSENTAKU.CRLT(iRow).intC).lngColor)
@@ -227,7 +227,7 @@ Partial Public Class FrmSJyuAdd
                     grdSJyu.Item(5, iRow).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFC0FF)
                     wkSENTAKU.CRLT(iRow).intR = 0
                 Else
-                    grdSJyu.Item(5, iRow).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+                    grdSJyu.Item(5, iRow).Style.BackColor = System.Drawing.SystemColors.Window
                 End If
                 If gintRColorFlg > 0 Then
                     grdSJyu.Item(5, iRow).Style.ForeColor = System.Drawing.ColorTranslator.FromOle(ROOM(wkSENTAKU.CRLT(iRow).intR).lngColor)
@@ -249,7 +249,7 @@ Partial Public Class FrmSJyuAdd
 
                         grdSJyu.Item(7 + iCol, iRow).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFFFC0)
                     Else
-                        grdSJyu.Item(7 + iCol, iRow).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+                        grdSJyu.Item(7 + iCol, iRow).Style.BackColor = System.Drawing.SystemColors.Window
                     End If
                     ' Mid is 1-based, so position iCol of jFlg maps to grid column 7 + iCol. If
                     ' jFlg is shorter than iCol, Mid returns "" and the period counts as unused.
@@ -297,7 +297,7 @@ Partial Public Class FrmSJyuAdd
 
                         grdSJyu.Item(7 + iCol, iRow).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFFFC0)
                     Else
-                        grdSJyu.Item(7 + iCol, iRow).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+                        grdSJyu.Item(7 + iCol, iRow).Style.BackColor = System.Drawing.SystemColors.Window
                     End If
                 Next iCol
             Else
@@ -307,7 +307,7 @@ Partial Public Class FrmSJyuAdd
 
                         grdSJyu.Item(7 + iCol, iRow).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFFFC0)
                     Else
-                        grdSJyu.Item(7 + iCol, iRow).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+                        grdSJyu.Item(7 + iCol, iRow).Style.BackColor = System.Drawing.SystemColors.Window
                     End If
                 Next iCol
             End If

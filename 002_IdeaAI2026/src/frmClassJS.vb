@@ -219,7 +219,7 @@ Partial Public Class frmClassJS
 
                 ' The value &H80000005 has the high bit set, so FromOle gives a system colour
                 ' rather than a fixed RGB value.
-                grdJyu(1, tmp0).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+                grdJyu(1, tmp0).Style.BackColor = System.Drawing.SystemColors.Window
                 grdJyu(1, tmp0).Value = ""
 
                 If (JUGYO(tyo).CRLT(0).intT <= 0) Or (JUGYO(tyo).CRLT(0).intT > gintTeach) Then

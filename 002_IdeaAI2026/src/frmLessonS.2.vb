@@ -34,7 +34,7 @@ Partial Public Class frmLessonS
         ' A colour of 0 shows the swatch in the OLE system colour &H8000000F instead of black,
         ' while the name boxes still use 0 as their fore colour.
         If Lesson(lNO).lngColor = 0 Then
-            Picture3.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
+            Picture3.BackColor = System.Drawing.SystemColors.Control
         Else
             Picture3.BackColor = System.Drawing.ColorTranslator.FromOle(Lesson(lNO).lngColor)
         End If
@@ -382,7 +382,7 @@ Partial Public Class frmLessonS
             _txtName_2.ForeColor = System.Drawing.ColorTranslator.FromOle(Lesson(lNO).lngColor)
             Command6.Enabled = True
             If Lesson(lNO).lngColor = 0 Then
-                Picture3.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
+                Picture3.BackColor = System.Drawing.SystemColors.Control
             Else
                 Picture3.BackColor = System.Drawing.ColorTranslator.FromOle(Lesson(lNO).lngColor)
             End If
@@ -391,7 +391,7 @@ Partial Public Class frmLessonS
             _txtName_1.ForeColor = System.Drawing.Color.Black
             _txtName_2.ForeColor = System.Drawing.Color.Black
             Command6.Enabled = False
-            Picture3.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
+            Picture3.BackColor = System.Drawing.SystemColors.Control
         End If
 
         _txtName_0.Text = Trim$(Lesson(lNO).strName)

@@ -51,7 +51,7 @@ Partial Public Class frmLessonS
                 Command6.Enabled = True
                 ' A colour of 0 (black) shows as the system window colour instead.
                 If Lesson(lNO).lngColor = 0 Then '黒ならウインドウの色に変える
-                    Picture3.BackColor = ColorTranslator.FromOle(&H8000000F)
+                    Picture3.BackColor = SystemColors.Control
                 Else
                     Picture3.BackColor = ColorTranslator.FromOle(Lesson(lNO).lngColor)
                 End If
@@ -60,7 +60,7 @@ Partial Public Class frmLessonS
                 _txtName_1.ForeColor = Color.Black
                 _txtName_2.ForeColor = Color.Black
                 Command6.Enabled = False
-                Picture3.BackColor = ColorTranslator.FromOle(&H8000000F) 'ウインドウ色
+                Picture3.BackColor = SystemColors.Control 'ウインドウ色
             End If
             _txtName_0.Text = Trim(Lesson(lNO).strName)
             _txtName_1.Text = Trim(Lesson(lNO).strName1)

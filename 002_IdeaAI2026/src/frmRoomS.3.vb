@@ -16,7 +16,7 @@ Partial Public Class frmRoomS
             _txtName_2.ForeColor = System.Drawing.ColorTranslator.FromOle(Room(rNO).lngColor)
             Command6.Enabled = True
             If Room(rNO).lngColor = 0 Then
-                Picture3.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
+                Picture3.BackColor = System.Drawing.SystemColors.Control
             Else
                 Picture3.BackColor = System.Drawing.ColorTranslator.FromOle(Room(rNO).lngColor)
             End If
@@ -25,7 +25,7 @@ Partial Public Class frmRoomS
             _txtName_1.ForeColor = System.Drawing.Color.Black
             _txtName_2.ForeColor = System.Drawing.Color.Black
             Command6.Enabled = False
-            Picture3.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
+            Picture3.BackColor = System.Drawing.SystemColors.Control
         End If
         _txtName_0.Text = Trim(Room(rNO).strName)
         _txtName_1.Text = Trim(Room(rNO).strName1)

@@ -377,7 +377,7 @@ Partial Public Class frmSJyugyo
                     grdSJyu.Item(2, Row).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFC0FF)
                     Sentaku(SNo).CRLT(Row).intT = 0
                 Else
-                    grdSJyu.Item(2, Row).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+                    grdSJyu.Item(2, Row).Style.BackColor = System.Drawing.SystemColors.Window
                 End If
 
                 If gintTColorFlg > 0 Then
@@ -392,7 +392,7 @@ Partial Public Class frmSJyugyo
                     grdSJyu.Item(3, Row).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFC0FF)
                     Sentaku(SNo).CRLT(Row).intL = 0
                 Else
-                    grdSJyu.Item(3, Row).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+                    grdSJyu.Item(3, Row).Style.BackColor = System.Drawing.SystemColors.Window
                 End If
                 If gintLColorFlg > 0 Then
                     grdSJyu.Item(3, Row).Style.ForeColor = System.Drawing.ColorTranslator.FromOle(Lesson(Sentaku(SNo).CRLT(Row).intL).lngColor)
@@ -406,7 +406,7 @@ Partial Public Class frmSJyugyo
                     grdSJyu.Item(4, Row).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFC0FF)
                     Sentaku(SNo).CRLT(Row).intC = 0
                 Else
-                    grdSJyu.Item(4, Row).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+                    grdSJyu.Item(4, Row).Style.BackColor = System.Drawing.SystemColors.Window
                 End If
                 If gintCColorFlg > 0 Then
                     grdSJyu.Item(4, Row).Style.ForeColor = System.Drawing.ColorTranslator.FromOle(Class_Renamed(Sentaku(SNo).CRLT(Row).intC).lngColor)
@@ -420,7 +420,7 @@ Partial Public Class frmSJyugyo
                     grdSJyu.Item(5, Row).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFC0FF)
                     Sentaku(SNo).CRLT(Row).intR = 0
                 Else
-                    grdSJyu.Item(5, Row).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+                    grdSJyu.Item(5, Row).Style.BackColor = System.Drawing.SystemColors.Window
                 End If
                 If gintRColorFlg > 0 Then
                     grdSJyu.Item(5, Row).Style.ForeColor = System.Drawing.ColorTranslator.FromOle(Room(Sentaku(SNo).CRLT(Row).intR).lngColor)
@@ -440,7 +440,7 @@ Partial Public Class frmSJyugyo
                     If JCNO = 7 + i And Row > 0 And (Row < grdSJyu.RowCount - 1 Or Row = Sentaku(SNo).intCRLTMAX) Then
                         grdSJyu.Item(7 + i, Row).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFFFC0)
                     Else
-                        grdSJyu.Item(7 + i, Row).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+                        grdSJyu.Item(7 + i, Row).Style.BackColor = System.Drawing.SystemColors.Window
                     End If
                     ' Character i of jFlg marks slot group i. Mid returns "" past the end of the
                     ' string, so a short jFlg leaves the remaining groups unused. Each "○" adds to
@@ -491,7 +491,7 @@ Partial Public Class frmSJyugyo
                     If JCNO = 7 + i And Row > 0 And (Row < grdSJyu.RowCount - 1 Or Row = Sentaku(SNo).intCRLTMAX) Then
                         grdSJyu.Item(7 + i, Row).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFFFC0)
                     Else
-                        grdSJyu.Item(7 + i, Row).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+                        grdSJyu.Item(7 + i, Row).Style.BackColor = System.Drawing.SystemColors.Window
                     End If
                 Next i
             Else
@@ -500,7 +500,7 @@ Partial Public Class frmSJyugyo
                     If JCNO = 7 + i And Row > 0 And (Row < grdSJyu.RowCount - 1 Or Row = Sentaku(SNo).intCRLTMAX) Then
                         grdSJyu.Item(7 + i, Row).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFFFC0)
                     Else
-                        grdSJyu.Item(7 + i, Row).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+                        grdSJyu.Item(7 + i, Row).Style.BackColor = System.Drawing.SystemColors.Window
                     End If
                 Next i
             End If

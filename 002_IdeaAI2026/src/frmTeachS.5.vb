@@ -112,7 +112,7 @@ Partial Public Class frmTeachS
             If Teach(tNO).lngColor = QBColor(0) Then
                 ' &H8000000F is the OLE system colour for button faces, so a black teacher colour
                 ' (QBColor(0)) shows in that colour rather than as black.
-                Picture3.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
+                Picture3.BackColor = System.Drawing.SystemColors.Control
             Else
                 Picture3.BackColor = System.Drawing.ColorTranslator.FromOle(Teach(tNO).lngColor)
             End If
@@ -121,7 +121,7 @@ Partial Public Class frmTeachS
             _txtName_1.ForeColor = System.Drawing.Color.Black
             _txtName_2.ForeColor = System.Drawing.Color.Black
             Command7.Enabled = False
-            Picture3.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
+            Picture3.BackColor = System.Drawing.SystemColors.Control
 
         End If
         _txtName_0.Text = VB.Trim(Teach(tNO).strName)

@@ -41,7 +41,7 @@ Partial Public Class frmTeachS
 				' A colour of 0 is treated as unset and shows the button face, so black cannot
 				' appear on the swatch.
 				If Teach(tNO).lngColor = 0 Then
-					Picture3.BackColor = ColorTranslator.FromOle(&H8000000F)  'vbButtonFace
+					Picture3.BackColor = SystemColors.Control  'vbButtonFace
 				Else
 					Picture3.BackColor = ColorTranslator.FromOle(Teach(tNO).lngColor) 'lngColor
 				End If
@@ -50,7 +50,7 @@ Partial Public Class frmTeachS
 				_txtName_1.ForeColor = Color.Black
 				_txtName_2.ForeColor = Color.Black
 				Command7.Enabled = False
-				Picture3.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)  'vbButtonFace
+				Picture3.BackColor = System.Drawing.SystemColors.Control  'vbButtonFace
 			End If
 			_txtName_0.Text = Trim(Teach(tNO).strName) 'V1.24.1.0
 			_txtName_1.Text = Trim(Teach(tNO).strName1)

@@ -740,6 +740,7 @@ Public Class Part7_LessonsTests
                 Dim f As frmSJyugyo = frmSJyugyo.Instance
                 Assert.True(f.Visible AndAlso f.Enabled)                   ' Load ran to its end (it disables the window at its start)
                 Assert.Equal("T1", CStr(f.grdSJyu.Item(2, 1).Value))       ' S1's first row
+                Assert.True(f.grdSJyu.Item(2, 1).InheritedStyle.BackColor.GetBrightness() > 0.5)   ' on a light cell, readable (system colours as OLE colours)
                 f.Close()
                 Assert.True(f.IsDisposed)
             Next
