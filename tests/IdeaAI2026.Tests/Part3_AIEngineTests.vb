@@ -297,39 +297,20 @@ Public Class Part3_AIEngineTests
             ketugou.gintOPTMC = 1 : ketugou.gintOPTMR = 1 : ketugou.gintOPTML = 1 : ketugou.gintOPTMT = 1
             ketugou.gintOPTMAdd = 1 : ketugou.gintOPTMSAdd = 1 : ketugou.gintOPTMdbl = 1 : ketugou.gintOPTDbl = 1
             gintUpdateFlg = 0
-            Picked(Sub() m.menuOpen.PerformClick(), good)
-            Assert.StartsWith("この形式のデータは結合処理できません。", Picked(Sub() m.menuketuM.PerformClick(), wrong))
+            Answered(Sub() m.menuOpen.PerformClick(), good)
+            Assert.StartsWith("この形式のデータは結合処理できません。", Answered(Sub() m.menuketuM.PerformClick(), wrong))
             Dim title = m.Text
-            Picked(Sub() m.menuketuM.PerformClick(), good)
+            Answered(Sub() m.menuketuM.PerformClick(), good)
             Assert.Equal(title & " + part3_good.idex", m.Text)
-            Picked(Sub() m.menuketuJ.PerformClick(), good)
+            Answered(Sub() m.menuketuJ.PerformClick(), good)
             Assert.Equal(title & " + part3_good.idex ＋ part3_good.idex", m.Text)
             Assert.Equal(10, gintDay)
-            Assert.Equal("連結する時間割の日数の合計が１２日をこえるため連結処理できません。;", Picked(Sub() m.menuketuJ.PerformClick(), good))
+            Assert.Equal("連結する時間割の日数の合計が１２日をこえるため連結処理できません。;", Answered(Sub() m.menuketuJ.PerformClick(), good))
             Assert.Equal(title & " + part3_good.idex ＋ part3_good.idex", m.Text)
             Assert.Equal(10, gintDay)
             created = False
         End SyncLock
     End Sub
-
-    ''' <summary>Runs a menu job, answering Mono's open dialog with <paramref name="file"/> and closing the other dialogs; returns the texts of its message boxes, each followed by ";".</summary>
-    Private Shared Function Picked(job As Action, file As String) As String
-        Dim seen As New System.Text.StringBuilder, done As New HashSet(Of Form)
-        Using New FormWatch(200, Sub(f)
-                                     If Not f.Modal OrElse Not done.Add(f) Then Exit Sub
-                                     If IsMessageBox(f) Then seen.Append(CStr(GetF(f, "msgbox_text")) & ";")
-                                     If f.GetType().Name.Contains("DialogForm") Then
-                                         Dim all = AllControls(f).ToList()             ' Mono's file dialog: type the name, press Open
-                                         all.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
-                                         f.BeginInvoke(New MethodInvoker(AddressOf all.OfType(Of Button)().First(Function(b) b.Text = "Open").PerformClick))
-                                     Else
-                                         f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
-                                     End If
-                                 End Sub)
-            job()
-        End Using
-        Return seen.ToString()
-    End Function
 
     ''' <summary>
     ''' 作成の続き（赤駒の自動振替, fTudukiAK）：はずした駒がまた重ならずに入る

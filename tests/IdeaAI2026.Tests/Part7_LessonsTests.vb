@@ -46,16 +46,7 @@ Public Class Part7_LessonsTests
         For Each x As Form In Application.OpenForms.Cast(Of Form).Where(Function(w) w IsNot m AndAlso w.Visible).ToArray()
             x.Visible = False                                             ' windows other tests left, shown with the main window: Open's closing would disable them, and Mono closes no disabled window
         Next
-        Using New Driver(DialogResult.OK, Function(fm)                        ' Mono's file dialog: type the name, press Open; the guides get OK
-                                              If Not fm.GetType().Name.Contains("DialogForm") Then Return False
-                                              fm.BeginInvoke(New MethodInvoker(Sub()
-                                                                                   AllControls(fm).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = fn
-                                                                                   AllControls(fm).OfType(Of Button).First(Function(b) b.Text = "Open").PerformClick()
-                                                                               End Sub))
-                                              Return True
-                                          End Function)
-            m.menuOpen.PerformClick()
-        End Using
+        Answered(Sub() m.menuOpen.PerformClick(), file:=fn, reply:=DialogResult.OK)   ' Mono's file dialog answered with fn; the guides get OK
         Assert.EndsWith(IO.Path.GetFileName(fn), m.Text)
         ItteModosi.gintItteFLG = 1
     End Sub
