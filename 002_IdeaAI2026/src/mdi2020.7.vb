@@ -27,11 +27,17 @@ Partial Public Class mdi2020
                     InClass2020(intCNT) = InClass2020(intCNT - 1).Clones     '挿入　2020/06/20
                 Next
             End If
-            ' With a held class, insert places it with its InClass2020 data; otherwise a blank
-            ' class numbered with the new count is made.
+            ' A cut class goes back with its number and InClass2020 data; a copy, as in paste, is
+            ' numbered with the new count, marked "(複写)" and starts with empty InClass2020 data;
+            ' otherwise a blank class numbered with the new count is made.
             If cutCFLG <> 0 Then
                 Class_Renamed(popCINDEX) = popClass.Clones
                 InClass2020(popCINDEX) = popInClass.Clones
+                If cutCFLG <> 1 Then
+                    Class_Renamed(popCINDEX).intNum = gintClass
+                    Class_Renamed(popCINDEX).strName = Trim(Class_Renamed(popCINDEX).strName) + "(複写)"
+                    InClass2020(popCINDEX) = New TblIN2020(True)
+                End If
                 cutCFLG = 0
             Else
                 Class_Renamed(popCINDEX) = New tblClass(True)
@@ -392,8 +398,8 @@ Partial Public Class mdi2020
         popInLesson = InLesson2020(popLINDEX).Clones
         popLCUT.Enabled = True
         popLINS.Text = "挿入"
-        ' Setting cutLFLG to 2 on a copy makes the next insert place the held lesson rather than a
-        ' blank one, and the next paste a copy of it.
+        ' Setting cutLFLG to 2 on a copy makes the next insert or paste place a copy of the held
+        ' lesson rather than a blank one.
         cutLFLG = 2
     End Sub
     Public Sub popLCUT_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles popLCUT.Click
@@ -504,11 +510,17 @@ Partial Public Class mdi2020
                     InLesson2020(intCNT) = InLesson2020(intCNT - 1).Clones     '挿入　2020/06/20
                 Next
             End If
-            ' With a held lesson, insert places it with its InLesson2020 data; otherwise a blank
-            ' lesson numbered with the new count is made.
+            ' A cut lesson goes back with its number and InLesson2020 data; a copy, as in paste, is
+            ' numbered with the new count, marked "(複写)" and starts with empty InLesson2020 data;
+            ' otherwise a blank lesson numbered with the new count is made.
             If cutLFLG <> 0 Then
                 Lesson(popLINDEX) = popLesson.Clones
                 InLesson2020(popLINDEX) = popInLesson.Clones     '挿入　2020/06/20
+                If cutLFLG <> 1 Then
+                    Lesson(popLINDEX).intNum = gintLesson
+                    Lesson(popLINDEX).strName = Trim(Lesson(popLINDEX).strName) + "(複写)"
+                    InLesson2020(popLINDEX) = New TblIN2020(True)
+                End If
                 cutLFLG = 0
             Else
                 Lesson(popLINDEX) = New tblLesson(True)

@@ -160,11 +160,17 @@ ERR1:
             Next
         End If
 
-        ' cutRFLG is 1 after popRCUT and 2 after popRCOPY. Otherwise a blank classroom is created,
-        ' numbered with the new count gintRoom.
+        ' cutRFLG is 1 after popRCUT (the room goes back with its number and InRoom2020 data) and 2
+        ' after popRCOPY (as in paste, a copy numbered with the new count gintRoom, marked "(複写)",
+        ' with empty InRoom2020 data). Otherwise a blank classroom is created, numbered gintRoom.
         If cutRFLG <> 0 Then
             Room(popRINDEX) = popROOM.Clones()
             InRoom2020(popRINDEX) = popInROOM.Clones()
+            If cutRFLG <> 1 Then
+                Room(popRINDEX).intNum = gintRoom
+                Room(popRINDEX).strName = Trim(Room(popRINDEX).strName) & "(複写)"
+                InRoom2020(popRINDEX) = New TblIN2020(True)
+            End If
             cutRFLG = 0
 
         Else

@@ -208,6 +208,28 @@ Public Class Part6_MastersTests
     End Sub
 
     <Fact>
+    Public Sub Part6_ListPopups_CopyThenInsertAfterTheSourceMakesANewItemAndTheLessonsStayWithTheSource()
+        Dim m = MainShown()
+        TestTimetable.Make()
+        Dim lists = {(CType(ShownList(Of frmClassA)(m.menuClass), Form), m.PopupClass, m.popCCOPY, m.popCINS),
+                     (ShownList(Of frmRoomA)(m.menuRoom), m.PopupRoom, m.popRCOPY, m.popRINS),
+                     (ShownList(Of frmLessonA)(m.menuLesson), m.PopupLesson, m.popLCOPY, m.popLINS),
+                     (ShownList(Of frmTeachA)(m.menuTeach), m.PopupTeach, m.popTCOPY, m.popTINS)}
+        For Each l In lists
+            RightClickTile(l.Item1, 1, l.Item2) : l.Item3.PerformClick()     ' 複写 the first
+            RightClickTile(l.Item1, 2, l.Item2) : l.Item4.PerformClick()     ' 挿入 before the second
+        Next
+        Assert.Equal({"C1(複写)", "R1(複写)", "L1(複写)", "T1(複写)"}, {Trim(Class_Renamed(2).strName), Trim(Room(2).strName), Trim(Lesson(2).strName), Trim(Teach(2).strName)})
+        With JUGYO(1).CRLT(0) : Assert.Equal({1, 1, 1, 1}, {.intC, .intR, .intL, .intT}) : End With   ' C1 L1 R1 T1 keeps its lesson
+        With JUGYO(6).CRLT(0) : Assert.Equal({3, 3, 3, 3}, {.intC, .intR, .intL, .intT}) : End With   ' C2 L2 R2 T2, now 3rd, keeps its own
+        RightClickTile(lists(0).Item1, 4, m.PopupClass) : m.popCCUT.PerformClick()     ' 切り取り C3
+        RightClickTile(lists(0).Item1, 1, m.PopupClass) : m.popCINS.PerformClick()     ' 挿入 before C1: C3 moves with its lessons
+        Assert.Equal("C3", Trim(Class_Renamed(1).strName)) : Assert.Equal(1, JUGYO(9).CRLT(0).intC)
+        For Each l In lists : l.Item1.Close() : Next
+        m.Hide()
+    End Sub
+
+    <Fact>
     Public Sub Part6_ClassDetails_ASecondWindowAndPopupEditsWorkWhileAClassWindowIsOpen()
         Dim m = MainShown()
         TestTimetable.Make()

@@ -363,9 +363,9 @@ Public Class Part8_SetteiMenuTests
         Assert.Equal(3, gintClass) : Assert.Equal("C1", Trim(Class_Renamed(3).strName))
         popupDEF1.popCINDEX = 1
         m.popCCOPY_Click(Nothing, EventArgs.Empty)                         ' コピー C2
-        m.popCINS_Click(Nothing, EventArgs.Empty)                          ' 挿入: a second C2
+        m.popCINS_Click(Nothing, EventArgs.Empty)                          ' 挿入: a copy of C2
         Assert.Equal(4, gintClass)
-        Assert.Equal("C2", Trim(Class_Renamed(1).strName)) : Assert.Equal("C2", Trim(Class_Renamed(2).strName))
+        Assert.Equal("C2(複写)", Trim(Class_Renamed(1).strName)) : Assert.Equal("C2", Trim(Class_Renamed(2).strName))
         f.Hide()
     End Sub
 

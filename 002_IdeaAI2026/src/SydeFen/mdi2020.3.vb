@@ -123,11 +123,17 @@ Partial Public Class mdi2020
 
                 Next
             End If
-            ' When cutTFLG is set, the held entry goes back with its InTeach2020 data. Otherwise a
-            ' new entry with default values is made, and ReNumTeach below corrects intNum.
+            ' When cutTFLG is 1, the cut entry goes back with its number and InTeach2020 data; at 2,
+            ' as in paste, a copy numbered with the new count gets "(複写)" and empty InTeach2020
+            ' data. Otherwise a new entry with default values is made. ReNumTeach below corrects intNum.
             If cutTFLG <> 0 Then
                 Teach(popTINDEX) = popTeach.Clones
                 InTeach2020(popTINDEX) = popInTeach.Clones
+                If cutTFLG <> 1 Then
+                    Teach(popTINDEX).intNum = gintTeach
+                    Teach(popTINDEX).strName = Trim(Teach(popTINDEX).strName) & "(複写)"
+                    InTeach2020(popTINDEX) = New TblIN2020(True)
+                End If
                 cutTFLG = 0
             Else
                 Teach(popTINDEX) = New tblTeach(True)
