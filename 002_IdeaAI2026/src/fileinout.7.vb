@@ -45,6 +45,7 @@ Partial Module fileinout
                     'ファイルが存在しない場合の処理
                     gstrDESTPATH = gstrDataFileName
                     MessageBox.Show(mdi2020.Instance, "指定されたファイルが見つかりません。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    funGetIdeFile = 55
                     Exit Function
                 ElseIf TypeOf ex Is System.IO.DirectoryNotFoundException Then
                     Dim result As DialogResult = MessageBox.Show(mdi2020.Instance, "フォルダが見つかりません。" & ControlChars.CrLf & "再試行しますか？", "ファイルアクセスエラー", MessageBoxButtons.YesNo, MessageBoxIcon.Warning)
