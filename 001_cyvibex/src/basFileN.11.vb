@@ -327,9 +327,9 @@ Partial Module basFileN
                 ' in several classes in that period.
                 FLG = 0
                 For Cnum = 1 To ClassCount
-                    ' Numbers above gintTMAX are matched by whether that entry's name contains the
-                    ' chosen teacher's name.
-                    If ActualRecords(KNO)._classes(Cnum)._teacherNumbers(Hnum) > gintTMAX Then
+                    ' A joint name ("(" or "（" first) is matched by whether it contains the chosen
+                    ' teacher's name.
+                    If strTname(ActualRecords(KNO)._classes(Cnum)._teacherNumbers(Hnum)) Like "[(（]*" Then
                         tmpFLG = InStr(strTname(ActualRecords(KNO)._classes(Cnum)._teacherNumbers(Hnum)), strTname(TT))
                     Else
                         tmpFLG = 0

@@ -740,6 +740,7 @@ Partial Class frmCalChilSet2
         '
         'Grid1
         '
+        Me.Grid1.AllowUserToAddRows = False
         Me.Grid1.CausedByMouse = False
         Me.Grid1.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.Grid1.ColumnHeadersVisible = False

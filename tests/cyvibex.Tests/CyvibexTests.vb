@@ -16,14 +16,19 @@ Public Class CyvibexTests
     Private Shared ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), "cyvibexTests")
     Private Shared mainForm As Form
     Private Shared ReadOnly TimetableFile As String = Path.Combine(Dir, "jikanwari.idex")
+    Private Shared ReadOnly ElectiveTimetableFile As String = Path.Combine(Dir, "jikanwari-sentaku.idex")
 
     Shared Sub New()
         Directory.CreateDirectory(Dir)
     End Sub
 
-    ''' <summary>A small timetable (5 days × 6 periods, two classes, lessons and teachers) written by IdeaAI2026's own writer.</summary>
-    Private Shared Sub MakeTimetable()
-        If File.Exists(TimetableFile) Then Exit Sub
+    ''' <summary>
+    ''' A small timetable (5 days × 6 periods, two classes, lessons and teachers) written by IdeaAI2026's own writer.
+    ''' ElectiveTimetableFile adds the elective 選択A (not placed), taught jointly by 先生1 (1組) and 先生2 (2組).
+    ''' </summary>
+    Private Shared Sub MakeTimetable(Optional ByVal fn As String = Nothing)
+        fn = If(fn, TimetableFile)
+        If File.Exists(fn) Then Exit Sub
         Ide.MainAndSub.subInitTBL()
         Ide.Define.gstrDataFileName = "" : Ide.Define.gintDAME = 0
         Ide.Define.gintDay = 5 : Ide.Define.gintHour = 6
@@ -53,7 +58,14 @@ Public Class CyvibexTests
         End With
         Ide.Define.gintSJyugyo = 0 : ReDim Ide.Define.Sentaku(1)
         For i = 0 To 1 : Ide.Define.Sentaku(i) = New Ide.Define2.TblAllJYUGYO(True) : Next
-        Dim fn As String = TimetableFile
+        If fn = ElectiveTimetableFile Then
+            Ide.Define.gintSJyugyo = 1
+            With Ide.Define.Sentaku(1)
+                .intNum = 1 : .strName = "選択A" : .strName1 = .strName : .strName2 = .strName
+                .intCRLTMAX = 2
+                For i = 1 To 2 : .CRLT(i).intC = i : .CRLT(i).intL = i : .CRLT(i).intR = i : .CRLT(i).intT = i : Next
+            End With
+        End If
         Assert.Equal(0, Ide.FileInOut2.funPutIdexFile(fn))
     End Sub
 
@@ -87,14 +99,14 @@ Public Class CyvibexTests
     End Function
 
     ''' <summary>File > New: frmSinki makes the school year from the timetable file.</summary>
-    Private Shared Sub NewYear(ByVal nendo As String)
-        MakeTimetable()
+    Private Shared Sub NewYear(ByVal nendo As String, Optional ByVal timetable As String = Nothing)
+        MakeTimetable(timetable)
         Dim f = StartProgram()
         Cy.filedefine.gintUpdateFlg = 0 ' nothing unsaved: File > New asks no question
         f.FileItemClick(0)
         Dim s = Cy.My.MyProject.Forms.frmSinki
         s.txtNendo.Text = nendo
-        s.txtJikanFile.Text = TimetableFile
+        s.txtJikanFile.Text = If(timetable, TimetableFile)
         Dim t = CloseDialogs()
         Try
             s._ComOkCan_0.PerformClick()
@@ -443,6 +455,37 @@ Public Class CyvibexTests
         Assert.Equal("国語", lastRow(Cy.My.MyProject.Forms.frmJyuDilgTea.grdJyuTea1, 1))
         f.ToolStripMenuItem24.PerformClick() ' 先生の授業実績一覧: the last teacher
         Assert.Equal("先生2", lastRow(Cy.My.MyProject.Forms.frmJyuDilgTeaA.grdJyuTea1, 0))
+        f.MdiUnAll()
+    End Sub
+
+    ''' <summary>A teacher's totals take in the joint elective 選択A "(先生1、先生2)", recorded for both classes in one period.</summary>
+    <Fact>
+    Public Sub Cyvibex_TeacherTotals_CountJointElectiveLessons()
+        NewYear("2025", ElectiveTimetableFile)
+        Dim f = StartProgram()
+        f.ToolStripMenuItem15.PerformClick() ' 授業実績入力
+        Dim cal = Cy.My.MyProject.Forms.frmCalSet
+        Dim hi As Short = Cy.frmKikan3.DayIndex(New Date(2025, 4, 7))
+        Assert.True(WithDialog(Sub() ClickDay(cal, hi), Function(fm) TypeOf fm Is Cy.frmCalChilSet2,
+                               Sub(fm)
+                                   Dim d = DirectCast(fm, Cy.frmCalChilSet2)
+                                   Clipboard.SetText(String.Join(vbCrLf, "選択A(国語、数学)", "(先生1、先生2)", "選択A(国語、数学)", "(先生1、先生2)")) ' 1組 and 2組, period 2
+                                   d.Grid1.ClearSelection()
+                                   d.Grid1.CurrentCell = d.Grid1(2, 1)
+                                   d.Grid1(2, 1).Selected = True
+                                   d.Grid1.PasteData(d.Grid1.COPY_PASTE_MODE)
+                                   d._ComOkCancel_0.PerformClick()
+                               End Sub))
+        cal._ComOkCancel_0.PerformClick()
+        Assert.Equal("(先生1、先生2)", Trim(Cy.basFileN.strTname(Cy.basFileN.ActualRecords(hi).CL(2).Tnum(2))))
+        f.ToolStripMenuItem23.PerformClick() ' 先生の授業実績の集計: one period, though in two classes
+        Dim tea = Cy.My.MyProject.Forms.frmJyuDilgTea
+        tea.cmbJyuDilg1.SelectedItem = "先生2"
+        Assert.Equal("1.0", Trim(tea.grd1lblTea.Text))
+        f.ToolStripMenuItem24.PerformClick() ' 先生の授業実績一覧: 先生1's 合計
+        Dim g = Cy.My.MyProject.Forms.frmJyuDilgTeaA.grdJyuTea1
+        Dim t1 = Enumerable.Range(1, g.RowCount - 1).First(Function(r) Trim(CStr(g(0, r).Value)) = "先生1")
+        Assert.Equal("1.0", Trim(CStr(g(1, t1).Value)))
         f.MdiUnAll()
     End Sub
 
