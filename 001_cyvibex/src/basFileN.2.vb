@@ -250,7 +250,7 @@ Partial Module basFileN
                         PRNfont = CFontSize(PRNfont, PRNfont.SizeInPoints * 0.9F)
                     Loop
                     PSTRMaker(CurrentX, CurrentY, New String(TeacherLessons(K).strLname), PRNfont, System.Drawing.Color.Black, PrintGraphics)
-                    PRNfont = CFontSize(PRNfont, sngM)
+                    PRNfont = NFontSize(PRNfont, sngM)
                     CurrentX = intZahyoTOPL + (GridStepX * 14)
                     CurrentY = intZahyoTOPT + (GridStepY * intG)
 
@@ -260,7 +260,7 @@ Partial Module basFileN
                         PRNfont = CFontSize(PRNfont, PRNfont.SizeInPoints * 0.9F)
                     Loop
                     PSTRMaker(CurrentX, CurrentY, New String(TeacherLessons(K).strCname), PRNfont, System.Drawing.Color.Black, PrintGraphics)
-                    PRNfont = CFontSize(PRNfont, sngM)
+                    PRNfont = NFontSize(PRNfont, sngM)
 
                     CurrentX = intZahyoTOPL + (GridStepX * 24)
                     CurrentY = intZahyoTOPT + (GridStepY * intG)

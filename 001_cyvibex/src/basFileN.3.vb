@@ -97,14 +97,14 @@ Partial Module basFileN
                         PRNfont = CFontSize(PRNfont, PRNfont.SizeInPoints * 0.9F)
                     Loop
                     Call PSTRMaker(CurrentX, CurrentY, ClassLessons(lessonIndex).strLname, PRNfont, System.Drawing.Color.Black, PrintGraphics)
-                    PRNfont = CFontSize(PRNfont, savedSize)
+                    PRNfont = NFontSize(PRNfont, savedSize)
                     CurrentX = GridStepX * 17 + leftMargin : CurrentY = topMargin + GridStepY * i
                     savedSize = PRNfont.SizeInPoints
                     Do While (PRNfont.SizeInPoints * VB.Len(Trim(ClassLessons(lessonIndex).strTname)) * 2.7 > ((GridStepX * 16 + leftMargin)) And PRNfont.SizeInPoints > 1.8)
                         PRNfont = CFontSize(PRNfont, PRNfont.SizeInPoints * 0.9F)
                     Loop
                     Call PSTRMaker(CurrentX, CurrentY, ClassLessons(lessonIndex).strTname, PRNfont, System.Drawing.Color.Black, PrintGraphics)
-                    PRNfont = CFontSize(PRNfont, savedSize)
+                    PRNfont = NFontSize(PRNfont, savedSize)
                     CurrentX = GridStepX * 30 + leftMargin : CurrentY = topMargin + GridStepY * i
                     If GIntPrint_Hun_or_Jisuu = 0 Then
                         ' intTimes is held in tenths, so 125 prints as 12.5. Right(..., 7)
@@ -216,7 +216,7 @@ Partial Module basFileN
                             CurrentX = leftMargin
                             strW = CalALL(i, colIndex).sNAME
                             Call PSTRMaker(CurrentX, CurrentY, strW, PRNfont, System.Drawing.Color.Black, PrintGraphics)
-                            PRNfont = CFontSize(PRNfont, savedSize)
+                            PRNfont = NFontSize(PRNfont, savedSize)
                             CurrentX = leftMargin + _columnStep
                             strW = Right("       " & Format(CalALL(i, colIndex).iCNT / 10, "#####.#"), 7)
                             Call PSTRMaker(CurrentX, CurrentY, strW, PRNfont, System.Drawing.Color.Black, PrintGraphics)
@@ -234,7 +234,7 @@ Partial Module basFileN
                             strW = Right("       " & Format(CalALL(i, colIndex).iCNT / 10, "#####.#"), 7)
                         End If
                         Call PSTRMaker(CurrentX, CurrentY, strW, PRNfont, System.Drawing.Color.Black, PrintGraphics)
-                        PRNfont = CFontSize(PRNfont, savedSize)
+                        PRNfont = NFontSize(PRNfont, savedSize)
                         colNo = colNo + 1
                     End If
                 Next

@@ -138,7 +138,7 @@ Partial Module basFileN
 							End If
 							CurrentX = LeftPoint
 							PSTRMaker(CurrentX, CurrentY, PRNfont, System.Drawing.Color.Black, PrintGraphics, CalALL(i, e).sNAME)
-							PRNfont = CFontSize(PRNfont, pointX)
+							PRNfont = NFontSize(PRNfont, pointX)
 							CurrentX = LeftPoint + _columnStep
 							' The totals column is compared with the column 0 average. For iCNT
 							' 1234 and an average of 120.0, this prints "    3.4", right-aligned
@@ -156,7 +156,7 @@ Partial Module basFileN
 									PRNfont = CFontSize(PRNfont, (pointX * 3.6F) / Len(CalALL(i, e).sNAME))
 								End If
 								PSTRMaker(CurrentX, CurrentY, PRNfont, System.Drawing.Color.Black, PrintGraphics, CalALL(i, e).sNAME)
-								PRNfont = CFontSize(PRNfont, pointX)
+								PRNfont = NFontSize(PRNfont, pointX)
 							Else
 								PSTRMaker(CurrentX, CurrentY, PRNfont, System.Drawing.Color.Black, PrintGraphics, Right("       " & Format(CType(CalALL(i, e).iCNT / 10, Double) - LessonAverages(e), "####0.0"), 7))
 							End If

@@ -261,6 +261,27 @@ Public Class Part5_PrintOutputTests
         f.Hide()
     End Sub
 
+    ''' <summary>印刷設定 opens with the list chosen last time (issue 30): クラス一覧 previews, no overflow.</summary>
+    <Fact>
+    Public Sub Preview_PrnSet_SavedClassListOpensAndPreviews()
+        Dim m = MainShown()
+        MakeTimetable()
+        Define.gintModeFLG = 2 : MainAndSub.subMenuSET()
+        Define.MESfmdcPrinSettei = 1                                 ' the guide was shown already
+        SaveSetting("ideaAI2026T", "Print" & MainAndSub.gstrPrtReg, "PrnBANGO", "8")   ' クラス一覧, chosen last time
+        prin.gintzahyoX = 0 : prin.gintzahyoY = 0                    ' as the program starts: no page drawn yet
+        Try
+            Assert.DoesNotContain("overflow", Answered(Sub() m.menuInsatuS.PerformClick()))
+            Dim pages = CType(m.pdPrinter.PrintController, Drawing.Printing.PreviewPrintController).GetPreviewPageInfo()
+            Assert.Equal(" 1/" & pages.Length & " 頁", PrnSet.Instance.Label9.Text)
+            Using bmp As New Drawing.Bitmap(pages(0).Image)
+                Assert.True(Enumerable.Range(0, bmp.Width \ 2).Sum(Function(x) Enumerable.Range(0, bmp.Height \ 2).Count(Function(y) bmp.GetPixel(2 * x, 2 * y).GetBrightness() < 0.5)) > 100, "the preview page is blank")
+            End Using
+        Finally
+            PrnSet.Instance.Close() : m.Hide()
+        End Try
+    End Sub
+
     ''' <summary>
     ''' The print path a user takes (issue 20): 印刷設定 ＆ プレビュー ＆ 印刷, クラス時間割, 対象の選択とプレビュー＆印刷,
     ''' all classes and 印刷 in PrnFrm2; the preview counts the 3 class pages and 次頁 turns to the next; its 印刷 and OK

@@ -592,6 +592,31 @@ Public Class CyvibexTests
         f.MdiUnAll()
     End Sub
 
+    ''' <summary>
+    ''' クラス別 (2) and 先生別 (12) printouts keep one text size on every row (issue 30): 1組 has 国語 and 数学 with 先生1,
+    ''' and both lesson names stand as tall in the PDF (pdftotext -bbox).
+    ''' </summary>
+    <Fact>
+    Public Sub Cyvibex_Print_ClassAndTeacherRowsKeepOneTextSize()
+        NewYear("2025")
+        Dim f = StartProgram()
+        If NoPrinterSaysSo(f, 5) Then Exit Sub
+        RecordALesson(New Date(2025, 4, 7))
+        With Cy.basFileN.ActualRecords(Cy.frmKikan3.DayIndex(New Date(2025, 4, 8))).CL(Array.IndexOf(Cy.basFileN.strCname, "1組"))
+            .Lnum(1) = CShort(Array.IndexOf(Cy.basFileN.strLname, "数学")) : .Tnum(1) = CShort(Array.IndexOf(Cy.basFileN.strTname, "先生1"))
+        End With
+        For Each bango As Short In {2, 12}
+            Dim pdf = PrintOut(f, bango)
+            Dim bbox As String
+            Using p = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("pdftotext", "-bbox """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                bbox = p.StandardOutput.ReadToEnd()
+            End Using
+            Dim height = Function(w As String) Text.RegularExpressions.Regex.Matches(bbox, "yMin=""([\d.]+)"" xMax=""[\d.]+"" yMax=""([\d.]+)"">" & w & "<").Cast(Of Text.RegularExpressions.Match).Select(Function(m) CDbl(m.Groups(2).Value) - CDbl(m.Groups(1).Value)).Single()
+            Assert.Equal(height("国語"), height("数学"), 1)
+        Next
+        f.MdiUnAll()
+    End Sub
+
     Private Shared Function MessageText(ByVal fm As Form) As String
         ' Mono's message box draws its text; it keeps it in the field msgbox_text
         Dim fld = fm.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
