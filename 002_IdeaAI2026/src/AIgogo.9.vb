@@ -196,7 +196,9 @@ Partial Module AIgogo
                         ' TeNA is read as a run of chains. Levels rise within one chain, and a
                         ' level that does not rise starts the next chain. jD1 counts finished
                         ' chains. When it reaches Zan1, Zan2 keeps the depth of that chain.
+                        ' Only chains whose level-1 slot is free (TenaARI 0) are read.
                         For jD = 1 To TeNAMAX
+                            If TeNA(jD).intLeveL = 1 AndAlso TenaARI.iNM(TeNA(jD).intDDD, TeNA(jD).intDHH) <> 0 Then Continue For
 
 
                             If TeNA(jD).intLeveL > iMax Then

@@ -145,15 +145,12 @@ TryAgain:
                                                 If gintCHUDAN <> 1 And gintLIMIT > 0 Then
                                                     If tTeiLen.intDDD > 0 And tTeiLen.intDHH > 0 Then
                                                         ' The lesson is taken out of its slot before the
-                                                        ' attempt. When the attempt returns 0, it is set
-                                                        ' again at the same day k and hour m.
+                                                        ' attempt. When the attempt returns 0, its closing
+                                                        ' rebuild (sJSSETALL) sets it again at day k, hour m.
                                                         If CRLOP1 = 1 Then Call AIgogo.sJOutTujyo(tTeiLen.intNum, tTeiLen.intJnum, tTeiLen.intLEN, k, m)
                                                     End If
                                                     '確定してみる
                                                     DWK1 = AIgogo.FJyuDOAK2020(1, tTeiLen.intNum, tTeiLen.intJnum)
-                                                    If DWK1 = 0 Then
-                                                        Call AIgogo.sJSetTujyo(tTeiLen.intNum, tTeiLen.intJnum, tTeiLen.intLEN, k, m, tTeiLen.intKnum)
-                                                    End If
                                                 End If
                                             End If
                                         Case 30, 31

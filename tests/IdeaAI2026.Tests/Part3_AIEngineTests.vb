@@ -340,6 +340,41 @@ Public Class Part3_AIEngineTests
     End Sub
 
     ''' <summary>
+    ''' 赤駒自動振替（作成メニュー、ＡＩ一覧表示の Command12 も同じ）：先生2の1日の上限を3にして出た赤駒を空いたコマに移し、
+    ''' 赤駒は減り、JUGYO に重なりはなく、クラス・先生の表は JUGYO と合う
+    ''' </summary>
+    <Fact>
+    Public Sub RedPieceSwap_LeavesNoClashAndTheTablesAgree()
+        SyncLock lockObj
+            Dim m = MainShown()
+            TestTimetable.Make() : TestTimetable.Create()
+            gintDAME = 0 : created = False
+            Teach(2).optMAX = 3
+            MainAndSub.sJSSETALL(True)
+            Dim a1, a2 As Integer
+            Dim red = AIgogo.fAKCNT(a1, a2)
+            Dim start As Func(Of Form, Boolean) = Function(f)
+                                                      If TypeOf f Is frmCName Then DirectCast(f, frmCName)._Command1_1.PerformClick() : Return True '開始
+                                                      Return False
+                                                  End Function
+            m.menuMake.ShowDropDown()                                   ' 作成
+            AutoCloseDialogs(Sub() m.menuSMakeAKA.PerformClick(), start)
+            m.menuMake.HideDropDown()
+            Assert.InRange(AIgogo.fAKCNT(a1, a2), 0, red - 1)
+            For Each kind As Char In "TRC"
+                Assert.True(Occupancy(kind).Values.All(Function(l) l.Distinct().Count() = l.Count), kind & " twice in a period")
+            Next
+            Dim tables = Function() String.Join(",", From i In Enumerable.Range(1, gintTeach), d In Enumerable.Range(1, gintDay), h In Enumerable.Range(1, gintHour)
+                                                      Select InTeach2020(i).DDHH(d)(h).IntNumZero & "/" & If(i <= gintClass, InClass2020(i).DDHH(d)(h).IntNumZero, 0))
+            Dim after = tables()
+            MainAndSub.sJSSETALL(True)                                  ' the tables as JUGYO gives them
+            Assert.Equal(tables(), after)
+            Assert.Equal(0, gintDAME)
+            m.Visible = False                                           ' the other tests start with the main window hidden
+        End SyncLock
+    End Sub
+
+    ''' <summary>
     ''' 授業のチェック（menuchekSJ, fCheckSJ）：多すぎるクラスや先生はなく、チェックの終わりをログに書く
     ''' </summary>
     <Fact>
