@@ -126,8 +126,8 @@ Partial Public Class frmTenall2
 
                 TeBlue = TenaDDSClones(TeDDS)
 
-                ' The drag cursor bitmap is sized to the current cursor.
-                DispIcn = New Bitmap(Me.Cursor.Size.Width, Me.Cursor.Size.Height)
+                ' The drag cursor bitmap is sized to the system cursor (Mono gives the standard cursors 0 x 0).
+                DispIcn = New Bitmap(SystemInformation.CursorSize.Width, SystemInformation.CursorSize.Height)
 
                 GRPICN = Graphics.FromImage(DispIcn)
                 GRPICN.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias

@@ -67,7 +67,7 @@ Partial Public Class frmTenav3
         ' Set only after the lock check has passed.
         mouseDowned = True
 
-        DispIcn = New Bitmap(Cursor.Size.Width, Cursor.Size.Height)
+        DispIcn = New Bitmap(SystemInformation.CursorSize.Width, SystemInformation.CursorSize.Height)
         Dim gr As Graphics = Graphics.FromImage(DispIcn)
         ' SplitFlg is true only while the cursor image is drawn.
         SplitFlg = True
@@ -83,9 +83,9 @@ Partial Public Class frmTenav3
         sP1FS = P1FS
         gr.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
 
-        Xdiff = Cursor.Size.Width
+        Xdiff = SystemInformation.CursorSize.Width
 
-        Ydiff = Cursor.Size.Height
+        Ydiff = SystemInformation.CursorSize.Height
         ' The font is scaled by the same ratio as the cell width. Example: a 64-pixel cell and a
         ' 32-pixel cursor halve P1FS.
         P1FS = P1FS * Xdiff / sXdiff

@@ -225,6 +225,28 @@ Public Class Part2_ViewsTests
     End Sub
 
     ''' <summary>
+    ''' 関連情報表示を一覧形式で（製品版のオプション gintSPv3 = 1 の frmTenav3）：置かれた駒の右クリックで駒のメニュー（PopITIRANK）が開く
+    ''' </summary>
+    <Fact>
+    Public Sub RelatedList_RightClickOnAPlacedPiece_OpensThePieceMenu()
+        Dim m As mdi2020 = mdi2020.Instance
+        Dim f = RightClickPiece(2, 2)
+        gintSPv3 = 1
+        m.pop1Kanren.PerformClick()                                       ' 関連情報表示
+        m.PopITIRAN.Close()
+        Dim v = Application.OpenForms.OfType(Of frmTenav3)().Single()
+        Dim r = Array.FindIndex(v.Tenav3tblVI, Function(t) t.crltVkind = 4 AndAlso t.crltNumV = 2)    ' the row of teacher 2
+        Dim p = Enumerable.Range(v.Xstart, v.XMAX).First(Function(n) InTeach2020(2).DDHH(intNarabiD(n))(intNarabiH(n)).IntNKJH_AR(1).intHOPT = 10)
+        RightClick(v.Pic1, CInt((p - v.Xstart + 1.5) * v.Xdiff), CInt((r - v.Ystart + 1.5) * v.Ydiff))
+        Assert.True(m.PopITIRANK.Visible)
+        Assert.Equal(2, TENAOSI.TeMigi.sTT)
+        m.PopITIRANK.Close()
+        v.Close() : f.Close()
+        gintSPv3 = 0
+        m.Visible = False                                                 ' the other tests start with the main window hidden
+    End Sub
+
+    ''' <summary>
     ''' 駒書き換え（製品版の右クリック項目 pop1Kakikae）：通常授業の駒では、その授業（JUGYO）の教室と先生が変わる
     ''' </summary>
     <Fact>

@@ -133,7 +133,7 @@ Friend Module TestForms
         ' Main after fiRegCheck
         GSngSysFntHRatio = 12.0F / TextRenderer.MeasureText("0あ", Drawing.SystemFonts.DefaultFont).Height
         gintResolution = Screen.PrimaryScreen.Bounds.Width
-        gintUsers = 1 : gintAIRENDO = 1 : gintItteFLG = 1 : gintSIKO = 4 : gintSEIGEN = 300 : gintTEIANV = 1 : gintSINTYOK = 1
+        gintUsers = 1 : gintAIRENDO = 1 : gintItteFLG = 1 : gintSIKO = 4 : gintSEIGEN = 300 : gintTEIANV = 1 : gintSINTYOK = 1 : TenaVFLGC = 1 : TenaVFLGT = 1
         subInitTBL() : TestTimetable.LoadMarks()
         PictIcnMou = Cursors.Default
         TENAOSI.RefreshTenatblV_Shitei() : TENAOSI.TenaAflg = 0
