@@ -172,6 +172,7 @@ Partial Class frmCalChilSet2
         '
         'DGV_Times
         '
+        Me.DGV_Times.AllowUserToAddRows = False
         Me.DGV_Times.CausedByMouse = False
         Me.DGV_Times.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.DGV_Times.ColumnHeadersVisible = False

@@ -802,6 +802,25 @@ Public Class CyvibexTests
         Assert.Equal(New TimeSpan(8, 40, 0), Cy.basFileN.GDateTimeKihon(1)(1).DateFrom.TimeOfDay)
         Assert.Equal(DateTime.MinValue, Cy.basFileN.GDateTimeKihon(1)(1).DateTo)
         Assert.NotEqual(DateTime.MinValue, Cy.basFileN.GDateTimeKihon(1)(2).DateTo)
+        ' the day dialog's time grid: an end time pasted on its last row (2組) is shown and stored
+        f.ToolStripMenuItem15.PerformClick() ' 授業実績入力
+        Dim cal = Cy.My.MyProject.Forms.frmCalSet
+        Dim hi As Short = Cy.frmKikan3.DayIndex(New Date(2025, 4, 7))
+        Dim shown As Object = Nothing
+        Assert.True(WithDialog(Sub() ClickDay(cal, hi), Function(fm) TypeOf fm Is Cy.frmCalChilSet2,
+                               Sub(fm)
+                                   Dim g = DirectCast(fm, Cy.frmCalChilSet2).DGV_Times
+                                   Clipboard.SetText("9:50")
+                                   g.ClearSelection()
+                                   g.CurrentCell = g(1, 4)
+                                   g(1, 4).Selected = True
+                                   g.PasteData(g.COPY_PASTE_MODE)
+                                   shown = g(1, 4).Value
+                                   DirectCast(fm, Cy.frmCalChilSet2)._ComOkCancel_0.PerformClick()
+                               End Sub))
+        cal._ComOkCancel_0.PerformClick()
+        Assert.Equal("09:50", shown)
+        Assert.Equal(New TimeSpan(9, 50, 0), Cy.basFileN.ActualRecords(hi).CL(2).DateJigenFromTo(1).DateTo.TimeOfDay)
     End Sub
 
     <Fact>
