@@ -71,6 +71,7 @@ Friend Class ClassResultsForm
         ClassGrid.Rows(0).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
         ClassGrid.Rows(0).DefaultCellStyle.BackColor = System.Drawing.SystemColors.Control
         ClassGrid.Rows(0).Frozen = True
+        ClassGrid.Rows(0).Height = 2 * ClassGrid.RowTemplate.Height ' an elective's heading, with its subjects, takes two lines
 
         'カレントセルの色指定
         ClassGrid.SelectionMode = DataGridViewSelectionMode.CellSelect

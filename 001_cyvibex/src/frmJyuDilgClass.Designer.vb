@@ -71,7 +71,7 @@ Partial Class frmJyuDilgClass
         Me._ComCal_0.Location = New System.Drawing.Point(5, 24)
         Me._ComCal_0.Name = "_ComCal_0"
         Me._ComCal_0.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me._ComCal_0.Size = New System.Drawing.Size(22, 19)
+        Me._ComCal_0.Size = New System.Drawing.Size(22, 23)
         Me._ComCal_0.TabIndex = 9
         Me._ComCal_0.Tag = 0
         Me._ComCal_0.Text = "▲"
@@ -87,7 +87,7 @@ Partial Class frmJyuDilgClass
         Me._ComCal_1.Location = New System.Drawing.Point(125, 24)
         Me._ComCal_1.Name = "_ComCal_1"
         Me._ComCal_1.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me._ComCal_1.Size = New System.Drawing.Size(22, 19)
+        Me._ComCal_1.Size = New System.Drawing.Size(22, 23)
         Me._ComCal_1.TabIndex = 8
         Me._ComCal_1.Tag = 1
         Me._ComCal_1.Text = "▼"
@@ -169,7 +169,7 @@ Partial Class frmJyuDilgClass
         Me.grd1lblCls.Location = New System.Drawing.Point(180, 26)
         Me.grd1lblCls.Name = "grd1lblCls"
         Me.grd1lblCls.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.grd1lblCls.Size = New System.Drawing.Size(68, 17)
+        Me.grd1lblCls.Size = New System.Drawing.Size(68, 18)
         Me.grd1lblCls.TabIndex = 2
         Me.grd1lblCls.TextAlign = System.Drawing.ContentAlignment.TopCenter
         '

@@ -71,7 +71,7 @@ Partial Class frmJyuDilgTea
         Me._ComCal_0.Location = New System.Drawing.Point(5, 26)
         Me._ComCal_0.Name = "_ComCal_0"
         Me._ComCal_0.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me._ComCal_0.Size = New System.Drawing.Size(22, 19)
+        Me._ComCal_0.Size = New System.Drawing.Size(22, 23)
         Me._ComCal_0.TabIndex = 9
         Me._ComCal_0.Tag = 0
         Me._ComCal_0.Text = "▲"
@@ -87,7 +87,7 @@ Partial Class frmJyuDilgTea
         Me._ComCal_1.Location = New System.Drawing.Point(125, 26)
         Me._ComCal_1.Name = "_ComCal_1"
         Me._ComCal_1.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me._ComCal_1.Size = New System.Drawing.Size(22, 19)
+        Me._ComCal_1.Size = New System.Drawing.Size(22, 23)
         Me._ComCal_1.TabIndex = 8
         Me._ComCal_1.Tag = 1
         Me._ComCal_1.Text = "▼"
@@ -169,7 +169,7 @@ Partial Class frmJyuDilgTea
         Me.grd1lblTea.Location = New System.Drawing.Point(185, 28)
         Me.grd1lblTea.Name = "grd1lblTea"
         Me.grd1lblTea.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.grd1lblTea.Size = New System.Drawing.Size(80, 17)
+        Me.grd1lblTea.Size = New System.Drawing.Size(80, 18)
         Me.grd1lblTea.TabIndex = 2
         Me.grd1lblTea.TextAlign = System.Drawing.ContentAlignment.TopCenter
         '

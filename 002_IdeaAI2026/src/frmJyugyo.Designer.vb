@@ -274,7 +274,7 @@ Partial Class frmJyugyo
         Me._Command3_4.Location = New System.Drawing.Point(9, 12)
         Me._Command3_4.Name = "_Command3_4"
         Me._Command3_4.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me._Command3_4.Size = New System.Drawing.Size(55, 17)
+        Me._Command3_4.Size = New System.Drawing.Size(55, 18)
         Me._Command3_4.TabIndex = 17
         Me._Command3_4.Tag = 4
         Me._Command3_4.Text = "先生順"
@@ -291,7 +291,7 @@ Partial Class frmJyugyo
         Me._Command3_1.Location = New System.Drawing.Point(133, 12)
         Me._Command3_1.Name = "_Command3_1"
         Me._Command3_1.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me._Command3_1.Size = New System.Drawing.Size(55, 17)
+        Me._Command3_1.Size = New System.Drawing.Size(55, 18)
         Me._Command3_1.TabIndex = 16
         Me._Command3_1.Tag = 1
         Me._Command3_1.Text = "クラス順"
@@ -308,7 +308,7 @@ Partial Class frmJyugyo
         Me._Command3_3.Location = New System.Drawing.Point(71, 12)
         Me._Command3_3.Name = "_Command3_3"
         Me._Command3_3.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me._Command3_3.Size = New System.Drawing.Size(55, 17)
+        Me._Command3_3.Size = New System.Drawing.Size(55, 18)
         Me._Command3_3.TabIndex = 15
         Me._Command3_3.Tag = 3
         Me._Command3_3.Text = "科目順"
@@ -388,7 +388,7 @@ Partial Class frmJyugyo
         Me._Command4_2.Location = New System.Drawing.Point(47, 19)
         Me._Command4_2.Name = "_Command4_2"
         Me._Command4_2.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me._Command4_2.Size = New System.Drawing.Size(45, 17)
+        Me._Command4_2.Size = New System.Drawing.Size(45, 18)
         Me._Command4_2.TabIndex = 27
         Me._Command4_2.Tag = 2
         Me._Command4_2.Text = "前へ"
@@ -406,7 +406,7 @@ Partial Class frmJyugyo
         Me._Command4_1.Location = New System.Drawing.Point(2, 19)
         Me._Command4_1.Name = "_Command4_1"
         Me._Command4_1.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me._Command4_1.Size = New System.Drawing.Size(45, 17)
+        Me._Command4_1.Size = New System.Drawing.Size(45, 18)
         Me._Command4_1.TabIndex = 26
         Me._Command4_1.Tag = 1
         Me._Command4_1.Text = "次へ"
@@ -423,7 +423,7 @@ Partial Class frmJyugyo
         Me._Command4_0.Location = New System.Drawing.Point(2, 2)
         Me._Command4_0.Name = "_Command4_0"
         Me._Command4_0.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me._Command4_0.Size = New System.Drawing.Size(90, 17)
+        Me._Command4_0.Size = New System.Drawing.Size(90, 18)
         Me._Command4_0.TabIndex = 25
         Me._Command4_0.Tag = 0
         Me._Command4_0.Text = "先生サーチ"

@@ -238,7 +238,7 @@ Partial Class frmSJyugyo
         Me._Command3_5.Location = New System.Drawing.Point(3, 92)
         Me._Command3_5.Name = "_Command3_5"
         Me._Command3_5.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me._Command3_5.Size = New System.Drawing.Size(75, 17)
+        Me._Command3_5.Size = New System.Drawing.Size(75, 19)
         Me._Command3_5.TabIndex = 24
         Me._Command3_5.Tag = 5
         Me._Command3_5.Text = "選択授業Jump"
@@ -597,7 +597,7 @@ Partial Class frmSJyugyo
         Me._Command4_1.Location = New System.Drawing.Point(41, 110)
         Me._Command4_1.Name = "_Command4_1"
         Me._Command4_1.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me._Command4_1.Size = New System.Drawing.Size(36, 17)
+        Me._Command4_1.Size = New System.Drawing.Size(36, 18)
         Me._Command4_1.TabIndex = 13
         Me._Command4_1.Tag = 1
         Me._Command4_1.Text = "前へ"
@@ -613,7 +613,7 @@ Partial Class frmSJyugyo
         Me._Command4_0.Location = New System.Drawing.Point(3, 110)
         Me._Command4_0.Name = "_Command4_0"
         Me._Command4_0.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me._Command4_0.Size = New System.Drawing.Size(36, 17)
+        Me._Command4_0.Size = New System.Drawing.Size(36, 18)
         Me._Command4_0.TabIndex = 12
         Me._Command4_0.Tag = 0
         Me._Command4_0.Text = "次へ"

@@ -70,6 +70,8 @@ Public Class frmSName
         Sentaku(s).strName1 = gstrSNAME1
         Sentaku(s).strName2 = gstrSNAME2
         gintUpdateFlg = 1
+        Me.DialogResult = DialogResult.OK
+        Me.Close()
         If frmSJyugyo.Instance.Visible Then
             With frmSJyugyo.Instance
                 If s < .ComboS.Items.Count Then .ComboS.Items(s) = gstrSNAME
@@ -88,8 +90,6 @@ Public Class frmSName
             Next
             Sentaku(s).numMAX = gintSTANI
         End If
-        Me.DialogResult = DialogResult.OK
-        Me.Close()
     End Sub
 End Class
 

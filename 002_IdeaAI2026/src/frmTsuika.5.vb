@@ -285,7 +285,7 @@ Partial Public Class frmTsuika
     Private Sub DGVclass_RowsRemoved(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsRemovedEventArgs) Handles DGVclass.RowsRemoved, DGVroom.RowsRemoved, DGVLesson.RowsRemoved, DGVteach.RowsRemoved
         ' A grid is never left with fewer than two rows. Deleting down to one or zero rows brings
         ' the count back to 2.
-        If sender.RowCount = 1 OrElse sender.RowCount = 0 Then sender.RowCount = 2
+        If Not Disposing AndAlso (sender.RowCount = 1 OrElse sender.RowCount = 0) Then sender.RowCount = 2
     End Sub
 
     Private Sub CheckAutosetVis_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CheckAutosetVis.CheckStateChanged

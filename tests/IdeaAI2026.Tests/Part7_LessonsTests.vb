@@ -778,7 +778,6 @@ Public Class Part7_LessonsTests
         Dim g As DBDataGridView = f.grdJyu
         Dim rightClick = Sub(row As Integer)
                              For r As Integer = row To row + 1 : For c As Integer = 2 To 5 : g.Item(c, r).Selected = True : Next : Next
-                             g.Focus()                                     ' a click gives the grid the focus
                              Dim at = g.GetCellDisplayRectangle(5, row + 1, False).Location + New Drawing.Size(3, 3)
                              Raise(g, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, at.X, at.Y, 0))   ' the right button on the selected range
                              Raise(g, "OnMouseUp", New MouseEventArgs(MouseButtons.Right, 1, at.X, at.Y, 0))

@@ -6,8 +6,9 @@ Imports IdeaAI2026.Define2
 
 ''' <summary>
 ''' Part 8: the 設定と表示 menu (quick setups, basic settings, find and replace, masters, tile layout)
-''' on TestTimetable.Make(), behind the licence check. The main window is never shown: frmAutoReport
-''' (whose constructor shows it) is put in place as its designer builds it, without that constructor.
+''' on TestTimetable.Make(), behind the licence check. The main window is not shown (except in the
+''' InTheShownMainWindow tests): frmAutoReport (whose constructor shows it) is put in place as its
+''' designer builds it, without that constructor.
 ''' </summary>
 <Collection("IdeaAI2026 UI")>
 Public Class Part8_SetteiMenuTests
@@ -199,14 +200,6 @@ Public Class Part8_SetteiMenuTests
         Return f
     End Function
 
-    ''' <summary>
-    ''' Closes the form without disposing its grids: under Mono a grid raises RowsRemoved while it is
-    ''' disposed, and the form's handler then throws (Windows raises no such event).
-    ''' </summary>
-    Private Shared Sub CloseTsuika(f As frmTsuika)
-        f.Hide() : f.Controls.Clear() : f.Dispose()
-    End Sub
-
     <Fact>
     Public Sub Part8_DirectInput_GridEditsAndNewRowsAreApplied()
         TestTimetable.Make()
@@ -217,7 +210,7 @@ Public Class Part8_SetteiMenuTests
             f.DGVteach.Rows(4).Cells(0).Value = "T5"                       ' a fifth teacher
             Invoke(f, "BtnReplace_Click", f.BtnReplace, EventArgs.Empty)
             Assert.Contains(a.seen, Function(s) s.EndsWith("完了"))
-            CloseTsuika(f)                                                       
+            f.Close()
         End Using
         Assert.Equal("国語", Trim(Lesson(1).strName)) : Assert.Equal(4, gintLesson)
         Assert.Equal(5, gintTeach) : Assert.Equal("T5", Trim(Teach(5).strName))
@@ -241,7 +234,7 @@ Public Class Part8_SetteiMenuTests
             RightClick(m.PopDGV, g)
             Invoke(m, "PasteFromClipB_Click", m.PasteFromClipB, EventArgs.Empty)
             Assert.Equal("L1", CStr(g.Rows(2).Cells(1).Value))
-            CloseTsuika(f)
+            f.Close()
         End Using
     End Sub
 
@@ -260,8 +253,23 @@ Public Class Part8_SetteiMenuTests
             f.TextCSVFile(2).Text = IO.Path.Combine(TempDir(), "none.csv")
             Invoke(f, "TextCSVFile_Leave", f._TextCSVFile_2, EventArgs.Empty)
             Assert.Contains(a.seen, Function(s) s.EndsWith("ファイルのエラー"))
-            CloseTsuika(f)
+            f.Close()
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub Part8_DirectInput_InTheShownMainWindow_CloseClosesItWithoutAnError()
+        Dim m = MainShown()
+        TestTimetable.Make()
+        Using a As New Answerer()
+            m.menuKantanDE.PerformClick()                                  ' 直接入力して設定
+            Dim f = frmTsuika.Instance
+            Application.DoEvents()                                         ' its Shown fills the grids
+            f.ComClose.PerformClick()                                      ' 閉じる
+            Assert.True(f.IsDisposed)
+            Assert.Equal({"OK|ガイドメッセージ"}, a.seen)                   ' no error (nor the exit that follows it)
+        End Using
+        m.Hide()
     End Sub
 
     <Fact>
@@ -284,6 +292,22 @@ Public Class Part8_SetteiMenuTests
         Assert.Equal(1, Sentaku(2).numMAX) : Assert.Equal(30, CInt(Sentaku(2).intNKJH(1).intHOPT))
         Assert.Equal(2, sj.ComboS.SelectedIndex)
         sj.Hide()
+    End Sub
+
+    <Fact>
+    Public Sub Part8_Meeting_InTheShownMainWindow_TheHoursAskedForReachTheMeeting()
+        Part7_LessonsTests.OpenedTimetable()
+        Using New Answerer(own:=Sub(fm)
+                                    Dim n = CType(fm, frmSName)
+                                    n.txtName(0).Text = "職員会議" : n.NumTani.Value = 2
+                                    n.ButtonOK.PerformClick()
+                                End Sub)
+            mdi2020.Instance.menuKantanK.PerformClick()                    ' 会議の簡単設定
+        End Using
+        Assert.Equal("職員会議", Sentaku(2).strName)
+        Assert.Equal(2, Sentaku(2).numMAX)
+        Assert.Equal(2, frmSJyugyo.Instance.ComboN.SelectedIndex)
+        frmSJyugyo.Instance.Close() : mdi2020.Instance.Hide()
     End Sub
 
     <Fact>
