@@ -295,6 +295,32 @@ Public Class CyvibexTests
         Throw New Exception("day " & hi & " is not on the calendar")
     End Sub
 
+    ''' <summary>
+    ''' 授業実績入力: the day dialog of date d, where <paramref name="before"/> runs first, text is pasted at (col, row) of the
+    ''' grid chosen, <paramref name="after"/> sees that grid, and OK confirms the day and the calendar. Returns the day's index.
+    ''' </summary>
+    Private Shared Function PasteInDay(ByVal f As Cy.fmdiNenkan, ByVal d As Date, ByVal grid As Func(Of Cy.frmCalChilSet2, Cy.DBDataGridView), ByVal col As Integer, ByVal row As Integer, ByVal text As String,
+                                       Optional ByVal before As Action(Of Cy.frmCalChilSet2) = Nothing, Optional ByVal after As Action(Of Cy.DBDataGridView) = Nothing) As Short
+        f.ToolStripMenuItem15.PerformClick() ' 授業実績入力
+        Dim cal = Cy.My.MyProject.Forms.frmCalSet
+        Dim hi As Short = Cy.frmKikan3.DayIndex(d)
+        Assert.True(WithDialog(Sub() ClickDay(cal, hi), Function(fm) TypeOf fm Is Cy.frmCalChilSet2,
+                               Sub(fm)
+                                   Dim dlg = DirectCast(fm, Cy.frmCalChilSet2)
+                                   If before IsNot Nothing Then before(dlg)
+                                   Dim g = grid(dlg)
+                                   Clipboard.SetText(text)
+                                   g.ClearSelection()
+                                   g.CurrentCell = g(col, row)
+                                   g(col, row).Selected = True
+                                   g.PasteData(g.COPY_PASTE_MODE)
+                                   If after IsNot Nothing Then after(g)
+                                   dlg._ComOkCancel_0.PerformClick()
+                               End Sub))
+        cal._ComOkCancel_0.PerformClick()
+        Return hi
+    End Function
+
     <Fact>
     Public Sub Cyvibex_Records_OneDay_ImportsTheTimetable()
         NewYear("2025")
@@ -463,20 +489,8 @@ Public Class CyvibexTests
     Public Sub Cyvibex_TeacherTotals_CountJointElectiveLessons()
         NewYear("2025", ElectiveTimetableFile)
         Dim f = StartProgram()
-        f.ToolStripMenuItem15.PerformClick() ' 授業実績入力
-        Dim cal = Cy.My.MyProject.Forms.frmCalSet
-        Dim hi As Short = Cy.frmKikan3.DayIndex(New Date(2025, 4, 7))
-        Assert.True(WithDialog(Sub() ClickDay(cal, hi), Function(fm) TypeOf fm Is Cy.frmCalChilSet2,
-                               Sub(fm)
-                                   Dim d = DirectCast(fm, Cy.frmCalChilSet2)
-                                   Clipboard.SetText(String.Join(vbCrLf, "選択A(国語、数学)", "(先生1、先生2)", "選択A(国語、数学)", "(先生1、先生2)")) ' 1組 and 2組, period 2
-                                   d.Grid1.ClearSelection()
-                                   d.Grid1.CurrentCell = d.Grid1(2, 1)
-                                   d.Grid1(2, 1).Selected = True
-                                   d.Grid1.PasteData(d.Grid1.COPY_PASTE_MODE)
-                                   d._ComOkCancel_0.PerformClick()
-                               End Sub))
-        cal._ComOkCancel_0.PerformClick()
+        Dim hi = PasteInDay(f, New Date(2025, 4, 7), Function(d) d.Grid1, 2, 1,
+                            String.Join(vbCrLf, "選択A(国語、数学)", "(先生1、先生2)", "選択A(国語、数学)", "(先生1、先生2)")) ' 1組 and 2組, period 2
         Assert.Equal("(先生1、先生2)", Trim(Cy.basFileN.strTname(Cy.basFileN.ActualRecords(hi).CL(2).Tnum(2))))
         f.ToolStripMenuItem23.PerformClick() ' 先生の授業実績の集計: one period, though in two classes
         Dim tea = Cy.My.MyProject.Forms.frmJyuDilgTea
@@ -757,23 +771,12 @@ Public Class CyvibexTests
     Public Sub Cyvibex_Records_OneDay_ClearThenPasteALesson()
         NewYear("2025")
         Dim f = StartProgram()
-        f.ToolStripMenuItem15.PerformClick()
-        Dim cal = Cy.My.MyProject.Forms.frmCalSet
-        Dim hi As Short = Cy.frmKikan3.DayIndex(New Date(2025, 4, 7))
         Dim c1 As Integer = Array.IndexOf(Cy.basFileN.strCname, "1組")
-        Assert.True(WithDialog(Sub() ClickDay(cal, hi), Function(fm) TypeOf fm Is Cy.frmCalChilSet2,
-                               Sub(fm)
-                                   Dim d = DirectCast(fm, Cy.frmCalChilSet2)
-                                   d._Command1_0.PerformClick() ' 時間割の取込
-                                   d._Command1_1.PerformClick() ' 取込み全削除
-                                   Clipboard.SetText("数学" & vbCrLf & "先生2")
-                                   d.Grid1.ClearSelection()
-                                   d.Grid1.CurrentCell = d.Grid1(2, 2 * c1 - 1)
-                                   d.Grid1(2, 2 * c1 - 1).Selected = True
-                                   d.Grid1.PasteData(d.Grid1.COPY_PASTE_MODE)
-                                   d._ComOkCancel_0.PerformClick()
-                               End Sub))
-        cal._ComOkCancel_0.PerformClick()
+        Dim hi = PasteInDay(f, New Date(2025, 4, 7), Function(d) d.Grid1, 2, 2 * c1 - 1, "数学" & vbCrLf & "先生2",
+                            before:=Sub(d)
+                                        d._Command1_0.PerformClick() ' 時間割の取込
+                                        d._Command1_1.PerformClick() ' 取込み全削除
+                                    End Sub)
         Assert.Equal(0, Cy.basFileN.ActualRecords(hi).CL(c1).Lnum(1))
         Assert.Equal("数学", Trim(Cy.basFileN.strLname(Cy.basFileN.ActualRecords(hi).CL(c1).Lnum(2))))
         Assert.Equal("先生2", Trim(Cy.basFileN.strTname(Cy.basFileN.ActualRecords(hi).CL(c1).Tnum(2))))
@@ -803,22 +806,8 @@ Public Class CyvibexTests
         Assert.Equal(DateTime.MinValue, Cy.basFileN.GDateTimeKihon(1)(1).DateTo)
         Assert.NotEqual(DateTime.MinValue, Cy.basFileN.GDateTimeKihon(1)(2).DateTo)
         ' the day dialog's time grid: an end time pasted on its last row (2組) is shown and stored
-        f.ToolStripMenuItem15.PerformClick() ' 授業実績入力
-        Dim cal = Cy.My.MyProject.Forms.frmCalSet
-        Dim hi As Short = Cy.frmKikan3.DayIndex(New Date(2025, 4, 7))
         Dim shown As Object = Nothing
-        Assert.True(WithDialog(Sub() ClickDay(cal, hi), Function(fm) TypeOf fm Is Cy.frmCalChilSet2,
-                               Sub(fm)
-                                   Dim g = DirectCast(fm, Cy.frmCalChilSet2).DGV_Times
-                                   Clipboard.SetText("9:50")
-                                   g.ClearSelection()
-                                   g.CurrentCell = g(1, 4)
-                                   g(1, 4).Selected = True
-                                   g.PasteData(g.COPY_PASTE_MODE)
-                                   shown = g(1, 4).Value
-                                   DirectCast(fm, Cy.frmCalChilSet2)._ComOkCancel_0.PerformClick()
-                               End Sub))
-        cal._ComOkCancel_0.PerformClick()
+        Dim hi = PasteInDay(f, New Date(2025, 4, 7), Function(d) d.DGV_Times, 1, 4, "9:50", after:=Sub(g) shown = g(1, 4).Value)
         Assert.Equal("09:50", shown)
         Assert.Equal(New TimeSpan(9, 50, 0), Cy.basFileN.ActualRecords(hi).CL(2).DateJigenFromTo(1).DateTo.TimeOfDay)
     End Sub
