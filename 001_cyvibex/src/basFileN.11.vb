@@ -157,7 +157,10 @@ Partial Module basFileN
         Public DateTo As Date
         Public Function GetTimeSpan() As TimeSpan
             Try
-                Return DateTo - DateFrom
+                ' Times of day only; a period with an unset time (cleared or 00:00, as the day
+                ' dialog shows both) adds no minutes.
+                If DateFrom.TimeOfDay = TimeSpan.Zero Or DateTo.TimeOfDay = TimeSpan.Zero Then Return TimeSpan.Zero
+                Return DateTo.TimeOfDay - DateFrom.TimeOfDay
             Catch ex As Exception
                 ' MinValue marks a failed span for the caller.
                 Return TimeSpan.MinValue
@@ -239,7 +242,7 @@ Partial Module basFileN
                     ' If a period has no time array the exception is swallowed, and the period is
                     ' counted in intTimes but adds no minutes.
                     Try
-                        Sa = ActualRecords(KNO)._classes(Cnum).DateJigenFromTo(Hnum).DateTo - ActualRecords(KNO)._classes(Cnum).DateJigenFromTo(Hnum).DateFrom
+                        Sa = ActualRecords(KNO)._classes(Cnum).DateJigenFromTo(Hnum).GetTimeSpan()
                         ' Minutes are not multiplied by the day weight, unlike intTimes.
                         ClassLessons(i).intMinutes += Sa.TotalMinutes
                         ClassLessons(0).intMinutes += Sa.TotalMinutes
@@ -355,7 +358,7 @@ Partial Module basFileN
                         TeacherLessons(Knum).intLnum = Lnum : TeacherLessons(Knum).intCnum = Cnum
                         TeacherLessons(Knum).intTimes = TeacherLessons(Knum).intTimes + (1 * NENTYPE)
                         Try
-                            Sa = ActualRecords(KNO)._classes(Cnum).DateJigenFromTo(Hnum).DateTo - ActualRecords(KNO)._classes(Cnum).DateJigenFromTo(Hnum).DateFrom
+                            Sa = ActualRecords(KNO)._classes(Cnum).DateJigenFromTo(Hnum).GetTimeSpan()
                             TeacherLessons(Knum).intMinutes += Sa.TotalMinutes
                             TeacherLessons(0).intMinutes += Sa.TotalMinutes
                         Catch ex As Exception

@@ -323,8 +323,10 @@ Friend Class frmJyuDilgTea
             ' Element 0 is read as the teacher's total, while the rows use elements 1 onward. The
             ' label is refreshed even when there are no lessons.
             grd1lblTea.Text = Strings.Right(Format(TeacherLessons(0).intTimes / 10, "#,##0.0"), 7)
+            LabelJissekiTime.Text = "時間"
         Else
             grd1lblTea.Text = Format(TeacherLessons(0).intMinutes, "#,##0.0")
+            LabelJissekiTime.Text = "分間"
         End If
 
     End Sub

@@ -812,6 +812,39 @@ Public Class CyvibexTests
         Assert.Equal(New TimeSpan(9, 50, 0), Cy.basFileN.ActualRecords(hi).CL(2).DateJigenFromTo(1).DateTo.TimeOfDay)
     End Sub
 
+    ''' <summary>
+    ''' Times changed in the day dialog count as the periods' lengths (issue 38): with the default base times (period 1 8:30-9:20) taken
+    ''' in by 時間割の取込, 1組's period-1 end pasted as 9:25 on 4/14 and cleared ("abc") on 4/21 give 55 minutes in the
+    ''' class and teacher summaries, and the teacher summary says 分間.
+    ''' </summary>
+    <Fact>
+    Public Sub Cyvibex_EditedTimes_MinuteTotalsAreThePeriodLengths()
+        NewYear("2025")
+        Dim f = StartProgram()
+        Assert.True(WithDialog(Sub() f.TSMenuKihonDateTime.PerformClick(), Function(fm) TypeOf fm Is Cy.FrmKihonDateTime,
+                               Sub(fm)
+                                   Dim k = DirectCast(fm, Cy.FrmKihonDateTime)
+                                   k.ButtonDefault.PerformClick() : k.ButtonAutoSet.PerformClick() : k.ButtonOK.PerformClick()
+                               End Sub))
+        For Each kv In {(New Date(2025, 4, 14), "9:25"), (New Date(2025, 4, 21), "abc")}
+            PasteInDay(f, kv.Item1, Function(d) d.DGV_Times, 1, 2, kv.Item2, before:=Sub(d) d._Command1_0.PerformClick()) ' 時間割の取込
+        Next
+        f.ToolStripMenuItem21.PerformClick() ' クラスの授業実績の集計: 1組, in minutes
+        Dim cls = Cy.My.MyProject.Forms.frmJyuDilgClass
+        cls.RadioB_Hunsuu.PerformClick()
+        Dim clsTotal = cls.grd1lblCls.Text
+        cls.RadioB_Jisuu.PerformClick()
+        f.ToolStripMenuItem23.PerformClick() ' 先生の授業実績の集計: 先生1, in minutes
+        Dim tea = Cy.My.MyProject.Forms.frmJyuDilgTea
+        tea.RadioB_Hunsuu.PerformClick()
+        Dim teaTotal = tea.grd1lblTea.Text, teaUnit = tea.LabelJissekiTime.Text
+        tea.RadioB_Jisuu.PerformClick()
+        f.MdiUnAll()
+        Assert.Equal("55", clsTotal)
+        Assert.Equal("55.0", teaTotal)
+        Assert.Equal("分間", teaUnit)
+    End Sub
+
     <Fact>
     Public Sub Cyvibex_Records_SwitchToAnotherTimetable()
         NewYear("2025")
