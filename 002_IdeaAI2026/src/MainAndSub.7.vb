@@ -115,6 +115,7 @@ Partial Module MainAndSub
 
 
     Public Function CopyClass(ByVal RemoveSJ As Boolean) As Boolean
+        If cutCFLG = 1 Then ReNumClass(False)
         mdi2020.Instance.popCPASTE.Enabled = True
         popClass = Class_Renamed(popCINDEX).Clones()
         popInClass = InClass2020(popCINDEX).Clones()
@@ -129,6 +130,7 @@ Partial Module MainAndSub
     End Function
     Public Sub DELClass()
         Dim i As Integer
+        If cutCFLG = 1 Then ReNumClass(False)
         TesuCNT = TesuCNT + 1
         ItteCount = ItteCount + 1
         gintUpdateFlg = 1

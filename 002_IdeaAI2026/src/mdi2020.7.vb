@@ -393,6 +393,7 @@ Partial Public Class mdi2020
     End Sub
 
     Public Sub popLCOPY_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles popLCOPY.Click
+        If cutLFLG = 1 Then ReNumLesson()
         popLPASTE.Enabled = True
         popLesson = Lesson(popLINDEX).Clones
         popInLesson = InLesson2020(popLINDEX).Clones
@@ -451,6 +452,7 @@ Partial Public Class mdi2020
         End Try
     End Sub
     Public Sub popLDEL_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles popLDEL.Click
+        If cutLFLG = 1 Then ReNumLesson()
         Dim intCNT As Integer
 
         TesuCNT = TesuCNT + 1
@@ -577,6 +579,7 @@ Partial Public Class mdi2020
         sfrmPaintALL()
     End Sub
     Public Sub popRCOPY_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles popRCOPY.Click
+        If cutRFLG = 1 Then ReNumRoom(False)
         popRPASTE.Enabled = True
         popROOM = Room(popRINDEX).Clones
         popInROOM = InRoom2020(popRINDEX).Clones

@@ -86,6 +86,7 @@ ERR1:
     End Sub
 
     Sub popRDEL_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles popRDEL.Click
+        If cutRFLG = 1 Then ReNumRoom(False)
 
         TesuCNT += 1
         ItteCount += 1
@@ -754,6 +755,7 @@ ERR1:
     End Sub
 
     Sub popTCOPY_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles popTCOPY.Click
+        If cutTFLG = 1 Then ReNumTeach()
 
 
         popTPASTE.Enabled = True

@@ -229,6 +229,33 @@ Public Class Part6_MastersTests
         m.Hide()
     End Sub
 
+    ''' <summary>A cut of the last item that コピー or 削除 lets go ends as a delete: its lessons go to 0, none to another item.</summary>
+    <Fact>
+    Public Sub Part6_ListPopups_CopyOrDeleteWhileTheLastItemIsCutLetsTheCutGoAndTheLessonsStayWithTheirOwn()
+        Dim m = MainShown()
+        TestTimetable.Make()
+        Dim lists = {(CType(ShownList(Of frmClassA)(m.menuClass), Form), m.PopupClass, m.popCCUT, m.popCCOPY, m.popCINS, m.popCDEL, 3),
+                     (ShownList(Of frmRoomA)(m.menuRoom), m.PopupRoom, m.popRCUT, m.popRCOPY, m.popRINS, m.popRDEL, 4),
+                     (ShownList(Of frmLessonA)(m.menuLesson), m.PopupLesson, m.popLCUT, m.popLCOPY, m.popLINS, m.popLDEL, 4),
+                     (ShownList(Of frmTeachA)(m.menuTeach), m.PopupTeach, m.popTCUT, m.popTCOPY, m.popTINS, m.popTDEL, 4)}
+        For Each l In lists
+            RightClickTile(l.Item1, l.Item7, l.Item2) : l.Item3.PerformClick()   ' 切り取り the last (C3 R4 L4 T4)
+            RightClickTile(l.Item1, 1, l.Item2) : l.Item4.PerformClick()         ' 複写 the first
+            RightClickTile(l.Item1, 1, l.Item2) : l.Item5.PerformClick()         ' 挿入 before it
+        Next
+        Assert.Equal({"C1(複写)", "R1(複写)", "L1(複写)", "T1(複写)"}, {Trim(Class_Renamed(1).strName), Trim(Room(1).strName), Trim(Lesson(1).strName), Trim(Teach(1).strName)})
+        Assert.DoesNotContain(1, JUGYO.Skip(1).Take(gintJyugyo).Select(Function(j) j.CRLT(0)).Concat(Sentaku(1).CRLT.Skip(1).Take(2)).SelectMany(Function(c) {c.intC, c.intR, c.intL, c.intT}))   ' the copies have no lessons
+        For Each l In lists
+            RightClickTile(l.Item1, l.Item7, l.Item2) : l.Item3.PerformClick()   ' 切り取り the last (C2 R3 L3 T3)
+            RightClickTile(l.Item1, 1, l.Item2) : l.Item6.PerformClick()         ' 削除 the copy
+        Next
+        Assert.Equal(0, gintDAME)
+        With JUGYO(1).CRLT(0) : Assert.Equal({1, 1, 1, 1}, {.intC, .intR, .intL, .intT}) : End With   ' C1 L1 R1 T1 keeps its lesson
+        With JUGYO(6).CRLT(0) : Assert.Equal({0, 2, 2, 2}, {.intC, .intR, .intL, .intT}) : End With   ' C2 (cut, let go) L2 R2 T2
+        For Each l In lists : l.Item1.Close() : Next
+        m.Hide()
+    End Sub
+
     <Fact>
     Public Sub Part6_ClassDetails_ASecondWindowAndPopupEditsWorkWhileAClassWindowIsOpen()
         Dim m = MainShown()

@@ -62,6 +62,7 @@ Partial Public Class mdi2020
         End Try
     End Sub
     Public Sub popTDEL_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles popTDEL.Click
+        If cutTFLG = 1 Then ReNumTeach()
         TesuCNT += 1  '２月２８日
         ItteCount += 1
         gintUpdateFlg = 1
