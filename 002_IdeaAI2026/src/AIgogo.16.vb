@@ -115,12 +115,24 @@ Partial Module AIgogo
                 If Not fDO2020Target(intSJ, SS, wkJ) Then Continue For
 
                 For JJ As Integer = 1 To wkJ.numMAX
-                    '連続の先頭の、未配置の駒だけ
-                    If wkJ.intNKJH(JJ).intJnum <> JJ OrElse wkJ.intDnum(JJ) <> 0 Then Continue For
+                    '連続の先頭の、未配置の駒だけ（赤駒の自動振替中は置かれた駒も）
+                    If wkJ.intNKJH(JJ).intJnum <> JJ OrElse wkJ.intDnum(JJ) <> 0 AndAlso Not BolAKorNot Then Continue For
                     '確定駒は動かさない
                     If intSJ = 1 AndAlso wkJ.intNKJH(JJ).intHOPT >= 20 Then Continue For
                     If intSJ = 2 AndAlso wkJ.intNKJH(JJ).intHOPT >= 40 Then Continue For
                     If wkJ.DisabledJnums IsNot Nothing AndAlso wkJ.DisabledJnums.Contains(CShort(JJ)) Then Continue For
+                    '置かれた赤駒は、赤駒自動振替（manuSMakeAKA）と同じく、はずして振替を試す
+                    If wkJ.intDnum(JJ) <> 0 Then
+                        Dim t As New tblTEIAN, hk As tblHYOUKA
+                        t.intSJ = CShort(intSJ) : t.intNum = SS : t.intJnum = CShort(JJ) : t.intKnum = CShort(JJ) : t.intDDD = wkJ.intDnum(JJ) : t.intDHH = wkJ.intHnum(JJ)
+                        sTeiLenSet(t)
+                        If intSJ = 1 Then fWatchJ(t, hk) Else fWatchS(t, hk)
+                        If hk.StatFLG < 7 OrElse gintCHUDAN > 0 Then Continue For
+                        If intSJ = 1 Then sJOutTujyo(SS, JJ, t.intLEN, t.intDDD, t.intDHH) : FJyuDOAK2020(2, SS, JJ) : Continue For
+                        sJOutTujyo2(SS, JJ, t.intLEN, t.intDDD, t.intDHH)
+                        If FSenDOAK2020(2, SS, JJ) = 0 Then sJSetTujyo2(SS, JJ, t.intLEN, t.intDDD, t.intDHH)
+                        Continue For
+                    End If
                     If gintCHUDAN > 0 Then
                         wkNokori += 1
                         Continue For

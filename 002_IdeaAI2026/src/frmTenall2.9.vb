@@ -965,7 +965,7 @@ KJump1:
 		
 		sTeTCRTClear(TeDDS)
 		sTeTCRTClear(TeDDD)
-		sJSSETALL(False)
+		sJSSETALL(True)
 		Call sfrmPaintALL()
 		Pic1.Enabled = True
 		

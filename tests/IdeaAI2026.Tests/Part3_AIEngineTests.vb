@@ -375,6 +375,89 @@ Public Class Part3_AIEngineTests
     End Sub
 
     ''' <summary>
+    ''' 作成（続き　赤駒の自動振替, menuSMake4）で科目 L2 を選ぶ：先生2の1日の上限を3にして出た L2 の赤駒を空いたコマに移し、
+    ''' 赤駒は減り、JUGYO に重なりはなく、クラス・先生の表は JUGYO と合う
+    ''' </summary>
+    <Fact>
+    Public Sub ContinueWithRedPieceSwap_MenuMovesTheChosenSubjectsRedPieces()
+        SyncLock lockObj
+            Dim m = MainShown()
+            TestTimetable.Make() : TestTimetable.Create()
+            gintDAME = 0 : created = False
+            Teach(2).optMAX = 3                                         ' 先生2（L2）の赤駒
+            MainAndSub.sJSSETALL(True)
+            Dim a1, a2 As Integer
+            Dim red = AIgogo.fAKCNT(a1, a2)
+            Assert.True(red > 0)
+            Dim pick As Func(Of Form, Boolean) = Function(f)
+                                                     If Not TypeOf f Is frmMLessonSEL Then Return False
+                                                     Dim s = DirectCast(f, frmMLessonSEL)
+                                                     s.ListPick.SetItemChecked(1, True) : s.ButtonOK.PerformClick() ' L2
+                                                     Return True
+                                                 End Function
+            m.menuMake.ShowDropDown()                                   ' 作成
+            AutoCloseDialogs(Sub() m.menuSMake4.PerformClick(), pick)      ' 作成（続き　赤駒の自動振替）
+            m.menuMake.HideDropDown()
+            Assert.InRange(AIgogo.fAKCNT(a1, a2), 0, red - 1)
+            Assert.Equal(35, PlacedCount())
+            For Each kind As Char In "TRC"
+                Assert.True(Occupancy(kind).Values.All(Function(l) l.Distinct().Count() = l.Count), kind & " twice in a period")
+            Next
+            Dim tables = Function() String.Join(",", From i In Enumerable.Range(1, gintTeach), d In Enumerable.Range(1, gintDay), h In Enumerable.Range(1, gintHour)
+                                                      Select InTeach2020(i).DDHH(d)(h).IntNumZero & "/" & If(i <= gintClass, InClass2020(i).DDHH(d)(h).IntNumZero, 0))
+            Dim after = tables()
+            MainAndSub.sJSSETALL(True)                                  ' the tables as JUGYO gives them
+            Assert.Equal(tables(), after)
+            Assert.Equal(0, gintDAME)
+            m.Visible = False                                           ' the other tests start with the main window hidden
+        End SyncLock
+    End Sub
+
+    ''' <summary>
+    ''' ＡＩ一覧表示の残り駒の帯：はずした2駒を帯の先頭から1駒ずつ本物のマウス（xdotool）で元の空いたコマへドラッグすると、
+    ''' 置くたびに帯は残りの駒だけを示し、2駒とも入って重なりはない
+    ''' </summary>
+    <Fact>
+    Public Sub RemainingStrip_TwoDropsInARowPlaceBothPieces()
+        SyncLock lockObj
+            Dim m = MainShown()
+            TestTimetable.Make() : TestTimetable.Create()
+            gintDAME = 0 : created = False
+            gintModeFLG = 2 : subMenuSET() : m.MainMenu1.Enabled = True      ' the menus as a made timetable leaves them
+            Dim slot As New Dictionary(Of Integer, Integer)                   ' 授業 → はずしたコマ（d * 100 + h）
+            For Each k In {2, 7}                                              ' C1 L2 T2 と C2 L3 T3 の2駒目をはずす
+                slot(k) = JUGYO(k).intDnum(2) * 100 + JUGYO(k).intHnum(2)
+                AIgogo.sJOutTujyo(k, 2, 1, JUGYO(k).intDnum(2), JUGYO(k).intHnum(2))
+                JUGYO(k).intDnum(2) = 0 : JUGYO(k).intHnum(2) = 0
+            Next
+            MainAndSub.sJSSETALL(True)
+            frmTenall2.Instance.Dispose() : fmLOG.Instance.Close()             ' (a log an earlier job left open would cover the list)
+            Answered(Sub() m.menuITIRAN0.PerformClick())                      ' ＡＩ一覧表示（案内を閉じる）
+            Dim f As frmTenall2 = frmTenall2.Instance
+            f._Option1_0.PerformClick()                                       ' 先生
+            m.Bounds = New Drawing.Rectangle(0, 0, 1270, 900) : f.Bounds = New Drawing.Rectangle(0, 0, 1200, 600)
+            Application.DoEvents()
+            For drop As Integer = 1 To 2
+                Assert.Equal(3 - drop, AIgogo.NOKORI(0).intNum)               ' the strip: the pieces still off
+                Dim k = AIgogo.NOKORI(1).intNum, t = JUGYO(k).CRLT(0).intT
+                Dim n = Enumerable.Range(1, Narabi).First(Function(x) intNarabiD(x) * 100 + intNarabiH(x) = slot(k))
+                Dim a = f.Pic3.PointToScreen(New Drawing.Point(CInt(f.Pic3.Width / f.iNokoriDisp / 2), f.Pic3.Height \ 2))
+                Dim b = f.Pic1.PointToScreen(New Drawing.Point(CInt((n - f.Xstart + 1.5) * f.Xdiff), CInt((t - f.Ystart + 1.5) * f.Ydiff)))
+                Dim p = Diagnostics.Process.Start("xdotool", String.Format("mousemove {0} {1} mousedown 1 sleep 0.3 mousemove {2} {1} sleep 0.3 mousemove {3} {4} sleep 0.3 mouseup 1", a.X, a.Y, a.X + 15, b.X, b.Y))
+                Do Until p.HasExited : Application.DoEvents() : Threading.Thread.Sleep(20) : Loop
+                For i = 1 To 20 : Application.DoEvents() : Threading.Thread.Sleep(20) : Next
+                Assert.Equal(33 + drop, PlacedCount())
+            Next
+            Assert.Equal(0, AIgogo.NOKORI(0).intNum)
+            For Each kind As Char In "TRC"
+                Assert.True(Occupancy(kind).Values.All(Function(l) l.Distinct().Count() = l.Count), kind & " twice in a period")
+            Next
+            f.Close()
+            m.Visible = False                                                 ' the other tests start with the main window hidden
+        End SyncLock
+    End Sub
+
+    ''' <summary>
     ''' 授業のチェック（menuchekSJ, fCheckSJ）：多すぎるクラスや先生はなく、チェックの終わりをログに書く
     ''' </summary>
     <Fact>
