@@ -55,6 +55,7 @@ Partial Public Class frmJyugyo
 			popupDEF1.popJINDEX = popupDEF1.MultiJINDEXf
 			grdJyu.Item(e.ColumnIndex, e.RowIndex).Selected = True
 			Call frmJyugyo_Paint(Me, False) '2014/6/3 append
+			Me.Activate()
 			grdJyu.Focus()
 			mdi2020.Instance.PopupJyugyo.Show(CType(sender, Control), CInt(X), CInt(Y))
 			mdi2020.Instance.PopupJyugyo.BringToFront()

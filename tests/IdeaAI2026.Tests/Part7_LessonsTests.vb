@@ -8,7 +8,7 @@ Imports IdeaAI2026.Define
 ''' Helper 7: the joined events of frmRoomS, frmTenall2 and frmTenav2, and the lesson jobs of the
 ''' 授業 menus (lessons grid, electives, checks, deleting, changing pieces, special operations).
 ''' Everything runs behind the licence check on TestTimetable.Make(), without showing mdi2020, except the
-''' issue-19 tests, which open the timetable in the shown main window (OpenedTimetable).
+''' issue-19 and issue-34 tests, which open the timetable in the shown main window (OpenedTimetable).
 ''' </summary>
 <Collection("IdeaAI2026 UI")>
 Public Class Part7_LessonsTests
@@ -743,6 +743,7 @@ Public Class Part7_LessonsTests
     ''' <summary>The lessons grid as 設定と表示 > 授業 opens it in the shown main window.</summary>
     Private Shared Function LessonsGridShown() As frmJyugyo
         OpenedTimetable()
+        If Not frmAutoReport.Instance.IsMdiChild Then frmAutoReport.Instance.Close()   ' an information window earlier tests built off the main window (it covers the grid)
         MESfrmJyugyo = 1
         mdi2020.Instance.menuJyugyo.PerformClick()
         Return frmJyugyo.Instance
@@ -793,6 +794,76 @@ Public Class Part7_LessonsTests
         With JUGYO(10).CRLT(0) : Assert.Equal("3,3,1,4", String.Join(",", .intT, .intL, .intC, .intR)) : End With
         Assert.Equal(3, JUGYO(9).numMAX)                                   ' nothing spilled into 単位数
         f.Close()
+    End Sub
+
+    ' ---------------- issue 34: real keys and clicks (xdotool) on the lesson and elective grids ----------------
+
+    ''' <summary>Runs xdotool with these arguments on the tests' display, the forms' events handled for a moment before (the screen shows what the code set) and after.</summary>
+    Private Shared Sub Xdo(ByVal args As String)
+        Pump()
+        Using p = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("xdotool", args) With {.UseShellExecute = False})
+            p.WaitForExit()
+        End Using
+        Pump()
+    End Sub
+
+    Private Shared Sub Pump()
+        Dim t = Now.AddMilliseconds(300)
+        Do While Now < t : Application.DoEvents() : Threading.Thread.Sleep(10) : Loop
+    End Sub
+
+    ''' <summary>xdotool's move of the mouse to point p of control c.</summary>
+    Private Shared Function MouseTo(ByVal c As Control, ByVal p As Drawing.Point) As String
+        Dim at = c.PointToScreen(p)
+        Return "mousemove " & at.X & " " & at.Y
+    End Function
+
+    ''' <summary>A real click on a lesson cell, then real Down and Right keys: the current cell moves and the teacher caption follows (the program once ended here).</summary>
+    <Fact>
+    Public Sub Part7_LessonsGrid_RealArrowKeys_MoveTheCurrentCell()
+        Dim f As frmJyugyo = LessonsGridShown()
+        Dim g As DBDataGridView = f.grdJyu
+        f.Location = Drawing.Point.Empty                                   ' its rows inside the main window's area
+        Xdo(MouseTo(g, g.GetCellDisplayRectangle(1, 2, False).Location + New Drawing.Size(5, 5)) & " click 1")   ' row 2's teacher, T2
+        Xdo("key Down Right")
+        Assert.Equal(New Drawing.Point(2, 3), g.CurrentCellAddress)        ' row 3's subject
+        Assert.Equal("T3先生の授業", f.lblT(0).Text)
+        f.Close()
+    End Sub
+
+    ''' <summary>
+    ''' With real clicks: grid g's window put at the top left and the information window beside it; that one clicked (made active),
+    ''' a right-click on the teacher of row r1 and the popup's cell copy, then the same with row r2 and cell paste.
+    ''' </summary>
+    Private Shared Sub CopyTeacherAfterAnotherWindow(ByVal g As DataGridView, ByVal popup As ContextMenuStrip, ByVal r1 As Integer, ByVal copy As ToolStripItem, ByVal r2 As Integer, ByVal paste As ToolStripItem)
+        Dim info As Form = frmAutoReport.Instance
+        info.Show() : Pump()                                               ' (its first Shown puts it at the top left)
+        g.FindForm().Location = Drawing.Point.Empty
+        info.Location = New Drawing.Point(g.FindForm().Right, 0) : info.BringToFront()
+        For Each x In {Tuple.Create(r1, copy), Tuple.Create(r2, paste)}
+            Xdo(MouseTo(info, New Drawing.Point(30, 60)) & " click 1")
+            Assert.Same(info, mdi2020.Instance.ActiveMdiChild)
+            Xdo(MouseTo(g, g.GetCellDisplayRectangle(2, x.Item1, False).Location + New Drawing.Size(5, 5)) & " click 3")
+            Xdo(MouseTo(popup, x.Item2.Bounds.Location + New Drawing.Size(20, 5)) & " click 1")
+        Next
+        info.Location = Drawing.Point.Empty
+    End Sub
+
+    ''' <summary>The lessons' and the electives' popup cell copy and paste, each right-click made while another window was active.</summary>
+    <Fact>
+    Public Sub Part7_LessonsAndElectivesPopup_CellCopyPasteAfterAnotherWindowWasActive()
+        Dim f As frmJyugyo = LessonsGridShown()
+        Dim m As mdi2020 = mdi2020.Instance
+        CopyTeacherAfterAnotherWindow(f.grdJyu, m.PopupJyugyo, 2, m.POPJCelCOPY, 9, m.POPJCelPASTE)
+        Assert.Equal(2, JUGYO(9).CRLT(0).intT)                             ' row 9's T1 became row 2's T2
+        f.Close()
+        If Not frmSJyugyo.Instance.IsMdiChild Then frmSJyugyo.Instance.Close()   ' one an earlier test built off the main window
+        MESfrmSJyugyo = 1
+        m.menuSjyugyo.PerformClick()                                       ' 選択・合同・展開･TT授業, on S1
+        Dim s As frmSJyugyo = frmSJyugyo.Instance
+        CopyTeacherAfterAnotherWindow(s.grdSJyu, m.PopupSJyugyo, 1, m.POPSJCelCOPY, 2, m.POPSJCelPASTE)
+        Assert.Equal(1, Sentaku(1).CRLT(2).intT)                           ' S1's second row: T2 became T1
+        s.Close()
     End Sub
 
     <Fact>

@@ -307,6 +307,7 @@ Partial Public Class frmSJyugyo
             If e.Button = System.Windows.Forms.MouseButtons.Right And e.RowIndex > 0 Then
                 'マウスの右クリック
                 Dim J As Integer
+                Me.Activate()
                 With grdSJyu
                     .Focus()
                 End With
