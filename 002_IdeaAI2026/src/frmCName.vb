@@ -80,6 +80,8 @@ Partial Public Class frmCName
 		Call CenterToParent()
 		
 		iMODE = 0
+		' Under Mono a button with a DialogResult closes the dialog before its Click handler has set iMODE; the handler sets the result itself.
+		_Command1_0.DialogResult = System.Windows.Forms.DialogResult.None
 		
 		If Bol_ONLY_gstrGoTitle = True Then
 			If gstrGoTitle <> "" Then

@@ -7,8 +7,9 @@ Option Explicit On
 '''   lblMessage : 今している処理の説明（呼び出し側が書く）
 '''   comCHUDAN  : 中断ボタン。押すと gintCHUDAN = 1 にして処理に止まってもらう
 '''   picBox     : 状況の表示。呼び出し側が picBox.Image に書き込むこともある
-'''   Timer2/Timer4 : 1 秒ごとに制限時間 gintLIMIT を 1 減らし、0 になったら止まる。
-'''                   処理の後で Enabled = False なら時間切れと分かる（Timer4 は赤駒の自動振替用）
+'''   Timer2/Timer4 : 1 秒ごとに制限時間 gintLIMIT を 1 減らし、0 になったら止まって、作成中
+'''                   （gintDAME = 1）なら gintCHUDAN = 1 にする。処理の後で Enabled = False なら
+'''                   時間切れと分かる（Timer4 は赤駒の自動振替用）
 '''   Timer1     : 2 秒ごとに picBox の下の行に残り時間と残り駒数を書き直す
 ''' </summary>
 Partial Public Class frmMsg
@@ -85,10 +86,11 @@ Partial Public Class frmMsg
         lblMessage.Text = "中断しています"
     End Sub
 
-    '制限時間を 1 秒ずつ減らす。0 になったらタイマーを止める（時間切れの印）
+    '制限時間を 1 秒ずつ減らす。0 になったらタイマーを止め（時間切れの印）、作成中なら処理にも止まってもらう
     Private Sub TimerLimit_Tick(sender As Object, e As EventArgs) Handles Timer2.Tick, Timer4.Tick
         If gintLIMIT > 0 Then gintLIMIT -= 1
         If gintLIMIT <= 0 Then CType(sender, System.Windows.Forms.Timer).Enabled = False
+        If gintLIMIT <= 0 And gintDAME = 1 And gintCHUDAN = 0 Then gintCHUDAN = 1
     End Sub
 
     '残り時間と残り駒数を picBox の下の行に書く（上の行は呼び出し側の表示に残す）

@@ -489,4 +489,39 @@ Public Class Part3_AIEngineTests
         AIgogo.setSentaku(1, 2) = 5
         Assert.False(AI2020.SentakuHyouka(1))
     End Sub
+
+    ''' <summary>
+    ''' Issue 39: in the shown main window, 作成（最初から） with more pieces of teacher T4 than open periods (T4 kept off
+    ''' 火-金) ends by itself at its 5-second limit with the time-up message, T4's extra pieces left off and no clash.
+    ''' </summary>
+    <Fact>
+    Public Sub Creation_EndsAtItsTimeLimitWhenPiecesCannotAllBePlaced()
+        SyncLock lockObj
+            Dim m = MainShown()
+            TestTimetable.Make() : created = False
+            For d As Integer = 2 To 5 : For h As Integer = 1 To 6 : Teach(4).iOPT.iNM(d, h) = 99 : Next : Next
+            m.menuView.Checked = False : gintSEIGEN = 5 : gintSINTYOK = 0 : gintGuideMSG = 0
+            Dim msgs As String = ""
+            Dim go As Func(Of Form, Boolean) = Function(f)
+                                                   If TypeOf f Is frmCName Then DirectCast(f, frmCName)._Command1_1.PerformClick() : Return True '開始
+                                                   Dim t As String = If(IsMessageBox(f), CStr(GetF(f, "msgbox_text")), "")
+                                                   msgs &= t & ";"
+                                                   If t.Contains("処理を継続しますか？　（T4：9時間）") Then f.DialogResult = DialogResult.Yes : Return True
+                                                   Return False
+                                               End Function
+            Dim sw = Stopwatch.StartNew()
+            Using New FormWatch(1000, Sub(f) If TypeOf f Is frmMsg AndAlso sw.Elapsed.TotalSeconds > 20 Then DirectCast(f, frmMsg).comCHUDAN.PerformClick()) '中断 when it runs on
+                AutoCloseDialogs(Sub() m.menuSMake.PerformClick(), go)
+            End Using
+            Assert.InRange(sw.Elapsed.TotalSeconds, 5, 10)
+            Assert.EndsWith(";指定時間になりましたので、時間割作成を終了しました。一覧表示をおこないますか？;", msgs)
+            Assert.True(Enumerable.Range(1, gintJyugyo).Where(Function(k) JUGYO(k).CRLT(0).intT = 4).All(Function(k) Enumerable.Range(1, 3).All(Function(j) JUGYO(k).intDnum(j) <= 1)), "T4 on a day kept off")
+            Assert.InRange(PlacedCount(), 1, 32)                       ' T4's pieces past 6 are left off
+            For Each kind As Char In "TRC"
+                Assert.True(Occupancy(kind).Values.All(Function(l) l.Distinct().Count() = l.Count), kind & " twice in a period")
+            Next
+            Assert.Equal(0, gintDAME)
+            m.Visible = False
+        End SyncLock
+    End Sub
 End Class

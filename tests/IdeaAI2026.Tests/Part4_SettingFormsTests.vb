@@ -239,4 +239,32 @@ Public Class Part4_SettingFormsTests
         End Using
         Assert.False(IO.File.Exists(IO.Path.Combine(good, "bk2.ideaaaa")))
     End Sub
+
+    ''' <summary>
+    ''' Issue 39: in the shown main window, a real click on キャンセル in 作成（最初から）'s settings dialog (frmCName)
+    ''' closes it without asking 「時間割作成を実行しますか」 and starts no run.
+    ''' </summary>
+    <Fact>
+    Public Sub Part4_CreationSettings_CancelAsksNothingAndStartsNoRun()
+        Dim m = MainShown()
+        MakeTimetable()
+        m.menuView.Checked = False : gintSEIGEN = 30 : gintSINTYOK = 0
+        Dim seen As New List(Of String), run As Boolean
+        Using New FormWatch(200, Sub(f)
+                                     If TypeOf f Is frmMsg AndAlso f.Visible Then run = True
+                                     If IsMessageBox(f) Then seen.Add(CStr(GetF(f, "msgbox_text"))) : f.DialogResult = DialogResult.No
+                                     If TypeOf f Is frmCName AndAlso f.Visible AndAlso Not seen.Contains("frmCName") Then
+                                         seen.Add("frmCName")
+                                         Dim b = DirectCast(f, frmCName)._Command1_0, p = b.PointToScreen(New Drawing.Point(b.Width \ 2, b.Height \ 2))
+                                         Process.Start(New ProcessStartInfo("xdotool", "sleep 0.5 mousemove " & p.X & " " & p.Y & " mousedown 1 sleep 0.1 mouseup 1") With {.UseShellExecute = False})   ' キャンセル
+                                     End If
+                                 End Sub)
+            m.menuSMake.PerformClick()
+        End Using
+        Assert.Contains("frmCName", seen)
+        Assert.DoesNotContain("時間割作成を実行しますか", seen)
+        Assert.False(run)
+        Assert.Equal(1, PlacedCount())
+        m.Visible = False
+    End Sub
 End Class
