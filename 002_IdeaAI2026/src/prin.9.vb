@@ -243,7 +243,7 @@ Partial Module prin
         Select Case gintPrnBANGO
             ' Only these print numbers set the line step from the font. All others keep
             ' whatever gintzahyoX and gintzahyoY already hold.
-            Case 21, 22, 19, 27, 30, 35, 36, 37, 7, 8, 11, 12, 13
+            Case 21, 22, 19, 27, 30, 35, 36, 37, 7, 8, 11, 12, 13, 1, 2, 3, 6
                 gintzahyoY = gintIFontSize * 1.333
                 gintzahyoX = gintIFontSize * 1.333
         End Select

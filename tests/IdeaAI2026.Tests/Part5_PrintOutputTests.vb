@@ -261,17 +261,20 @@ Public Class Part5_PrintOutputTests
         f.Hide()
     End Sub
 
-    ''' <summary>印刷設定 opens with the list chosen last time (issue 30): クラス一覧 previews, no overflow.</summary>
-    <Fact>
-    Public Sub Preview_PrnSet_SavedClassListOpensAndPreviews()
+    ''' <summary>印刷設定 opens in a new start with each choice PrnSet offers saved last time (issues 30, 37): a drawn preview, no error.</summary>
+    <Theory>
+    <InlineData(1)> <InlineData(2)> <InlineData(3)> <InlineData(4)> <InlineData(5)> <InlineData(6)> <InlineData(7)> <InlineData(8)>
+    <InlineData(10)> <InlineData(11)> <InlineData(12)> <InlineData(13)> <InlineData(54)> <InlineData(55)> <InlineData(56)>
+    Public Sub Preview_PrnSet_SavedClassListOpensAndPreviews(choice As Integer)
         Dim m = MainShown()
         MakeTimetable()
         Define.gintModeFLG = 2 : MainAndSub.subMenuSET()
         Define.MESfmdcPrinSettei = 1                                 ' the guide was shown already
-        SaveSetting("ideaAI2026T", "Print" & MainAndSub.gstrPrtReg, "PrnBANGO", "8")   ' クラス一覧, chosen last time
+        SaveSetting("ideaAI2026T", "Print" & MainAndSub.gstrPrtReg, "PrnBANGO", CStr(choice))   ' chosen last time
         prin.gintzahyoX = 0 : prin.gintzahyoY = 0                    ' as the program starts: no page drawn yet
         Try
-            Assert.DoesNotContain("overflow", Answered(Sub() m.menuInsatuS.PerformClick()))
+            Assert.DoesNotMatch("エラー|overflow", Answered(Sub() m.menuInsatuS.PerformClick()))   ' no printer error, no overflow
+            Assert.Equal(choice, prin.gintPrnBANGO)
             Dim pages = CType(m.pdPrinter.PrintController, Drawing.Printing.PreviewPrintController).GetPreviewPageInfo()
             Assert.Equal(" 1/" & pages.Length & " 頁", PrnSet.Instance.Label9.Text)
             Using bmp As New Drawing.Bitmap(pages(0).Image)
