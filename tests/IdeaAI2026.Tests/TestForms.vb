@@ -171,8 +171,10 @@ Friend Module TestForms
                                     ElseIf f.GetType().Name.Contains("DialogForm") Then
                                         ' Mono's file dialog: type the name, press Open/Save (or Cancel)
                                         Dim all = AllControls(f).ToList()
-                                        If file IsNot Nothing Then all.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
                                         Dim btn = all.OfType(Of Button)().First(Function(b) If(file Is Nothing, b.Text = "Cancel", b.Text = "Open" OrElse b.Text = "Save"))
+                                        Dim box = all.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                                        ' (its folder first: from its first folder, Desktop, Mono's dialog takes no full path)
+                                        If file IsNot Nothing Then box.Text = IO.Path.GetDirectoryName(file) : btn.PerformClick() : box.Text = file
                                         f.BeginInvoke(New MethodInvoker(AddressOf btn.PerformClick))
                                     Else
                                         Dim tb = AllControls(f).OfType(Of TextBox)().FirstOrDefault()
