@@ -346,31 +346,10 @@ Public Class Part3_AIEngineTests
     <Fact>
     Public Sub RedPieceSwap_LeavesNoClashAndTheTablesAgree()
         SyncLock lockObj
-            Dim m = MainShown()
-            TestTimetable.Make() : TestTimetable.Create()
-            gintDAME = 0 : created = False
-            Teach(2).optMAX = 3
-            MainAndSub.sJSSETALL(True)
-            Dim a1, a2 As Integer
-            Dim red = AIgogo.fAKCNT(a1, a2)
-            Dim start As Func(Of Form, Boolean) = Function(f)
-                                                      If TypeOf f Is frmCName Then DirectCast(f, frmCName)._Command1_1.PerformClick() : Return True '開始
-                                                      Return False
-                                                  End Function
-            m.menuMake.ShowDropDown()                                   ' 作成
-            AutoCloseDialogs(Sub() m.menuSMakeAKA.PerformClick(), start)
-            m.menuMake.HideDropDown()
-            Assert.InRange(AIgogo.fAKCNT(a1, a2), 0, red - 1)
-            For Each kind As Char In "TRC"
-                Assert.True(Occupancy(kind).Values.All(Function(l) l.Distinct().Count() = l.Count), kind & " twice in a period")
-            Next
-            Dim tables = Function() String.Join(",", From i In Enumerable.Range(1, gintTeach), d In Enumerable.Range(1, gintDay), h In Enumerable.Range(1, gintHour)
-                                                      Select InTeach2020(i).DDHH(d)(h).IntNumZero & "/" & If(i <= gintClass, InClass2020(i).DDHH(d)(h).IntNumZero, 0))
-            Dim after = tables()
-            MainAndSub.sJSSETALL(True)                                  ' the tables as JUGYO gives them
-            Assert.Equal(tables(), after)
-            Assert.Equal(0, gintDAME)
-            m.Visible = False                                           ' the other tests start with the main window hidden
+            RedPiecesSwappedBy(Function(m) m.menuSMakeAKA, Function(f)
+                                                              If TypeOf f Is frmCName Then DirectCast(f, frmCName)._Command1_1.PerformClick() : Return True '開始
+                                                              Return False
+                                                          End Function)
         End SyncLock
     End Sub
 
@@ -381,36 +360,44 @@ Public Class Part3_AIEngineTests
     <Fact>
     Public Sub ContinueWithRedPieceSwap_MenuMovesTheChosenSubjectsRedPieces()
         SyncLock lockObj
-            Dim m = MainShown()
-            TestTimetable.Make() : TestTimetable.Create()
-            gintDAME = 0 : created = False
-            Teach(2).optMAX = 3                                         ' 先生2（L2）の赤駒
-            MainAndSub.sJSSETALL(True)
-            Dim a1, a2 As Integer
-            Dim red = AIgogo.fAKCNT(a1, a2)
-            Assert.True(red > 0)
-            Dim pick As Func(Of Form, Boolean) = Function(f)
-                                                     If Not TypeOf f Is frmMLessonSEL Then Return False
-                                                     Dim s = DirectCast(f, frmMLessonSEL)
-                                                     s.ListPick.SetItemChecked(1, True) : s.ButtonOK.PerformClick() ' L2
-                                                     Return True
-                                                 End Function
-            m.menuMake.ShowDropDown()                                   ' 作成
-            AutoCloseDialogs(Sub() m.menuSMake4.PerformClick(), pick)      ' 作成（続き　赤駒の自動振替）
-            m.menuMake.HideDropDown()
-            Assert.InRange(AIgogo.fAKCNT(a1, a2), 0, red - 1)
+            RedPiecesSwappedBy(Function(m) m.menuSMake4, Function(f)      ' 作成（続き　赤駒の自動振替）
+                                                            If Not TypeOf f Is frmMLessonSEL Then Return False
+                                                            Dim s = DirectCast(f, frmMLessonSEL)
+                                                            s.ListPick.SetItemChecked(1, True) : s.ButtonOK.PerformClick() ' L2
+                                                            Return True
+                                                        End Function)
             Assert.Equal(35, PlacedCount())
-            For Each kind As Char In "TRC"
-                Assert.True(Occupancy(kind).Values.All(Function(l) l.Distinct().Count() = l.Count), kind & " twice in a period")
-            Next
-            Dim tables = Function() String.Join(",", From i In Enumerable.Range(1, gintTeach), d In Enumerable.Range(1, gintDay), h In Enumerable.Range(1, gintHour)
-                                                      Select InTeach2020(i).DDHH(d)(h).IntNumZero & "/" & If(i <= gintClass, InClass2020(i).DDHH(d)(h).IntNumZero, 0))
-            Dim after = tables()
-            MainAndSub.sJSSETALL(True)                                  ' the tables as JUGYO gives them
-            Assert.Equal(tables(), after)
-            Assert.Equal(0, gintDAME)
-            m.Visible = False                                           ' the other tests start with the main window hidden
         End SyncLock
+    End Sub
+
+    ''' <summary>
+    ''' In the shown main window, on the test timetable made whole with teacher 2's daily maximum then set to 3 (red pieces of L2):
+    ''' runs the 作成 menu's item, answer taking its dialogs, and checks that the red pieces fell, no period holds a teacher, room or
+    ''' class twice, and the class/teacher tables agree with JUGYO.
+    ''' </summary>
+    Private Shared Sub RedPiecesSwappedBy(ByVal item As Func(Of mdi2020, ToolStripItem), ByVal answer As Func(Of Form, Boolean))
+        Dim m = MainShown()
+        TestTimetable.Make() : TestTimetable.Create()
+        gintDAME = 0 : created = False
+        Teach(2).optMAX = 3
+        MainAndSub.sJSSETALL(True)
+        Dim a1, a2 As Integer
+        Dim red = AIgogo.fAKCNT(a1, a2)
+        Assert.True(red > 0)
+        m.menuMake.ShowDropDown()                                   ' 作成
+        AutoCloseDialogs(Sub() item(m).PerformClick(), answer)
+        m.menuMake.HideDropDown()
+        Assert.InRange(AIgogo.fAKCNT(a1, a2), 0, red - 1)
+        For Each kind As Char In "TRC"
+            Assert.True(Occupancy(kind).Values.All(Function(l) l.Distinct().Count() = l.Count), kind & " twice in a period")
+        Next
+        Dim tables = Function() String.Join(",", From i In Enumerable.Range(1, gintTeach), d In Enumerable.Range(1, gintDay), h In Enumerable.Range(1, gintHour)
+                                                  Select InTeach2020(i).DDHH(d)(h).IntNumZero & "/" & If(i <= gintClass, InClass2020(i).DDHH(d)(h).IntNumZero, 0))
+        Dim after = tables()
+        MainAndSub.sJSSETALL(True)                                  ' the tables as JUGYO gives them
+        Assert.Equal(tables(), after)
+        Assert.Equal(0, gintDAME)
+        m.Visible = False                                           ' the other tests start with the main window hidden
     End Sub
 
     ''' <summary>
