@@ -224,7 +224,7 @@ Partial Module basFileN
                 PSTRMaker(CurrentX, CurrentY, "クラス名　", PRNfont, System.Drawing.Color.Black, PrintGraphics)
                 CurrentX = intZahyoTOPL + (GridStepX * 23)
                 CurrentY = intZahyoTOPT + (GridStepY * intG)
-                PSTRMaker(CurrentX, CurrentY, "年間時数", PRNfont, System.Drawing.Color.Black, PrintGraphics)
+                PSTRMaker(CurrentX, CurrentY, If(GIntPrint_Hun_or_Jisuu = 0, "年間時数", "授業実績分間"), PRNfont, System.Drawing.Color.Black, PrintGraphics)
                 CurrentX = intZahyoTOPL + (GridStepX * 32)
                 CurrentY = intZahyoTOPT + (GridStepY * intG)
                 If GIntPrint_Hun_or_Jisuu = 0 Then

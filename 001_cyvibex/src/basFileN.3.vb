@@ -82,9 +82,9 @@ Partial Module basFileN
                 End If
                 CurrentX = GridStepX * 36 + leftMargin : CurrentY = topMargin + GridStepY * i
                 If GIntPrint_Hun_or_Jisuu = 0 Then
-                    Call PSTRMaker(CurrentX, CurrentY, "時数/" & GIntPrint_Hun_or_Jisuu.ToString & "h", PRNfont, System.Drawing.Color.Black, PrintGraphics)
+                    Call PSTRMaker(CurrentX, CurrentY, "時数/" & GIntPrint_DivideBy.ToString & "h", PRNfont, System.Drawing.Color.Black, PrintGraphics)
                 Else
-                    Call PSTRMaker(CurrentX, CurrentY, "分間/" & GIntPrint_Hun_or_Jisuu & "min", PRNfont, System.Drawing.Color.Black, PrintGraphics)
+                    Call PSTRMaker(CurrentX, CurrentY, "分間/" & GIntPrint_DivideBy & "min", PRNfont, System.Drawing.Color.Black, PrintGraphics)
                 End If
 
                 For lessonIndex = 1 To ClassLessonMax

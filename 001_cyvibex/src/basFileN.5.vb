@@ -225,9 +225,9 @@ PrnCALALLCLSHD: 'エラー時のこの処理へ飛ぶ
                 WriteLine(intCL0, "クラス名", Trim(strCname(intMaxclass)))
                 intSJL0 = intSJL0 + 1
                 If GIntPrint_Hun_or_Jisuu = 0 Then
-                    WriteLine(intCL0, "科目名", "先生名", "授業実績時数", "授業時数/" & GIntPrint_Hun_or_Jisuu.ToString & "h")
+                    WriteLine(intCL0, "科目名", "先生名", "授業実績時数", "授業時数/" & GIntPrint_DivideBy.ToString & "h")
                 Else
-                    WriteLine(intCL0, "科目名", "先生名", "授業実績分間", "授業分間/" & GIntPrint_Hun_or_Jisuu.ToString & "min")
+                    WriteLine(intCL0, "科目名", "先生名", "授業実績分間", "授業分間/" & GIntPrint_DivideBy.ToString & "min")
                 End If
                 ' Rows 1 to ClassLessonMax hold the lessons, and row 0 holds the class total used
                 ' below.
@@ -340,9 +340,9 @@ PrnCALCLSHD: 'エラー時のこの処理へ飛ぶ
                 WriteLine(intCL0, "先生名", Trim(strTname(intMaxclass)))
                 intSJL0 = intSJL0 + 1
                 If GIntPrint_Hun_or_Jisuu = 0 Then
-                    WriteLine(intCL0, "科目名", "クラス名", "授業実績時数", "授業時数/" & GIntPrint_Hun_or_Jisuu.ToString & "h")
+                    WriteLine(intCL0, "科目名", "クラス名", "授業実績時数", "授業時数/" & GIntPrint_DivideBy.ToString & "h")
                 Else
-                    WriteLine(intCL0, "科目名", "クラス名", "授業実績分間", "授業分間/" & GIntPrint_Hun_or_Jisuu.ToString & "min")
+                    WriteLine(intCL0, "科目名", "クラス名", "授業実績分間", "授業分間/" & GIntPrint_DivideBy.ToString & "min")
                 End If
                 ' Rows 1 to gintTeajyuKMAX are lessons, and row 0 holds the teacher's total.
                 For intLineCnt = 1 To gintTeajyuKMAX

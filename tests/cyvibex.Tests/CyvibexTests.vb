@@ -664,14 +664,52 @@ Public Class CyvibexTests
         End With
         For Each bango As Short In {2, 12}
             Dim pdf = PrintOut(f, bango)
-            Dim bbox As String
-            Using p = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("pdftotext", "-bbox """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-                bbox = p.StandardOutput.ReadToEnd()
-            End Using
+            Dim bbox = PdfText(pdf, "-bbox ")
             Dim height = Function(w As String) Text.RegularExpressions.Regex.Matches(bbox, "yMin=""([\d.]+)"" xMax=""[\d.]+"" yMax=""([\d.]+)"">" & w & "<").Cast(Of Text.RegularExpressions.Match).Select(Function(m) CDbl(m.Groups(2).Value) - CDbl(m.Groups(1).Value)).Single()
             Assert.Equal(height("国語"), height("数学"), 1)
         Next
         f.MdiUnAll()
+    End Sub
+
+    ''' <summary>The PDF's text (pdftotext; opts e.g. "-bbox " for the words' boxes).</summary>
+    Private Shared Function PdfText(ByVal pdf As String, Optional ByVal opts As String = "") As String
+        Using p = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("pdftotext", opts & """" & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Return p.StandardOutput.ReadToEnd()
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' Minutes mode with the divisor 35 set in 印刷設定 (issue 46): the teacher printout heads its minutes column 授業実績分間,
+    ''' and the ratio headings of the class printout and of the class and teacher files show that divisor (分間/35min).
+    ''' </summary>
+    <Fact>
+    Public Sub Cyvibex_Print_MinutesHeadingsShowTheDivisor()
+        NewYear("2025")
+        Dim f = StartProgram()
+        If NoPrinterSaysSo(f, 4) Then Exit Sub
+        RecordALesson(New Date(2025, 4, 7))
+        Dim setMode = Sub(minutes As Boolean, xOffset As String)
+                          f.FileItemClick(4) ' 印刷設定: the mode, the divisor and the left offset
+                          Dim ps = Cy.My.MyProject.Forms.fmdcPrnSettei
+                          If minutes Then ps.RadioB_Hunsuu.PerformClick() : ps.NumericUpDown1.Value = 35 Else ps.RadioB_Jisuu.PerformClick()
+                          ps.cmbPrnSet3.SelectedItem = xOffset
+                          ps._comPrnSetOK_0.PerformClick()
+                      End Sub
+        Dim oldX = CStr(Cy.basFileN.gintRPriterYokoyo)
+        setMode(True, "0") ' offset 0 keeps the class printout's last column on the page here (text stands 1.39 times as far)
+        Try
+            Dim teacherPdf = PdfText(PrintOut(f, 12))
+            Assert.Contains("授業実績分間", teacherPdf)
+            Assert.DoesNotContain("年間時数", teacherPdf)
+            Assert.Contains("分間/35min", PdfText(PrintOut(f, 2)))
+            For Each kv In {(CShort(3), "クラスの時数.txt"), (CShort(13), "先生の時数.txt")}
+                FileOutput(f, kv.Item1, Path.Combine(Dir, kv.Item2))
+                Assert.Contains("授業分間/35min", File.ReadAllText(Path.Combine(Dir, kv.Item2)))
+            Next
+        Finally
+            setMode(False, oldX)
+            f.MdiUnAll()
+        End Try
     End Sub
 
     Private Shared Function MessageText(ByVal fm As Form) As String
