@@ -249,9 +249,9 @@ Partial Module MainAndSub
         End If
         If gintTeach > 0 Then
             For i = 1 To gintTeach
-                ' A teacher's class reference beyond the class count is recorded for undo and set
+                ' A teacher's class reference beyond TranTBL's bound is recorded for undo and set
                 ' to 0, which TranTBL maps to 0.
-                If Teach(i).intRoom > gintClass Then
+                If Teach(i).intRoom > UBound(TranTBL) Then
                     Call sItteT(i)
                     Teach(i).intRoom = 0
                 End If
@@ -317,8 +317,8 @@ Partial Module MainAndSub
         End If
         If gintClass > 0 Then
             For i = 1 To gintClass
-                ' Room references above the room count are set to 0 instead of being mapped.
-                If Class_Renamed(i).intRoom > gintRoom Then
+                ' Room references beyond TranTBL's bound are set to 0 instead of being mapped.
+                If Class_Renamed(i).intRoom > UBound(TranTBL) Then
                     Class_Renamed(i).intRoom = 0
                 Else
                     Class_Renamed(i).intRoom = TranTBL(Class_Renamed(i).intRoom)
@@ -327,7 +327,7 @@ Partial Module MainAndSub
         End If
         If gintLesson > 0 Then
             For i = 1 To gintLesson
-                If Lesson(i).intRoom > gintRoom Then
+                If Lesson(i).intRoom > UBound(TranTBL) Then
                     Lesson(i).intRoom = 0
                 Else
                     Lesson(i).intRoom = TranTBL(Lesson(i).intRoom)

@@ -256,6 +256,29 @@ Public Class Part6_MastersTests
         m.Hide()
     End Sub
 
+    ''' <summary>削除 of tile 1, or 切り取り of tile 2 + 貼り付け on tile 1, in the class and room lists: the links to the last class and room stay, those to the removed item go to 0.</summary>
+    <Fact>
+    Public Sub Part6_ListPopups_DeleteOrPasteOnTheFirstKeepsTheLinksToTheLastClassAndRoom()
+        Dim m = MainShown()
+        For Each cut In {False, True}
+            TestTimetable.Make()
+            Teach(1).intRoom = 1 : Teach(2).intRoom = 3                        ' 担任 C1, C3 (the last)
+            Class_Renamed(2).intRoom = 4 : Class_Renamed(3).intRoom = 1 : Lesson(1).intRoom = 4 : Lesson(2).intRoom = 1   ' R4 (the last), R1
+            Dim lists = {(CType(ShownList(Of frmClassA)(m.menuClass), Form), m.PopupClass, m.popCCUT, m.popCPASTE, m.popCDEL),
+                         (ShownList(Of frmRoomA)(m.menuRoom), m.PopupRoom, m.popRCUT, m.popRPASTE, m.popRDEL)}
+            For Each l In lists
+                If cut Then RightClickTile(l.Item1, 2, l.Item2) : l.Item3.PerformClick()   ' 切り取り C2 / R2
+                RightClickTile(l.Item1, 1, l.Item2)
+                Call If(cut, l.Item4, l.Item5).PerformClick()                  ' 貼り付け onto / 削除 C1 / R1
+            Next
+            Assert.Equal({"C2", "C3", "R2", "R3", "R4"}, {Class_Renamed(1).strName, Class_Renamed(2).strName, Room(1).strName, Room(2).strName, Room(3).strName}.Select(AddressOf Trim))
+            Assert.Equal({0, 2}, {Teach(1).intRoom, Teach(2).intRoom})
+            Assert.Equal({3, 0, 3, 0}, {Class_Renamed(1).intRoom, Class_Renamed(2).intRoom, Lesson(1).intRoom, Lesson(2).intRoom})
+            For Each l In lists : l.Item1.Close() : Next
+        Next
+        m.Hide()
+    End Sub
+
     <Fact>
     Public Sub Part6_ClassDetails_ASecondWindowAndPopupEditsWorkWhileAClassWindowIsOpen()
         Dim m = MainShown()
