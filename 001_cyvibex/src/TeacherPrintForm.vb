@@ -289,6 +289,7 @@ Friend Class TeacherPrintForm
                 Case "RadioB_Jisuu"
                     GIntPrint_Hun_or_Jisuu = 0
             End Select
+            Call fileout.GetRegDivideBy() ' the divisor is kept per mode
         End If
     End Sub
 End Class

@@ -246,6 +246,7 @@ Friend Class fmdcPrnFrm2
                 Case "RadioB_Jisuu"             '実績印刷
                     GIntPrint_Hun_or_Jisuu = 0
             End Select
+            Call fileout.GetRegDivideBy() ' the divisor is kept per mode
         End If
     End Sub
 End Class

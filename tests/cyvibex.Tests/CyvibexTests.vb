@@ -679,8 +679,9 @@ Public Class CyvibexTests
     End Function
 
     ''' <summary>
-    ''' Minutes mode with the divisor 35 set in 印刷設定 (issue 46): the teacher printout heads its minutes column 授業実績分間,
-    ''' and the ratio headings of the class printout and of the class and teacher files show that divisor (分間/35min).
+    ''' Minutes mode with the divisor 70 set in 印刷設定 (issue 46): the teacher printout heads its minutes column 授業実績分間,
+    ''' and the ratio headings of the class printout and of the class and teacher files show that divisor (分間/70min),
+    ''' also after a new start, which reads the hours divisor (35) until a picker reads the mode.
     ''' </summary>
     <Fact>
     Public Sub Cyvibex_Print_MinutesHeadingsShowTheDivisor()
@@ -691,20 +692,21 @@ Public Class CyvibexTests
         Dim setMode = Sub(minutes As Boolean, xOffset As String)
                           f.FileItemClick(4) ' 印刷設定: the mode, the divisor and the left offset
                           Dim ps = Cy.My.MyProject.Forms.fmdcPrnSettei
-                          If minutes Then ps.RadioB_Hunsuu.PerformClick() : ps.NumericUpDown1.Value = 35 Else ps.RadioB_Jisuu.PerformClick()
+                          If minutes Then ps.RadioB_Hunsuu.PerformClick() : ps.NumericUpDown1.Value = 70 Else ps.RadioB_Jisuu.PerformClick()
                           ps.cmbPrnSet3.SelectedItem = xOffset
                           ps._comPrnSetOK_0.PerformClick()
                       End Sub
         Dim oldX = CStr(Cy.basFileN.gintRPriterYokoyo)
         setMode(True, "0") ' offset 0 keeps the class printout's last column on the page here (text stands 1.39 times as far)
+        Cy.basFileN.GIntPrint_Hun_or_Jisuu = 0 : Cy.fileout.subGetReg() ' as a new start reads the settings: the pickers read the mode
         Try
             Dim teacherPdf = PdfText(PrintOut(f, 12))
             Assert.Contains("授業実績分間", teacherPdf)
             Assert.DoesNotContain("年間時数", teacherPdf)
-            Assert.Contains("分間/35min", PdfText(PrintOut(f, 2)))
+            Assert.Contains("分間/70min", PdfText(PrintOut(f, 2)))
             For Each kv In {(CShort(3), "クラスの時数.txt"), (CShort(13), "先生の時数.txt")}
                 FileOutput(f, kv.Item1, Path.Combine(Dir, kv.Item2))
-                Assert.Contains("授業分間/35min", File.ReadAllText(Path.Combine(Dir, kv.Item2)))
+                Assert.Contains("授業分間/70min", File.ReadAllText(Path.Combine(Dir, kv.Item2)))
             Next
         Finally
             setMode(False, oldX)
