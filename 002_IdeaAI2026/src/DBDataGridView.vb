@@ -195,7 +195,7 @@ Public Class DBDataGridView
             AndAlso Not Me.Item(e.ColumnIndex, e.RowIndex).Selected Then
 
             ClearSelection()
-            Item(e.ColumnIndex, e.RowIndex).Selected = True
+            SetSelectedCellCore(e.ColumnIndex, e.RowIndex, True)                ' raises SelectionChanged (Mono's Selected setter raises none)
 
         End If
         StartingIndex = e.RowIndex

@@ -409,6 +409,12 @@ Partial Public Class frmJyugyo
 
     End Sub
 
+    ' An in-place editor hidden while it holds the focus gives the focus back to the grid, as Windows
+    ' moves it off a hidden control (Mono leaves it there, and later keys would change the lesson).
+    Private Sub Editor_VisibleChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles comboT.VisibleChanged, comboL.VisibleChanged, comboC.VisibleChanged, comboR.VisibleChanged, ComboN.VisibleChanged, TextName.VisibleChanged
+        If Not eventSender.Visible AndAlso eventSender.ContainsFocus Then grdJyu.Focus()
+    End Sub
+
     Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command1.Click ' 閉じる
         On Error Resume Next
         Me.Close()

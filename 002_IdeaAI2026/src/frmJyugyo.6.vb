@@ -532,7 +532,7 @@ Partial Public Class frmJyugyo
                     End If
                 End If
 
-                If grdJyu.CausedByMouse = False AndAlso grdJyu.Pasting = False AndAlso grdJyu.CurrentCell IsNot grdJyu.SelectedCells(0) Then grdJyu.CurrentCell = grdJyu.SelectedCells(0)
+                If grdJyu.CausedByMouse = False AndAlso grdJyu.Pasting = False AndAlso (grdJyu.CurrentCell Is Nothing OrElse Not grdJyu.CurrentCell.Selected) Then grdJyu.CurrentCell = grdJyu.SelectedCells(0)
                 mz = JNO
 
                 frmJyugyo_Paint(Me, False)

@@ -8,7 +8,7 @@ Imports IdeaAI2026.Define
 ''' Helper 7: the joined events of frmRoomS, frmTenall2 and frmTenav2, and the lesson jobs of the
 ''' 授業 menus (lessons grid, electives, checks, deleting, changing pieces, special operations).
 ''' Everything runs behind the licence check on TestTimetable.Make(), without showing mdi2020, except the
-''' issue-19 and issue-34 tests, which open the timetable in the shown main window (OpenedTimetable).
+''' issue-19, -34 and -43 tests, which open the timetable in the shown main window (OpenedTimetable).
 ''' </summary>
 <Collection("IdeaAI2026 UI")>
 Public Class Part7_LessonsTests
@@ -828,6 +828,30 @@ Public Class Part7_LessonsTests
         Xdo("key Down Right")
         Assert.Equal(New Drawing.Point(2, 3), g.CurrentCellAddress)        ' row 3's subject
         Assert.Equal("T3先生の授業", f.lblT(0).Text)
+        f.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Issue 43, with real input: a click shows the row's teacher; Enter's list, opened and hidden by the same Enter, leaves the keys
+    ''' to the grid (Escape, Down, Enter change no teacher); shift+Down and shift+Right extend the selection.
+    ''' </summary>
+    <Fact>
+    Public Sub Part7_LessonsGrid_RealClickEnterAndShiftArrows()
+        Dim f As frmJyugyo = LessonsGridShown()
+        Dim g As DBDataGridView = f.grdJyu
+        f.Location = Drawing.Point.Empty
+        Dim teachers = Function() String.Join(",", Enumerable.Range(1, gintJyugyo).Select(Function(k) JUGYO(k).CRLT(0).intT))
+        Dim before As String = teachers()
+        Xdo(MouseTo(g, g.GetCellDisplayRectangle(2, 4, False).Location + New Drawing.Size(5, 5)) & " click 1")   ' row 4's teacher, T4
+        Assert.Equal("T4先生の授業", f.lblT(0).Text)
+        Xdo("key Return Escape Down Return")
+        Assert.Equal(before, teachers())
+        Assert.Equal(New Drawing.Point(2, 7), g.CurrentCellAddress)
+        Xdo("key shift+Down")
+        Assert.Equal(2, g.SelectedCells.Count)                             ' rows 7-8's teachers
+        Xdo("key shift+Right")
+        Assert.Equal(New Drawing.Point(3, 8), g.CurrentCellAddress)
+        Assert.True(g(2, 7).Selected AndAlso g(3, 8).Selected)              ' (Mono adds the new cell's row, not the whole block)
         f.Close()
     End Sub
 
