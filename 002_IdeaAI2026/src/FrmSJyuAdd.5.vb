@@ -497,7 +497,7 @@ Partial Public Class FrmSJyuAdd
                 ' When the row changes, the current column is reset to the first slot column.
                 If prevJNO <> JNO Then JCNO = 8
                 prevJNO = JNO
-                grdSJyu.CurrentCell = grdSJyu.SelectedCells(0)
+                If grdSJyu.CurrentCell Is Nothing OrElse Not grdSJyu.CurrentCell.Selected Then grdSJyu.CurrentCell = grdSJyu.SelectedCells(0)
                 If sFin AndAlso JNO < 51 Then
                     If PreventDoublePainted = False Then
                         PreventDoublePainted = True

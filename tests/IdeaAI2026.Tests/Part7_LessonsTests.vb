@@ -831,6 +831,21 @@ Public Class Part7_LessonsTests
         f.Close()
     End Sub
 
+    ''' <summary>設定と表示 > 選択・合同・展開・TT授業の表入力設定 (FrmSJyuAdd) with two real clicks: the current cell follows, and the program goes on.</summary>
+    <Fact>
+    Public Sub Part7_ElectiveTableInput_RealClicksMoveTheCurrentCell()
+        OpenedTimetable()
+        mdi2020.Instance.menuSJyuAdd.PerformClick()
+        Dim f As FrmSJyuAdd = FrmSJyuAdd.Instance
+        Dim g As DBDataGridView = f.grdSJyu
+        f.Location = Drawing.Point.Empty
+        For c As Integer = 2 To 3
+            Xdo(MouseTo(g, g.GetCellDisplayRectangle(c, 1, False).Location + New Drawing.Size(5, 5)) & " click 1")
+        Next
+        Assert.Equal(New Drawing.Point(3, 1), g.CurrentCellAddress)
+        f.Close()
+    End Sub
+
     ''' <summary>
     ''' Issue 43, with real input: a click shows the row's teacher; Enter's list, opened and hidden by the same Enter, leaves the keys
     ''' to the grid (Escape, Down, Enter change no teacher); shift+Down and shift+Right extend the selection.
