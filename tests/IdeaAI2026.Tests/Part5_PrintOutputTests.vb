@@ -298,18 +298,9 @@ Public Class Part5_PrintOutputTests
         Define.gintModeFLG = 2 : MainAndSub.subMenuSET()             ' the menus as an opened timetable leaves them
         m.Enabled = True : m.MainMenu1.Enabled = True                ' no job running (other tests may leave them off)
         Define.MESfmdcPrinSettei = 1                                 ' the guide was shown already
-        ' cups-pdf writes to the PDF folder in the job owner's home (from the user database, not $HOME)
-        Dim pdfDir = Path.Combine(File.ReadAllLines("/etc/passwd").Select(Function(l) l.Split(":"c)).First(Function(u) u(0) = Environment.UserName)(5), "PDF")
-        Dim before = If(Directory.Exists(pdfDir), Directory.GetFiles(pdfDir, "*.pdf"), {})
+        Dim before = If(Directory.Exists(PdfDir()), Directory.GetFiles(PdfDir(), "*.pdf"), {})
         Try
-            Dim answered As New HashSet(Of Form)
-            Using New FormWatch(200, Sub(fm)
-                                         If Not fm.Visible OrElse Not fm.Modal OrElse Not answered.Add(fm) Then Exit Sub
-                                         Dim p2 = TryCast(fm, PrnFrm2)
-                                         If p2 IsNot Nothing Then p2._comSenPrn2_2.PerformClick()   ' 全選択, then 印刷
-                                         Dim ok = If(p2 IsNot Nothing, p2._comSenPrn2_0, AllControls(fm).OfType(Of Button).First(Function(b) b.Text = "OK"))
-                                         fm.BeginInvoke(New MethodInvoker(AddressOf ok.PerformClick))  ' the print dialog and 印刷終了: OK
-                                     End Sub)
+            Using AllClassesPrinted()
                 m.menuInsatuS.PerformClick()
                 PrnSet.Instance._optSenakuPrn1_5.PerformClick()         ' クラス時間割
                 PrnSet.Instance._comPrnSetOK_1.PerformClick()           ' 対象の選択とプレビュー＆印刷
@@ -320,19 +311,72 @@ Public Class Part5_PrintOutputTests
                 Assert.Equal(1, pv.PicPreview.StartPage)
                 pv.ButtonPrint.PerformClick()
             End Using
-            Dim txt = ""
-            Dim deadline = Now.AddSeconds(60)
-            Do Until txt.Contains("印刷組") OrElse Now > deadline
-                Threading.Thread.Sleep(500)
-                For Each f In If(Directory.Exists(pdfDir), Directory.GetFiles(pdfDir, "*.pdf").Except(before), {})
-                    Using p = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("pdftotext", """" & f & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-                        Dim t = p.StandardOutput.ReadToEnd()
-                        If t.Contains("印刷組") Then txt = t
-                    End Using
-                Next
-            Loop
+            Dim txt = PrintedText(before, "印刷組")
             Assert.True(txt <> "", "no PDF of the class timetables came out of CUPS")
             Assert.Contains("C1", txt) : Assert.Contains("C3", txt) : Assert.Contains("L1", txt)
+        Finally
+            For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) TypeOf x Is PrnSet OrElse TypeOf x Is frmPreView).ToArray() : f.Close() : Next
+            m.Dispose()                                             ' the other tests start from a main window never shown
+        End Try
+    End Sub
+
+    ''' <summary>cups-pdf writes to the PDF folder in the job owner's home (from the user database, not $HOME).</summary>
+    Private Shared Function PdfDir() As String
+        Return Path.Combine(File.ReadAllLines("/etc/passwd").Select(Function(l) l.Split(":"c)).First(Function(u) u(0) = Environment.UserName)(5), "PDF")
+    End Function
+
+    ''' <summary>Answers PrnFrm2 with 全選択 and 印刷, the print dialog and 印刷終了 with OK.</summary>
+    Private Shared Function AllClassesPrinted() As FormWatch
+        Dim answered As New HashSet(Of Form)
+        Return New FormWatch(200, Sub(fm)
+                                      If Not fm.Visible OrElse Not fm.Modal OrElse Not answered.Add(fm) Then Exit Sub
+                                      Dim p2 = TryCast(fm, PrnFrm2)
+                                      If p2 IsNot Nothing Then p2._comSenPrn2_2.PerformClick()   ' 全選択, then 印刷
+                                      Dim ok = If(p2 IsNot Nothing, p2._comSenPrn2_0, AllControls(fm).OfType(Of Button).First(Function(b) b.Text = "OK"))
+                                      fm.BeginInvoke(New MethodInvoker(AddressOf ok.PerformClick))  ' the print dialog and 印刷終了: OK
+                                  End Sub)
+    End Function
+
+    ''' <summary>The text (a form feed after each page) of the first new PDF that holds mark, waited for up to 60 s; "" if none came.</summary>
+    Private Shared Function PrintedText(before As String(), mark As String) As String
+        Dim deadline = Now.AddSeconds(60)
+        Do Until Now > deadline
+            Threading.Thread.Sleep(500)
+            For Each f In If(Directory.Exists(PdfDir()), Directory.GetFiles(PdfDir(), "*.pdf").Except(before), {})
+                Using p = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("pdftotext", """" & f & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                    Dim t = p.StandardOutput.ReadToEnd()
+                    If t.Contains(mark) Then Return t
+                End Using
+            Next
+        Loop
+        Return ""
+    End Function
+
+    ''' <summary>
+    ''' 授業振替分(クラス) (55) after another choice's preview in the same run (issue 45): 印刷設定 opens on クラス時間割
+    ''' and draws its preview; then 55, 全選択 (PrnFrm2 enables only C1: its fixed piece is not in the state recorded
+    ''' at opening) and 印刷 give one page, C1's, with no empty class page before it, on screen and from CUPS.
+    ''' </summary>
+    <Fact>
+    Public Sub PrintPath_PrnSet_ChangedClassesAfterAnotherPreview()
+        Dim m = MainShown()
+        MakeTimetable()
+        Define.Class_Renamed(1).strName = "振替組"                    ' finds this printout among others in the PDF folder
+        Define.gintModeFLG = 2 : MainAndSub.subMenuSET()
+        Define.MESfmdcPrinSettei = 1                                 ' the guide was shown already
+        SaveSetting("ideaAI2026T", "Print" & MainAndSub.gstrPrtReg, "PrnBANGO", "5")   ' クラス時間割, chosen last time
+        Dim before = If(Directory.Exists(PdfDir()), Directory.GetFiles(PdfDir(), "*.pdf"), {})
+        Try
+            Using AllClassesPrinted()
+                m.menuInsatuS.PerformClick()                            ' opens on the preview of クラス時間割
+                PrnSet.Instance._optSenakuPrn1_55.PerformClick()        ' 授業振替分(クラス)
+                PrnSet.Instance._comPrnSetOK_1.PerformClick()           ' 対象の選択とプレビュー＆印刷
+                Assert.Equal(" 1/1 頁", frmPreView.Instance.LabelPage.Text)
+                frmPreView.Instance.ButtonPrint.PerformClick()
+            End Using
+            Dim pages = PrintedText(before, "振替組").Split(ChrW(12)).Where(Function(t) t.Trim() <> "").ToArray()
+            Assert.Equal(1, pages.Length)
+            Assert.Contains("振替組", pages(0))
         Finally
             For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) TypeOf x Is PrnSet OrElse TypeOf x Is frmPreView).ToArray() : f.Close() : Next
             m.Dispose()                                             ' the other tests start from a main window never shown
