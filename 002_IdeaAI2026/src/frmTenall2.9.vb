@@ -604,7 +604,7 @@ sTenJump4:
 					TenaARI.iNM(TeDDD.sDD, TeDDD.sHH) = 99
 					sTeTCRTClear(TeDDS)
 					sTeTCRTClear(TeDDD)
-					sJSSETALL(False)
+					sJSSETALL(True)
 					sfrmPaintALL()
 					Pic1.Enabled = True
 					Exit Sub
@@ -776,7 +776,7 @@ sTenJump4:
 
 					sTeTCRTClear(TeDDS)
 					sTeTCRTClear(TeDDD)
-					sJSSETALL(False)
+					sJSSETALL(True)
 					sfrmPaintALL()
 					Pic1.Enabled = True
 					Exit Sub
@@ -944,7 +944,7 @@ sTenJump4:
 					TenaARI.iNM(TeDDD.sDD, TeDDD.sHH) = 99
 					sTeTCRTClear(TeDDS)
 					sTeTCRTClear(TeDDD)
-					sJSSETALL(False)
+					sJSSETALL(True)
 					sfrmPaintALL()
 					Pic1.Enabled = True
 					Exit Sub

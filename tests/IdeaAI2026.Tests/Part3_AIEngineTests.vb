@@ -430,12 +430,68 @@ Public Class Part3_AIEngineTests
                 Dim n = Enumerable.Range(1, Narabi).First(Function(x) intNarabiD(x) * 100 + intNarabiH(x) = slot(k))
                 Dim a = f.Pic3.PointToScreen(New Drawing.Point(CInt(f.Pic3.Width / f.iNokoriDisp / 2), f.Pic3.Height \ 2))
                 Dim b = f.Pic1.PointToScreen(New Drawing.Point(CInt((n - f.Xstart + 1.5) * f.Xdiff), CInt((t - f.Ystart + 1.5) * f.Ydiff)))
-                Dim p = Diagnostics.Process.Start("xdotool", String.Format("mousemove {0} {1} mousedown 1 sleep 0.3 mousemove {2} {1} sleep 0.3 mousemove {3} {4} sleep 0.3 mouseup 1", a.X, a.Y, a.X + 15, b.X, b.Y))
-                Do Until p.HasExited : Application.DoEvents() : Threading.Thread.Sleep(20) : Loop
-                For i = 1 To 20 : Application.DoEvents() : Threading.Thread.Sleep(20) : Next
+                Drag(a, b)
                 Assert.Equal(33 + drop, PlacedCount())
             Next
             Assert.Equal(0, AIgogo.NOKORI(0).intNum)
+            For Each kind As Char In "TRC"
+                Assert.True(Occupancy(kind).Values.All(Function(l) l.Distinct().Count() = l.Count), kind & " twice in a period")
+            Next
+            f.Close()
+            m.Visible = False                                                 ' the other tests start with the main window hidden
+        End SyncLock
+    End Sub
+
+    ''' <summary>A real drag (xdotool) from screen point a to b, the forms' events handled meanwhile and for a moment after.</summary>
+    Private Shared Sub Drag(a As Drawing.Point, b As Drawing.Point)
+        Dim p = Diagnostics.Process.Start("xdotool", String.Format("mousemove {0} {1} mousedown 1 sleep 0.3 mousemove {2} {1} sleep 0.3 mousemove {3} {4} sleep 0.3 mouseup 1", a.X, a.Y, a.X + 15, b.X, b.Y))
+        Do Until p.HasExited : Application.DoEvents() : Threading.Thread.Sleep(20) : Loop
+        For i = 1 To 20 : Application.DoEvents() : Threading.Thread.Sleep(20) : Next
+    End Sub
+
+    ''' <summary>
+    ''' Issue 44: ＡＩ一覧表示で、置かれた駒を本物のマウス（xdotool）で同じコマの別の先生の行へ（次にクラスの一覧で別のクラスの行へ）
+    ''' ドラッグして「はい」と答えると、授業の先生（クラス）が変わり、はずれた駒がそのまま残り駒の帯に出て、帯の先頭を取り上げるたびに1駒入る
+    ''' </summary>
+    <Fact>
+    Public Sub RemainingStrip_ShowsThePiecesATeacherOrClassChangeTookOff()
+        SyncLock lockObj
+            Dim m = MainShown()
+            TestTimetable.Make() : TestTimetable.Create()
+            gintDAME = 0 : created = False
+            gintModeFLG = 2 : subMenuSET() : m.MainMenu1.Enabled = True
+            frmTenall2.Instance.Dispose() : fmLOG.Instance.Close()
+            Answered(Sub() m.menuITIRAN0.PerformClick())                      ' ＡＩ一覧表示（案内を閉じる）
+            Dim f As frmTenall2 = frmTenall2.Instance
+            m.Bounds = New Drawing.Rectangle(0, 0, 1270, 900) : f.Bounds = New Drawing.Rectangle(0, 0, 1200, 600)
+            Const k = 2                                                       ' J2: C1 L2 R1 T2, 3駒
+            gintOPTMAX = 0                                                    ' no daily maximum for teachers (an earlier test may leave 5)
+            For Each view In {f._Option1_0, f._Option1_1}                     ' 先生、クラス
+                view.PerformClick() : Application.DoEvents()
+                Dim d = JUGYO(k).intDnum(1), h = JUGYO(k).intHnum(1), placed = PlacedCount()
+                Dim n = Enumerable.Range(1, Narabi).First(Function(x) intNarabiD(x) = d AndAlso intNarabiH(x) = h)
+                Dim byT = view Is f._Option1_0, rows = If(byT, InTeach2020, InClass2020), own = If(byT, JUGYO(k).CRLT(0).intT, JUGYO(k).CRLT(0).intC)
+                Dim other = Enumerable.Range(1, If(byT, gintTeach, gintClass)).First(Function(r) r <> own AndAlso rows(r).DDHH(d)(h).IntNumZero <> 0)   ' 同じコマに授業のある行
+                Dim cell = Function(x As Integer, r As Integer) f.Pic1.PointToScreen(New Drawing.Point(CInt((x - f.Xstart + 1.5) * f.Xdiff), CInt((r - f.Ystart + 1.5) * f.Ydiff)))
+                Answered(Sub() Drag(cell(n, own), cell(n, other)), reply:=DialogResult.Yes)   ' 変更しますか？ はい
+                Assert.Equal(other, If(byT, JUGYO(k).CRLT(0).intT, JUGYO(k).CRLT(0).intC))
+                Dim off = Enumerable.Range(1, JUGYO(k).numMAX).Where(Function(j) JUGYO(k).intDnum(j) = 0).ToList()
+                Assert.NotEmpty(off)
+                Assert.Equal(placed - off.Count, PlacedCount())
+                Assert.Equal(off.Select(Function(j) k * 100 + j), Enumerable.Range(1, AIgogo.NOKORI(0).intNum).Select(Function(i) AIgogo.NOKORI(i).intNum * 100 + AIgogo.NOKORI(i).intJnum))
+                Dim a = f.Pic3.PointToScreen(New Drawing.Point(CInt(f.Pic3.Width / f.iNokoriDisp / 2), f.Pic3.Height \ 2))
+                Dim c = JUGYO(k).CRLT(0)
+                For i = 1 To off.Count                                        ' 帯の先頭を取り上げ、先生・クラス・教室の空いた、J2 のない日のコマへ
+                    Dim free = Enumerable.Range(1, Narabi).First(Function(x)
+                                                                     Dim dd = intNarabiD(x), hh = intNarabiH(x)
+                                                                     Return gintKihon.iNM(dd, hh) = 1 AndAlso Teach(c.intT).iOPT.iNM(dd, hh) = 1 AndAlso InTeach2020(c.intT).DDHH(dd)(hh).IntNumZero = 0 AndAlso
+                                                                         InClass2020(c.intC).DDHH(dd)(hh).IntNumZero = 0 AndAlso InRoom2020(c.intR).DDHH(dd)(hh).IntNumZero = 0 AndAlso Not JUGYO(k).intDnum.Contains(CShort(dd))
+                                                                 End Function)
+                    Assert.Equal("", Answered(Sub() Drag(a, cell(free, If(byT, c.intT, c.intC)))))
+                    Assert.Equal(placed - off.Count + i, PlacedCount())
+                Next
+                Assert.Equal(0, AIgogo.NOKORI(0).intNum)
+            Next
             For Each kind As Char In "TRC"
                 Assert.True(Occupancy(kind).Values.All(Function(l) l.Distinct().Count() = l.Count), kind & " twice in a period")
             Next
