@@ -418,19 +418,15 @@ Public Class Part3_AIEngineTests
                 JUGYO(k).intDnum(2) = 0 : JUGYO(k).intHnum(2) = 0
             Next
             MainAndSub.sJSSETALL(True)
-            frmTenall2.Instance.Dispose() : fmLOG.Instance.Close()             ' (a log an earlier job left open would cover the list)
-            Answered(Sub() m.menuITIRAN0.PerformClick())                      ' ＡＩ一覧表示（案内を閉じる）
-            Dim f As frmTenall2 = frmTenall2.Instance
+            Dim f As frmTenall2 = AiListShown(m)
             f._Option1_0.PerformClick()                                       ' 先生
-            m.Bounds = New Drawing.Rectangle(0, 0, 1270, 900) : f.Bounds = New Drawing.Rectangle(0, 0, 1200, 600)
             Application.DoEvents()
             For drop As Integer = 1 To 2
                 Assert.Equal(3 - drop, AIgogo.NOKORI(0).intNum)               ' the strip: the pieces still off
                 Dim k = AIgogo.NOKORI(1).intNum, t = JUGYO(k).CRLT(0).intT
                 Dim n = Enumerable.Range(1, Narabi).First(Function(x) intNarabiD(x) * 100 + intNarabiH(x) = slot(k))
                 Dim a = f.Pic3.PointToScreen(New Drawing.Point(CInt(f.Pic3.Width / f.iNokoriDisp / 2), f.Pic3.Height \ 2))
-                Dim b = f.Pic1.PointToScreen(New Drawing.Point(CInt((n - f.Xstart + 1.5) * f.Xdiff), CInt((t - f.Ystart + 1.5) * f.Ydiff)))
-                Drag(a, b)
+                Drag(a, ListCell(f, n, t))
                 Assert.Equal(33 + drop, PlacedCount())
             Next
             Assert.Equal(0, AIgogo.NOKORI(0).intNum)
@@ -441,6 +437,20 @@ Public Class Part3_AIEngineTests
             m.Visible = False                                                 ' the other tests start with the main window hidden
         End SyncLock
     End Sub
+
+    ''' <summary>ＡＩ一覧表示 as its menu opens it (its guide closed), the main window and the list placed on the screen for real input.</summary>
+    Private Shared Function AiListShown(m As mdi2020) As frmTenall2
+        frmTenall2.Instance.Dispose() : fmLOG.Instance.Close()                 ' (a log an earlier job left open would cover the list)
+        Answered(Sub() m.menuITIRAN0.PerformClick())                          ' ＡＩ一覧表示（案内を閉じる）
+        Dim f As frmTenall2 = frmTenall2.Instance
+        m.Bounds = New Drawing.Rectangle(0, 0, 1270, 900) : f.Bounds = New Drawing.Rectangle(0, 0, 1200, 600)
+        Return f
+    End Function
+
+    ''' <summary>The screen point of the list's cell in column n (the period intNarabiD/H(n)) and row r.</summary>
+    Private Shared Function ListCell(f As frmTenall2, n As Integer, r As Integer) As Drawing.Point
+        Return f.Pic1.PointToScreen(New Drawing.Point(CInt((n - f.Xstart + 1.5) * f.Xdiff), CInt((r - f.Ystart + 1.5) * f.Ydiff)))
+    End Function
 
     ''' <summary>A real drag (xdotool) from screen point a to b, the forms' events handled meanwhile and for a moment after.</summary>
     Private Shared Sub Drag(a As Drawing.Point, b As Drawing.Point)
@@ -460,10 +470,7 @@ Public Class Part3_AIEngineTests
             TestTimetable.Make() : TestTimetable.Create()
             gintDAME = 0 : created = False
             gintModeFLG = 2 : subMenuSET() : m.MainMenu1.Enabled = True
-            frmTenall2.Instance.Dispose() : fmLOG.Instance.Close()
-            Answered(Sub() m.menuITIRAN0.PerformClick())                      ' ＡＩ一覧表示（案内を閉じる）
-            Dim f As frmTenall2 = frmTenall2.Instance
-            m.Bounds = New Drawing.Rectangle(0, 0, 1270, 900) : f.Bounds = New Drawing.Rectangle(0, 0, 1200, 600)
+            Dim f As frmTenall2 = AiListShown(m)
             Const k = 2                                                       ' J2: C1 L2 R1 T2, 3駒
             gintOPTMAX = 0                                                    ' no daily maximum for teachers (an earlier test may leave 5)
             For Each view In {f._Option1_0, f._Option1_1}                     ' 先生、クラス
@@ -472,8 +479,7 @@ Public Class Part3_AIEngineTests
                 Dim n = Enumerable.Range(1, Narabi).First(Function(x) intNarabiD(x) = d AndAlso intNarabiH(x) = h)
                 Dim byT = view Is f._Option1_0, rows = If(byT, InTeach2020, InClass2020), own = If(byT, JUGYO(k).CRLT(0).intT, JUGYO(k).CRLT(0).intC)
                 Dim other = Enumerable.Range(1, If(byT, gintTeach, gintClass)).First(Function(r) r <> own AndAlso rows(r).DDHH(d)(h).IntNumZero <> 0)   ' 同じコマに授業のある行
-                Dim cell = Function(x As Integer, r As Integer) f.Pic1.PointToScreen(New Drawing.Point(CInt((x - f.Xstart + 1.5) * f.Xdiff), CInt((r - f.Ystart + 1.5) * f.Ydiff)))
-                Answered(Sub() Drag(cell(n, own), cell(n, other)), reply:=DialogResult.Yes)   ' 変更しますか？ はい
+                Answered(Sub() Drag(ListCell(f, n, own), ListCell(f, n, other)), reply:=DialogResult.Yes)   ' 変更しますか？ はい
                 Assert.Equal(other, If(byT, JUGYO(k).CRLT(0).intT, JUGYO(k).CRLT(0).intC))
                 Dim off = Enumerable.Range(1, JUGYO(k).numMAX).Where(Function(j) JUGYO(k).intDnum(j) = 0).ToList()
                 Assert.NotEmpty(off)
@@ -487,7 +493,7 @@ Public Class Part3_AIEngineTests
                                                                      Return gintKihon.iNM(dd, hh) = 1 AndAlso Teach(c.intT).iOPT.iNM(dd, hh) = 1 AndAlso InTeach2020(c.intT).DDHH(dd)(hh).IntNumZero = 0 AndAlso
                                                                          InClass2020(c.intC).DDHH(dd)(hh).IntNumZero = 0 AndAlso InRoom2020(c.intR).DDHH(dd)(hh).IntNumZero = 0 AndAlso Not JUGYO(k).intDnum.Contains(CShort(dd))
                                                                  End Function)
-                    Assert.Equal("", Answered(Sub() Drag(a, cell(free, If(byT, c.intT, c.intC)))))
+                    Assert.Equal("", Answered(Sub() Drag(a, ListCell(f, free, If(byT, c.intT, c.intC)))))
                     Assert.Equal(placed - off.Count + i, PlacedCount())
                 Next
                 Assert.Equal(0, AIgogo.NOKORI(0).intNum)
