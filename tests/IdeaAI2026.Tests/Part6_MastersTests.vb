@@ -207,6 +207,33 @@ Public Class Part6_MastersTests
         m.Hide()                                                           ' out of sight again for the tests that build windows without it
     End Sub
 
+    ''' <summary>Issue 50: 貼り付け with nothing copied (the paste items as the program starts) changes nothing in the four lists; after コピー it pastes.</summary>
+    <Fact>
+    Public Sub Part6_ListPopups_PasteBeforeAnyCopyChangesNothing()
+        Dim m = MainShown()
+        TestTimetable.Make()
+        Using start As New mdi2020()                                       ' earlier tests have copied: back to the start
+            For Each p In {(m.popCPASTE, start.popCPASTE), (m.popRPASTE, start.popRPASTE), (m.popLPASTE, start.popLPASTE), (m.popTPASTE, start.popTPASTE)}
+                p.Item1.Enabled = p.Item2.Enabled
+            Next
+        End Using
+        Dim lists = {(CType(ShownList(Of frmClassA)(m.menuClass), Form), m.PopupClass, m.popCCOPY, m.popCPASTE),
+                     (ShownList(Of frmRoomA)(m.menuRoom), m.PopupRoom, m.popRCOPY, m.popRPASTE),
+                     (ShownList(Of frmLessonA)(m.menuLesson), m.PopupLesson, m.popLCOPY, m.popLPASTE),
+                     (ShownList(Of frmTeachA)(m.menuTeach), m.PopupTeach, m.popTCOPY, m.popTPASTE)}
+        For Each l In lists
+            RightClickTile(l.Item1, 2, l.Item2) : l.Item4.PerformClick()     ' 貼り付け onto the second, nothing held
+        Next
+        Assert.Equal({"C2", "R2", "L2", "T2"}, {Trim(Class_Renamed(2).strName), Trim(Room(2).strName), Trim(Lesson(2).strName), Trim(Teach(2).strName)})
+        For Each l In lists
+            RightClickTile(l.Item1, 1, l.Item2) : l.Item3.PerformClick()     ' 複写 the first
+            RightClickTile(l.Item1, 2, l.Item2) : l.Item4.PerformClick()     ' 貼り付け onto the second
+        Next
+        Assert.Equal({"C1(複写)", "R1(複写)", "L1(複写)", "T1(複写)"}, {Trim(Class_Renamed(2).strName), Trim(Room(2).strName), Trim(Lesson(2).strName), Trim(Teach(2).strName)})
+        For Each l In lists : l.Item1.Close() : Next
+        m.Hide()
+    End Sub
+
     <Fact>
     Public Sub Part6_ListPopups_CopyThenInsertAfterTheSourceMakesANewItemAndTheLessonsStayWithTheSource()
         Dim m = MainShown()

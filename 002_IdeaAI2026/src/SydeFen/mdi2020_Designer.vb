@@ -1585,6 +1585,7 @@ Partial Class mdi2020
         '
         'popRPASTE
         '
+        Me.popRPASTE.Enabled = False
         Me.popRPASTE.Name = "popRPASTE"
         Me.popRPASTE.Size = New System.Drawing.Size(150, 22)
         Me.popRPASTE.Text = "貼り付け　(&P)"
@@ -1634,6 +1635,7 @@ Partial Class mdi2020
         '
         'popLPASTE
         '
+        Me.popLPASTE.Enabled = False
         Me.popLPASTE.Name = "popLPASTE"
         Me.popLPASTE.Size = New System.Drawing.Size(150, 22)
         Me.popLPASTE.Text = "貼り付け　(&P)"
@@ -1683,6 +1685,7 @@ Partial Class mdi2020
         '
         'popTPASTE
         '
+        Me.popTPASTE.Enabled = False
         Me.popTPASTE.Name = "popTPASTE"
         Me.popTPASTE.Size = New System.Drawing.Size(150, 22)
         Me.popTPASTE.Text = "貼り付け　(&P)"
