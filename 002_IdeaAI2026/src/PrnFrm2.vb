@@ -394,8 +394,9 @@ Partial Public Class PrnFrm2
                 End If
             End If
         Next i
-        ' With no saved order no rank is kept, as in PrnFrm1, whatever order a preview left in WK.
-        If Array.TrueForAll(Define.Class_Renamed, Function(c As Define.tblClass) c.intPRTJun = 0) Then prin.gintPrnTjunMax = 0
+        ' When no class kept a saved order (none saved, or all above the count) no rank is kept, as in
+        ' PrnFrm1, whatever order a preview left in WK.
+        If Not Enumerable.Range(1, Define.gintClass).Any(Function(k) prin.gintPrnOptClass(k).iJUN > 0) Then prin.gintPrnTjunMax = 0
 
  
         ' While the list is disabled the handler returns at once, so inserting the placeholder and

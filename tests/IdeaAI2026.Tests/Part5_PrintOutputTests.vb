@@ -355,13 +355,15 @@ Public Class Part5_PrintOutputTests
     ''' <summary>
     ''' 授業振替分(クラス) (55) after another choice's preview in the same run (issue 45): 印刷設定 opens on クラス時間割
     ''' and draws its preview; then 55, 全選択 (PrnFrm2 enables only C1: its fixed piece is not in the state recorded
-    ''' at opening) and 印刷 give one page, C1's, with no empty class page before it, on screen and from CUPS.
+    ''' at opening) and 印刷 give one page, C1's, with no empty class page before it, on screen and from CUPS; also
+    ''' when C1's saved order lies above the class count (issue 51).
     ''' </summary>
-    <Fact>
-    Public Sub PrintPath_PrnSet_ChangedClassesAfterAnotherPreview()
+    <Theory, InlineData(0), InlineData(4)>
+    Public Sub PrintPath_PrnSet_ChangedClassesAfterAnotherPreview(savedOrder As Integer)
         Dim m = MainShown()
         MakeTimetable()
         Define.Class_Renamed(1).strName = "振替組"                    ' finds this printout among others in the PDF folder
+        Define.Class_Renamed(1).intPRTJun = savedOrder
         Define.gintModeFLG = 2 : MainAndSub.subMenuSET()
         Define.MESfmdcPrinSettei = 1                                 ' the guide was shown already
         SaveSetting("ideaAI2026T", "Print" & MainAndSub.gstrPrtReg, "PrnBANGO", "5")   ' クラス時間割, chosen last time
@@ -377,6 +379,7 @@ Public Class Part5_PrintOutputTests
             Dim pages = PrintedText(before, "振替組").Split(ChrW(12)).Where(Function(t) t.Trim() <> "").ToArray()
             Assert.Equal(1, pages.Length)
             Assert.Contains("振替組", pages(0))
+            Assert.Equal(1, Define.Class_Renamed(1).intPRTJun)
         Finally
             For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) TypeOf x Is PrnSet OrElse TypeOf x Is frmPreView).ToArray() : f.Close() : Next
             m.Dispose()                                             ' the other tests start from a main window never shown
