@@ -533,7 +533,8 @@ Partial Public Class FrmSJyuAdd
                     If JNO < grdSJyu.RowCount Then
                         ' DNLH records that a teacher was just set on this row. Together with an
                         ' unset subject, it moves entry straight to the subject combo over column
-                        ' 3 of the same row.
+                        ' 3 of the same row, starting at 未設定; not when a click left the list
+                        ' (the click moves the current row).
                         DNLH = JNO
                     End If
                     grdSJyu(2, JNO).Value = Trim(CMBGetItemString(comboT, comboT.SelectedIndex))
@@ -541,14 +542,13 @@ Partial Public Class FrmSJyuAdd
             End If
 
             comboT.Visible = False
-            If wkSENTAKU.CRLT(JNO).intL = 0 And GrdFlg = 0 And DNLH = JNO Then
+            If wkSENTAKU.CRLT(JNO).intL = 0 And GrdFlg = 0 And DNLH = JNO And MouseButtons = MouseButtons.None Then
                 comboL.Top = grdSJyu.Top + grdSJyu.GetCellDisplayRectangle(CInt(3), JNO, False).Top
                 comboL.Left = grdSJyu.Left + grdSJyu.GetCellDisplayRectangle(CInt(3), JNO, False).Left
                 comboL.Visible = True
-                If wkSENTAKU.CRLT(JNO).intL > 0 Then
-                    comboL.SelectedIndex = wkSENTAKU.CRLT(JNO).intL
-                End If
-                comboL.Focus()
+                comboL.SelectedIndex = wkSENTAKU.CRLT(JNO).intL
+                ' GrdFlg = 1: the teacher list's Leave that this raises leaves the focus on the subject list.
+                GrdFlg = 1 : comboL.Focus() : GrdFlg = 0
             Else
                 If GrdFlg = 0 Then
                     grdSJyu.Focus()

@@ -291,19 +291,6 @@ Partial Public Class FrmSJyuAdd
 
     End Sub
 
-    ''' <summary>
-    ''' Enter opens the editor for the selected cell in the same way a double-click does.
-    ''' </summary>
-    Private Sub grdSJyu_KeyPress(sender As Object, e As KeyPressEventArgs) Handles grdSJyu.KeyPress
-        If grdSJyu.SelectedCells.Count <= 0 Then Exit Sub
-        Dim ROWSEL, COLSEL As Integer
-        ROWSEL = grdSJyu.SelectedCells(0).RowIndex
-        COLSEL = grdSJyu.SelectedCells(0).ColumnIndex
-        If Asc(e.KeyChar) = 13 Then
-            grdSJyu_DblClick(COLSEL, ROWSEL)
-        End If
-    End Sub
-
     Private Sub grdSJyu_KeyUp(sender As Object, e As KeyEventArgs) Handles grdSJyu.KeyUp
         If grdSJyu.SelectedCells.Count > 0 Then
             Dim ROWSEL, COLSEL As Integer

@@ -461,29 +461,6 @@ Partial Public Class frmJyugyo
         Next
     End Sub
 
-    Private Sub grdJyu_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles grdJyu.KeyPress
-        Dim j As Integer
-        Dim r As Integer
-
-        If grdJyu.SelectedCells.Count = 0 Then
-            Exit Sub
-        End If
-        If grdJyu.SelectedCells.Count = 1 Then
-
-            j = grdJyu.SelectedCells(0).ColumnIndex
-            r = grdJyu.SelectedCells(0).RowIndex
-            If Asc(e.KeyChar) = 13 Then
-
-                ' Columns 0 to 6 are the editable lesson fields. Enter opens the same editor as a
-                ' double click.
-                If j < 7 Then
-                    grdJyu_DblClick(j, r)
-                End If
-            End If
-
-        End If
-    End Sub
-
     Private Sub grdJyu_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles grdJyu.KeyUp
         Dim r As Integer
         Dim j As Integer

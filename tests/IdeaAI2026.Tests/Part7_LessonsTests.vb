@@ -847,8 +847,8 @@ Public Class Part7_LessonsTests
     End Sub
 
     ''' <summary>
-    ''' Issue 43, with real input: a click shows the row's teacher; Enter's list, opened and hidden by the same Enter, leaves the keys
-    ''' to the grid (Escape, Down, Enter change no teacher); shift+Down and shift+Right extend the selection.
+    ''' Issue 43, with real input: a click shows the row's teacher; Enter, Escape, Down and Enter move the current cell and change no
+    ''' teacher; shift+Down and shift+Right extend the selection.
     ''' </summary>
     <Fact>
     Public Sub Part7_LessonsGrid_RealClickEnterAndShiftArrows()
@@ -868,6 +868,38 @@ Public Class Part7_LessonsTests
         Assert.Equal(New Drawing.Point(3, 8), g.CurrentCellAddress)
         Assert.True(g(2, 7).Selected AndAlso g(3, 8).Selected)              ' (Mono adds the new cell's row, not the whole block)
         f.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Issue 49, with real input: Enter in the lessons grid and in FrmSJyuAdd's grid edits no row and adds no lesson; the subject list
+    ''' that a teacher chosen with the keys opens stands on that row at 未設定, and a click that leaves the teacher list opens none.
+    ''' </summary>
+    <Fact>
+    Public Sub Part7_LessonAndElectiveGrids_RealEnterEditsNothing_TheSubjectListStaysOnItsRow()
+        Dim f As frmJyugyo = LessonsGridShown()
+        f.Location = Drawing.Point.Empty
+        Dim cell = Function(g As DataGridView, c As Integer, r As Integer, act As String) MouseTo(g, g.GetCellDisplayRectangle(c, r, False).Location + New Drawing.Size(5, 5)) & " " & act
+        Xdo(cell(f.grdJyu, 2, 5, "click 1") & " key Delete")              ' row 5: no teacher
+        Xdo(cell(f.grdJyu, 2, 3, "click --repeat 2 --delay 80 1") & " key Down Return")   ' row 3: T3 -> T4 in its list
+        Xdo(cell(f.grdJyu, 2, 4, "click 1") & " key Return")
+        Xdo(cell(f.grdJyu, 2, 12, "click 1") & " key Return")             ' the last lesson
+        Assert.Equal("1,2,4,4,0,2,3,4,1,2,3,4", String.Join(",", Enumerable.Range(1, gintJyugyo).Select(Function(k) JUGYO(k).CRLT(0).intT)))
+        f.Close()
+        mdi2020.Instance.menuSJyuAdd.PerformClick()
+        Dim s As FrmSJyuAdd = FrmSJyuAdd.Instance
+        Dim sg As DBDataGridView = s.grdSJyu
+        s.Location = Drawing.Point.Empty
+        Dim rows = Function() String.Join(" ", Enumerable.Range(1, 3).Select(Function(k) CType(GetF(s, "wkSENTAKU"), Define2.TblAllJYUGYO).CRLT(k)).Select(Function(c) c.intT & "/" & c.intL))
+        Xdo(cell(sg, 2, 1, "click --repeat 2 --delay 80 1") & " key Down Down Return")   ' row 1's teacher T1
+        Assert.True(s.comboL.Visible AndAlso s.comboL.Focused AndAlso s.comboL.SelectedIndex = 0)
+        Assert.Equal(sg.Top + sg.GetCellDisplayRectangle(3, 1, False).Top, s.comboL.Top)
+        Xdo("key Down Down Return")                                        ' its subject L2
+        Xdo(cell(sg, 2, 1, "click 1") & " key Return")
+        Xdo(cell(sg, 2, 2, "click --repeat 2 --delay 80 1") & " key Down Return Escape")  ' row 2's teacher T2, its subject list left unset
+        Xdo(cell(sg, 2, 3, "click --repeat 2 --delay 80 1") & " key Down")               ' row 3's teacher T3, left by a click on row 1
+        Xdo(cell(sg, 6, 1, "click 1") & " " & cell(sg, 6, 2, "click 1"))
+        Assert.Equal("1/2 2/0 3/0", rows())
+        Answered(Sub() s.Close(), reply:=DialogResult.OK)                 ' (its edits dropped)
     End Sub
 
     ''' <summary>
