@@ -184,32 +184,9 @@ Public Class Part6_MastersTests
         Return CType(GetType(T).GetProperty("Instance").GetValue(Nothing), T)
     End Function
 
+    ''' <summary>貼り付け with nothing copied (the paste items as the program starts) changes nothing in the four lists (issue 50); after コピー it pastes a copy.</summary>
     <Fact>
     Public Sub Part6_ListPopups_CopyThenPastePastesACopyAndTheLessonsStayWithTheirOwn()
-        Dim m = MainShown()
-        TestTimetable.Make()
-        Dim lists = {(CType(ShownList(Of frmClassA)(m.menuClass), Form), m.PopupClass, m.popCCOPY, m.popCPASTE),
-                     (ShownList(Of frmRoomA)(m.menuRoom), m.PopupRoom, m.popRCOPY, m.popRPASTE),
-                     (ShownList(Of frmLessonA)(m.menuLesson), m.PopupLesson, m.popLCOPY, m.popLPASTE),
-                     (ShownList(Of frmTeachA)(m.menuTeach), m.PopupTeach, m.popTCOPY, m.popTPASTE)}
-        For Each l In lists
-            RightClickTile(l.Item1, 1, l.Item2) : l.Item3.PerformClick()     ' 複写 the first
-            RightClickTile(l.Item1, 2, l.Item2) : l.Item4.PerformClick()     ' 貼り付け onto the second
-        Next
-        Assert.Equal({"C1(複写)", "R1(複写)", "L1(複写)", "T1(複写)"}, {Trim(Class_Renamed(2).strName), Trim(Room(2).strName), Trim(Lesson(2).strName), Trim(Teach(2).strName)})
-        Assert.Equal({2, 2, 2, 2}, {Class_Renamed(2).intNum, Room(2).intNum, Lesson(2).intNum, Teach(2).intNum})
-        With JUGYO(1).CRLT(0) : Assert.Equal({1, 1, 1, 1}, {.intC, .intR, .intL, .intT}) : End With   ' C1 L1 R1 T1 keeps its lesson
-        With JUGYO(6).CRLT(0) : Assert.Equal({2, 2, 2, 2}, {.intC, .intR, .intL, .intT}) : End With   ' C2 L2 R2 T2 keeps its own
-        RightClickTile(lists(0).Item1, 3, m.PopupClass) : m.popCCUT.PerformClick()     ' 切り取り C3
-        RightClickTile(lists(0).Item1, 1, m.PopupClass) : m.popCPASTE.PerformClick()   ' 貼り付け onto C1: the cut class itself
-        Assert.Equal("C3", Trim(Class_Renamed(1).strName))
-        For Each l In lists : l.Item1.Close() : Next
-        m.Hide()                                                           ' out of sight again for the tests that build windows without it
-    End Sub
-
-    ''' <summary>Issue 50: 貼り付け with nothing copied (the paste items as the program starts) changes nothing in the four lists; after コピー it pastes.</summary>
-    <Fact>
-    Public Sub Part6_ListPopups_PasteBeforeAnyCopyChangesNothing()
         Dim m = MainShown()
         TestTimetable.Make()
         Using start As New mdi2020()                                       ' earlier tests have copied: back to the start
@@ -230,8 +207,14 @@ Public Class Part6_MastersTests
             RightClickTile(l.Item1, 2, l.Item2) : l.Item4.PerformClick()     ' 貼り付け onto the second
         Next
         Assert.Equal({"C1(複写)", "R1(複写)", "L1(複写)", "T1(複写)"}, {Trim(Class_Renamed(2).strName), Trim(Room(2).strName), Trim(Lesson(2).strName), Trim(Teach(2).strName)})
+        Assert.Equal({2, 2, 2, 2}, {Class_Renamed(2).intNum, Room(2).intNum, Lesson(2).intNum, Teach(2).intNum})
+        With JUGYO(1).CRLT(0) : Assert.Equal({1, 1, 1, 1}, {.intC, .intR, .intL, .intT}) : End With   ' C1 L1 R1 T1 keeps its lesson
+        With JUGYO(6).CRLT(0) : Assert.Equal({2, 2, 2, 2}, {.intC, .intR, .intL, .intT}) : End With   ' C2 L2 R2 T2 keeps its own
+        RightClickTile(lists(0).Item1, 3, m.PopupClass) : m.popCCUT.PerformClick()     ' 切り取り C3
+        RightClickTile(lists(0).Item1, 1, m.PopupClass) : m.popCPASTE.PerformClick()   ' 貼り付け onto C1: the cut class itself
+        Assert.Equal("C3", Trim(Class_Renamed(1).strName))
         For Each l In lists : l.Item1.Close() : Next
-        m.Hide()
+        m.Hide()                                                           ' out of sight again for the tests that build windows without it
     End Sub
 
     <Fact>

@@ -818,13 +818,18 @@ Public Class Part7_LessonsTests
         Return "mousemove " & at.X & " " & at.Y
     End Function
 
+    ''' <summary>xdotool's move of the mouse into cell (c, r) of grid g.</summary>
+    Private Shared Function MouseToCell(ByVal g As DataGridView, ByVal c As Integer, ByVal r As Integer) As String
+        Return MouseTo(g, g.GetCellDisplayRectangle(c, r, False).Location + New Drawing.Size(5, 5))
+    End Function
+
     ''' <summary>A real click on a lesson cell, then real Down and Right keys: the current cell moves and the teacher caption follows (the program once ended here).</summary>
     <Fact>
     Public Sub Part7_LessonsGrid_RealArrowKeys_MoveTheCurrentCell()
         Dim f As frmJyugyo = LessonsGridShown()
         Dim g As DBDataGridView = f.grdJyu
         f.Location = Drawing.Point.Empty                                   ' its rows inside the main window's area
-        Xdo(MouseTo(g, g.GetCellDisplayRectangle(1, 2, False).Location + New Drawing.Size(5, 5)) & " click 1")   ' row 2's teacher, T2
+        Xdo(MouseToCell(g, 1, 2) & " click 1")   ' row 2's teacher, T2
         Xdo("key Down Right")
         Assert.Equal(New Drawing.Point(2, 3), g.CurrentCellAddress)        ' row 3's subject
         Assert.Equal("T3先生の授業", f.lblT(0).Text)
@@ -840,7 +845,7 @@ Public Class Part7_LessonsTests
         Dim g As DBDataGridView = f.grdSJyu
         f.Location = Drawing.Point.Empty
         For c As Integer = 2 To 3
-            Xdo(MouseTo(g, g.GetCellDisplayRectangle(c, 1, False).Location + New Drawing.Size(5, 5)) & " click 1")
+            Xdo(MouseToCell(g, c, 1) & " click 1")
         Next
         Assert.Equal(New Drawing.Point(3, 1), g.CurrentCellAddress)
         f.Close()
@@ -857,7 +862,7 @@ Public Class Part7_LessonsTests
         f.Location = Drawing.Point.Empty
         Dim teachers = Function() String.Join(",", Enumerable.Range(1, gintJyugyo).Select(Function(k) JUGYO(k).CRLT(0).intT))
         Dim before As String = teachers()
-        Xdo(MouseTo(g, g.GetCellDisplayRectangle(2, 4, False).Location + New Drawing.Size(5, 5)) & " click 1")   ' row 4's teacher, T4
+        Xdo(MouseToCell(g, 2, 4) & " click 1")   ' row 4's teacher, T4
         Assert.Equal("T4先生の授業", f.lblT(0).Text)
         Xdo("key Return Escape Down Return")
         Assert.Equal(before, teachers())
@@ -878,11 +883,10 @@ Public Class Part7_LessonsTests
     Public Sub Part7_LessonAndElectiveGrids_RealEnterEditsNothing_TheSubjectListStaysOnItsRow()
         Dim f As frmJyugyo = LessonsGridShown()
         f.Location = Drawing.Point.Empty
-        Dim cell = Function(g As DataGridView, c As Integer, r As Integer, act As String) MouseTo(g, g.GetCellDisplayRectangle(c, r, False).Location + New Drawing.Size(5, 5)) & " " & act
-        Xdo(cell(f.grdJyu, 2, 5, "click 1") & " key Delete")              ' row 5: no teacher
-        Xdo(cell(f.grdJyu, 2, 3, "click --repeat 2 --delay 80 1") & " key Down Return")   ' row 3: T3 -> T4 in its list
-        Xdo(cell(f.grdJyu, 2, 4, "click 1") & " key Return")
-        Xdo(cell(f.grdJyu, 2, 12, "click 1") & " key Return")             ' the last lesson
+        Xdo(MouseToCell(f.grdJyu, 2, 5) & " click 1 key Delete")               ' row 5: no teacher
+        Xdo(MouseToCell(f.grdJyu, 2, 3) & " click --repeat 2 --delay 80 1 key Down Return")   ' row 3: T3 -> T4 in its list
+        Xdo(MouseToCell(f.grdJyu, 2, 4) & " click 1 key Return")
+        Xdo(MouseToCell(f.grdJyu, 2, 12) & " click 1 key Return")             ' the last lesson
         Assert.Equal("1,2,4,4,0,2,3,4,1,2,3,4", String.Join(",", Enumerable.Range(1, gintJyugyo).Select(Function(k) JUGYO(k).CRLT(0).intT)))
         f.Close()
         mdi2020.Instance.menuSJyuAdd.PerformClick()
@@ -890,14 +894,14 @@ Public Class Part7_LessonsTests
         Dim sg As DBDataGridView = s.grdSJyu
         s.Location = Drawing.Point.Empty
         Dim rows = Function() String.Join(" ", Enumerable.Range(1, 3).Select(Function(k) CType(GetF(s, "wkSENTAKU"), Define2.TblAllJYUGYO).CRLT(k)).Select(Function(c) c.intT & "/" & c.intL))
-        Xdo(cell(sg, 2, 1, "click --repeat 2 --delay 80 1") & " key Down Down Return")   ' row 1's teacher T1
+        Xdo(MouseToCell(sg, 2, 1) & " click --repeat 2 --delay 80 1 key Down Down Return")   ' row 1's teacher T1
         Assert.True(s.comboL.Visible AndAlso s.comboL.Focused AndAlso s.comboL.SelectedIndex = 0)
         Assert.Equal(sg.Top + sg.GetCellDisplayRectangle(3, 1, False).Top, s.comboL.Top)
         Xdo("key Down Down Return")                                        ' its subject L2
-        Xdo(cell(sg, 2, 1, "click 1") & " key Return")
-        Xdo(cell(sg, 2, 2, "click --repeat 2 --delay 80 1") & " key Down Return Escape")  ' row 2's teacher T2, its subject list left unset
-        Xdo(cell(sg, 2, 3, "click --repeat 2 --delay 80 1") & " key Down")               ' row 3's teacher T3, left by a click on row 1
-        Xdo(cell(sg, 6, 1, "click 1") & " " & cell(sg, 6, 2, "click 1"))
+        Xdo(MouseToCell(sg, 2, 1) & " click 1 key Return")
+        Xdo(MouseToCell(sg, 2, 2) & " click --repeat 2 --delay 80 1 key Down Return Escape")  ' row 2's teacher T2, its subject list left unset
+        Xdo(MouseToCell(sg, 2, 3) & " click --repeat 2 --delay 80 1 key Down")               ' row 3's teacher T3, left by a click on row 1
+        Xdo(MouseToCell(sg, 6, 1) & " click 1 " & MouseToCell(sg, 6, 2) & " click 1")
         Assert.Equal("1/2 2/0 3/0", rows())
         Answered(Sub() s.Close(), reply:=DialogResult.OK)                 ' (its edits dropped)
     End Sub
@@ -914,7 +918,7 @@ Public Class Part7_LessonsTests
         For Each x In {Tuple.Create(r1, copy), Tuple.Create(r2, paste)}
             Xdo(MouseTo(info, New Drawing.Point(30, 60)) & " click 1")
             Assert.Same(info, mdi2020.Instance.ActiveMdiChild)
-            Xdo(MouseTo(g, g.GetCellDisplayRectangle(2, x.Item1, False).Location + New Drawing.Size(5, 5)) & " click 3")
+            Xdo(MouseToCell(g, 2, x.Item1) & " click 3")
             Xdo(MouseTo(popup, x.Item2.Bounds.Location + New Drawing.Size(20, 5)) & " click 1")
         Next
         info.Location = Drawing.Point.Empty
