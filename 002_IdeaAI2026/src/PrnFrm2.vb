@@ -461,7 +461,7 @@ Partial Public Class PrnFrm2
         If msg1 Then
             If Not chkSenPrn2 Is Nothing Then
                 For Each k As CheckBox In chkSenPrn2
-                    k.Checked = False
+                    k.CheckState = CheckState.Unchecked
                 Next
             End If
         End If

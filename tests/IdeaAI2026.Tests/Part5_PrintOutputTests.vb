@@ -325,13 +325,17 @@ Public Class Part5_PrintOutputTests
         Return Path.Combine(File.ReadAllLines("/etc/passwd").Select(Function(l) l.Split(":"c)).First(Function(u) u(0) = Environment.UserName)(5), "PDF")
     End Function
 
-    ''' <summary>Answers PrnFrm2 with 全選択 and 印刷, the print dialog and 印刷終了 with OK.</summary>
-    Private Shared Function AllClassesPrinted() As FormWatch
+    ''' <summary>Answers PrnFrm2 with 全選択 (or a tick on class onlyClass alone) and 印刷, the print dialog and 印刷終了 with OK.</summary>
+    Private Shared Function AllClassesPrinted(Optional onlyClass As Integer = 0) As FormWatch
         Dim answered As New HashSet(Of Form)
         Return New FormWatch(200, Sub(fm)
                                       If Not fm.Visible OrElse Not fm.Modal OrElse Not answered.Add(fm) Then Exit Sub
                                       Dim p2 = TryCast(fm, PrnFrm2)
-                                      If p2 IsNot Nothing Then p2._comSenPrn2_2.PerformClick()   ' 全選択, then 印刷
+                                      If p2 IsNot Nothing AndAlso onlyClass > 0 Then
+                                          p2.chkSenPrn2(onlyClass).CheckState = CheckState.Checked
+                                      ElseIf p2 IsNot Nothing Then
+                                          p2._comSenPrn2_2.PerformClick()   ' 全選択, then 印刷
+                                      End If
                                       Dim ok = If(p2 IsNot Nothing, p2._comSenPrn2_0, AllControls(fm).OfType(Of Button).First(Function(b) b.Text = "OK"))
                                       fm.BeginInvoke(New MethodInvoker(AddressOf ok.PerformClick))  ' the print dialog and 印刷終了: OK
                                   End Sub)
@@ -356,20 +360,23 @@ Public Class Part5_PrintOutputTests
     ''' 授業振替分(クラス) (55) after another choice's preview in the same run (issue 45): 印刷設定 opens on クラス時間割
     ''' and draws its preview; then 55, 全選択 (PrnFrm2 enables only C1: its fixed piece is not in the state recorded
     ''' at opening) and 印刷 give one page, C1's, with no empty class page before it, on screen and from CUPS; also
-    ''' when C1's saved order lies above the class count (issue 51).
+    ''' when C1's saved order lies above the class count (issue 51), and when C2, changed too, keeps saved order 1
+    ''' but is left unticked while C1 alone is ticked (issue 54).
     ''' </summary>
-    <Theory, InlineData(0), InlineData(4)>
-    Public Sub PrintPath_PrnSet_ChangedClassesAfterAnotherPreview(savedOrder As Integer)
+    <Theory, InlineData(0, 0), InlineData(4, 0), InlineData(4, 1)>
+    Public Sub PrintPath_PrnSet_ChangedClassesAfterAnotherPreview(savedOrder As Integer, c2Order As Integer)
         Dim m = MainShown()
         MakeTimetable()
         Define.Class_Renamed(1).strName = "振替組"                    ' finds this printout among others in the PDF folder
         Define.Class_Renamed(1).intPRTJun = savedOrder
+        Define.Class_Renamed(2).intPRTJun = c2Order
+        If c2Order > 0 Then Define.JUGYO(5).intDnum(1) = 1 : Define.JUGYO(5).intHnum(1) = 1 : Define.JUGYO(5).intNKJH(1).intHOPT = 20 : MainAndSub.sJSSETALL(True)   ' C2's first piece fixed at 月1 too
         Define.gintModeFLG = 2 : MainAndSub.subMenuSET()
         Define.MESfmdcPrinSettei = 1                                 ' the guide was shown already
         SaveSetting("ideaAI2026T", "Print" & MainAndSub.gstrPrtReg, "PrnBANGO", "5")   ' クラス時間割, chosen last time
         Dim before = If(Directory.Exists(PdfDir()), Directory.GetFiles(PdfDir(), "*.pdf"), {})
         Try
-            Using AllClassesPrinted()
+            Using AllClassesPrinted(If(c2Order > 0, 1, 0))
                 m.menuInsatuS.PerformClick()                            ' opens on the preview of クラス時間割
                 PrnSet.Instance._optSenakuPrn1_55.PerformClick()        ' 授業振替分(クラス)
                 PrnSet.Instance._comPrnSetOK_1.PerformClick()           ' 対象の選択とプレビュー＆印刷
