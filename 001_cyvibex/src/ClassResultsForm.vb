@@ -215,6 +215,9 @@ Friend Class ClassResultsForm
         'クラス別科目別 Class-specific Subjects by
         For cc = 1 To ClassCount
             Call subClsNen(cc)
+            For intY = 1 To LessonColumnMax
+                ClassGrid(intY + 1, cc).Value = ""
+            Next
             '教科の時間数がある場合 If the number of hours Subject
             If ClassLessonMax > 0 Then
                 For intZ = 1 To ClassLessonMax
@@ -222,13 +225,13 @@ Friend Class ClassResultsForm
                         If wkIntRadioB_Hun_or_Jisuu = 0 Then
                             ClassGrid.Columns(1 + ClassLessons(intZ).intLnum).Width = 45 / GSngSysFntHRatio
                             If ClassGrid(1 + ClassLessons(intZ).intLnum, cc).Value = "" Then ClassGrid(1 + ClassLessons(intZ).intLnum, cc).Value = "0"
-                            ' Here each lesson's value replaces the cell rather than adding to it.
-                            ClassGrid(1 + ClassLessons(intZ).intLnum, cc).Value = Strings.Right("      " & Format((ClassLessons(intZ).intTimes / 10), "#,##0.0"), 7)
+                            ' Here each lesson's value is added to what the cell already holds.
+                            ClassGrid(1 + ClassLessons(intZ).intLnum, cc).Value = Strings.Right("      " & Format((ClassLessons(intZ).intTimes / 10) + CDbl(ClassGrid(1 + ClassLessons(intZ).intLnum, cc).Value), "#,##0.0"), 7)
                         Else
                             ClassGrid.Columns(1 + ClassLessons(intZ).intLnum).Width = 45 / GSngSysFntHRatio
                             If ClassGrid(1 + ClassLessons(intZ).intLnum, cc).Value = "" Then ClassGrid(1 + ClassLessons(intZ).intLnum, cc).Value = "0"
                             ' Minutes mode shows intMinutes without the 7-character padding.
-                            ClassGrid(1 + ClassLessons(intZ).intLnum, cc).Value = Format(ClassLessons(intZ).intMinutes, "#,##0.0")
+                            ClassGrid(1 + ClassLessons(intZ).intLnum, cc).Value = Format(ClassLessons(intZ).intMinutes + CDbl(ClassGrid(1 + ClassLessons(intZ).intLnum, cc).Value), "#,##0.0")
                         End If
                     End If
                     If ClassLessons(intZ).intSnum > 0 Then
