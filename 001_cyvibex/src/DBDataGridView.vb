@@ -362,6 +362,7 @@ KAISI:
         If Pasting Then Return
         Pasting = True
         Me.SuspendLayout()
+        Try
         Dim DEAD As String
         Dim DEAD2 As Boolean
         Dim PASTED As String
@@ -381,7 +382,7 @@ KAISI:
                 ' then reselected as a whole.
                 DEAD2 = AreAllCellsSelected(False)
                 If DEAD.Length = 0 Then Pasting = False : Exit Sub
-                If DEAD.Length > 2 AndAlso DEAD(DEAD.Length - 1) = vbLf AndAlso DEAD(DEAD.Length - 2) = vbCr Then DEAD.Remove(DEAD.Length - 2, 2)
+                If DEAD.Length > 2 AndAlso DEAD(DEAD.Length - 1) = vbLf AndAlso DEAD(DEAD.Length - 2) = vbCr Then DEAD = DEAD.Remove(DEAD.Length - 2, 2)
                 TEMPBYTE = DEAD.Replace(vbLf, "").Split(vbCrLf)
                 ' A trailing line break leaves an empty last line, which is dropped, so "a" &
                 ' vbTab & "b" & vbCrLf pastes as one row.
@@ -427,11 +428,11 @@ KAISI:
                         '複数項目選択済み
                         '構成メンバ変化対応
 
-                        If ColumnCount - FirstColumn < BYTER(0).Length Then
-                            ' Clipboard columns past the last grid column are cut off. Only the
-                            ' first row's width is tested.
+                        If Array.Exists(BYTER, Function(strs As String()) ColumnCount - FirstColumn < strs.Length) Then
+                            ' Clipboard columns past the last grid column are cut off. Every
+                            ' row's width is tested, and only rows that are too wide are shortened.
                             BYTER = Array.ConvertAll(BYTER, Function(strs As String())
-                                                                Array.Resize(strs, ColumnCount - FirstColumn)
+                                                                If strs.Length > ColumnCount - FirstColumn Then Array.Resize(strs, ColumnCount - FirstColumn)
                                                                 Return strs
                                                             End Function)
                         End If
@@ -442,10 +443,10 @@ KAISI:
                         ' selection and a 4-by-5 clipboard block paste 2 columns by 3 rows.
                         If (Me(LastColumn, LCELLR) Is Me(FirstColumn, FCELLR)) AndAlso RowCount < FCELLR + BYTER.Length Then
                             RowCount = LCELLR + BYTER.Length + 1
-                        ElseIf SelectedCells.Count >= lastRowIndex AndAlso Me(LastColumn, LCELLR) IsNot SelectedCells(lastRowIndex) Then
-                            If LastColumn <> FirstColumn AndAlso LastColumn - FirstColumn < BYTER(0).Length Then
+                        ElseIf SelectedCells.Count > lastRowIndex AndAlso Me(LastColumn, LCELLR) IsNot SelectedCells(lastRowIndex) Then
+                            If LastColumn <> FirstColumn AndAlso Array.Exists(BYTER, Function(strs As String()) LastColumn - FirstColumn < strs.Length) Then
                                 BYTER = Array.ConvertAll(BYTER, Function(strs As String())
-                                                                    Array.Resize(strs, LastColumn - FirstColumn + 1)
+                                                                    If strs.Length > LastColumn - FirstColumn + 1 Then Array.Resize(strs, LastColumn - FirstColumn + 1)
                                                                     Return strs
                                                                 End Function)
                             End If
@@ -648,9 +649,9 @@ KAISI:
                     Case 3
                         '+-数量のみ連続する空セル無視貼り付け
                         '構成メンバ変化対応
-                        If ColumnCount - FirstColumn < BYTER(0).Length Then
+                        If Array.Exists(BYTER, Function(strs As String()) ColumnCount - FirstColumn < strs.Length) Then
                             BYTER = Array.ConvertAll(BYTER, Function(strs As String())
-                                                                Array.Resize(strs, ColumnCount - FirstColumn)
+                                                                If strs.Length > ColumnCount - FirstColumn Then Array.Resize(strs, ColumnCount - FirstColumn)
                                                                 Return strs
                                                             End Function)
                         End If
@@ -761,10 +762,10 @@ ENDE:
                             '複数項目選択済み
                             If (Me(LastColumn, LCELLR) Is Me(FirstColumn, FCELLR)) AndAlso RowCount < FCELLR + BYTER.Length Then
                                 RowCount = LCELLR + BYTER.Length + 1
-                            ElseIf SelectedCells.Count >= lastRowIndex AndAlso Me(LastColumn, LCELLR) IsNot SelectedCells(lastRowIndex) Then
-                                If LastColumn <> FirstColumn AndAlso LastColumn - FirstColumn < BYTER(0).Length Then
+                            ElseIf SelectedCells.Count > lastRowIndex AndAlso Me(LastColumn, LCELLR) IsNot SelectedCells(lastRowIndex) Then
+                                If LastColumn <> FirstColumn AndAlso Array.Exists(BYTER, Function(strs As String()) LastColumn - FirstColumn < strs.Length) Then
                                     BYTER = Array.ConvertAll(BYTER, Function(strs As String())
-                                                                        Array.Resize(strs, LastColumn - FirstColumn + 1)
+                                                                        If strs.Length > LastColumn - FirstColumn + 1 Then Array.Resize(strs, LastColumn - FirstColumn + 1)
                                                                         Return strs
                                                                     End Function)
                                 End If
@@ -861,12 +862,14 @@ ENDE:
                 RaiseEvent Pasted()
             End If
         End If
-        Me.ResumeLayout()
+        Finally
+            Me.ResumeLayout()
+            Pasting = False
+        End Try
         Me.Update()
         ' Set on every call that reaches the end, even when the clipboard held no text or nothing
         ' was selected.
         filedefine.gintUpdateFlg = 1
-        Pasting = False
     End Sub
     Public Event Pasted()
     Public Event Deleted()
