@@ -524,9 +524,8 @@ Module Define2
                 For intAI As Integer = 1 To CType(定義.gintDay, Integer)
 
                     For itod As Integer = 1 To 定義.gintHour
-                        Dim bTOnoke As Boolean
+                        Dim bTOnoke As Boolean = True
                         For intCRLT As Integer = 1 To Me.intCRLTMAX
-                            bTOnoke = True
 
                             If CRLT(intCRLT).jFlg(intinud - 1) = "○"c Then
                                 ' A class number of 0 means no class is assigned, so no class
@@ -1071,7 +1070,7 @@ Module Define2
 
         Public Function JnumFind(ByVal num() As Short, Optional ByRef i As Integer = 0) As Boolean
             i = Array.FindLastIndex(Of Short)(Me.intJnum, Function(ii As Integer)
-                                                              Array.ForEach(Of Short)(num, Function(iii As Integer)
+                                                              Return Array.Exists(Of Short)(num, Function(iii As Integer)
                                                                                                If ii = iii Then
                                                                                                    Return True
                                                                                                Else
