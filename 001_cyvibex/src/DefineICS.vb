@@ -93,12 +93,10 @@ Module DefineICS
             fr_str_writeToFile &= vbCrLf & "LOCATION:" & str_location
             fr_str_writeToFile &= vbCrLf & "SEQUENCE:" & int_Sequence.ToString()
             If cancelornot Then
-                fr_str_writeToFile &= vbCrLf & "METHOD:CANCEL"
                 fr_str_writeToFile &= vbCrLf & "STATUS:CANCELLED"
             Else
                 fr_str_writeToFile &= vbCrLf & "STATUS:CONFIRMED"
             End If
-            fr_str_writeToFile &= vbCrLf & "STATUS:" & str_Status
             fr_str_writeToFile &= vbCrLf & "SUMMARY:" & str_Summary
             fr_str_writeToFile &= vbCrLf & "TRANSP:" & str_Transp
             fr_str_writeToFile &= vbCrLf & "End:VEVENT"
