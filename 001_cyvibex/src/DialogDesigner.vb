@@ -15,8 +15,8 @@ Module DialogDesigner
                             ByRef PagePer As Integer, ByRef PageMax As Integer, _
                             ByRef WidthMax As Integer, ByRef PageNow As Integer, _
                             Optional ReduceText As Boolean = True)
-        frm.SuspendLayout()
         If frm.Enabled = False Then Exit Sub
+        frm.SuspendLayout()
         Dim maxTwipsX As Integer = fmdiNenkan.ClientRectangle.Width * 15
 
         ' CShort(True) is -1, so any ratio other than 10 adds 50 twips and ratio 13 adds 280 more.
@@ -58,9 +58,9 @@ Module DialogDesigner
         WidthMax = fr_initialWidth * 15
 
         ' Columns are dropped until they fit the main window. If one column is wider than the
-        ' window, PageLow ends at 0.
+        ' window, PageLow stays at 1.
         Do
-            If PageLow * fr_NameWidth > maxTwipsX Then
+            If PageLow > 1 AndAlso PageLow * fr_NameWidth > maxTwipsX Then
                 PageLow -= 1
             Else
                 Exit Do
@@ -153,7 +153,7 @@ Module DialogDesigner
             chkBArray(i).Font = FandS.NFontSize(chkBArray(i).Font, 9.0F * FntRatio / 10)
 
             chkBArray(i).Height = CInt(16 * FntRatio / 10 / GSngSysFntHRatio)
-            chkBArray(i).Width = CInt(chkBArray(0).Width * FntRatio / 10 - CShort(FntRatio <> 10) * 50 - CShort(FntRatio = 13) * 280)
+            chkBArray(i).Width = CInt(chkBArray(0).Width * FntRatio / 10 - (CShort(FntRatio <> 10) * 50 + CShort(FntRatio = 13) * 280) / 15)
 
             ' Names of 6 or more characters lose 2pt of font size, and names of 9 or more lose a
             ' further 1.5pt.
@@ -225,7 +225,7 @@ Module DialogDesigner
             AddHandler chkBArrayT(i).CheckStateChanged, ChkEvChkSChange
             chkBArrayT(i).Font = FandS.NFontSize(chkBArrayT(i).Font, 9.0F * FntRatio / 10)
             chkBArrayT(i).Height = CInt(16 * FntRatio / 10 / GSngSysFntHRatio)
-            chkBArrayT(i).Width = CInt(chkBArrayT(0).Width * FntRatio / 10 - CShort(FntRatio <> 10) * 50 - CShort(FntRatio = 13) * 280)
+            chkBArrayT(i).Width = CInt(chkBArrayT(0).Width * FntRatio / 10 - (CShort(FntRatio <> 10) * 50 + CShort(FntRatio = 13) * 280) / 15)
 
 
             If Len(Trim(Teach(i).strName)) >= 6 Then

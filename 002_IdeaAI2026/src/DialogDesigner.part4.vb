@@ -43,7 +43,7 @@ Partial Module DialogDesigner
         cnt.Font = FandS.NFontSize(cnt.Font, 9.0F * FntRatio / 10)
         cnt.Height = CInt(16 * FntRatio / 10 / GSngSysFntHRatio)
         Dim w0 As Integer = If(cnt0 Is Nothing, 120, cnt0.Width)
-        cnt.Width = CInt(w0 * FntRatio / 10 - CShort(FntRatio <> 10) * 50 - CShort(FntRatio = 13) * 280)
+        cnt.Width = CInt(w0 * FntRatio / 10 - (CShort(FntRatio <> 10) * 50 + CShort(FntRatio = 13) * 280) / 15)
         ' 6 文字以上は 2pt、9 文字以上はさらに 1.5pt 小さくする。
         If Len(sName) >= 6 Then
             cnt.Font = FandS.NFontSize(cnt.Font, cnt.Font.SizeInPoints - 2)

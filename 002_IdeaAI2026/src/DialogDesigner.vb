@@ -23,8 +23,8 @@ Partial Module DialogDesigner
                             ByRef PagePer As Integer, ByRef PageMax As Integer,
                             ByRef WidthMax As Integer, ByRef PageNow As Integer,
                             Optional ReduceText As Boolean = True)
-        frm.SuspendLayout()
         If frm.Enabled = False Then Exit Sub
+        frm.SuspendLayout()
         Dim maxTwipsX As Integer = mdi2020.Instance.ClientRectangle.Width * 15
 
         Dim fr_NameWidth As Integer = CInt((1800 * FntRatio / 10 - CShort(FntRatio <> 10) * 50 - CShort(FntRatio = 13) * 280) / GSngSysFntHRatio)

@@ -303,9 +303,9 @@ Partial Public Class frmLessonOPTSet
             chkSenPrn1(i).Font = FandS.NFontSize(chkSenPrn1(i).Font, (chkSenPrn1(0).Font.SizeInPoints * gintFontRatioL / 10))
             chkSenPrn1(i).Height = CInt(chkSenPrn1(0).Height * gintFontRatioL / 10)
             ' A true comparison is -1 in VB, so both terms add width rather than subtract it. With
-            ' a template width of 86: ratio 7 gives 60.2+50=110, ratio 10 gives 86, and ratio 13
-            ' gives 111.8+50+280=442.
-            chkSenPrn1(i).Width = CInt(chkSenPrn1(0).Width * gintFontRatioL / 10 - (gintFontRatioL <> 10) * 50 - (gintFontRatioL = 13) * 280)
+            ' a template width of 86: ratio 7 gives 60.2+50/15=63.5, ratio 10 gives 86, and ratio 13
+            ' gives 111.8+330/15=133.8 (the 50 and 280 are twips).
+            chkSenPrn1(i).Width = CInt(chkSenPrn1(0).Width * gintFontRatioL / 10 - ((gintFontRatioL <> 10) * 50 + (gintFontRatioL = 13) * 280) / 15)
             ' Names of 6 or more characters get a tooltip and a font 2 pt smaller. Names of 9 or
             ' more lose another 1.5 pt.
             If Len(Trim(Lesson(i).strName)) >= 6 Then

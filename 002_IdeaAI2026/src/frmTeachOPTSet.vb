@@ -358,7 +358,7 @@ Partial Public Class frmTeachOPTSet
             chkSenPrn1(SenCNT).Height = chkSenPrn1(0).Height * gintFontRatioT / 10
             ' Boolean terms are -1 when true, so any ratio other than 10 adds 50 and ratio 13 adds
             ' another 280.
-            chkSenPrn1(SenCNT).Width = chkSenPrn1(0).Width * gintFontRatioT / 10 - (gintFontRatioT <> 10) * 50 - (gintFontRatioT = 13) * 280
+            chkSenPrn1(SenCNT).Width = chkSenPrn1(0).Width * gintFontRatioT / 10 - ((gintFontRatioT <> 10) * 50 + (gintFontRatioT = 13) * 280) / 15
             ' Names of 6 or more characters get a tooltip and a font 2 points smaller; names of 9
             ' or more lose another 1.5.
             If Len(Trim(Teach(SenCNT).strName)) >= 6 Then
