@@ -107,7 +107,7 @@ Partial Public Class FrmKihonDateTime
                     End Select
                     Dim wkKihonTimeLength As Integer = gintHMAX * 2 - 1
                     For wkKihongjZahyou As Integer = 0 To wkKihonTimeLength
-                        If Not wkKihonTime(wkVerticalHorizonZahyou) Is Nothing Then
+                        If wkVerticalHorizonZahyou < wkKihonTime.Length AndAlso Not wkKihonTime(wkVerticalHorizonZahyou) Is Nothing Then
                             ' Even rows hold a period's start time and odd rows its end time. Row
                             ' r is period Int(r / 2) + 1, so row 5 is the end of period 3.
                             If wkKihongjZahyou = 0 OrElse wkKihongjZahyou Mod 2 = 0 Then
@@ -176,7 +176,7 @@ Partial Public Class FrmKihonDateTime
                             wkHorizonVerticalStr_y = ""
                     End Select
                     For wkHorizonX As Integer = 0 To DGV_KihonDT.ColumnCount - 1
-                        If Not wkKihonTime(Int(wkHorizonVerticalZahyou / 2)) Is Nothing Then
+                        If Int(wkHorizonVerticalZahyou / 2) < wkKihonTime.Length AndAlso Not wkKihonTime(Int(wkHorizonVerticalZahyou / 2)) Is Nothing Then
                             If wkHorizonVerticalZahyou = 0 OrElse wkHorizonVerticalZahyou Mod 2 = 0 Then
                                 DGV_KihonDT.Rows(wkHorizonVerticalZahyou).Cells(wkHorizonX).Value = wkKihonTime(Int(wkHorizonVerticalZahyou / 2))(wkHorizonX).DateFrom.ToString("HH:mm")
                             Else
@@ -281,16 +281,17 @@ Partial Public Class FrmKihonDateTime
 
     Private Sub DGV_KihonDT_CellMouseDoubleClick(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DGV_KihonDT.CellMouseDoubleClick
         If e.ColumnIndex < 1 OrElse e.RowIndex < 0 Then Exit Sub
-        If wkKihonTime Is Nothing OrElse wkKihonTime.Length <= e.ColumnIndex OrElse wkKihonTime(e.ColumnIndex) Is Nothing Then Exit Sub
+        Dim wkDay As Integer = If(OptViewVH = 1, CInt(Int(e.RowIndex / 2)), e.ColumnIndex)
+        If wkKihonTime Is Nothing OrElse wkKihonTime.Length <= wkDay OrElse wkKihonTime(wkDay) Is Nothing Then Exit Sub
         ' AndAlso binds tighter than OrElse, so each view's condition is checked as a pair.
-        If Not (wkKihonTime(e.ColumnIndex).Length > Int(e.RowIndex / 2) + 1 AndAlso OptViewVH = 0 OrElse wkKihonTime.Length > Int(e.ColumnIndex / 2) AndAlso OptViewVH = 1) Then Exit Sub
+        If Not (wkKihonTime(wkDay).Length > Int(e.RowIndex / 2) + 1 AndAlso OptViewVH = 0 OrElse wkKihonTime(wkDay).Length > e.ColumnIndex AndAlso OptViewVH = 1) Then Exit Sub
         wkedited = 1
         Dim gcCurrentY As Rectangle = DGV_KihonDT.GetCellDisplayRectangle(e.ColumnIndex, e.RowIndex, False)
         Dim wkSTRtime As String = ""
-        ' An empty or unparsable cell opens the picker at DateTime.MinValue.
+        ' An empty or unparsable cell opens the picker at 0:00 today.
         If DGV_KihonDT(e.ColumnIndex, e.RowIndex).Value IsNot Nothing AndAlso DGV_KihonDT(e.ColumnIndex, e.RowIndex).Value <> "0:00" Then wkSTRtime = DGV_KihonDT(e.ColumnIndex, e.RowIndex).Value
         Dim wkDateTimetime As DateTime
-        If wkSTRtime = "" OrElse DateTime.TryParse(wkSTRtime, wkDateTimetime) = False Then wkDateTimetime = DateTime.MinValue
+        If wkSTRtime = "" OrElse DateTime.TryParse(wkSTRtime, wkDateTimetime) = False Then wkDateTimetime = Date.Today
 
         If e.RowIndex = 0 OrElse e.RowIndex Mod 2 = 0 Then
             '開始時間入力時
