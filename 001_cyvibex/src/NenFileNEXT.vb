@@ -15,7 +15,7 @@ Module NenFileNEXT
 
             gstrDataFileName = fileout.gstrDESTPATH
 
-            Dim sw As New System.IO.StreamWriter(gstrDataFileName, False, System.Text.Encoding.GetEncoding("shift_jis"))
+            Using sw As New System.IO.StreamWriter(gstrDataFileName, False, System.Text.Encoding.GetEncoding("shift_jis"))
             sw.NewLine = vbCrLf ' 読込は CRLF で行を分けるので、Mono でも CRLF で書く
 
             Dim wstrKeiST As String = PeriodStart
@@ -177,12 +177,15 @@ Module NenFileNEXT
             Next
 
 
-            ' Reached only when every section has been written. If an exception occurs, it is
-            ' discarded, gintUpdateFlg keeps its value, and isWriting is still cleared below.
+            ' Reached only when every section has been written. If an exception occurs, it goes on
+            ' to the caller, which tells the user; gintUpdateFlg keeps its value, isWriting is cleared.
             sw.Close()
             gintUpdateFlg = 0
+            End Using
 
         Catch ex As Exception
+            isWriting = False
+            Throw
         End Try
         isWriting = False
     End Sub
@@ -394,7 +397,7 @@ Module NenFileNEXT
         End If
         If PeriodEnd = "" Then
             PeriodEnd = gstrNENGETU(12)
-            strTmp = "31"
+            PeriodEndDay = "31"
         End If
 
         ' Marks the months from the start month through the end month with 1. Example: start at
@@ -516,8 +519,8 @@ Module NenFileNEXT
         ' appear in any order, and any day that is absent keeps its InitializePre state.
         While i1 < hikakunenkan.Length - 1
             '実績データ
-            ActualRecords(CLNUM).JikanFile = ""
             CLNUM = CShort(hikakunenkan(i1))
+            ActualRecords(CLNUM).JikanFile = ""
             i1 = i1 + 1
             idxs = hikakunenkan(i1).Split(New Char() {","c})
 
