@@ -23,7 +23,7 @@ Partial Module basFileN
                 Return
             End If
             ' The file is written in Shift_JIS and any existing file is overwritten.
-            Dim datafile As System.IO.StreamWriter = New System.IO.StreamWriter(gstrPATH, False, System.Text.Encoding.GetEncoding("shift_jis"))
+            Using datafile As System.IO.StreamWriter = New System.IO.StreamWriter(gstrPATH, False, System.Text.Encoding.GetEncoding("shift_jis"))
             datafile.NewLine = vbCrLf ' 読込は CRLF で行を分けるので、Mono でも CRLF で書く
             file1 = PeriodStart
             If PeriodStartDay <> "" Then file1 = file1 & "/" & PeriodStartDay
@@ -88,8 +88,11 @@ Partial Module basFileN
             Next i
 
             datafile.Close()
+            End Using
             gintUpdateFlg = 0
         Catch ex As Exception
+            _putInProgress = False
+            Throw
         End Try
         _putInProgress = False
     End Sub
@@ -115,7 +118,7 @@ Partial Module basFileN
             gstrNDestName = wFileName
             _loadGuard = False
             NboolOpenWriteFile = False
-            gstrNDestName = gstrDESTPATH
+            gstrNDestName = wFileName
             Exit Function
         End If
         frmMsg.Show()
@@ -124,7 +127,16 @@ Partial Module basFileN
         frmMsg.lblMessage.Text = gstrDESTPATH & "を保存中です"
         frmMsg.Refresh()
         SetMousePtr(gintMOUSE_HOURGLASS)
-        subPutNewNFile()
+        Try
+            subPutNewNFile()
+        Catch ex As Exception
+            SetMousePtr(gintMOUSE_DEFAULT)
+            frmMsg.Close()
+            MsgBox("年間実績データを保存できませんでした" & vbCrLf & ex.Message, MsgBoxStyle.Critical, "年間実績ファイル書き込みエラー")
+            _loadGuard = False
+            NboolOpenWriteFile = False
+            Exit Function
+        End Try
         gstrNDestName = gstrDESTPATH '*.idjx対応
         NboolOpenWriteFile = True
         gintUpdateFlg = 0
