@@ -59,7 +59,7 @@ Partial Module basFileN
             For Each PaperSourceBuf As PaperSource In fmdiNenkan.PrintDialog1.Document.PrinterSettings.PaperSources
                 If PaperSourceBuf.RawKind = gintRPaperBin Then
                     PPSource = True
-                    fmdiNenkan.PrintDialog1.Document.DefaultPageSettings.PaperSource.RawKind = gintRPaperBin
+                    fmdiNenkan.PrintDialog1.Document.DefaultPageSettings.PaperSource = PaperSourceBuf
                     Exit For
                 Else
                     PPaperSource = PaperSourceBuf
@@ -85,6 +85,7 @@ Partial Module basFileN
                 ' paper kind, and that kind is what SAVEREG then stores.
                 If PPaperSize Is Nothing AndAlso PS.DefaultPageSettings.PaperSize IsNot Nothing Then
                     gintRPaperSize = PS.DefaultPageSettings.PaperSize.Kind
+                    fmdiNenkan.PrintDialog1.Document.DefaultPageSettings.PaperSize = PS.DefaultPageSettings.PaperSize
 
                 ElseIf PPaperSize Is Nothing AndAlso gintRPaperSize = PaperKind.Custom Then
 
