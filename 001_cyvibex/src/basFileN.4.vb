@@ -295,6 +295,12 @@ openerror:
 		
 		'エラーをクリアする
 		Err.Clear()
+		frmMsg.Timer2.Enabled = False
+		frmMsg.picBox.Visible = False
+		frmMsg.Close()
+		
+		'** マウスポインタをﾃﾞﾌｫﾙﾄにする
+		SetMousePtr(gintMOUSE_DEFAULT)
 		prnCALALLCLSF = False
 		
 	End Function

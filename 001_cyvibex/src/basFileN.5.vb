@@ -162,6 +162,7 @@ Partial Module basFileN
 PrnCALALLCLSHD: 'エラー時のこの処理へ飛ぶ
         MsgBox("指定のﾌｧｲﾙはｵｰﾌﾟﾝできません。出力を中止します。他ｱﾌﾟﾘｹｰｼｮﾝで使用中かもしれません", , "オープンエラー")
         Err.Clear()
+        Call SetMousePtr(gintMOUSE_DEFAULT)
         Exit Sub
     End Sub
     ''' <summary>
