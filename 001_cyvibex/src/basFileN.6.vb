@@ -129,8 +129,9 @@ Partial Module basFileN
 								'-- 単位数
 								CurrentY = CurrentY + GridStepY / 4
 								CurrentX = CurrentX + KOMA / 2.5
-								' Only the size is saved, and the restored font is rebuilt from
-								' family and size.
+								' The current font is kept and put back after the smaller one
+								' is used.
+								Dim PseFontMem As Font = PrinterSetNT.PRNfont
 								PseFontszMem = PrinterSetNT.PRNfont.Size
 								PrinterSetNT.PRNfont = New Font(PrinterSetNT.PRNfont.FontFamily, CSng(PrinterSetNT.PRNfont.Size * 0.6))
 								If GIntPrint_Tan_Hun_or_Percent = 0 Then
@@ -141,7 +142,8 @@ Partial Module basFileN
 									' 50 gives 35, and ntype 3 with 45 gives 13.5.
 									PSTRMaker(CurrentX, CurrentY, PrinterSetNT.PRNfont, Color.Black, PrinterSetNT.PrintGraphics, Format(Nenkan(CalendarGrid(intCol, intRow)).ntype / 10 * ikiti, "#0.##") & "分授業")
 								End If
-								PrinterSetNT.PRNfont = New Font(PrinterSetNT.PRNfont.FontFamily, PseFontszMem)
+								PrinterSetNT.PRNfont.Dispose()
+								PrinterSetNT.PRNfont = PseFontMem
 							End If
 							'---- 構成文、メモ
 							CurrentX = intCol * KOMA + MARGIN_X1
@@ -156,7 +158,7 @@ Partial Module basFileN
 				Loop While intCol <= 6
 				gintDONE = gintDONE + 1
 				' The fit checks for the next month read these values.
-				CurrentX = 7 * KOMA
+				CurrentX = MARGIN_X1 + 7 * KOMA
 				CurrentY = 6 * (GridStepY * 4) + (GridStepY * 3) + MARGIN_Y1 + 20
 			End If
 		Next i
