@@ -21,6 +21,9 @@ Partial Module basFileN
         strN = gstrDESTPATH
         If FileExists(strN) = False Then
             S = MsgBox(ResolveResString(551), vbOKOnly)
+            Call SetMousePtr(gintMOUSE_DEFAULT)
+            frmReport.Visible = True
+            Return
         End If
         If System.IO.Path.GetExtension(strN) = ".idjx" Then
             Call subGetNewIdjxFile()
@@ -120,7 +123,7 @@ Partial Module basFileN
         End If
         If PeriodEnd = "" Then
             PeriodEnd = gstrNENGETU(12)
-            m = "31"
+            PeriodEndDay = "31"
         End If
 
         ' Months from PeriodStart to PeriodEnd get 1, with both ends included. The flag is set
@@ -216,10 +219,10 @@ Partial Module basFileN
         ' Stops one line short of the end, because the trailing CRLF leaves an empty last element
         ' after the split.
         Do While i < varH.Length - 1
-            ActualRecords(ii).JikanFile = ""
             ' The record index must fall within 0 to 366, otherwise the resulting error lands in
             ' L1.
             ii = varH(i)
+            ActualRecords(ii).JikanFile = ""
             i += 1
             varL = varH(i).Split(CType(",", Char))
             ActualRecords(ii).atDate = varL(0)
