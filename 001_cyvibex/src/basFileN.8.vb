@@ -30,6 +30,10 @@ Partial Module basFileN
         NENFILE = gstrDESTPATH
         If FileExists(NENFILE) = 0 Then
             X = MsgBox(ResolveResString(551), MsgBoxStyle.OkOnly)
+            gstrDESTPATH = ""
+            Call SetMousePtr(gintMOUSE_DEFAULT)
+            frmReport.Visible = True
+            Exit Sub
         End If
 
         'テーブルの初期化
@@ -124,7 +128,7 @@ Partial Module basFileN
         ' An empty end falls back to month 12.
         If PeriodEnd = "" Then
             PeriodEnd = gstrNENGETU(12)
-            strBufD = "31"
+            PeriodEndDay = "31"
         End If
 
         ' Months from the start month through the end month, inclusive, get 1. For example, a
