@@ -286,13 +286,7 @@ Partial Module basFileN
                         ReDim Preserve strTname(TeacherCount)
                         strTname(j) = strngg
                     End If
-                    If i > gintSMAX OrElse strSTNUM Is Nothing OrElse strSTNUM.Length <= i Then
-                        gintSMAX = gintSMAX + 1
-                        ReDim Preserve strSTNUM(gintSMAX)
-                        strSTNUM(gintSMAX) = j
-                    Else
-                        strSTNUM(i) = j
-                    End If
+                    If strSTNUM Is Nothing OrElse strSTNUM.Length <= gintSMAX Then ReDim Preserve strSTNUM(gintSMAX)
 
                     strSTNUM(i) = j
                 Next i
@@ -420,7 +414,7 @@ Partial Module basFileN
         If _isWriting Then Exit Sub
         _isWriting = True
 
-
+        Try
         strPath = gstrDESTPATH
         gfilenum = FreeFile()
         ' Output mode starts the file empty, so any earlier contents are replaced.
@@ -491,6 +485,11 @@ Partial Module basFileN
             Next j
         Next i
         FileClose(gfilenum)
+        Catch
+            If gfilenum > 0 Then FileClose(gfilenum)
+            _isWriting = False
+            Throw
+        End Try
 
         ' The update flag is cleared only after the file has been fully written and closed.
         gintUpdateFlg = 0
