@@ -45,7 +45,9 @@ Module fileout
         Static intStarNo As Short = 0
         intStarNo = intStarNo + 1
         If intStarNo > 8 Then intStarNo = 0
-        frmMsg.ImageList1.Draw(Graphics.FromImage(frmMsg.Pict1.Image), 0, 0, intStarNo)
+        Using g As Graphics = Graphics.FromImage(frmMsg.Pict1.Image)
+            frmMsg.ImageList1.Draw(g, 0, 0, intStarNo)
+        End Using
         frmMsg.Refresh()
     End Sub
 
@@ -72,7 +74,9 @@ Module fileout
                 ' Any error while the dialog runs goes to PathERR, and the function returns "".
                 On Error GoTo PathERR
 
-                fmdiSt.cdlgMdiOpen.ShowDialog()
+                If fmdiSt.cdlgMdiOpen.ShowDialog() = DialogResult.Cancel Then
+                    GoTo PathERR
+                End If
                 ' The open and save dialogs are kept in step, so either one next starts at the
                 ' chosen file.
                 fmdiSt.cdlgMdiSave.FileName = fmdiSt.cdlgMdiOpen.FileName
@@ -131,7 +135,7 @@ Module fileout
                 fmdiSt.cdlgMdiSave.OverwritePrompt = True
                 On Error GoTo PathERR
 
-                ' Only this case treats Cancel as failure. Cases 1 and 11 rely on the FileName
+                ' Cases 0 and 19 treat Cancel as failure. Cases 1 and 11 rely on the FileName
                 ' cleared above staying empty.
                 If fmdiSt.cdlgMdiSave.ShowDialog() = DialogResult.Cancel Then
                     GoTo PathERR
@@ -246,7 +250,7 @@ PathERR:
         Next i
 
         'ついかしょり 200905
-        ReDim KOMA(16000)
+        ReDim KOMA(Math.Max(gintKMAX, 16000))
         Input(intWk, strWk0)
 
         '教室データの読み込み
@@ -657,10 +661,11 @@ L1:
 
             PRCHelp.StartInfo = PINFHelp
 
-            PRCHelp.Start()
-            GstrNameOfHelpP = PRCHelp.ProcessName
-            ' Saved so the check above can find the viewer.
-            SaveSetting(gconstCyviBexRegName, "USER", "NameOfHelp", GstrNameOfHelpP)
+            If PRCHelp.Start() Then
+                GstrNameOfHelpP = PRCHelp.ProcessName
+                ' Saved so the check above can find the viewer.
+                SaveSetting(gconstCyviBexRegName, "USER", "NameOfHelp", GstrNameOfHelpP)
+            End If
 
         Catch ex As Exception
             PRCHelp = Nothing
