@@ -265,7 +265,7 @@ Friend Class TeacherPrintForm
 
 
             Me.PageNow = 1
-            Me.PageMax = Int(gintTMAX / Me.PagePer) + 1
+            Me.PageMax = Int((gintTMAX - 1) / Me.PagePer) + 1
             If Me.PageMax > 1 Then
                 _comSenPrn1_4.Visible = True
                 _comSenPrn1_4.Enabled = True

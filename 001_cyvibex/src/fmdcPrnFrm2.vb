@@ -118,7 +118,7 @@ Friend Class fmdcPrnFrm2
 		PagePer = PageLow * 20
 		' This replaces both PageMax values set above. For example, a width of 411 gives WidthMax
 		' 6165, PageLow 3 and PagePer 60, so 45 classrooms make PageMax 1.
-		PageMax = Int(ClassCount / PagePer) + 1
+		PageMax = Int((ClassCount - 1) / PagePer) + 1
 		PageNow = 1
 		If PageMax > 1 Then
 			_comSenPrn1_4.Visible = True
@@ -224,7 +224,7 @@ Friend Class fmdcPrnFrm2
         WidthMax = 15 * Me.Width
         PageLow = Int((WidthMax - 1668) * GSngSysFntHRatio / 1500) + 1
         PagePer = PageLow * 20
-        PageMax = Int(ClassCount / PagePer) + 1
+        PageMax = Int((ClassCount - 1) / PagePer) + 1
         PageNow = 1
         If PageMax > 1 Then
             _comSenPrn1_4.Visible = True
