@@ -433,6 +433,8 @@ ERR_Renamed:
 
 	Private Sub RadioB_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioB_Hunsuu.CheckedChanged, RadioB_Jisuu.CheckedChanged
 		If sender.Checked = True AndAlso sfin = True Then
+			' The divisor shown so far belongs to the mode being left, so it is stored under that mode's key first.
+			SaveSetting(gconstCyviBexRegName, "Print", "DivideBy" & GIntPrint_Hun_or_Jisuu.ToString(), GIntPrint_DivideBy.ToString())
 			Select Case sender.Name
 
 				Case "RadioB_Hunsuu"
