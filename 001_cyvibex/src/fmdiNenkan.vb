@@ -311,6 +311,7 @@ Friend Class fmdiNenkan
             If FileExists(gstrDESTPATH) = 0 Then
                 gstrNDestName = ""
                 frmMsg.Close()
+                Call SetMousePtr(gintMOUSE_DEFAULT)
                 MsgBox("ファイルが見つかりませんでした。ファイルが存在するかどうか確認してください。", MsgBoxStyle.OkOnly, "確認")
                 bp = False
                 Exit Sub
@@ -621,7 +622,7 @@ Friend Class fmdiNenkan
                 Call RegSort(0)
                 frmReport.Show()
             Case 2 ''上書き保存
-                Call NboolOpenWriteFile(gstrNDestName)
+                If Not NboolOpenWriteFile(gstrNDestName) Then Exit Sub
                 Call subPutRecentFiles(gstrNDestName)
                 Call RegSort(0)
                 Me.Text = "イデアのAI時間割 年間実績 ：" & VB.StrConv(CStr(gintNENDO), VbStrConv.Wide, 1041) & "年度の実績　" & gstrNDestName
@@ -629,7 +630,7 @@ Friend Class fmdiNenkan
             Case 3 ''名前を付けて保存
                 ' Passes an empty name instead of gstrNDestName, which is the only difference from
                 ' case 2.
-                Call NboolOpenWriteFile(FName)
+                If Not NboolOpenWriteFile(FName) Then Exit Sub
                 Call subPutRecentFiles(gstrNDestName)
                 Call RegSort(0)
                 Me.Text = "イデアのAI時間割 年間実績 ：" & VB.StrConv(CStr(gintNENDO), VbStrConv.Wide, 1041) & "年度の実績　" & gstrNDestName
