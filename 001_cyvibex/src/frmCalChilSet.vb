@@ -136,6 +136,7 @@ Friend Class frmCalChilSet
             Case Else
 
         End Select
+        UpdateFlg = 0
     End Sub
 
     Private Sub frmCalChilSet_FormClosing(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
@@ -196,9 +197,9 @@ Friend Class frmCalChilSet
             End If
 
             gstrInST = gstrNENGETU(intGetu_S + 1)
-            gstrInSTD = FandS.CMBGetItemString(_hinichi_0, intnNi_S)
+            gstrInSTD = FandS.CMBGetItemString(If(intGetu_S = _cmbNenGetu_0.SelectedIndex, _hinichi_0, _hinichi_1), intnNi_S)
             gstrInED = gstrNENGETU(intGetu_E + 1)
-            gstrInEDD = FandS.CMBGetItemString(_hinichi_1, intnNi_E)
+            gstrInEDD = FandS.CMBGetItemString(If(intGetu_E = _cmbNenGetu_1.SelectedIndex, _hinichi_1, _hinichi_0), intnNi_E)
 
             Dim intFLG_ACTIVE As Short
 
@@ -376,6 +377,7 @@ Friend Class frmCalChilSet
         Dim gr As System.Drawing.Graphics
 
         gr = System.Drawing.Graphics.FromImage(picDaySet.Image)
+        gr.Dispose()
 
         ' Each period column is 40 units wide before scaling, e.g. with ratio 1, X = 85 gives
         ' period 3. The top 16 pixels hold the period labels and ignore clicks.
@@ -413,7 +415,9 @@ Friend Class frmCalChilSet
 		Dim gr As System.Drawing.Graphics
 
         ' A new bitmap is made on each redraw, sized to the current picture box.
+        Dim oldImage As System.Drawing.Image = picDaySet.Image
         picDaySet.Image = New System.Drawing.Bitmap(picDaySet.Width, picDaySet.Height)
+        If oldImage IsNot Nothing Then oldImage.Dispose()
 
 
         gr = System.Drawing.Graphics.FromImage(picDaySet.Image)
@@ -431,8 +435,11 @@ Friend Class frmCalChilSet
             ' by GSngSysFntHRatio. The colours match the legend boxes.
             gr.FillRectangle(brushIJigen, CSng(((i - 1) * 40) + 2) / GSngSysFntHRatio, 16 / GSngSysFntHRatio, 36 / GSngSysFntHRatio, 34 / GSngSysFntHRatio)
 
-            Call PSTRMaker(CSng((i * 40) - 38) / GSngSysFntHRatio, 2 / GSngSysFntHRatio, Format(i, "#") & "時限", picDaySet.Font, System.Drawing.Color.Black, System.Drawing.Graphics.FromImage(picDaySet.Image))
+            Using grStr As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(picDaySet.Image)
+                Call PSTRMaker(CSng((i * 40) - 38) / GSngSysFntHRatio, 2 / GSngSysFntHRatio, Format(i, "#") & "時限", picDaySet.Font, System.Drawing.Color.Black, grStr)
+            End Using
         Next i
+        gr.Dispose()
 
         picDaySet.Refresh()
         GC.Collect()
