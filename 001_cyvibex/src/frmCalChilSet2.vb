@@ -128,6 +128,8 @@ Partial Friend Class frmCalChilSet2
         Dim c As Short
 
         Combo1.Visible = False
+        r = c1R
+        c = c1C
 
         'ホーカス復帰
         Grid1.Item(c, r).Selected = True
@@ -175,6 +177,8 @@ Partial Friend Class frmCalChilSet2
         Dim c As Short
 
         Combo2.Visible = False
+        r = c2R
+        c = c2C
 
         'ホーカス復帰
         Grid1.Item(c, r).Selected = True
@@ -308,7 +312,7 @@ Partial Friend Class frmCalChilSet2
                         bc = CShort(GridForUse.SelectedCells(0).ColumnIndex)
                         bd = CShort(GridForUse.SelectedCells(GridForUse.SelectedCells.Count - 1).ColumnIndex)
                     End If
-                    If GridForUse.SelectedCells(0).RowIndex > GridForUse.SelectedCells(GridForUse.SelectedCells.Count - 1).ColumnIndex Then
+                    If GridForUse.SelectedCells(0).RowIndex > GridForUse.SelectedCells(GridForUse.SelectedCells.Count - 1).RowIndex Then
                         r1 = CShort(GridForUse.SelectedCells(GridForUse.SelectedCells.Count - 1).RowIndex)
                         r2 = CShort(GridForUse.SelectedCells(0).RowIndex)
                     Else
@@ -548,7 +552,7 @@ Partial Friend Class frmCalChilSet2
                         bc = CShort(GridForUse.SelectedCells(0).ColumnIndex)
                         bd = CShort(GridForUse.SelectedCells(GridForUse.SelectedCells.Count - 1).ColumnIndex)
                     End If
-                    If GridForUse.SelectedCells(0).RowIndex > GridForUse.SelectedCells(GridForUse.SelectedCells.Count - 1).ColumnIndex Then
+                    If GridForUse.SelectedCells(0).RowIndex > GridForUse.SelectedCells(GridForUse.SelectedCells.Count - 1).RowIndex Then
                         r1 = CShort(GridForUse.SelectedCells(GridForUse.SelectedCells.Count - 1).RowIndex)
                         r2 = CShort(GridForUse.SelectedCells(0).RowIndex)
                     Else
@@ -627,6 +631,8 @@ Partial Friend Class frmCalChilSet2
                 Next
 
         End Select
+        If SFin Then UpdateFlg = 1
+        AllDELflg = 0
     End Sub
 
     Private Sub ComOkCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles _ComOkCancel_0.Click, _ComOkCancel_1.Click, _ComOkCancel_2.Click
@@ -700,7 +706,7 @@ Partial Friend Class frmCalChilSet2
         combSET()
 
         ReDisp()
-        ' These date fields are assigned only here. Import and delete stamp every time they write
+        ' These date fields are assigned here and again when the day changes. Import and delete stamp every time they write
         ' with this date.
         currentDay = workNenKan(workNenIndex).intNiti
         currentMonthIndex = workNenKan(workNenIndex).intNenGetu
@@ -1122,6 +1128,12 @@ Partial Friend Class frmCalChilSet2
         AllDELflg = 1
         endType = 0
 
+        currentDay = workNenKan(workNenIndex).intNiti
+        currentMonthIndex = workNenKan(workNenIndex).intNenGetu
+        currentMonthNum = gintGETU(currentMonthIndex)
+        currentYear = gintNEN(currentMonthIndex)
+        currentYOBI = workNenKan(workNenIndex).intYOBI + 1
+
         ReDisp()
 
         Me.ResumeLayout(True)
@@ -1146,7 +1158,7 @@ Partial Friend Class frmCalChilSet2
             Combo0.Items.Insert(c, basFileN.strLname(c))
         Next
         'ADD 20101107 "既定の行事"(Grid＝行事帯を特定)を分類リストに登録
-        Dim X1 = (workNenKan(workNenIndex).intJigen(0) = 2)
+        Dim X1 = (workNenKan(workNenIndex).intJigen(0) = 2 AndAlso Array.FindIndex(basFileN.strLname, Function(StrL) StrL = Trim(CStr(workNenKan(workNenIndex).strGyoji))) < 0)
         X1 = X1 Or (workNenKan(workNenIndex).intJigen(0) = 3 AndAlso Array.FindIndex(basFileN.strLname, Function(StrL) StrL = Trim(CStr(workNenKan(workNenIndex).strGyoji))) < 0)
         If X1 Then
             Combo0.Items.Insert(c, Trim(CStr(workNenKan(workNenIndex).strGyoji)))
@@ -1250,7 +1262,9 @@ Partial Friend Class frmCalChilSet2
         ' One coloured mark and one number are drawn per period at a 21 px pitch. The mark starts
         ' at (c - 1) * 21 + 3 and is 15 wide, with the number at c * 21 - 15, so period 1 spans 3
         ' to 18 with its number at 6; all values are divided by GSngSysFntHRatio.
+        Dim oldImg As Image = picDaySet.Image
         picDaySet.Image = New Bitmap(picDaySet.Width, picDaySet.Height)
+        If oldImg IsNot Nothing Then oldImg.Dispose()
 
         g = Graphics.FromImage(picDaySet.Image)
         g.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
@@ -1267,6 +1281,7 @@ Partial Friend Class frmCalChilSet2
             PSTRMaker((c * 21 - 15) / GSngSysFntHRatio, 1 / GSngSysFntHRatio, c.ToString(), picDaySet.Font, picDaySet.ForeColor, g)
         Next
 
+        g.Dispose()
         picDaySet.Refresh()
         Call System.GC.Collect()
 
@@ -1535,7 +1550,7 @@ Partial Friend Class frmCalChilSet2
                 r = CShort(e.RowIndex)
                 c = CShort(e.ColumnIndex)
 
-                If r = 0 And c = 0 And Not Grid1.AreAllCellsSelected(False) Then
+                If r = 0 And c = 0 And Not DGV_Times.AreAllCellsSelected(False) Then
                     DGV_Times.SelectAll()
                     For co = 0 To Grid1.ColumnCount - 1
                         DGV_Times.Item(co, 0).Selected = False
@@ -1572,7 +1587,7 @@ Partial Friend Class frmCalChilSet2
                 Dim wcr As Rectangle = DGV_Times.GetCellDisplayRectangle(e.ColumnIndex, e.RowIndex, False)
                 Dim stdtimeWK As String = ""
                 If DGV_Times.Item(e.ColumnIndex, e.RowIndex).Value IsNot Nothing _
-                    AndAlso DGV_Times.Item(e.ColumnIndex, e.RowIndex).Value <> "0:00" Then
+                    AndAlso DGV_Times.Item(e.ColumnIndex, e.RowIndex).Value <> "00:00" Then
                     stdtimeWK = CStr(DGV_Times.Item(e.ColumnIndex, e.RowIndex).Value)
                 End If
                 Dim dtWk As DateTime
@@ -1598,7 +1613,7 @@ Partial Friend Class frmCalChilSet2
                             ' An empty cell or a cleared stored time starts from the base time for
                             ' the weekday and period. If the lookup fails, dtWk stays as it is.
                             If dtWk = Date.MinValue OrElse basFileN.WorkNnTBL(workNenIndex).CL(CInt(Int((r + 1) / 2))).DateJigenFromTo(c).DateFrom = Date.MinValue Then
-                                dtWk = (basFileN.GDateTimeKihon(workNenKan(workNenIndex).intYOBI)(e.ColumnIndex).DateFrom)
+                                dtWk = (basFileN.GDateTimeKihon(workNenKan(workNenIndex).intYOBI + 1)(e.ColumnIndex).DateFrom)
                             End If
                         Catch ex As Exception
                             'pass
@@ -1620,7 +1635,7 @@ Partial Friend Class frmCalChilSet2
                         DateTimePickerTo.Visible = True
                         Try
                             If dtWk = Date.MinValue OrElse basFileN.WorkNnTBL(workNenIndex).CL(CInt(Int((r + 1) / 2))).DateJigenFromTo(c).DateTo = Date.MinValue Then
-                                dtWk = basFileN.GDateTimeKihon(workNenKan(workNenIndex).intYOBI)(e.ColumnIndex).DateTo
+                                dtWk = basFileN.GDateTimeKihon(workNenKan(workNenIndex).intYOBI + 1)(e.ColumnIndex).DateTo
                             End If
                         Catch ex As Exception
                             'pass
@@ -1678,6 +1693,8 @@ Partial Friend Class frmCalChilSet2
             Catch ex As Exception
                 'pass
             End Try
+            If SFin Then UpdateFlg = 1
+            AllDELflg = 0
             ReDisp()
         End If
         DGV_Times.Focus()
@@ -1693,6 +1710,8 @@ Partial Friend Class frmCalChilSet2
             Catch ex As Exception
                 'pass
             End Try
+            If SFin Then UpdateFlg = 1
+            AllDELflg = 0
             ReDisp()
         End If
         DGV_Times.Focus()
