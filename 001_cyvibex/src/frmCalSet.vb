@@ -187,7 +187,9 @@ Friend Class frmCalSet
 		yval = picCalender.Height / 28
 
 		'描画の初期化
+		Dim oldImage As System.Drawing.Image = picCalender.Image
 		picCalender.Image = Nothing
+		If oldImage IsNot Nothing Then oldImage.Dispose()
 		'UPGRADE_WARNING: PictureBox プロパティの picCalender.Picture には新しい動作があります。 詳細については、'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6BA9B8D2-2A32-4B9E-B78B-900A57FE16F3"'をクリックしてください。
 		picCalender.Image = New System.Drawing.Bitmap(picCalender.Width, picCalender.Height)
 
@@ -300,6 +302,7 @@ Friend Class frmCalSet
 
 			Next ii
 		Next jj
+		gPicCalender.Dispose()
 		'全体表示
 		picCalender.Refresh()
 
@@ -381,6 +384,7 @@ Friend Class frmCalSet
 
 		'ポインタの位置に一致する日付を検索
 		jjj = Int((X_Renamed + picCalender.Width * 0.01) / (picCalender.Width / 7))
+		If jjj > 6 Then jjj = 6
 		' Rows start after about 0.78 of a cell, under the weekday header. With a height of 304, y
 		' = 50 gives (50 - 33.87) / 43.43 = 0.37, so row 0. Clicks in the header give -1.
 		jjjj = Int((Y_Renamed - picCalender.Height / 7 * 0.78) / (picCalender.Height / 7))
@@ -438,7 +442,11 @@ Friend Class frmCalSet
 				' Walks back to find the last counter that is not zero. It stays 0 if no earlier
 				' day has one.
 				For iii = workNenIndex To 1 Step -1
-					jjjj = ActualRecords(iii)._periodNumbers(0)
+					If WorkNnTBL(iii).JikanFile <> "" OrElse WorkNnTBL(iii).updated Then
+						jjjj = WorkNnTBL(iii)._periodNumbers(0)
+					Else
+						jjjj = ActualRecords(iii)._periodNumbers(0)
+					End If
 					If jjjj > 0 Then Exit For
 				Next iii
 				For iii = 1 To gintHMAX
