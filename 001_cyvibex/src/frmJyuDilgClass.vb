@@ -91,7 +91,7 @@ Friend Class frmJyuDilgClass
             Next Bytindex
         End If
         cmbJyuDilg1.Enabled = True
-        cmbJyuDilg1.SelectedIndex = 0
+        If ClassCount > 0 Then cmbJyuDilg1.SelectedIndex = 0
 
         grdJyuCls1.ColumnCount = 6
         grdJyuCls1.RowTemplate.Height = 15 / GSngSysFntHRatio
@@ -156,6 +156,7 @@ Friend Class frmJyuDilgClass
                 ' Row 0, the header, is kept.
                 grdJyuCls1.Item(1, Bytindex).Value = "" : grdJyuCls1.Item(2, Bytindex).Value = ""
                 grdJyuCls1.Item(3, Bytindex).Value = "" : grdJyuCls1.Item(4, Bytindex).Value = ""
+                grdJyuCls1.Item(5, Bytindex).Value = ""
             Next Bytindex
         End If
     End Sub
