@@ -145,7 +145,13 @@ Friend Class frmJyuDilgTea
         cmbJyuDilg1.Enabled = True
         ' This raises SelectedIndexChanged, which builds the grid through grdJyuTeaDISP (six
         ' columns). The column loops below depend on that having run first.
-        cmbJyuDilg1.SelectedIndex = 0
+        If cmbJyuDilg1.Items.Count > 0 Then
+            cmbJyuDilg1.SelectedIndex = 0
+        Else
+            gintTeajyuKMAX = 0 : ReDim TeacherLessons(1)
+            Call grdJyuTeaCLR()
+            Call grdJyuTeaDISP()
+        End If
 
         For i = 1 To 5
             grdJyuTea1.Columns(i).Width = (86 / GSngSysFntHRatio)
