@@ -124,6 +124,7 @@ Friend Class frmJyuDilgTeaA
                 j = grdJyuTea1.RowCount - 1
                 For i = 1 To j
                     grdJyuTea1.Item(wkintCNT, i).Value = ""
+                    grdJyuTea1.Item(wkintCNT, i).Style.BackColor = Color.Empty
                 Next
             Next
 
@@ -223,6 +224,7 @@ Friend Class frmJyuDilgTeaA
                 End If
             Next
         Catch ex As Exception
+            MsgBox(ex.Message)
 
 		End Try
 	End Sub
