@@ -204,10 +204,10 @@ Friend Class frmKikan2
         End If
         '----------------------------------------------------------------------
         basFileN.gstrInST = basFileN.gstrNENGETU(fromNen + 1)
-        basFileN.gstrInSTD = CMBGetItemString(_hinichi_0, CShort(fromHiD))
+        basFileN.gstrInSTD = VB.Right(" " & Trim(Str(fromHiD + 1)), 2)
 
         basFileN.gstrInED = basFileN.gstrNENGETU(toNen + 1)
-        basFileN.gstrInEDD = CMBGetItemString(_hinichi_1, CShort(toHiD))
+        basFileN.gstrInEDD = VB.Right(" " & Trim(Str(toHiD + 1)), 2)
 
         k = 0
         op = 1
@@ -248,10 +248,11 @@ Friend Class frmKikan2
             Dim f As New FrmSelectCT
             f.TargetType = 1
             f.ShowDialog(fmdiNenkan)
+            f.Dispose()
             Dim max As Integer = gintCMAX
             For icnt As Integer = 1 To max
                 If icnt < GtprnSelectClass.Length Then
-                    If GtprnSelectClass(CNUM).FLG = 1 Then
+                    If GtprnSelectClass(icnt).FLG = 1 Then
                         Continue For
                     End If
                 End If
