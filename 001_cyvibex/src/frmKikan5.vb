@@ -163,9 +163,9 @@ Partial Friend Class frmKikan5
 		End If
 		'対象期間の設定
 		gstrInST = gstrNENGETU(kaishi + 1)
-		gstrInSTD = CMBGetItemString((Me._hinichi_0), i1)
+		gstrInSTD = Strings.Right(" " & Trim(Conversion.Str(i1 + 1)), 2)
 		gstrInED = gstrNENGETU(syuryo + 1)
-		gstrInEDD = CMBGetItemString((Me._hinichi_1), i2)
+		gstrInEDD = Strings.Right(" " & Trim(Conversion.Str(i2 + 1)), 2)
 		
 		itmp1 = 0
 		For itmp2 = 1 To 12
@@ -208,8 +208,9 @@ Partial Friend Class frmKikan5
 			Dim WfrmSelectCT As New FrmSelectCT
 			WfrmSelectCT.TargetType = 1 '授業実績全クラス対象確認
 			WfrmSelectCT.ShowDialog(fmdiNenkan)
+			WfrmSelectCT.Dispose()
 			For cNo As Integer = 1 To gintCMAX
-				If cNo < GtprnSelectClass.Length AndAlso GtprnSelectClass(targetCNo).FLG = 1 Then
+				If cNo < GtprnSelectClass.Length AndAlso GtprnSelectClass(cNo).FLG = 1 Then
 				Else
 					nokoriCFLG = False
 					Exit For
