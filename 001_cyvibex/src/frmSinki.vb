@@ -69,7 +69,7 @@ Friend Class frmSinki
 
         frmReport.Visible = False
         txtJikanFile.Text = gstrJikanFile
-        If gintNENDO > 1901 And gintNENDO < 2100 Then
+        If gintNENDO >= 1901 And gintNENDO < 2100 Then
             txtNendo.Text = Str(gintNENDO)
         Else
             txtNendo.Text = Format(Today, "yyyy")
