@@ -220,7 +220,7 @@ Partial Module AI2020
                             ' CountedChoices set. A repeat skips the tallies but still adds to
                             ' TotalLength and SentakuCount below. CountedChoices must be set
                             ' before the first Ktype 1 call.
-                            If Not (Stage.Value <= 2 AndAlso Stage.Value <> 0 OrElse CountedChoices.ContainsKey(NKR.intNum)) OrElse Not CountedChoices(NKR.intNum).Contains(NKR.intJnum) Then
+                            If Not (Stage.Value <= 2 AndAlso Stage.Value <> 0 OrElse CountedChoices.ContainsKey(NKR.intNum)) OrElse Not (CountedChoices.ContainsKey(NKR.intNum) AndAlso CountedChoices(NKR.intNum).Contains(NKR.intJnum)) Then
                                 If Not CountedChoices.ContainsKey(NKR.intNum) Then
                                     CountedChoices.Add(NKR.intNum, New HashSet(Of Integer))
                                 End If
