@@ -66,7 +66,7 @@ Partial Module AI2020
                 ' always be open.
                 If gintKihon.iNM(iDD, kCH) <> 0 AndAlso gintKihon.iNM(iDD, kCH) <> 17 AndAlso gintKihon.iNM(iDD, kCH) <> 57 AndAlso
                      Class_Renamed(iCC).iOPT.iNM(iDD, kCH) <> 0 Then
-                    If Lesson(iLL).iOPT.iNM(iDD, i) > 89 Then
+                    If Lesson(iLL).iOPT.iNM(iDD, kCH) > 89 Then
                         tblINM(i).RType = -1 : tblINM(i).BolAR(11) = True
                     ElseIf Teach(iTT).iOPT.iNM(iDD, kCH) > 89 Then
                         ' Exit For ends only the period scan for this start; the option checks
@@ -184,7 +184,7 @@ Partial Module AI2020
                                     "" AndAlso Class_Renamed(iCC).strZoku1 <>
                                     Class_Renamed(JUGYO(tblINDH2020TeacherFrom(i - 1).IntNKJH_AR(1).intNum).CRLT(0).intC).strZoku1 _
                                     Then tblINM(i).RType = -1 : tblINM(i).BolAR(43) = True : Continue For
-                                If OPTSameSchool AndAlso
+                                If OPTSameSchool AndAlso Class_Renamed(iCC).intSchool <> 0 AndAlso
                                     Class_Renamed(iCC).intSchool <> Class_Renamed(JUGYO(tblINDH2020TeacherFrom(i - 1).IntNKJH_AR(1).intNum).CRLT(0).intC).intSchool _
                                     Then tblINM(i).RType = -1 : tblINM(i).BolAR(45) = True : Continue For
                             Case 30, 31, 32, 33, 40, 41, 42, 43
@@ -192,15 +192,16 @@ Partial Module AI2020
                                 s = tblINDH2020TeacherFrom(i - 1).IntNKJH_AR(1).intNum
                                 X = tblINDH2020TeacherFrom(i - 1).IntNKJH_AR(1).intJnum
                                 ' A group booking counts only when it is not CannotIn, has slot X,
-                                ' and includes this teacher. Each rule then blocks when iCC is
-                                ' among the group's classes.
+                                ' and includes this teacher. Each rule then blocks as for a single
+                                ' booking: iCC among the group's classes (38), or a group class of a
+                                ' different non-empty grade (43) or a different school (45).
                                 If Sentaku(s).CannotIn = False AndAlso Sentaku(s).JTTdict.ContainsKey(X) AndAlso
                                     Array.Exists(Sentaku(s).JTTdict(X), Function(ii) ii = iTT) Then
                                     If OPTTCLSRENflg AndAlso Array.Exists(Sentaku(s).JCCdict(X), Function(ii) ii = iCC) Then _
                                        tblINM(i).RType = -1 : tblINM(i).BolAR(38) = True : Continue For
-                                    If OPTSameGaknnen AndAlso Array.Exists(Sentaku(s).JCCdict(X), Function(ii) ii = iCC) Then _
+                                    If OPTSameGaknnen AndAlso Class_Renamed(iCC).strZoku1 <> "" AndAlso Array.Exists(Sentaku(s).JCCdict(X), Function(ii) Class_Renamed(ii).strZoku1 <> "" AndAlso Class_Renamed(ii).strZoku1 <> Class_Renamed(iCC).strZoku1) Then _
                                        tblINM(i).RType = -1 : tblINM(i).BolAR(43) = True : Continue For
-                                    If OPTSameSchool AndAlso Array.Exists(Sentaku(s).JCCdict(X), Function(ii) ii = iCC) Then _
+                                    If OPTSameSchool AndAlso Class_Renamed(iCC).intSchool <> 0 AndAlso Array.Exists(Sentaku(s).JCCdict(X), Function(ii) Class_Renamed(ii).intSchool <> Class_Renamed(iCC).intSchool) Then _
                                        tblINM(i).RType = -1 : tblINM(i).BolAR(45) = True : Continue For
                                 End If
                         End Select
@@ -219,7 +220,7 @@ Partial Module AI2020
                                    Class_Renamed(iCC).strZoku1 <>
                                    Class_Renamed(JUGYO(tblINDH2020TeacherFrom(Addiwatasi).IntNKJH_AR(1).intNum).CRLT(0).intC).strZoku1 Then _
                                    tblINM(i).RType = -1 : tblINM(i).BolAR(43) = True : Continue For
-                                If OPTSameSchool AndAlso Class_Renamed(iCC).intSchool <>
+                                If OPTSameSchool AndAlso Class_Renamed(iCC).intSchool <> 0 AndAlso Class_Renamed(iCC).intSchool <>
                                    Class_Renamed(JUGYO(tblINDH2020TeacherFrom(Addiwatasi).IntNKJH_AR(1).intNum).CRLT(0).intC).intSchool Then _
                                    tblINM(i).RType = -1 : tblINM(i).BolAR(45) = True : Continue For
 
@@ -230,9 +231,9 @@ Partial Module AI2020
                                     Array.Exists(Sentaku(s).JTTdict(X), Function(ii) ii = iTT) Then
                                     If OPTTCLSRENflg AndAlso Array.Exists(Sentaku(s).JCCdict(X), Function(ii) ii = iCC) Then _
                                        tblINM(i).RType = -1 : tblINM(i).BolAR(38) = True : Continue For
-                                    If OPTSameGaknnen AndAlso Array.Exists(Sentaku(s).JCCdict(X), Function(ii) ii = iCC) Then _
+                                    If OPTSameGaknnen AndAlso Class_Renamed(iCC).strZoku1 <> "" AndAlso Array.Exists(Sentaku(s).JCCdict(X), Function(ii) Class_Renamed(ii).strZoku1 <> "" AndAlso Class_Renamed(ii).strZoku1 <> Class_Renamed(iCC).strZoku1) Then _
                                        tblINM(i).RType = -1 : tblINM(i).BolAR(43) = True : Continue For
-                                    If OPTSameSchool AndAlso Array.Exists(Sentaku(s).JCCdict(X), Function(ii) ii = iCC) Then _
+                                    If OPTSameSchool AndAlso Class_Renamed(iCC).intSchool <> 0 AndAlso Array.Exists(Sentaku(s).JCCdict(X), Function(ii) Class_Renamed(ii).intSchool <> Class_Renamed(iCC).intSchool) Then _
                                        tblINM(i).RType = -1 : tblINM(i).BolAR(45) = True : Continue For
                                 End If
                         End Select
