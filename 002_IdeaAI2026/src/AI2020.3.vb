@@ -145,11 +145,11 @@ Partial Module AI2020
 
                     End If
                     ' A covered period is usable only if its base grid value is not 0, 17 or 57
-                    ' and the class option is non-zero. Even then, a lesson option at the start or
+                    ' and the class option is non-zero. Even then, a lesson option or
                     ' a teacher option at the period above 89 blocks it.
                     If (gintKihon.iNM(iDD, lngJ1) <> 0 AndAlso gintKihon.iNM(iDD, lngJ1) <> 17 AndAlso gintKihon.iNM(iDD, lngJ1) <> 57) _
                             AndAlso GKK.iOPT.iNM(iDD, lngJ1) <> 0 Then
-                        If Lesson(LL).iOPT.iNM(iDD, i) > 89 OrElse INTeacher.iOPT.iNM(iDD, lngJ1) > 89 Then
+                        If Lesson(LL).iOPT.iNM(iDD, lngJ1) > 89 OrElse INTeacher.iOPT.iNM(iDD, lngJ1) > 89 Then
                             INMList(i).RType = -1 '2012.12.12
                             GoTo NEXT_i
                         End If
@@ -290,7 +290,7 @@ Partial Module AI2020
                                             End If
                                         End If
                                         If blnTKGAKUNEN2 AndAlso
-                                              GKK.intSchool <> Class_Renamed(JUGYO(INTeach(i - 1).IntNKJH_AR(1).intNum).CRLT(0).intC).intSchool Then '前コマと異なる学校
+                                              GKK.intSchool <> 0 AndAlso GKK.intSchool <> Class_Renamed(JUGYO(INTeach(i - 1).IntNKJH_AR(1).intNum).CRLT(0).intC).intSchool Then '前コマと異なる学校
                                             INMList(i).RType = -1 '2012.12.13
                                             GoTo NEXT_i '2012.12.13
 
@@ -318,7 +318,7 @@ Partial Module AI2020
                                                 GoTo NEXT_i '2012.12.13
                                             End If
                                             If blnTKGAKUNEN2 AndAlso Array.Exists(Sentaku(lngA).JCCdict(lngB),
-                                                    Function(cls) Class_Renamed(cls).intSchool <> GKK.intSchool) Then
+                                                    Function(cls) GKK.intSchool <> 0 AndAlso Class_Renamed(cls).intSchool <> GKK.intSchool) Then
                                                 INMList(i).RType = -1 '2012.12.13
                                                 GoTo NEXT_i '2012.12.13
 
@@ -351,7 +351,7 @@ Partial Module AI2020
                                                 End If
                                             End If
                                         End If
-                                        If blnTKGAKUNEN2 Then
+                                        If blnTKGAKUNEN2 AndAlso GKK.intSchool <> 0 Then
                                             If GKK.intSchool <> Class_Renamed(JUGYO(INTeach(lngD).IntNKJH_AR(1).intNum).CRLT(0).intC).intSchool Then '後コマと異なる学校
                                                 INMList(i).RType = -1 '2012.12.13
                                                 GoTo NEXT_i '2012.12.13
@@ -379,7 +379,7 @@ Partial Module AI2020
 
                                             End If
                                             If blnTKGAKUNEN2 AndAlso Array.Exists(Sentaku(lngA).JCCdict(lngB),
-                                                    Function(cls) Class_Renamed(cls).intSchool <> GKK.intSchool) Then
+                                                    Function(cls) GKK.intSchool <> 0 AndAlso Class_Renamed(cls).intSchool <> GKK.intSchool) Then
                                                 INMList(i).RType = -1 '2012.12.13
 
                                                 GoTo NEXT_i '2012.12.13
@@ -900,7 +900,7 @@ Partial Module AI2020
                                         lngH = j
 
                                         If intRENBRK = 0 AndAlso
-                                       i <= gintHiruyasumi AndAlso (j = gintHiruyasumi) > optREN Then
+                                       i <= gintHiruyasumi AndAlso j = gintHiruyasumi Then
                                             Exit For
 
                                         End If
@@ -1352,7 +1352,7 @@ Partial Module AI2020
                                                     If Sentaku(lngA).JCCdict.TryGetValue(lngB, JCC) Then
                                                         For kj = 0 To JCC.Length - 1
                                                             lngttt = JCC(kj)
-                                                            If Class_Renamed(lngttt).strZoku1 <> "" AndAlso Class_Renamed(lngttt).strZoku1 <> Class_Renamed(CC).strZoku1 Then
+                                                            If Class_Renamed(CC).strZoku1 <> "" AndAlso Class_Renamed(lngttt).strZoku1 <> "" AndAlso Class_Renamed(lngttt).strZoku1 <> Class_Renamed(CC).strZoku1 Then
                                                                 '2019
 
                                                                 INMList(i).RType = -1
@@ -1393,7 +1393,7 @@ Partial Module AI2020
                                                             If Sentaku(lngA).JCCdict.TryGetValue(lngB, JCC) Then
                                                                 For kj = 0 To JCC.Length - 1
                                                                     lngttt = JCC(kj)
-                                                                    If Class_Renamed(lngttt).strZoku1 <> "" Then
+                                                                    If Class_Renamed(CC).strZoku1 <> "" AndAlso Class_Renamed(lngttt).strZoku1 <> "" Then
                                                                         If Class_Renamed(lngttt).strZoku1 <> Class_Renamed(CC).strZoku1 Then
 
                                                                             INMList(i).RType = -1
@@ -1431,7 +1431,7 @@ Partial Module AI2020
                                                     If Sentaku(lngA).JCCdict.TryGetValue(lngB, JCC) Then
                                                         For kj = 0 To JCC.Length - 1
                                                             lngttt = JCC(kj)
-                                                            If Class_Renamed(lngttt).strZoku1 <> "" Then
+                                                            If Class_Renamed(CC).strZoku1 <> "" AndAlso Class_Renamed(lngttt).strZoku1 <> "" Then
                                                                 If Class_Renamed(lngttt).strZoku1 <> Class_Renamed(CC).strZoku1 Then
 
                                                                     INMList(i).RType = -1
