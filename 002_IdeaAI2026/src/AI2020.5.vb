@@ -115,11 +115,11 @@ Partial Module AI2020
                             wkDDHH(HH).RType = -1 : wkDDHH(HH).BolAR(99) = True
                             GoTo NEXTHH
                         Else
-                            ' This tests the start period HH for every slot. It does not jump to
+                            ' This tests the slot's own period kushiKT. It does not jump to
                             ' NEXTHH, so the checks that follow can still add more flags to the
                             ' same start.
                             For Each iLesson As Integer In kLL
-                                If Lesson(iLesson).iOPT.iNM(iDD, HH) > 89 Then
+                                If Lesson(iLesson).iOPT.iNM(iDD, kushiKT) > 89 Then
                                     wkDDHH(HH).RType = -1 : wkDDHH(HH).BolAR(11) = True
                                 End If
                             Next
@@ -1028,7 +1028,7 @@ NEXTY1a:
 NEXTxx:
                                     Next
 
-                                    If wkKOMA > gintOPTREN AndAlso gintOPTREN > 0 Then
+                                    If wkKOMA > RENMAX AndAlso RENMAX > 0 Then
                                         wkDDHH(HH).RType = -1 : wkDDHH(HH).BolAR(33) = True : GoTo NEXTHH
                                     End If
 
@@ -1214,7 +1214,7 @@ NEXTxx:
                                     For k2 As Integer = 1 To jLen
                                         If HH + k2 - 1 <= gintHour Then
                                             With InRoom2020(iRR).DDHH(iDD)(HH + k2 - 1)
-                                                If .IntNumZero > 0 AndAlso (TENAOSI.TenaLEVEL > 1 OrElse Not wkDDHH(HH - 1).Bol62) Then
+                                                If .IntNumZero > 0 AndAlso (TENAOSI.TenaLEVEL > 1 OrElse Not wkDDHH(HH + k2 - 1).Bol62) Then
                                                     For k1 As Integer = 1 To .IntNumZero
                                                         Select Case .IntNKJH_AR(k1).intHOPT
                                                             Case 10, 11, 12, 13, 20, 21, 22, 23
@@ -1323,7 +1323,7 @@ NEXTxx:
                                     For k2 As Integer = 1 To jLen
                                         If HH + k2 - 1 <= gintHour Then
                                             With InRoom2020(iRR).DDHH(iDD)(HH + k2 - 1)
-                                                If .IntNumZero > 0 AndAlso (TENAOSI.TenaLEVEL > 1 OrElse Not wkDDHH(HH - 1).Bol62) Then
+                                                If .IntNumZero > 0 AndAlso (TENAOSI.TenaLEVEL > 1 OrElse Not wkDDHH(HH + k2 - 1).Bol62) Then
                                                     For k1 As Integer = 1 To .IntNumZero
                                                         Select Case .IntNKJH_AR(k1).intHOPT
                                                             Case 10, 11, 12, 13, 20, 21, 22, 23
