@@ -290,18 +290,13 @@ Partial Module AI2020
                             NUM3 = JUGYO(NUM).WK_Dnum(NUM03)
                             NUM4 = JUGYO(NUM).WK_Hnum(NUM03)
                             If NUM3 > 0 And NUM4 > 0 Then
-                                ' The test looks at the session index only. With TenaLEVEL 1,
-                                ' entry number intJnum is passed over in every matching JUGYO, not
-                                ' just the placed one.
-                                If TenaLEVEL <> 1 OrElse NUM03 <> TenaTEIAN.intJnum Then
+                                ' With TenaLEVEL 1, entry number intJnum is passed over only in
+                                ' the placed JUGYO. Other matching JUGYO are still guarded.
+                                If Not (TenaLEVEL = 1 AndAlso NUM = TenaTEIAN.intNum) OrElse NUM03 <> TenaTEIAN.intJnum Then
                                     BDAY = NUM3
                                     NUM1 = BDAY
                                     BHOUR = NUM4
                                     NUM2 = BHOUR
-                                    ' Here Bol62 goes on the session's first period, before the
-                                    ' walk. The other branches mark the block's last period.
-                                    sTenaARI(BDAY)(BHOUR).Bol62 = True
-                                    sTenaARI(BDAY)(BHOUR).RType = -1
                                     ' OBI is clamped to 1 only once a session is found. Because
                                     ' OBI lives for the whole call, the clamp also holds for the
                                     ' Sentaku scan below.
@@ -336,6 +331,8 @@ Partial Module AI2020
                                             Loop
                                         Next
                                     End If
+                                    sTenaARI(BDAY)(BHOUR).Bol62 = True
+                                    sTenaARI(BDAY)(BHOUR).RType = -1
                                     ' All-class guards use the full gintOBIFLG + OBI - 1 steps.
                                     ' HIWA plays no part in this branch.
                                     For C300 = 1 To gintOBIFLG + OBI - 1
