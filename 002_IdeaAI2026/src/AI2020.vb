@@ -225,10 +225,10 @@ Partial Module AI2020
         ' VB converts True to -1, so each CType(condition, Integer) term lowers the score by 1, or
         ' by 3 where multiplied, when its condition holds. The last term is -5 times jmpoint2 when
         ' the key is found. A lower total marks the harder lesson.
-        wktscore = 0 - jnumTop + -jnomsawaseP + CType(JUGYO(setJugyo(0, j)).intPRjnum > 0, Integer) + CTisinTop(JUGYO(setJugyo(0, j)).CRLT) + CType(JUGYO(setJugyo(0, j)).intDifficulty2 > JUGYO(setJugyo(0, j + 1)).intDifficulty2, Integer) * 3 + CType(DicTopofJUGYO.ContainsKey(setJugyo(0, j)), Integer) * 3 + CType(JUGYO(setJugyo(0, j)).intDifficulty <> 0, Integer) * 3 + CType(setJugyo(1, j) > setJugyo(1, j + 1), Integer) + CInt(CountOfJUGYO.ContainsKey(setJugyo(1, j + 1))) * jmpoint2 * 5
+        wktscore = 0 - jnumTop + -jnomsawaseP + CType(JUGYO(setJugyo(0, j)).intPRjnum > 0, Integer) + CTisinTop(JUGYO(setJugyo(0, j)).CRLT) + CType(JUGYO(setJugyo(0, j)).intDifficulty2 > JUGYO(setJugyo(0, j + 1)).intDifficulty2, Integer) * 3 + CType(DicTopofJUGYO.ContainsKey(setJugyo(0, j)), Integer) * 3 + CType(JUGYO(setJugyo(0, j)).intDifficulty <> 0, Integer) * 3 + CType(setJugyo(1, j) > setJugyo(1, j + 1), Integer) + CInt(CountOfJUGYO.ContainsKey(setJugyo(0, j + 1))) * jmpoint2 * 5
 
         jugyopoint = 0 - jnumTop2 + -jnomsawaseT _
-            + CType(JUGYO(setJugyo(0, (j + 1))).intPRjnum > 0, Integer) + CTisinTop(JUGYO(setJugyo(0, (j + 1))).CRLT) + CType(JUGYO(setJugyo(0, j)).intDifficulty2 < JUGYO(setJugyo(0, (j + 1))).intDifficulty2, Integer) * 3 + CType(DicTopofJUGYO.ContainsKey(setJugyo(0, (j + 1))), Integer) * 3 + CType(JUGYO(setJugyo(0, (j + 1))).intDifficulty <> 0, Integer) * 3 + CType(setJugyo(1, j) < setJugyo(1, (j + 1)), Integer) + CInt(CountOfJUGYO.ContainsKey(setJugyo(1, j))) * jmpoint * 5
+            + CType(JUGYO(setJugyo(0, (j + 1))).intPRjnum > 0, Integer) + CTisinTop(JUGYO(setJugyo(0, (j + 1))).CRLT) + CType(JUGYO(setJugyo(0, j)).intDifficulty2 < JUGYO(setJugyo(0, (j + 1))).intDifficulty2, Integer) * 3 + CType(DicTopofJUGYO.ContainsKey(setJugyo(0, (j + 1))), Integer) * 3 + CType(JUGYO(setJugyo(0, (j + 1))).intDifficulty <> 0, Integer) * 3 + CType(setJugyo(1, j) < setJugyo(1, (j + 1)), Integer) + CInt(CountOfJUGYO.ContainsKey(setJugyo(0, j))) * jmpoint * 5
 
         i = jugyopoint - wktscore
 
