@@ -227,6 +227,7 @@ Partial Module AIgogo
             wkSTR = "基本授業エラー：" & errJUGYO & " 件、選択授業エラー" & errSJUGYO & " 件"
             Dim frmGR As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(frmMsg.Instance.picBox.Image)
             GRPDrawstring(wkSTR, frmGR, frmMsg.Instance.picBox.Font, frmMsg.Instance.picBox.ForeColor, 0, 0)
+            frmGR.Dispose()
 
             fmLOG.Instance.Text1.Text = fmLOG.Instance.Text1.Text & "基本授業エラー：" & errJUGYO & " 件、選択授業エラー" & errSJUGYO & " 件" & vbCrLf
         End If
@@ -835,8 +836,7 @@ Partial Module AIgogo
         intENDFLG3 = 0
         intMODE = 0
         Do Until Not gintCHUDAN = 0 Or intENDFLG > 0 Or wkNOKORI <> 0
-            ' gintSIKO is put back only when gintShiteFLG is below 2. Otherwise it remains 3 after
-            ' the loop.
+            ' gintSIKO is put back after the first round, whatever gintShiteFLG is.
             intRET = Define.gintSIKO
             Define.gintSIKO = 3
             fSenDO2020(2, False, 0.1)
@@ -847,8 +847,8 @@ Partial Module AIgogo
                 intENDFLG3 = fJYURGo(2)
                 intENDFLG3 = fJYUDO(2)
                 intENDFLG3 = fJYUDO(3)
-                Define.gintSIKO = intRET
             End If
+            Define.gintSIKO = intRET
 
             intENDFLG2 = fSenDO(2)
             If gintShiteFLG < 2 Then

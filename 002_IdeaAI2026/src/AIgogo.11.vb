@@ -156,16 +156,16 @@ Partial Module AIgogo
 
         Do While (gintCHUDAN = 0 And I1 = 0 And KAIFAG = 0)
 
-            ' gintSIKO is forced to 3 for the first fSenDO and is put back only inside the If, so
-            ' when gintShiteFLG is 2 or more it stays 3.
+            ' gintSIKO is forced to 3 for the first fSenDO and is put back after the first round,
+            ' whatever gintShiteFLG is.
             w2 = gintSIKO
             gintSIKO = 3
             J1 = fSenDO(2)
             If gintShiteFLG < 2 Then
                 w = fJYURGo(2)
                 w = fJYUDO(2)
-                gintSIKO = w2
             End If
+            gintSIKO = w2
             J1 = fSenDO(2)
 
             If gintShiteFLG < 2 Then
