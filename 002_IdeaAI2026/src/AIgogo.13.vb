@@ -38,11 +38,11 @@ Partial Module AIgogo
         WL = JUGYO(JyUGYO).CRLT(0).intL
 
         WR = JUGYO(JyUGYO).CRLT(0).intR
-        ' A room number above gintRoom is written back as gintRoom, so later calls read the
-        ' clamped value.
+        ' A room number above gintRoom is written back as 0, so later calls read the
+        ' reset value.
         If WR > gintRoom Then
-            JUGYO(JyUGYO).CRLT(0).intR = gintRoom
-            WR = gintRoom
+            JUGYO(JyUGYO).CRLT(0).intR = 0
+            WR = 0
         End If
 
         ' 20241216注
@@ -320,8 +320,8 @@ Partial Module AIgogo
                     win = .KRRdict(CType(wkKnum, Int16))
                     For Each WR In win
                         If WR > gintRoom Then
+                            win(Array.IndexOf(win, WR)) = 0
                             WR = 0
-                            .CRLT(ec).intR = 0
                         End If
                         ' When JName(0) equals the literal above, each room is counted once.
                         ' Otherwise DiciRR_Renamed gives how many times the room is counted, with
@@ -783,8 +783,8 @@ Partial Module AIgogo
                     wqs = .KRRdict(samZZ)
                     For Each WR In wqs
                         If WR > gintRoom Then
+                            wqs(Array.IndexOf(wqs, CInt(WR))) = 0
                             WR = 0
-                            .CRLT(r).intR = 0
                         End If
                         If nmnm = True Then
                             WZ = 1
