@@ -30,7 +30,7 @@ Partial Module AIgogo
 
         Dim iDD As Integer, iHH As Integer, ijlp As Integer, tmpJNO As Integer = 0, jLLL As Integer, jBak As Integer
 
-        Dim blnShortDays As Boolean = JUGYO(JNO).AvailableDays(jnum).Keys.Count < JUGYO(JNO).numMAX
+        Dim blnShortDays As Boolean = JUGYO(JNO).AvailableDays.ContainsKey(jnum) AndAlso JUGYO(JNO).AvailableDays(jnum).Keys.Count < JUGYO(JNO).numMAX
 
         For iDD = 1 To gintDay
             For iHH = 1 To gintHour
@@ -107,6 +107,8 @@ Partial Module AIgogo
 
         If lsDayMIS(iD) = 0 Then
             ret = 0
+        ElseIf numDunded / gintDay < 0.25 AndAlso lsDayMIS(iD) = 1 Then
+            ret = 0
         Else
             Dim int2DayMISmin As Integer
 
@@ -119,8 +121,6 @@ Partial Module AIgogo
                 ret = 36
             ElseIf lsDayMIS(iD) = int2DayMISmin - 1 + AddCnt Then
                 ret = 23
-            ElseIf numDunded / gintDay < 0.25 AndAlso lsDayMIS(iD) = 1 Then
-                ret = 0
             End If
         End If
 
@@ -318,7 +318,7 @@ Partial Module AIgogo
                                         ' different jnum, its CRLT row is one of LLAR and its jFlg
                                         ' entry is "○". blnHit stops the slot scan after one hit.
                                         If intSJ = 2 AndAlso Not (intSJ = 2 AndAlso tmpSNo = intN AndAlso jnum = InClass2020(CC).DDHH(tmpiD)(iHH).IntNKJH_AR(ijlp).intJnum) _
-                                                AndAlso Array.Exists(LLAR, Function(LL As Integer) If(OBIGAS, ((Lesson(LL).int2DayOBI > 0 Or Array.IndexOf(OBISYUSSEKI, LL) > 0) AndAlso Sentaku(tmpSNo).CRLT(jLLL).intL = LL), Sentaku(tmpSNo).CRLT(jLLL).intL = LL)) _
+                                                AndAlso Array.Exists(LLAR, Function(LL As Integer) If(OBIGAS, ((Lesson(LL).int2DayOBI > 0 Or Array.IndexOf(OBISYUSSEKI, LL) >= 0) AndAlso Sentaku(tmpSNo).CRLT(jLLL).intL = LL), Sentaku(tmpSNo).CRLT(jLLL).intL = LL)) _
                                                 AndAlso Sentaku(tmpSNo).CRLT(jLLL).jFlg(InClass2020(CC).DDHH(tmpiD)(iHH).IntNKJH_AR(ijlp).intJnum - 1) = "○"c _
                                                 AndAlso Not (InClass2020(CC).DDHH(tmpiD)(iHH).IntNKJH_AR(ijlp).intJnum = jnum AndAlso tmpSNo = intN AndAlso intSJ = 2) Then
                                             lsDay(tmpiD) += 1
