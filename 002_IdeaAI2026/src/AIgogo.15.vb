@@ -37,7 +37,7 @@ Partial Module AIgogo
                                 ' Only the first CRLT entry's lesson is checked for int2PDay.
                                 If Lesson(JUGYO(intNum).CRLT(0).intL).int2PDay = 0 Then
                                     sYosu1 = "この授業に使用されている科目のオプション「" & OPTstringsLesson(5) & "」を有効にすると改善される場合があります。"
-                                    tiptext = sYosu1 & vbCrLf
+                                    tiptext &= sYosu1 & vbCrLf
                                 End If
                             End If
                         End If
@@ -47,7 +47,7 @@ Partial Module AIgogo
                         If Sentaku(intNum).AvailableDays(intJnum).Count < Sentaku(intNum).numMAX Then
                             If gintONAJI > 0 Then
                                 sYosu1 = "この授業に使用されている科目のオプション「" & OPTstringsLesson(5) & "」を有効にすると改善される場合があります。"
-                                tiptext = sYosu1 & vbCrLf
+                                tiptext &= sYosu1 & vbCrLf
                             End If
                         End If
                     End If
