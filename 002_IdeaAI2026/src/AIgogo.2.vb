@@ -56,7 +56,7 @@ Partial Module AIgogo
 
                             If TeOSI(i).intDDD > 0 AndAlso TeOSI(i).intDHH > 0 Then
                                 c = TeOSI(i).intDHH + TeOSI(i).intJnum - TeOSI(i).intKnum
-                                Call komaCHK.sSetKakutei2(2, TeOSI(i).intNum, TeOSI(i).intJnum, TeOSI(i).intLEN, TeOSI(i).intDDD, TeOSI(i).intDHH)
+                                Call komaCHK.sSetKakutei2(2, TeOSI(i).intNum, TeOSI(i).intJnum, TeOSI(i).intLEN, TeOSI(i).intDDD, c)
                             End If
 
                         End If
@@ -291,7 +291,7 @@ Partial Module AIgogo
                 If (AXD <= vRoomNo(0, 0)) AndAlso (YH <= 224) Then   '現在の教室数
                     Dim gNum1 As Integer
                     I1 = vRoomNo(1, AXD)    '* 同時展開確認用  '於、255番目
-                    ' Codes the Select below does not list, such as 58, 59 and 60, keep this raw
+                    ' Codes the Select below does not list keep this raw
                     ' reason code as the returned guide value.
                     gNum1 = TenaARI.iNM(XD, intHH) '配置不能であることを確認
 
@@ -384,6 +384,8 @@ Partial Module AIgogo
                         Case 56
                             gNum1 = 34
                         Case 57
+                            gNum1 = 34
+                        Case 58, 59, 60
                             gNum1 = 34
                         Case 99
                             gNum1 = 0
