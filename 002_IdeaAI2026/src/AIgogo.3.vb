@@ -272,6 +272,7 @@ Partial Module AIgogo
         '先生ごと、時間数の確認（授業数、選択数）
         For i = 1 To Define.gintTeach
 
+            isStaticOrNot = 0
             setTeach(1, i) = fTJcheck(i, jCnt, sJCnt, tCnt, t0, isStaticOrNot)
 
             setTeach(2, i) = jCnt
