@@ -569,7 +569,7 @@ Partial Module AI2020
 						If wkTCLSRen OrElse wkSameGakunen OrElse wkSameSchoolREN Then
 							' A neighbour counts unless TenaLEVEL is 1 or less and that period
 							' has Bol62 set. wkTCLSRen forbids the same class, wkSameGakunen
-							' the same nonempty strZoku1, and wkSameSchoolREN the same nonzero
+							' another nonempty strZoku1, and wkSameSchoolREN another nonzero
 							' intSchool, directly next to this block for this teacher.
 							If Koma > 1 AndAlso Koma - 1 <> gintHiruyasumi AndAlso (InTeach2020(wkTT).DDHH(iDD)(Koma - 1).IntNumZero > 0 AndAlso (TENAOSI.TenaLEVEL > 1 OrElse Not wkINM(Koma - 1).Bol62)) Then
 								Select Case InTeach2020(wkTT).DDHH(iDD)(Koma - 1).IntNKJH_AR(1).intHOPT
@@ -578,11 +578,11 @@ Partial Module AI2020
 											wkINM(Koma).RType = -1
 											GoTo NextKoma
 										End If
-										If wkSameGakunen AndAlso Array.Exists(wkJCC, Function(wkC) Class_Renamed(wkC).strZoku1 <> "" AndAlso Class_Renamed(wkC).strZoku1 = Class_Renamed(JUGYO(InTeach2020(wkTT).DDHH(iDD)(Koma - 1).IntNKJH_AR(1).intNum).CRLT(0).intC).strZoku1) Then
+										If wkSameGakunen AndAlso Class_Renamed(JUGYO(InTeach2020(wkTT).DDHH(iDD)(Koma - 1).IntNKJH_AR(1).intNum).CRLT(0).intC).strZoku1 <> "" AndAlso Array.Exists(wkJCC, Function(wkC) Class_Renamed(wkC).strZoku1 <> "" AndAlso Class_Renamed(wkC).strZoku1 <> Class_Renamed(JUGYO(InTeach2020(wkTT).DDHH(iDD)(Koma - 1).IntNKJH_AR(1).intNum).CRLT(0).intC).strZoku1) Then
 											wkINM(Koma).RType = -1
 											GoTo NextKoma
 										End If
-										If wkSameSchoolREN AndAlso Array.Exists(wkJCC, Function(wkC) Class_Renamed(wkC).intSchool <> 0 AndAlso Class_Renamed(wkC).intSchool = Class_Renamed(JUGYO(InTeach2020(wkTT).DDHH(iDD)(Koma - 1).IntNKJH_AR(1).intNum).CRLT(0).intC).intSchool) Then
+										If wkSameSchoolREN AndAlso Class_Renamed(JUGYO(InTeach2020(wkTT).DDHH(iDD)(Koma - 1).IntNKJH_AR(1).intNum).CRLT(0).intC).intSchool <> 0 AndAlso Array.Exists(wkJCC, Function(wkC) Class_Renamed(wkC).intSchool <> 0 AndAlso Class_Renamed(wkC).intSchool <> Class_Renamed(JUGYO(InTeach2020(wkTT).DDHH(iDD)(Koma - 1).IntNKJH_AR(1).intNum).CRLT(0).intC).intSchool) Then
 											wkINM(Koma).RType = -1
 											GoTo NextKoma
 										End If
@@ -596,11 +596,11 @@ Partial Module AI2020
 												wkINM(Koma).RType = -1
 												GoTo NextKoma
 											End If
-											If wkSameGakunen AndAlso Array.Exists(wkJCC, Function(wkC) Class_Renamed(wkC).strZoku1 <> "" AndAlso Sentaku(ssNaka).JCCdict.ContainsKey(wkJNum) AndAlso Array.Exists(Sentaku(ssNaka).JCCdict(wkJNum), Function(wkCS) Class_Renamed(wkCS).strZoku1 = Class_Renamed(wkC).strZoku1)) Then
+											If wkSameGakunen AndAlso Array.Exists(wkJCC, Function(wkC) Class_Renamed(wkC).strZoku1 <> "" AndAlso Sentaku(ssNaka).JCCdict.ContainsKey(wkJNum) AndAlso Array.Exists(Sentaku(ssNaka).JCCdict(wkJNum), Function(wkCS) Class_Renamed(wkCS).strZoku1 <> "" AndAlso Class_Renamed(wkCS).strZoku1 <> Class_Renamed(wkC).strZoku1)) Then
 												wkINM(Koma).RType = -1
 												GoTo NextKoma
 											End If
-											If wkSameSchoolREN AndAlso Array.Exists(wkJCC, Function(wkC) Class_Renamed(wkC).intSchool <> 0 AndAlso Sentaku(ssNaka).JCCdict.ContainsKey(wkJNum) AndAlso Array.Exists(Sentaku(ssNaka).JCCdict(wkJNum), Function(wkCS) Class_Renamed(wkCS).intSchool = Class_Renamed(wkC).intSchool)) Then
+											If wkSameSchoolREN AndAlso Array.Exists(wkJCC, Function(wkC) Class_Renamed(wkC).intSchool <> 0 AndAlso Sentaku(ssNaka).JCCdict.ContainsKey(wkJNum) AndAlso Array.Exists(Sentaku(ssNaka).JCCdict(wkJNum), Function(wkCS) Class_Renamed(wkCS).intSchool <> 0 AndAlso Class_Renamed(wkCS).intSchool <> Class_Renamed(wkC).intSchool)) Then
 												wkINM(Koma).RType = -1
 												GoTo NextKoma
 											End If
@@ -615,11 +615,11 @@ Partial Module AI2020
 											wkINM(Koma).RType = -1
 											GoTo NextKoma
 										End If
-										If wkSameGakunen AndAlso Class_Renamed(JUGYO(InTeach2020(wkTT).DDHH(iDD)(Koma + jLen + jnum - knum).IntNKJH_AR(1).intNum).CRLT(0).intC).strZoku1 <> "" AndAlso Array.Exists(wkJCC, Function(wkC) Class_Renamed(wkC).strZoku1 = Class_Renamed(JUGYO(InTeach2020(wkTT).DDHH(iDD)(Koma + jLen + jnum - knum).IntNKJH_AR(1).intNum).CRLT(0).intC).strZoku1) Then
+										If wkSameGakunen AndAlso Class_Renamed(JUGYO(InTeach2020(wkTT).DDHH(iDD)(Koma + jLen + jnum - knum).IntNKJH_AR(1).intNum).CRLT(0).intC).strZoku1 <> "" AndAlso Array.Exists(wkJCC, Function(wkC) Class_Renamed(wkC).strZoku1 <> "" AndAlso Class_Renamed(wkC).strZoku1 <> Class_Renamed(JUGYO(InTeach2020(wkTT).DDHH(iDD)(Koma + jLen + jnum - knum).IntNKJH_AR(1).intNum).CRLT(0).intC).strZoku1) Then
 											wkINM(Koma).RType = -1
 											GoTo NextKoma
 										End If
-										If wkSameSchoolREN AndAlso Array.Exists(wkJCC, Function(wkC) Class_Renamed(wkC).intSchool <> 0 AndAlso Class_Renamed(wkC).intSchool = Class_Renamed(JUGYO(InTeach2020(wkTT).DDHH(iDD)(Koma + jLen + jnum - knum).IntNKJH_AR(1).intNum).CRLT(0).intC).intSchool) Then
+										If wkSameSchoolREN AndAlso Class_Renamed(JUGYO(InTeach2020(wkTT).DDHH(iDD)(Koma + jLen + jnum - knum).IntNKJH_AR(1).intNum).CRLT(0).intC).intSchool <> 0 AndAlso Array.Exists(wkJCC, Function(wkC) Class_Renamed(wkC).intSchool <> 0 AndAlso Class_Renamed(wkC).intSchool <> Class_Renamed(JUGYO(InTeach2020(wkTT).DDHH(iDD)(Koma + jLen + jnum - knum).IntNKJH_AR(1).intNum).CRLT(0).intC).intSchool) Then
 											wkINM(Koma).RType = -1
 											GoTo NextKoma
 										End If
@@ -631,11 +631,11 @@ Partial Module AI2020
 												wkINM(Koma).RType = -1
 												GoTo NextKoma
 											End If
-											If wkSameGakunen AndAlso Array.Exists(wkJCC, Function(wkC) Class_Renamed(wkC).strZoku1 <> "" AndAlso Sentaku(ssNaka).JCCdict.ContainsKey(wkJNum) AndAlso Array.Exists(Sentaku(ssNaka).JCCdict(wkJNum), Function(wkCS) Class_Renamed(wkCS).strZoku1 = Class_Renamed(wkC).strZoku1)) Then
+											If wkSameGakunen AndAlso Array.Exists(wkJCC, Function(wkC) Class_Renamed(wkC).strZoku1 <> "" AndAlso Sentaku(ssNaka).JCCdict.ContainsKey(wkJNum) AndAlso Array.Exists(Sentaku(ssNaka).JCCdict(wkJNum), Function(wkCS) Class_Renamed(wkCS).strZoku1 <> "" AndAlso Class_Renamed(wkCS).strZoku1 <> Class_Renamed(wkC).strZoku1)) Then
 												wkINM(Koma).RType = -1
 												GoTo NextKoma
 											End If
-											If wkSameSchoolREN AndAlso Array.Exists(wkJCC, Function(wkC) Class_Renamed(wkC).intSchool <> 0 AndAlso Sentaku(ssNaka).JCCdict.ContainsKey(wkJNum) AndAlso Array.Exists(Sentaku(ssNaka).JCCdict(wkJNum), Function(wkCS) Class_Renamed(wkCS).intSchool = Class_Renamed(wkC).intSchool)) Then
+											If wkSameSchoolREN AndAlso Array.Exists(wkJCC, Function(wkC) Class_Renamed(wkC).intSchool <> 0 AndAlso Sentaku(ssNaka).JCCdict.ContainsKey(wkJNum) AndAlso Array.Exists(Sentaku(ssNaka).JCCdict(wkJNum), Function(wkCS) Class_Renamed(wkCS).intSchool <> 0 AndAlso Class_Renamed(wkCS).intSchool <> Class_Renamed(wkC).intSchool)) Then
 												wkINM(Koma).RType = -1
 												GoTo NextKoma
 											End If

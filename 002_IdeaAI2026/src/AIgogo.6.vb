@@ -167,7 +167,7 @@ Partial Module AIgogo
 
             ' A value above 89 ends the scan. The lesson is tested before the teacher, so when
             ' both exceed 89 the result is 11.
-            If Define.Lesson(intLESSONNO).iOPT.iNM(intDDD, intDHH) > 89 Then
+            If Define.Lesson(intLESSONNO).iOPT.iNM(intDDD, iR) > 89 Then
                 i = 11
                 Exit For
             End If
@@ -518,12 +518,12 @@ Partial Module AIgogo
                                         GoTo line13250
                                     End If
                                     If bln2PDAY AndAlso Define.Class_Renamed(intCLASSNO).strZoku1 <> "" _
-                                    AndAlso Array.Exists(Define.Sentaku(bytCOMDATA1).JCCdict(intCOMDATA2), Function(x) Define.Class_Renamed(x).strZoku1 = Define.Class_Renamed(intCLASSNO).strZoku1) Then
+                                    AndAlso Array.Exists(Define.Sentaku(bytCOMDATA1).JCCdict(intCOMDATA2), Function(x) Define.Class_Renamed(x).strZoku1 <> "" AndAlso Define.Class_Renamed(x).strZoku1 <> Define.Class_Renamed(intCLASSNO).strZoku1) Then
                                         Hyouka.StatFLG = fHyoukaADD(Hyouka.StatFLG, 7)
                                         i = 7
                                         GoTo line13250
                                     End If
-                                    If bln2NO_CLNUM AndAlso Array.Exists(Define.Sentaku(bytCOMDATA1).JCCdict(intCOMDATA2), Function(x) x = intTEACHERNO) Then
+                                    If bln2NO_CLNUM AndAlso Array.Exists(Define.Sentaku(bytCOMDATA1).JCCdict(intCOMDATA2), Function(x) Define.Class_Renamed(x).intSchool <> 0 AndAlso Define.Class_Renamed(intCLASSNO).intSchool <> Define.Class_Renamed(x).intSchool) Then
                                         Hyouka.StatFLG = fHyoukaADD(Hyouka.StatFLG, 7)
                                         i = 7
                                         GoTo line13250
@@ -569,12 +569,12 @@ Partial Module AIgogo
                                         GoTo line13250
                                     End If
                                     If bln2PDAY AndAlso Define.Class_Renamed(intCLASSNO).strZoku1 <> "" _
-                                    AndAlso Array.Exists(Define.Sentaku(bytCOMDATA1).JCCdict(intCOMDATA2), Function(x) Define.Class_Renamed(x).strZoku1 = Define.Class_Renamed(intCLASSNO).strZoku1) Then
+                                    AndAlso Array.Exists(Define.Sentaku(bytCOMDATA1).JCCdict(intCOMDATA2), Function(x) Define.Class_Renamed(x).strZoku1 <> "" AndAlso Define.Class_Renamed(x).strZoku1 <> Define.Class_Renamed(intCLASSNO).strZoku1) Then
                                         Hyouka.StatFLG = fHyoukaADD(Hyouka.StatFLG, 7)
                                         i = 7
                                         GoTo line13250
                                     End If
-                                    If bln2NO_CLNUM AndAlso Array.Exists(Define.Sentaku(bytCOMDATA1).JCCdict(intCOMDATA2), Function(x) x = intTEACHERNO) Then
+                                    If bln2NO_CLNUM AndAlso Array.Exists(Define.Sentaku(bytCOMDATA1).JCCdict(intCOMDATA2), Function(x) Define.Class_Renamed(x).intSchool <> 0 AndAlso Define.Class_Renamed(intCLASSNO).intSchool <> Define.Class_Renamed(x).intSchool) Then
                                         Hyouka.StatFLG = fHyoukaADD(Hyouka.StatFLG, 7)
                                         i = 7
                                         GoTo line13250
@@ -709,9 +709,9 @@ Partial Module AIgogo
                         If Define.Lesson(iLNo).intNOCount = 0 Then   '' noCountでない講座か
                             If iStartT = 0 Then iStartT = m
                             iEndT = m
-                            ' Periods already holding this same block widen the span but are
-                            ' not added to s, since intLEN adds them in the tests below.
-                            If Define2.InTeach2020(intTEACHERNO).DDHH(intDDD)(m).IntNKJH_AR(1).intHOPT < 29 AndAlso Define2.InTeach2020(intTEACHERNO).DDHH(intDDD)(m).IntNKJH_AR(1).intNum = intNum AndAlso Define2.InTeach2020(intTEACHERNO).DDHH(intDDD)(m).IntNKJH_AR(1).intJnum = intJnum Then
+                            ' Periods of this block, or holding this same block, widen the span
+                            ' but are not added to s, since intLEN adds them in the tests below.
+                            If (m >= intDHH AndAlso m <= intDHH + intLEN - 1) OrElse Define2.InTeach2020(intTEACHERNO).DDHH(intDDD)(m).IntNKJH_AR(1).intHOPT < 29 AndAlso Define2.InTeach2020(intTEACHERNO).DDHH(intDDD)(m).IntNKJH_AR(1).intNum = intNum AndAlso Define2.InTeach2020(intTEACHERNO).DDHH(intDDD)(m).IntNKJH_AR(1).intJnum = intJnum Then
                                 s = s
                             Else
                                 If m <= Define.gintHiruyasumi Then
@@ -736,7 +736,7 @@ Partial Module AIgogo
                     GoTo line13250
                 End If
                 If Define.Teach(intTEACHERNO).optMAXKousoku > 0 Then
-                    intHiruMINUS = CInt(Define.Teach(intTEACHERNO).optMAXKousokuHiruyasumi > 0 AndAlso iStartT <= Define.gintHiruyasumi AndAlso iEndT > Define.gintHiruyasumi)
+                    intHiruMINUS = If(Define.Teach(intTEACHERNO).optMAXKousokuHiruyasumi > 0 AndAlso iStartT <= Define.gintHiruyasumi AndAlso iEndT > Define.gintHiruyasumi, 1, 0)
                     If iEndT - iStartT - intHiruMINUS + 1 > Define.Teach(intTEACHERNO).optMAXKousoku Then
                         Hyouka.iDMAXFLG = 1
                         Hyouka.StatFLG = fHyoukaADD(Hyouka.StatFLG, 7)

@@ -690,12 +690,11 @@ NEXTEXIT003:
                                         GoTo LastOUT
                                     End If
                                     If Define.Teach(teil).optMAXKousoku > 0 Then
-                                        ' CInt(True) is -1 in VB, so intHiru is -1 when the
-                                        ' teacher's first and last counted lessons sit on opposite
-                                        ' sides of gintHiruyasumi and optMAXKousokuHiruyasumi is
-                                        ' on, and 0 otherwise. Example: first 2, last 6,
-                                        ' gintHiruyasumi 4 gives 6 - 2 - (-1) + 1 = 6.
-                                        intHiru = CInt(Define.Teach(teil).optMAXKousokuHiruyasumi > 0 AndAlso fstTeCL <= Define.gintHiruyasumi AndAlso nowTeCL > Define.gintHiruyasumi)
+                                        ' intHiru is 1 when the teacher's first and last counted
+                                        ' lessons sit on opposite sides of gintHiruyasumi and
+                                        ' optMAXKousokuHiruyasumi is on, and 0 otherwise. Example:
+                                        ' first 2, last 6, gintHiruyasumi 4 gives 6 - 2 - 1 + 1 = 4.
+                                        intHiru = If(Define.Teach(teil).optMAXKousokuHiruyasumi > 0 AndAlso fstTeCL <= Define.gintHiruyasumi AndAlso nowTeCL > Define.gintHiruyasumi, 1, 0)
                                         ' The span from the first to the last counted lesson may
                                         ' not exceed optMAXKousoku. Example: first 2, last 5,
                                         ' intHiru 0 gives 4.
@@ -1056,8 +1055,8 @@ NEXTEXIT003:
                         ' flg2: the same class back to back with this teacher. A per-day optNo
                         ' entry switches it off.
                         flg2 = (Define.gintTCLSRen > 0 OrElse Define.Teach(teil).optTCLSRen > 0) AndAlso (optNo = -1)
-                        ' flg3: back to back with a class of the same strZoku1. flg4: back to back
-                        ' with a class of the same intSchool.
+                        ' flg3: back to back with a class of another strZoku1. flg4: back to back
+                        ' with a class of another intSchool.
                         flg3 = (Define.Teach(teil).optSameGakunen > 0)
                         flg4 = (Define.Teach(teil).optSameSchoolREN > 0)
 
@@ -1076,13 +1075,13 @@ NEXTEXIT003:
                                                 GoTo LastOUT
                                             End If
                                             ttt_zoku1 = Define.Class_Renamed(Define.JUGYO(Define2.InTeach2020(teil).DDHH(J_intDDD)(J_intHHH - 1 + qTeNo - qCLNo).IntNKJH_AR(1).intNum).CRLT(0).intC).strZoku1
-                                            If flg3 AndAlso Array.Exists(jcc, Function(cls) Define.Class_Renamed(cls).strZoku1 = ttt_zoku1) Then
+                                            If flg3 AndAlso ttt_zoku1 <> "" AndAlso Array.Exists(jcc, Function(cls) Define.Class_Renamed(cls).strZoku1 <> "" AndAlso Define.Class_Renamed(cls).strZoku1 <> ttt_zoku1) Then
                                                 Hyouka.StatFLG = fHyoukaADD(Hyouka.StatFLG, 7)
                                                 iMSG = 7
                                                 GoTo LastOUT
                                             End If
                                             ttt_school1 = Define.Class_Renamed(Define.JUGYO(Define2.InTeach2020(teil).DDHH(J_intDDD)(J_intHHH - 1 + qTeNo - qCLNo).IntNKJH_AR(1).intNum).CRLT(0).intC).intSchool
-                                            If flg4 AndAlso Array.Exists(jcc, Function(cls) Define.Class_Renamed(cls).intSchool = ttt_school1) Then
+                                            If flg4 AndAlso ttt_school1 <> 0 AndAlso Array.Exists(jcc, Function(cls) Define.Class_Renamed(cls).intSchool <> 0 AndAlso Define.Class_Renamed(cls).intSchool <> ttt_school1) Then
                                                 Hyouka.StatFLG = fHyoukaADD(Hyouka.StatFLG, 7)
                                                 iMSG = 7
                                                 GoTo LastOUT
@@ -1100,12 +1099,12 @@ NEXTEXIT003:
                                                     iMSG = 7
                                                     GoTo LastOUT
                                                 End If
-                                                If flg3 AndAlso Array.Exists(jcc, Function(cls) Define.Sentaku(qGkNo).JCCdict.ContainsKey(qKyNo) AndAlso Array.Exists(Define.Sentaku(qGkNo).JCCdict(qKyNo), Function(cls2) Define.Class_Renamed(cls2).strZoku1 = Define.Class_Renamed(cls).strZoku1)) Then
+                                                If flg3 AndAlso Array.Exists(jcc, Function(cls) Define.Sentaku(qGkNo).JCCdict.ContainsKey(qKyNo) AndAlso Array.Exists(Define.Sentaku(qGkNo).JCCdict(qKyNo), Function(cls2) Define.Class_Renamed(cls2).strZoku1 <> "" AndAlso Define.Class_Renamed(cls).strZoku1 <> "" AndAlso Define.Class_Renamed(cls2).strZoku1 <> Define.Class_Renamed(cls).strZoku1)) Then
                                                     Hyouka.StatFLG = fHyoukaADD(Hyouka.StatFLG, 7)
                                                     iMSG = 7
                                                     GoTo LastOUT
                                                 End If
-                                                If flg4 AndAlso Array.Exists(jcc, Function(cls) Define.Sentaku(qGkNo).JCCdict.ContainsKey(qKyNo) AndAlso Array.Exists(Define.Sentaku(qGkNo).JCCdict(qKyNo), Function(cls2) Define.Class_Renamed(cls2).intSchool = Define.Class_Renamed(cls).intSchool)) Then
+                                                If flg4 AndAlso Array.Exists(jcc, Function(cls) Define.Sentaku(qGkNo).JCCdict.ContainsKey(qKyNo) AndAlso Array.Exists(Define.Sentaku(qGkNo).JCCdict(qKyNo), Function(cls2) Define.Class_Renamed(cls2).intSchool <> 0 AndAlso Define.Class_Renamed(cls).intSchool <> 0 AndAlso Define.Class_Renamed(cls2).intSchool <> Define.Class_Renamed(cls).intSchool)) Then
                                                     Hyouka.StatFLG = fHyoukaADD(Hyouka.StatFLG, 7)
                                                     iMSG = 7
                                                     GoTo LastOUT
@@ -1125,13 +1124,13 @@ NEXTEXIT003:
                                                 GoTo LastOUT
                                             End If
                                             ttt_zoku1 = Define.Class_Renamed(Define.JUGYO(Define2.InTeach2020(teil).DDHH(J_intDDD)(J_CLmax).IntNKJH_AR(1).intNum).CRLT(0).intC).strZoku1
-                                            If flg3 AndAlso Array.Exists(jcc, Function(cls) Define.Class_Renamed(cls).strZoku1 = ttt_zoku1) Then
+                                            If flg3 AndAlso ttt_zoku1 <> "" AndAlso Array.Exists(jcc, Function(cls) Define.Class_Renamed(cls).strZoku1 <> "" AndAlso Define.Class_Renamed(cls).strZoku1 <> ttt_zoku1) Then
                                                 Hyouka.StatFLG = fHyoukaADD(Hyouka.StatFLG, 7)
                                                 iMSG = 7
                                                 GoTo LastOUT
                                             End If
                                             ttt_school1 = Define.Class_Renamed(Define.JUGYO(Define2.InTeach2020(teil).DDHH(J_intDDD)(J_CLmax).IntNKJH_AR(1).intNum).CRLT(0).intC).intSchool
-                                            If flg4 AndAlso Array.Exists(jcc, Function(cls) Define.Class_Renamed(cls).intSchool = ttt_school1) Then
+                                            If flg4 AndAlso ttt_school1 <> 0 AndAlso Array.Exists(jcc, Function(cls) Define.Class_Renamed(cls).intSchool <> 0 AndAlso Define.Class_Renamed(cls).intSchool <> ttt_school1) Then
                                                 Hyouka.StatFLG = fHyoukaADD(Hyouka.StatFLG, 7)
                                                 iMSG = 7
                                                 GoTo LastOUT
@@ -1147,12 +1146,12 @@ NEXTEXIT003:
                                                     iMSG = 7
                                                     GoTo LastOUT
                                                 End If
-                                                If flg3 AndAlso Array.Exists(jcc, Function(cls) Define.Sentaku(qGkNo).JCCdict.ContainsKey(qKyNo) AndAlso Array.Exists(Define.Sentaku(qGkNo).JCCdict(qKyNo), Function(cls2) Define.Class_Renamed(cls2).strZoku1 = Define.Class_Renamed(cls).strZoku1)) Then
+                                                If flg3 AndAlso Array.Exists(jcc, Function(cls) Define.Sentaku(qGkNo).JCCdict.ContainsKey(qKyNo) AndAlso Array.Exists(Define.Sentaku(qGkNo).JCCdict(qKyNo), Function(cls2) Define.Class_Renamed(cls2).strZoku1 <> "" AndAlso Define.Class_Renamed(cls).strZoku1 <> "" AndAlso Define.Class_Renamed(cls2).strZoku1 <> Define.Class_Renamed(cls).strZoku1)) Then
                                                     Hyouka.StatFLG = fHyoukaADD(Hyouka.StatFLG, 7)
                                                     iMSG = 7
                                                     GoTo LastOUT
                                                 End If
-                                                If flg4 AndAlso Array.Exists(jcc, Function(cls) Define.Sentaku(qGkNo).JCCdict.ContainsKey(qKyNo) AndAlso Array.Exists(Define.Sentaku(qGkNo).JCCdict(qKyNo), Function(cls2) Define.Class_Renamed(cls2).intSchool = Define.Class_Renamed(cls).intSchool)) Then
+                                                If flg4 AndAlso Array.Exists(jcc, Function(cls) Define.Sentaku(qGkNo).JCCdict.ContainsKey(qKyNo) AndAlso Array.Exists(Define.Sentaku(qGkNo).JCCdict(qKyNo), Function(cls2) Define.Class_Renamed(cls2).intSchool <> 0 AndAlso Define.Class_Renamed(cls).intSchool <> 0 AndAlso Define.Class_Renamed(cls2).intSchool <> Define.Class_Renamed(cls).intSchool)) Then
                                                     Hyouka.StatFLG = fHyoukaADD(Hyouka.StatFLG, 7)
                                                     iMSG = 7
                                                     GoTo LastOUT
