@@ -136,7 +136,7 @@ Partial Module AIgogo
             End If
 
             ' Only a lesson that currently has a day can be moved.
-            If JUGYO(SS).intDnum(JJ) <> 0 Then
+            If iJD = 0 And JUGYO(SS).intDnum(JJ) <> 0 Then
 
                 TeachTeNaMode = 1
 
@@ -374,6 +374,7 @@ Partial Module AIgogo
 
         wkPhaseBAK = PhaseOfTeian
         giSikoBAK = gintSIKO
+        TeachTeNaModeBAK = TeachTeNaMode
 
         Try
 
@@ -651,15 +652,14 @@ Partial Module AIgogo
 
                 End If
             End If
+        Catch ex As Exception
+
+        Finally
             ' Slot 0 always holds the sum of slots 1 to 3.
             gintKamokuLLres(0) = gintKamokuLLres(1) + gintKamokuLLres(2) + gintKamokuLLres(3)
 
             TeachTeNaMode = TeachTeNaModeBAK
             gintSIKO = giSikoBAK
-
-
-        Catch ex As Exception
-
         End Try
 
 
