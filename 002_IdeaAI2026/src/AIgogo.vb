@@ -62,14 +62,14 @@ Partial Module AIgogo
         fintMSKCls = 0 : If gintClassMASK = 0 Or gintUsers <= 1 Then Exit Function
         If iOPT < 30 Then
             If iNum <= gintJyugyo Then
-                If Lesson(JUGYO(iNum).CRLT(0).intC).optMASK = 1 Then
+                If Class_Renamed(JUGYO(iNum).CRLT(0).intC).optMASK = 1 Then
                     fintMSKCls = 1
                 End If
             End If
         Else
             If iNum <= gintSJyugyo Then
                 For ii As Integer = 1 To Sentaku(iNum).intCRLTMAX
-                    If Lesson(Sentaku(iNum).CRLT(ii).intC).optMASK = 1 AndAlso Mid(Sentaku(iNum).CRLT(ii).jFlg, jnum, 1) = ("○") Then
+                    If Class_Renamed(Sentaku(iNum).CRLT(ii).intC).optMASK = 1 AndAlso Mid(Sentaku(iNum).CRLT(ii).jFlg, jnum, 1) = ("○") Then
                         fintMSKCls = 1 : Exit For
                     End If
                 Next
