@@ -39,12 +39,12 @@ Public Class DBDataGridView
 
     Private Sub FireHScroll(ByVal wParam As System.IntPtr, ByVal lParam As IntPtr)
         Dim D As Int64 = wParam.ToInt64
-        ' The tilt delta in the high word of WParam is read unsigned. A right tilt of +120 gives
-        ' 120 and a left tilt of -120 gives 65416. ChangeHScroll scrolls right only for multiples
-        ' of 120, and 65416 Mod 120 = 16, so a left tilt scrolls left.
+        ' The tilt delta in the high word of WParam is signed: a right tilt is positive and a left
+        ' tilt negative. Only its sign is passed on, as 120 to scroll right and 1 to scroll left.
         Dim I As Integer = (D >> 16) And &HFFFF
+        If I >= &H8000 Then I -= &H10000
         Dim W As Integer = HorizontalScrollBar.LargeChange
-        ChangeHScroll(I)
+        ChangeHScroll(If(I >= 0, 120, 1))
     End Sub
 
     Private Sub ChangeHScroll(ByVal nVal As Integer)
@@ -63,7 +63,10 @@ Public Class DBDataGridView
             ElseIf HorizontalScrollBar.Value + W + 1 < HorizontalScrollBar.Maximum Then
                 HorizontalScrollBar.Value += 1
             End If
-            Me.HorizontalScrollingOffset += 15
+            Try
+                Me.HorizontalScrollingOffset += 15
+            Catch ex As ArgumentOutOfRangeException
+            End Try
         Else
             If HorizontalScrollBar.Value - 60 > HorizontalScrollBar.Minimum Then
                 HorizontalScrollBar.Value -= 60
@@ -242,7 +245,7 @@ Public Class DBDataGridView
     ''' <remarks></remarks>
     Public Function DeleteAllCells() As Boolean
         Try
-            ' Cells become empty strings rather than Nothing, and any exception is swallowed.
+            ' Cells become empty strings rather than Nothing; any exception gives False.
             If Me.RowCount > 0 And Me.ColumnCount > 0 Then
                 For i = 0 To Me.ColumnCount - 1
                     For o = 0 To Me.RowCount - 1
@@ -250,9 +253,9 @@ Public Class DBDataGridView
                     Next
                 Next
             End If
-
+            Return True
         Catch ex As Exception
-
+            Return False
         End Try
     End Function
 
@@ -498,6 +501,7 @@ Public Class DBDataGridView
                 Dim c9d As Boolean = AreAllCellsSelected(False)
 
                 If strs.Length = 0 Then
+                    Me.ResumeLayout()
                     Pasting = False
                     Exit Sub
                 End If
@@ -523,6 +527,7 @@ Public Class DBDataGridView
                 ' With ignoreNothing False, hidden cells and cells in frozen rows are deselected
                 ' and left out of the range.
                 If SColRowRange(firstR, firstC, lastR, lastC, False) = False Then
+                    Me.ResumeLayout()
                     Pasting = False
                     Exit Sub
                 End If
@@ -554,9 +559,9 @@ Public Class DBDataGridView
                         ''行列をいずれかに該当するように配列を拡張する
 
                         'セルの全選択をしていない タメ に、ペーストすると範囲クリップボードデータが含まれていた場合
-                        If (Me.ColumnCount - firstC) < dataGrid(0).Length Then
+                        If Array.Exists(dataGrid, Function(wkRow As String()) (Me.ColumnCount - firstC) < wkRow.Length) Then
                             dataGrid = Array.ConvertAll(dataGrid, Function(wkRow As String())
-                                                                      Array.Resize(wkRow, Me.ColumnCount - firstC)
+                                                                      If wkRow.Length > Me.ColumnCount - firstC Then Array.Resize(wkRow, Me.ColumnCount - firstC)
                                                                       Return wkRow
                                                                   End Function)
                         End If
@@ -565,7 +570,7 @@ Public Class DBDataGridView
                         If Me.Item(lastC, lastR) Is Me.Item(firstC, firstR) AndAlso Me.RowCount < firstR + dataGrid.Length Then
                             'ペーストすると列ヘッダが追加された場合にリサイズ、行削除が行われます
                             Me.RowCount = (lastR + dataGrid.Length) + 1
-                        ElseIf SelectedCells.Count >= measure AndAlso Not Me.Item(lastC, lastR) Is SelectedCells.Item(measure) Then
+                        ElseIf SelectedCells.Count > measure AndAlso Not Me.Item(lastC, lastR) Is SelectedCells.Item(measure) Then
                             '範囲選択でなく、コピーデータが範囲を超えていた場合は行リサイズしない
                             If lastC <> firstC AndAlso (lastC - firstC) < dataGrid(0).Length Then
                                 dataGrid = Array.ConvertAll(dataGrid, Function(wkRow As String())
@@ -667,9 +672,9 @@ Public Class DBDataGridView
 
                         Dim cellpy As Integer
 
-                        If (Me.ColumnCount - firstC) < dataGrid(0).Length Then
+                        If Array.Exists(dataGrid, Function(wkRow As String()) (Me.ColumnCount - firstC) < wkRow.Length) Then
                             dataGrid = Array.ConvertAll(dataGrid, Function(wkRow As String())
-                                                                      Array.Resize(wkRow, Me.ColumnCount - firstC)
+                                                                      If wkRow.Length > Me.ColumnCount - firstC Then Array.Resize(wkRow, Me.ColumnCount - firstC)
                                                                       Return wkRow
                                                                   End Function)
                         End If
@@ -678,7 +683,7 @@ Public Class DBDataGridView
                         If Me.Item(lastC, lastR) Is Me.Item(firstC, firstR) AndAlso Me.RowCount < firstR + dataGrid.Length Then
                             'ペーストすると列ヘッダが追加された場合にリサイズ、行削除が行われます
                             Me.RowCount = (lastR + dataGrid.Length) + 1
-                        ElseIf SelectedCells.Count >= measure AndAlso Not Me.Item(lastC, lastR) Is SelectedCells.Item(measure) Then
+                        ElseIf SelectedCells.Count > measure AndAlso Not Me.Item(lastC, lastR) Is SelectedCells.Item(measure) Then
                             '範囲選択でなく、コピーデータが範囲を超えていた場合は行リサイズしない
                             If lastC <> firstC AndAlso (lastC - firstC) < dataGrid(0).Length Then
                                 dataGrid = Array.ConvertAll(dataGrid, Function(wkRow As String())
@@ -809,9 +814,9 @@ Public Class DBDataGridView
 
                     Case 3
 
-                        If Me.ColumnCount - firstC < dataGrid(0).Length Then
+                        If Array.Exists(dataGrid, Function(wkRow As String()) Me.ColumnCount - firstC < wkRow.Length) Then
                             dataGrid = Array.ConvertAll(dataGrid, Function(wkRow As String())
-                                                                      Array.Resize(wkRow, Me.ColumnCount - firstC)
+                                                                      If wkRow.Length > Me.ColumnCount - firstC Then Array.Resize(wkRow, Me.ColumnCount - firstC)
                                                                       Return wkRow
                                                                   End Function)
                         End If
@@ -936,7 +941,7 @@ JJJ:
                             If Me.Item(lastC, lastR) Is Me.Item(firstC, firstR) AndAlso Me.RowCount < firstR + dataGrid.Length Then
                                 'ペーストすると列ヘッダが追加された場合にリサイズ、行削除が行われます
                                 Me.RowCount = (lastR + dataGrid.Length) + 1
-                            ElseIf SelectedCells.Count >= measure AndAlso Not Me.Item(lastC, lastR) Is SelectedCells.Item(measure) Then
+                            ElseIf SelectedCells.Count > measure AndAlso Not Me.Item(lastC, lastR) Is SelectedCells.Item(measure) Then
                                 '範囲選択でなく、コピーデータが範囲を超えていた場合は行リサイズしない
                                 If lastC <> firstC AndAlso (lastC - firstC) < dataGrid(0).Length Then
                                     dataGrid = Array.ConvertAll(dataGrid, Function(wkRow As String())
@@ -1083,7 +1088,8 @@ JJJ:
         Dim WORKX()() As String = Array.ConvertAll(WORKSTR, Function(WWSTR As String) WWSTR.Split(vbTab))
 
         ' The origin is the top-left of the selection. Each selected cell maps into WORKX by its
-        ' offset from it, so the base text's rows and fields have to line up with the selection.
+        ' offset from it, so the base text's rows and fields have to line up with the selection;
+        ' a leading row-header field, when the base adds one, is stepped over.
         Dim SCC As Integer = SelectedCells(0).ColumnIndex
         Dim SCR As Integer = SelectedCells(0).RowIndex
 
@@ -1096,16 +1102,18 @@ JJJ:
             End If
         Next
 
+        Dim HDC As Integer = If(WORKX(0).Length > Columns.GetColumnCount(DataGridViewElementStates.Visible), 1, 0)
+
         For Each CEL As DataGridViewCell In SelectedCells
             If TypeOf CEL Is DataGridViewCheckBoxCell Then
                 If TypeOf CEL.Value Is Boolean AndAlso CEL.Value = True Then
-                    WORKX(CEL.RowIndex - SCR)(CEL.ColumnIndex - SCC) = Columns(CEL.ColumnIndex).HeaderText
+                    WORKX(CEL.RowIndex - SCR)(CEL.ColumnIndex - SCC + HDC) = Columns(CEL.ColumnIndex).HeaderText
                 Else
                     ' A string value equal to the header also counts as checked.
                     If TypeOf CEL.Value Is String AndAlso CEL.Value = Columns(CEL.ColumnIndex).HeaderText Then
-                        WORKX(CEL.RowIndex - SCR)(CEL.ColumnIndex - SCC) = Columns(CEL.ColumnIndex).HeaderText
+                        WORKX(CEL.RowIndex - SCR)(CEL.ColumnIndex - SCC + HDC) = Columns(CEL.ColumnIndex).HeaderText
                     Else
-                        WORKX(CEL.RowIndex - SCR)(CEL.ColumnIndex - SCC) = ""
+                        WORKX(CEL.RowIndex - SCR)(CEL.ColumnIndex - SCC + HDC) = ""
                     End If
                 End If
                 Continue For
