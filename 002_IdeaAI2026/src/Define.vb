@@ -323,7 +323,7 @@ UFO:                result = StrConv(num.ToString, VbStrConv.Wide, 1041)
             If iOPT.iNM IsNot Nothing Then
                 New1.iOPT.iNM = DirectCast(iOPT.iNM.Clone(), Integer(,))
             Else
-                iOPT.Initialize()
+                New1.iOPT.Initialize()
             End If
 
             Return New1
@@ -549,7 +549,7 @@ UFO:                result = StrConv(num.ToString, VbStrConv.Wide, 1041)
                     Dim wkDim(initDay, maxHour) As Integer
 
                     If maxHour < initHour Then
-                        ReDim Preserve wkDim(gintDay, initHour)
+                        ReDim Preserve wkDim(initDay, initHour)
 
                     End If
                     Array.Copy(iNM, wkDim, iNM.Length)
@@ -587,11 +587,14 @@ UFO:                result = StrConv(num.ToString, VbStrConv.Wide, 1041)
                     If maxHour < gintHour Then
                         ReDim Preserve wkDim(gintDay, gintHour)
                     End If
-                    ' Array.Copy treats both grids as flat row-major sequences. Each day's periods
-                    ' therefore land on the same day only while source and target have the same
-                    ' period width. Example: a 13 × 17 grid copied into a 20 × 17 grid keeps every
-                    ' cell in place.
-                    Array.Copy(iNM, wkDim, iNM.Length)
+                    ' Cells are copied by day and period, so each day's periods land on the same
+                    ' day even when the period width grows. Example: a 13 × 17 grid copied into a
+                    ' 20 × 17 grid keeps every cell in place.
+                    For d As Integer = 0 To maxDay
+                        For h As Integer = 0 To maxHour
+                            wkDim(d, h) = iNM(d, h)
+                        Next
+                    Next
                     iNM = DirectCast(wkDim.Clone(), Integer(,))
                 End If
 
@@ -760,10 +763,10 @@ UFO:                result = StrConv(num.ToString, VbStrConv.Wide, 1041)
         Function Clones() As tblTest
 
             Dim New1 As tblTest = DirectCast(Me.MemberwiseClone(), tblTest)
-            Array.Copy(LDDHH, New1.LDDHH, LDDHH.Length)
-            Array.Copy(iCC, New1.iCC, iCC.Length)
-            Array.Copy(iLL, New1.iLL, iLL.Length)
-            Array.Copy(iTT, New1.iTT, iTT.Length)
+            New1.LDDHH = DirectCast(LDDHH.Clone(), Integer(,))
+            New1.iCC = DirectCast(iCC.Clone(), Integer())
+            New1.iLL = DirectCast(iLL.Clone(), Integer())
+            New1.iTT = DirectCast(iTT.Clone(), Integer())
             Return New1
 
         End Function
@@ -922,7 +925,7 @@ UFO:                result = StrConv(num.ToString, VbStrConv.Wide, 1041)
                         Catch ex As Exception
                             ' If growing fails for any reason, the Hn table is rebuilt from
                             ' scratch through InitTbINand2.
-                            ReDim HnClass2020(gintTeach + 1)
+                            ReDim HnClass2020(gintClass + 1)
                             InitTbINand2(HnClass2020)
                         End Try
                     Case 1
@@ -976,7 +979,7 @@ UFO:                result = StrConv(num.ToString, VbStrConv.Wide, 1041)
                                 End Function)
                             End If
                         Catch ex As Exception
-                            ReDim HnRoom2020(gintTeach + 1)
+                            ReDim HnRoom2020(gintRoom + 1)
                             InitTbINand2(HnRoom2020)
                         End Try
                     Case 2
@@ -1066,9 +1069,9 @@ UFO:                result = StrConv(num.ToString, VbStrConv.Wide, 1041)
             ' Parallel.For wraps a failure from any branch in an AggregateException. All three Hn
             ' tables are then rebuilt. Each In table keeps whatever was assigned to it before the
             ' failure.
-            ReDim Preserve HnClass2020(gintTeach + 1)
+            ReDim Preserve HnClass2020(gintClass + 1)
             InitTbINand2(HnClass2020)
-            ReDim Preserve HnRoom2020(gintTeach + 1)
+            ReDim Preserve HnRoom2020(gintRoom + 1)
             InitTbINand2(HnRoom2020)
             ReDim Preserve HnTeach2020(gintTeach + 1)
             InitTbINand2(HnTeach2020)
