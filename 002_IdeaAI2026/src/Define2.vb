@@ -1615,7 +1615,7 @@ OrElse Room(CRLT(0).intR).intRNoGakunenTime > 0))
                                 Return True
                             End If
                         Case 2 ' tbAll 行動
-                            For i2 As Integer = 1 To intCRLTMAX
+                            For i2 As Integer = 1 To tbAll.intCRLTMAX
                                 If tbAll.CRLT(i2).intT = CRLT(0).intT OrElse tbAll.CRLT(i2).intC = CRLT(0).intC OrElse tbAll.CRLT(i2).intR = CRLT(0).intR Then
                                     Return True
                                 End If
