@@ -86,7 +86,9 @@ Public Module FandS
         With Frm
             ' This icon is cut from the bitmap before the arrows are drawn. So PictIcnDrg shows
             ' the plain image and PictIcnDrg2 the image with arrows.
-            NIcn = Icon.FromHandle(DIcn.Clone(New Rectangle(0, 0, .Cursor.Size.Width, .Cursor.Size.Height), Imaging.PixelFormat.DontCare).GetHicon)
+            Dim bmpN As Bitmap = DIcn.Clone(New Rectangle(0, 0, .Cursor.Size.Width, .Cursor.Size.Height), Imaging.PixelFormat.DontCare)
+            NIcn = Icon.FromHandle(bmpN.GetHicon)
+            bmpN.Dispose()
             Dim g As Graphics = Graphics.FromImage(DIcn)
             ' Pen width is a tenth of the cursor width. CInt(CBool(True)) is -1, so 2 is added
             ' only when that tenth is zero or less. For a 32-pixel cursor the width is 3.2.
@@ -98,7 +100,11 @@ Public Module FandS
             Dim B As Single = .Cursor.Size.Height / 20
             g.DrawCurve(p, New PointF() {New PointF(4 * A, B * 16), New PointF(3 * A, B * 10), New PointF(4 * A, B * 4)})
             g.DrawCurve(p, New PointF() {New PointF(16 * A, B * 4), New PointF(A * 17, B * 10), New PointF(A * 16, B * 16)})
-            Dim CRCico As Icon = Icon.FromHandle(DIcn.Clone(New Rectangle(0, 0, .Cursor.Size.Width, .Cursor.Size.Height), Imaging.PixelFormat.DontCare).GetHicon)
+            g.Dispose()
+            p.Dispose()
+            Dim bmpC As Bitmap = DIcn.Clone(New Rectangle(0, 0, .Cursor.Size.Width, .Cursor.Size.Height), Imaging.PixelFormat.DontCare)
+            Dim CRCico As Icon = Icon.FromHandle(bmpC.GetHicon)
+            bmpC.Dispose()
             Define.PictIcnDrg2 = New Cursor(CRCico.Handle)
             Define.PictIcnDrg = New Cursor(NIcn.Handle)
             ' The caller's bitmap is disposed here and must not be used after this call.
@@ -132,7 +138,9 @@ Public Module FandS
     ''' There is no size check here: a zero width or height makes the Bitmap constructor throw.
     ''' </summary>
     Public Sub ClsP(Cnt As Control)
+        Dim oldImg As Image = Cnt.BackgroundImage
         Cnt.BackgroundImage = Nothing
+        If oldImg IsNot Nothing Then oldImg.Dispose()
         Cnt.BackgroundImage = New Bitmap(Cnt.Width, Cnt.Height)
     End Sub
 
@@ -294,8 +302,9 @@ Public Module FandS
             ' Splitting on CRLF always gives at least one element, and text ending in CRLF gives a
             ' final empty one.
             ClipRows = Split(Clipboard.GetText, vbCrLf)
-            Array.ForEach(ClipRows, Sub(str) Replace(str, vbLf, ""))
-            Array.ForEach(ClipRows, Sub(str) Replace(str, vbCr, ""))
+            For i As Integer = 0 To ClipRows.Length - 1
+                ClipRows(i) = ClipRows(i).Replace(vbLf, "").Replace(vbCr, "")
+            Next
             ans = True
         Else '###クリップボードが空
             For Each _C As Control In cntDGV.FindForm.Controls
@@ -343,7 +352,7 @@ Public Module FandS
             ' If there are too many fields and force is off, the paste stops and returns False,
             ' but rows already written stay changed. With force on, the extra fields are cut to
             ' the grid's column count.
-            If cntDGV.ColumnCount < CSPCols.Length + pcol Then
+            If cntDGV.ColumnCount < CSPCols.Length Then
                 If force = False Then
                     Return False
                 Else
@@ -352,10 +361,11 @@ Public Module FandS
             End If
             ' SetValues writes the array in order from column 0, so each array index must equal
             ' its column index. The tab prefix and this loop keep that true; each hidden column at
-            ' or after pcol grows the array by one slot.
+            ' or after pcol, within the array, grows the array by one slot.
             For _Ncol As Integer = pcol To cntDGV.Columns.Count - 1 '飛び越し列のオフセット調整
-                If Not cntDGV.Columns(_Ncol).Visible Then
+                If Not cntDGV.Columns(_Ncol).Visible AndAlso _Ncol < CSPCols.Length Then
                     Dim _buf(CSPCols.Length) As String
+                    Array.Copy(CSPCols, _buf, _Ncol)
                     Array.Copy(CSPCols, _Ncol, _buf, _Ncol + 1, CSPCols.Length - _Ncol)
                     ReDim CSPCols(CSPCols.Length)
                     Array.Copy(_buf, CSPCols, _buf.Length)
@@ -364,7 +374,7 @@ Public Module FandS
             cntDGV.Rows(prow + cri).SetValues(CSPCols)
         Next cri
 
-        Return False
+        Return True
     End Function
 
     Public Function DGVPasteT(ByRef cntDGV As DBDataGridView, ByRef force As Boolean) As Boolean
@@ -391,7 +401,7 @@ Public Module FandS
 
             Dim CSPCols() As String = Split(cspLines(cri), vbTab)
 
-            If cntDGV.ColumnCount < CSPCols.Length + pcol Then
+            If cntDGV.ColumnCount < CSPCols.Length Then
                 If force = False Then
                     If MessageBox.Show(mdi2020.Instance, "貼り付け元のデータと適合しません。強制的に貼り付けを実行しますか？", "", MessageBoxButtons.YesNo) = DialogResult.Yes Then
                         ReDim Preserve CSPCols(cntDGV.ColumnCount - 1)
@@ -415,9 +425,9 @@ Public Module FandS
                     If InStr(CSPCols(cci), ",") > 0 Then
                         Dim strAr() As String = Split(CSPCols(cci), ",")
                         For _loop As Integer = 0 To strAr.Length - 1
-                            ' For this grid the list may run past the last column, so it stops at
+                            ' The list may run past the last column, so it stops at
                             ' the last one.
-                            If cntDGV.Name = "DGVteach" And cci + _loop > cntDGV.ColumnCount - 1 Then
+                            If cci + _loop > cntDGV.ColumnCount - 1 Then
                                 Exit For
                             Else
                                 If InStr(strAr(_loop), cntDGV.Columns(cci + _loop).HeaderText) > 0 Then
@@ -548,30 +558,42 @@ Public Module FandS
     End Sub
 
     Public Sub GRPDrawstring(STRS As String, ByRef kmGPC As Graphics, STRFONT As Font, colorC As Color, x As Single, y As Single)
-        kmGPC.DrawString(STRS, STRFONT, New SolidBrush(colorC), x, y, New StringFormat(StringFormatFlags.NoClip))
+        Using br As New SolidBrush(colorC), sf As New StringFormat(StringFormatFlags.NoClip)
+            kmGPC.DrawString(STRS, STRFONT, br, x, y, sf)
+        End Using
     End Sub
 
     Public Sub PSTRMakerSize(x As Single, y As Single, STRFONT As Font, colorC As Color, ByRef kmGPC As Graphics, ByRef sSize As SizeF, STRS As String)
         sSize = kmGPC.MeasureString(STRS, STRFONT)
-        kmGPC.DrawString(STRS, STRFONT, New SolidBrush(colorC), x, y, New StringFormat(StringFormatFlags.NoClip))
+        Using br As New SolidBrush(colorC), sf As New StringFormat(StringFormatFlags.NoClip)
+            kmGPC.DrawString(STRS, STRFONT, br, x, y, sf)
+        End Using
     End Sub
 
     Public Sub PRLNMaker(kmGPC As Graphics, x As Single, y As Single, x2 As Single, y2 As Single, colorIN As Integer, PenSize As Single)
         ' x2 and y2 are the opposite corner, not a size. colorIN is an OLE colour as read by
         ' ColorTranslator.FromOle.
-        kmGPC.DrawRectangle(New Pen(ColorTranslator.FromOle(colorIN), PenSize), x, y, x2 - x, y2 - y)
+        Using pn As New Pen(ColorTranslator.FromOle(colorIN), PenSize)
+            kmGPC.DrawRectangle(pn, x, y, x2 - x, y2 - y)
+        End Using
     End Sub
 
     Public Sub PRFLMaker(kmGPC As Graphics, x As Single, y As Single, x2 As Single, y2 As Single, colorIN As Integer)
-        kmGPC.FillRectangle(New SolidBrush(ColorTranslator.FromOle(colorIN)), x, y, x2 - x, y2 - y)
+        Using br As New SolidBrush(ColorTranslator.FromOle(colorIN))
+            kmGPC.FillRectangle(br, x, y, x2 - x, y2 - y)
+        End Using
     End Sub
 
     Public Sub POLNMaker(kmGPC As Graphics, x As Single, y As Single, x2 As Single, y2 As Single, colorIN As Integer, Pensize As Single)
-        kmGPC.DrawLine(New Pen(ColorTranslator.FromOle(colorIN), Pensize), x, y, x2, y2)
+        Using pn As New Pen(ColorTranslator.FromOle(colorIN), Pensize)
+            kmGPC.DrawLine(pn, x, y, x2, y2)
+        End Using
     End Sub
 
     Public Sub PELLMaker(kmGPC As Graphics, x As Single, y As Single, wid As Single, hei As Single, colorIN As Integer, Pensize As Single)
-        kmGPC.DrawEllipse(New Pen(ColorTranslator.FromOle(colorIN), Pensize), x, y, wid, hei)
+        Using pn As New Pen(ColorTranslator.FromOle(colorIN), Pensize)
+            kmGPC.DrawEllipse(pn, x, y, wid, hei)
+        End Using
     End Sub
 
     <MethodImpl(MethodImplOptions.AggressiveInlining)>
