@@ -71,6 +71,7 @@ RETRY:
 
         Catch ex As Exception
             mflgFromFILE = False
+            If fsi IsNot Nothing Then fsi.Dispose()
             If (TypeOf ex Is FileNotFoundException) Then
                 gstrDESTPATH = gstrDataFileName     '「名前を付けて保存」のデフォルト名を元に戻す
                 MessageBox.Show(mdi2020.Instance, "指定されたファイルが見つかりません。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -104,8 +105,13 @@ RETRY:
                 End If
             ElseIf (TypeOf ex Is UnauthorizedAccessException) Then
                 '読み取り専用ファイル等
+                funGetIdexFile = Err.Number
+                gstrDESTPATH = gstrDataFileName     '「名前を付けて保存」のデフォルト名を元に戻す
+                MessageBox.Show(mdi2020.Instance, ex.Message.ToString, "ファイルアクセスエラー", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                Exit Function
             Else
                 ' Err.Number holds the VB error code mapped from the caught exception.
+                funGetIdexFile = Err.Number
                 Select Case Err.Number
                     Case 61     '領域に空きがない
                         gstrDESTPATH = gstrDataFileName     '「名前を付けて保存」のデフォルト名を元に戻す
@@ -135,6 +141,7 @@ RETRY:
                         'ファイル名を拡張子なしに戻す
                         gstrDESTPATH = gstrDataFileName     '「名前を付けて保存」のデフォルト名を元に戻す
                 End Select
+                Exit Function
             End If
         End Try
 
@@ -719,11 +726,11 @@ RETRY:
                         Teach(k).optSameSchoolREN = CShort(ary2(6))      '2連続を同一校舎にする　
                         If ary2.Length > 7 Then
                             Teach(k).optNoSameSchoolPDay = CShort(ary2(7))      ''2連続を同一校舎にする　
-                            If ary2.Length > 11 Then
+                            If ary2.Length > 10 Then
                                 Teach(k).optMAXAM = CInt(ary2(8))      '優先（平均午前指定Avec）　
                                 Teach(k).optMAXPM = CInt(ary2(9))      '優先（平均午後指定Avec）　
                                 Teach(k).optMAXKousoku = CInt(ary2(10))      '優先（拘束上限時間Avec）　
-                                Teach(k).optMAXKousokuHiruyasumi = CInt(ary2(11))      '優先（拘束上限時の昼休込はFalse　
+                                If ary2.Length > 11 Then Teach(k).optMAXKousokuHiruyasumi = CInt(ary2(11))      '優先（拘束上限時の昼休込はFalse　
                             End If
                         End If
                     End If

@@ -93,6 +93,7 @@ Partial Public Module FileInOut2
                 ' 読み込みエラー(存在しないファイルが指定された)
                 '**********************************************
                 If TypeOf ex Is IO.FileNotFoundException Then
+                    funGetIdexFileHn = Err.Number
                     MessageBox.Show(mdi2020, "指定されたファイルが見つかりません。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     GoTo 1
 
@@ -138,12 +139,14 @@ Partial Public Module FileInOut2
                     ' アクセス権限なし
                     '**********************************************
                 ElseIf TypeOf ex Is UnauthorizedAccessException Then
-
+                    funGetIdexFileHn = Err.Number
+                    MessageBox.Show(mdi2020, ex.Message, "ファイルアクセスエラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    GoTo 1
                 Else
 
                     ' These are Visual Basic runtime error numbers that Err assigns to the
-                    ' exception. Cases that do not jump away continue into the parsing block
-                    ' below.
+                    ' exception. Cases that do not retry leave the function with that number.
+                    funGetIdexFileHn = Err.Number
                     Select Case Err.Number
                         Case 61
                             gstrDESTPATH = gstrDataFileName
@@ -180,7 +183,7 @@ Partial Public Module FileInOut2
                             gstrDESTPATH = gstrDataFileName
 
                     End Select
-
+                    GoTo 1
                 End If
 
             End Try

@@ -30,10 +30,9 @@ Partial Module fileinout
             Try
                 ' The whole file is decoded as Shift_JIS. Text saved in any other encoding gets
                 ' through the read but fails the header checks below.
-                Dim SR As New System.IO.StreamReader(FileName, System.Text.Encoding.GetEncoding("shift_jis"), False, 1)
-                strFnameORG = SR.ReadToEnd()
-                SR.Close()
-                SR.Dispose()
+                Using SR As New System.IO.StreamReader(FileName, System.Text.Encoding.GetEncoding("shift_jis"), False, 1)
+                    strFnameORG = SR.ReadToEnd()
+                End Using
                 '改行をとる()
                 strFnameORG = strFnameORG.Replace(Chr(34), "")
                 strFnameORG = strFnameORG.Replace(Chr(10), "")
@@ -80,19 +79,23 @@ Partial Module fileinout
                 ElseIf TypeOf ex Is System.UnauthorizedAccessException Then
                     ' アクセス権の問題が発生した場合の処理
                     '★クラウドサービスで利用可能にする修正（強制終了にしないこと）
-                    Exit Do
+                    funGetIdeFile = Err().Number
+                    gstrDESTPATH = gstrDataFileName
+                    MessageBox.Show(mdi2020.Instance, ex.Message, "ファイルアクセスエラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    Exit Function
                 Else
                     ' Exceptions of other types are matched by the VB error number that Err
                     ' assigns to them, so each case below depends on that mapping.
+                    funGetIdeFile = Err().Number
                     Select Case Err().Number
                         Case 61
                             gstrDESTPATH = gstrDataFileName
                             MessageBox.Show(mdi2020.Instance, "ディスクの空き容量が不足しています。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                            Exit Do
+                            Exit Function
                         Case 62
                             gstrDESTPATH = gstrDataFileName
                             MessageBox.Show(mdi2020.Instance, "時間割データが壊れています。正しく読み込めませんでした。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                            Exit Do
+                            Exit Function
                         Case 70
                             gstrDESTPATH = gstrDataFileName
                             If MessageBox.Show(mdi2020.Instance, "ディスクが準備されていません。", "エラー", MessageBoxButtons.RetryCancel, MessageBoxIcon.Exclamation) = DialogResult.Retry Then
@@ -109,12 +112,12 @@ Partial Module fileinout
                                 ik = True
                                 Continue Do
                             Else
-                                Exit Do
+                                Exit Function
                             End If
                         Case Else
                             MessageBox.Show(mdi2020.Instance, "読み込み中にエラーが起きました。データを正しく読み込めませんでした。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                             gstrDESTPATH = gstrDataFileName
-                            Exit Do
+                            Exit Function
                     End Select
                 End If
             End Try

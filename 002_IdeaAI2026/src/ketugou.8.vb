@@ -59,6 +59,7 @@ Retry_LOAD:
             ' progress when it jumps back.
             typFLG = False
             If TypeOf ex Is FileNotFoundException Then
+                rtFLG = Err.Number
                 MessageBox.Show(mdi2020.Instance, "指定されたファイルが見つかりません。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 GoTo Exit_be1
             ElseIf TypeOf ex Is DirectoryNotFoundException Then
@@ -84,8 +85,12 @@ Retry_LOAD:
                     GoTo Exit_be1
                 End If
             ElseIf TypeOf ex Is UnauthorizedAccessException Then
+                rtFLG = Err.Number
+                MessageBox.Show(mdi2020.Instance, ex.Message, "ファイルアクセスエラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                GoTo Exit_be1
             Else
                 ' Err.Number is the VB runtime error number mapped from the exception.
+                rtFLG = Err.Number
                 Select Case Err.Number
                     Case 61
                         MessageBox.Show(mdi2020.Instance, "ディスクの空き容量が不足しています。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -108,6 +113,7 @@ Retry_LOAD:
                     Case Else
                         MessageBox.Show(mdi2020.Instance, "読み込み中にエラーが起きました。データを正しく読み込めませんでした。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 End Select
+                GoTo Exit_be1
             End If
         End Try
 
