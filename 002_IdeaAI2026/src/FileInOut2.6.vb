@@ -45,10 +45,9 @@ Partial Public Module FileInOut2
 TRINO03S:
         Try
             ' The file is always decoded as Shift_JIS, with byte-order-mark detection off.
-            Dim sr As New StreamReader(FileName, System.Text.Encoding.GetEncoding("shift_jis"), False, 1)
-            actstr = sr.ReadToEnd()
-            sr.Close()
-            sr.Dispose()
+            Using sr As New StreamReader(FileName, System.Text.Encoding.GetEncoding("shift_jis"), False, 1)
+                actstr = sr.ReadToEnd()
+            End Using
             ' All double quotes are removed before splitting, so fields are split on every comma.
             ' A field cannot carry a comma even if it is quoted in the file.
             actstr = Replace(actstr, Chr(34), "")
@@ -61,6 +60,7 @@ TRINO03S:
             ' jumps back to retry.
             InFLG = False
             If TypeOf ex Is IO.FileNotFoundException Then
+                funGetIdexFileSetting = Err.Number
                 gstrDESTPATH = gstrDataFileName
                 MessageBox.Show(mdi2020.Instance, "指定されたファイルが見つかりません。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Exit Function
@@ -91,10 +91,15 @@ TRINO03S:
                     Exit Function
                 End If
             ElseIf TypeOf ex Is UnauthorizedAccessException Then
+                funGetIdexFileSetting = Err.Number
+                gstrDESTPATH = gstrDataFileName
+                MessageBox.Show(mdi2020.Instance, ex.Message, "ファイルアクセスエラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Exit Function
 
             Else
                 ' Other exceptions are told apart by their VB runtime error number. The message in
                 ' each case names the condition.
+                funGetIdexFileSetting = Err.Number
                 Select Case Err.Number
                     Case 61
                         gstrDESTPATH = gstrDataFileName
@@ -129,6 +134,7 @@ TRINO03S:
                         MessageBox.Show(mdi2020.Instance, "読み込み中にエラーが起きました。データを正しく読み込めませんでした。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         gstrDESTPATH = gstrDataFileName
                 End Select
+                Exit Function
             End If 'TypeOf ex Is IO.FileNotFoundException Then
         End Try
 
@@ -702,7 +708,8 @@ TRINO03S:
                     If Teach(OS2).intLEN = 0 Then Teach(OS2).intLEN = 1
 
                     ' intRoom is the teacher's homeroom class, shifted by the old class count.
-                    ' Out-of-range values are cleared together with the homeroom name. The name
+                    ' Out-of-range values are cleared, together with the homeroom name when classes
+                    ' are loaded. The name
                     ' match after all sections may set it again.
                     If Mid(sReadFLG, 2, 1) = "C" Then
                         Teach(OS2).intRoom += jobojiC   '2017.08.02
@@ -713,7 +720,7 @@ TRINO03S:
                     If Teach(OS2).intLEN = 0 Then Teach(OS2).intLEN = 1
                     If Teach(OS2).intRoom > gintClass Or Teach(OS2).intRoom <= 0 Then
                         Teach(OS2).intRoom = 0
-                        Teach(OS2).strZoku3 = ""
+                        If Mid(sReadFLG, 2, 1) = "C" Then Teach(OS2).strZoku3 = ""
                     End If
 
                     ilColorJunCONV(YY, Teach(OS2).lngColor, Teach(OS2).intPRTJun)
@@ -727,7 +734,7 @@ TRINO03S:
                     Teach(OS2).opt1JKin = CShort(strArray2(2))
                     Teach(OS2).optGOZEN = CShort(strArray2(3))
                     Teach(OS2).optTCLSRen = CShort(strArray2(4))    'FlagClaas連対象クラスを追加
-                    ' Each further field is optional and read only when present. With 9 to 11
+                    ' Each further field is optional and read only when present. With 9 or 10
                     ' fields, the four limit fields keep their current values.
                     If strArray2.Length > 5 Then
                         Teach(OS2).optSameGakunen = CShort(strArray2(5))    '2017.11.18
@@ -735,11 +742,11 @@ TRINO03S:
                             Teach(OS2).optSameSchoolREN = CShort(strArray2(6))  '2019.2.18
                             If strArray2.Length > 7 Then
                                 Teach(OS2).optNoSameSchoolPDay = CShort(strArray2(7))  '2019.3.7
-                                If strArray2.Length > 11 Then
+                                If strArray2.Length > 10 Then
                                     Teach(OS2).optMAXAM = CInt(strArray2(8))    '2021.2.21 教員の最大コマ数　午前
                                     Teach(OS2).optMAXPM = CInt(strArray2(9))    '2021.2.21 教員の最大コマ数　午後 
                                     Teach(OS2).optMAXKousoku = CInt(strArray2(10))  '2021.8.18 教員 速度　0:追い越し 1:追い越し待ち 2:普通 3:各駅停車
-                                    Teach(OS2).optMAXKousokuHiruyasumi = CInt(strArray2(11))  '2024.11.11 教員 速度　0:追い越し 1:追い越し待ち 2:普通 3:各駅停車
+                                    If strArray2.Length > 11 Then Teach(OS2).optMAXKousokuHiruyasumi = CInt(strArray2(11))  '2024.11.11 教員 速度　0:追い越し 1:追い越し待ち 2:普通 3:各駅停車
                                 End If
                             End If
                         End If

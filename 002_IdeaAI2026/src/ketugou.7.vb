@@ -62,6 +62,7 @@ Partial Module ketugou
 			Catch ex As Exception
 				bolOpen = False
 				If TypeOf ex Is System.IO.FileNotFoundException Then
+					funGetIdexFileM = Err.Number
 					MessageBox.Show(mdi2020.Instance, "指定されたファイルが見つかりません。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 					Exit Function
 				ElseIf TypeOf ex Is System.IO.DirectoryNotFoundException Then
@@ -88,10 +89,13 @@ Partial Module ketugou
 						Exit Function
 					End If
 				ElseIf TypeOf ex Is System.UnauthorizedAccessException Then
-					'アクセス拒否エラーの場合はここでは何もしない
+					funGetIdexFileM = Err.Number
+					MessageBox.Show(mdi2020.Instance, ex.Message, "ファイルアクセスエラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+					Exit Function
 				Else
 					' Exceptions without a specific branch are sorted by the VB error number that
 					' the Catch sets.
+					funGetIdexFileM = Err.Number
 					Select Case Err.Number
 						Case 61
 							'ディスクがいっぱいの場合、読み込み処理を中断
@@ -115,6 +119,7 @@ Partial Module ketugou
 						Case Else
 							MessageBox.Show(mdi2020.Instance, "読み込み中にエラーが起きました。データを正しく読み込めませんでした。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 					End Select
+					Exit Function
 				End If
 			End Try
 			' The loop repeats only through the Continue Do branches.
@@ -578,19 +583,19 @@ Partial Module ketugou
 				'13/11/25----------------------------------
 				MTeach(i).optTCLSRen = d(4)
 				' Fields 5, 6 and 7 are optional and each is read only if the ones before it
-				' exist. Fields 8 to 11 are read only as a group, when there are at least 12
-				' fields.
+				' exist. Fields 8 to 10 are read as a group when there are at least 11 fields,
+				' and field 11 when there are 12.
 				If d.Length > 5 Then
 					MTeach(i).optSameGakunen = d(5)
 					If d.Length > 6 Then
 						MTeach(i).optSameSchoolREN = d(6)
 						If d.Length > 7 Then
 							MTeach(i).optNoSameSchoolPDay = d(7)
-							If d.Length > 11 Then
+							If d.Length > 10 Then
 								MTeach(i).optMAXAM = d(8)
 								MTeach(i).optMAXPM = d(9)
 								MTeach(i).optMAXKousoku = d(10)
-								MTeach(i).optMAXKousokuHiruyasumi = d(11)
+								If d.Length > 11 Then MTeach(i).optMAXKousokuHiruyasumi = d(11)
 							End If
 						End If
 					End If
