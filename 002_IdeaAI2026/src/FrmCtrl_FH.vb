@@ -195,10 +195,9 @@ Public Class FrmCtrl_FH
         Try
             ' The position is stored multiplied by GSngSysFntHRatio and divided here. With ratio
             ' 1.25, a top of 200 is saved as 250 and read back as 200. With nothing stored, the
-            ' default is divided twice: ratio 1.5 gives CInt(30 / 1.5) = 20, then 20 / 1.5 rounds
-            ' to 13.
-            Me.Top = CInt(CInt(GetSetting("ideaAI2026T", "CTRLHF", "ATOP", CStr(CInt(30 / GSngSysFntHRatio)))) / GSngSysFntHRatio)
-            Me.Left = CInt(CInt(GetSetting("ideaAI2026T", "CTRLHF", "ALEFT", CStr(CInt(30 / GSngSysFntHRatio)))) / GSngSysFntHRatio)
+            ' default 30 is divided once: ratio 1.5 gives 20.
+            Me.Top = CInt(CInt(GetSetting("ideaAI2026T", "CTRLHF", "ATOP", CStr(30))) / GSngSysFntHRatio)
+            Me.Left = CInt(CInt(GetSetting("ideaAI2026T", "CTRLHF", "ALEFT", CStr(30))) / GSngSysFntHRatio)
             ' The search position starts at block 1, record 0, going forward, and the first
             ' replace press only finds.
             firstreplace = True
@@ -219,8 +218,8 @@ Public Class FrmCtrl_FH
             End If
             sComb2Set(ComboNen, "")
 
-            ' Record counts are captured only here, once per form instance. AdjustIndex and
-            ' retryIndex use this snapshot.
+            ' Record counts are captured here and refreshed by AdjustIndex before each search.
+            ' AdjustIndex and retryIndex use this snapshot.
             putMAXintoDictionary()
             Button_ReplaceNext.Visible = TabControl1.SelectedIndex = 1
 
@@ -710,7 +709,7 @@ FINDROLLBACK:
                         If borf > 0 Then
                             ' Teachers have columns 1 to 8: strName, strName1, strName2, strZoku6,
                             ' the class named by intRoom, strZoku1, strZoku2 and strZoku4.
-                            lastvalue = 5
+                            lastvalue = 8
                         Else
                             lastvalue = 1
                         End If
@@ -948,7 +947,7 @@ FINDROLLBACK:
                                 For wkcol = start To lastvalue Step borf
                                     ' Columns 1–3 are the record's header names and are searched
                                     ' only when the ID/name checkbox is on.
-                                    If GINT_HF_TargetFindJID > 0 Then
+                                    If GINT_HF_TargetFindJID > 0 AndAlso (borf > 0 OrElse wkCRLT_Ind <= 1) Then
                                         If wkcol = 1 Then
                                             If strcontains(Sentaku(wkindex).strName, TargetString) Then
                                                 Try
@@ -1119,8 +1118,9 @@ FINDROLLBACK:
     ''' </summary>
     Private Function AdjustIndex(ByVal borf As Integer) As Boolean
         Dim index_max As Integer
-        ' Counts come from the dictionary filled at Load. FindTargetThing reads the gint globals
-        ' directly instead.
+        ' Counts come from the dictionary, refreshed here from the gint globals that
+        ' FindTargetThing reads directly.
+        putMAXintoDictionary()
         index_max = dic_gintMAX(currentBlock)
         Select Case currentBlock
             Case 1
@@ -1223,7 +1223,7 @@ FINDROLLBACK:
                     End If
                     If currentCRLT_Ind > Sentaku(currentIndex).intCRLTMAX Then
                         currentIndex += borf
-                        If currentIndex < index_max Then
+                        If currentIndex <= index_max Then
                             currentCol = 0
                             currentCRLT_Ind = 1
                         End If
@@ -1383,7 +1383,6 @@ Replace:
                 ReplaceFound = False
             End If
         Else
-            AdjustIndex(1)
             FindNext()
 
             If Not ReplaceFound Then
