@@ -14,7 +14,7 @@ Public Class FrmOPTDAYS
     ''' </summary>
     Overloads Function ShowDialog(ByVal owner As IWin32Window, bol As Boolean) As System.Windows.Forms.DialogResult
         localOPTDAYS = CLOPT_DAYS_ONOFF.Clone
-        Return MyBase.ShowDialog()
+        Return MyBase.ShowDialog(owner)
     End Function
 
     Private Sub FrmOPTDAYS_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -140,7 +140,7 @@ Public Class FrmOPTDAYS
 
         'データグリッドビュー更新内容をクラスに反映させる
         For rnn As Integer = 1 To Define.gintDay
-            If Me.DGV_OPTDAYS.Rows(rnn).Cells(1).Value IsNot Nothing Then
+            If Me.DGV_OPTDAYS.Rows(rnn).Cells(1).Value IsNot Nothing AndAlso Not IsDBNull(Me.DGV_OPTDAYS.Rows(rnn).Cells(1).Value) AndAlso CStr(Me.DGV_OPTDAYS.Rows(rnn).Cells(1).Value) <> "" Then
                 If Me.localOPTDAYS.DIC_OPT_OPTMAX_ONOFF.ContainsKey(rnn) = False Then
                     ' Each entry is added if it is missing and overwritten if it exists.
                     Me.localOPTDAYS.DIC_OPT_OPTMAX_ONOFF.TryAdd(rnn, CInt(Me.DGV_OPTDAYS.Rows(rnn).Cells(1).Value))
@@ -148,7 +148,7 @@ Public Class FrmOPTDAYS
                     Me.localOPTDAYS.DIC_OPT_OPTMAX_ONOFF.Item(rnn) = CInt(Me.DGV_OPTDAYS.Rows(rnn).Cells(1).Value)
                 End If
             End If
-            If Me.DGV_OPTDAYS.Rows(rnn).Cells(2).Value IsNot Nothing Then
+            If Me.DGV_OPTDAYS.Rows(rnn).Cells(2).Value IsNot Nothing AndAlso Not IsDBNull(Me.DGV_OPTDAYS.Rows(rnn).Cells(2).Value) AndAlso CStr(Me.DGV_OPTDAYS.Rows(rnn).Cells(2).Value) <> "" Then
                 If Me.localOPTDAYS.DIC_OPT_OPTREN_ONOFF.ContainsKey(rnn) = False Then
                     Me.localOPTDAYS.DIC_OPT_OPTREN_ONOFF.TryAdd(rnn, CInt(Me.DGV_OPTDAYS.Rows(rnn).Cells(2).Value))
                 Else
@@ -206,7 +206,7 @@ Public Class FrmOPTDAYS
     Private Sub DGV_OPTDAYS_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles DGV_OPTDAYS.CellEndEdit
         '入力値に応じてエラー処理
         If TypeOf Me.DGV_OPTDAYS(e.ColumnIndex, e.RowIndex) Is DataGridViewTextBoxCell Then
-            If Me.DGV_OPTDAYS(e.ColumnIndex, e.RowIndex).Value IsNot Nothing Then
+            If Me.DGV_OPTDAYS(e.ColumnIndex, e.RowIndex).Value IsNot Nothing AndAlso Not IsDBNull(Me.DGV_OPTDAYS(e.ColumnIndex, e.RowIndex).Value) Then
                 If Me.DGV_OPTDAYS(e.ColumnIndex, e.RowIndex).Value IsNot "" Then
                     Dim STR As String = CStr(Me.DGV_OPTDAYS(e.ColumnIndex, e.RowIndex).Value)
                     Dim NUM1 As Integer = 0

@@ -168,7 +168,7 @@ Public Class frmJyuSpecial
         For i = 1 To gintTeach
 
             Try
-                If DGVTeachSet.Rows(i - 1).Cells(1).Value IsNot Nothing Then
+                If DGVTeachSet.Rows(i - 1).Cells(1).Value IsNot Nothing AndAlso Not IsDBNull(DGVTeachSet.Rows(i - 1).Cells(1).Value) Then
                     Dim strTEMP As String = CStr(DGVTeachSet.Rows(i - 1).Cells(1).Value)
                     Dim intValue As Integer
                     ' Column 1 (午前休) feeds FLG 0, column 2 (午後休) FLG 1 and column 3 (全休) FLG 2;
@@ -176,13 +176,13 @@ Public Class frmJyuSpecial
                     If Integer.TryParse(strTEMP, intValue) AndAlso intValue > 0 Then dicTeachHAI_KamaAllDay.TryAdd(i, intValue)
                 End If
 
-                If DGVTeachSet.Rows(i - 1).Cells(2).Value IsNot Nothing Then
+                If DGVTeachSet.Rows(i - 1).Cells(2).Value IsNot Nothing AndAlso Not IsDBNull(DGVTeachSet.Rows(i - 1).Cells(2).Value) Then
                     Dim strTEMP As String = CStr(DGVTeachSet.Rows(i - 1).Cells(2).Value)
                     Dim intValue As Integer
                     If Integer.TryParse(strTEMP, intValue) AndAlso intValue > 0 Then dicTeachHA_KamaAllDay.TryAdd(i, intValue)
                 End If
 
-                If DGVTeachSet.Rows(i - 1).Cells(3).Value IsNot Nothing Then
+                If DGVTeachSet.Rows(i - 1).Cells(3).Value IsNot Nothing AndAlso Not IsDBNull(DGVTeachSet.Rows(i - 1).Cells(3).Value) Then
                     Dim strTemp As String = CStr(DGVTeachSet.Rows(i - 1).Cells(3).Value)
                     Dim intValue As Integer
                     If Integer.TryParse(strTemp, intValue) AndAlso intValue > 0 Then dicTeachHA_hirumeAllDay.TryAdd(i, intValue)
