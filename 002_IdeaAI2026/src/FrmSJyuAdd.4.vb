@@ -137,6 +137,8 @@ Partial Public Class FrmSJyuAdd
             Me.Refresh()
             Exit Sub
         Catch ex As Exception
+            Me.ResumeLayout(True)
+            sFin = True
 		End Try
 	End Sub
 	''' <summary>
