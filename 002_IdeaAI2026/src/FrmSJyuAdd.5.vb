@@ -11,7 +11,7 @@ Partial Public Class FrmSJyuAdd
         If Rowin = 0 Then Exit Sub
         Try
             isEdited = True
-            If RowCTop > wkSENTAKU.numMAX Then '指定した単位数をこえた
+            If Colin - 7 > wkSENTAKU.numMAX Then '指定した単位数をこえた
                 MessageBox.Show(mdi2020.Instance, "指定した単位数を超えています", "警告", MessageBoxButtons.OK, MessageBoxIcon.Hand)
                 Exit Sub
             End If
@@ -94,6 +94,8 @@ Partial Public Class FrmSJyuAdd
                     If grdSJyu(Colin, Rowin).Value = "" Then
                         If JNO > 1 And Trim(wkSENTAKU.JName(JNO - 1)) <> "" Then
                             TextName.Text = Trim(wkSENTAKU.JName(JNO - 1))
+                        Else
+                            TextName.Text = ""
                         End If
                     Else
                         TextName.Text = CType(grdSJyu(Colin, Rowin).Value, String)
@@ -187,10 +189,8 @@ Partial Public Class FrmSJyuAdd
                     If (15 * TxtintG.Width) < grdSJyu.Columns(5).Width Then
                         TxtintG.Width = grdSJyu.Columns(5).Width + 6
                     End If
+                    TxtintG.Text = CType(wkSENTAKU.CRLT(JNO).intG, String)
                     TxtintG.Visible = True
-                    If wkSENTAKU.CRLT(JNO).intR > 0 Then
-                        TxtintG.Text = CType(wkSENTAKU.CRLT(JNO).intG, String)
-                    End If
                     TxtintG.Focus()
                 Case 6
                 Case 8 To 39
