@@ -55,10 +55,10 @@ Partial Public Class FrmSJyuAdd
                         CRLT = wkSENTAKU.intCRLTMAX
                         wkSENTAKU.intCRLTMAX = JNO
 
-                        ' The loop starts at the old maximum, so that row is refilled too. With an
-                        ' old max of 3 and JNO 5, every column mark of rows 3, 4 and 5 becomes
+                        ' The loop starts after the old maximum, so that row keeps its data. With an
+                        ' old max of 3 and JNO 5, every column mark of rows 4 and 5 becomes
                         ' "○".
-                        For wkComNo = CRLT To wkSENTAKU.intCRLTMAX
+                        For wkComNo = CRLT + 1 To wkSENTAKU.intCRLTMAX
                             For w = 1 To wkSENTAKU.numMAX
                                 Mid(wkSENTAKU.CRLT(wkComNo).jFlg, w, 1) = "○"
                             Next w
@@ -299,7 +299,7 @@ Partial Public Class FrmSJyuAdd
     End Sub
 
     Private Sub PopSJaddPASTE_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PopSJaddPASTE.Click
-        ' Any exception in this handler is discarded without a message.
+        ' Any exception in this handler is shown in a message box.
         Try
 
             frmSJyugyo.Instance.grdSJyu_PASTE() '基本授業行コピー
@@ -342,6 +342,7 @@ Partial Public Class FrmSJyuAdd
                 isEdited = True
             End If
         Catch ex As Exception
+            Call MessageBox.Show(mdi2020.Instance, ex.Message)
         End Try
 
     End Sub

@@ -394,7 +394,7 @@ Partial Public Class frmSJyugyo
                         If JNO > Sentaku(SNo).intCRLTMAX Then
                             Dim iMax As Integer = Sentaku(SNo).intCRLTMAX
                             Sentaku(SNo).intCRLTMAX = JNO
-                            For jMaxI = iMax To Sentaku(SNo).intCRLTMAX
+                            For jMaxI = iMax + 1 To Sentaku(SNo).intCRLTMAX
                                 '選択授業構造体の中には未だ無い可能性を承知の上で指定し、
                                 '時限ごとのフラグを書いていく
                                 For jci = 1 To Sentaku(SNo).numMAX
