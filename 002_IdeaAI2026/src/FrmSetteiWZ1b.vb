@@ -157,7 +157,7 @@ Public Class frmSetteiWZ1b
                 ComCSVFile(1).Focus()
                 Exit Sub
             End If
-            Call TextCSVFile_Leave(TextCSVFile(Index), New System.EventArgs())
+            Call TextCSVFile_Leave(TextCSVFile(1), New System.EventArgs())
             If TextCSVFile(1).SelectionLength > 0 Then
                 ComCSVFile(1).Focus()
                 Exit Sub
@@ -185,7 +185,7 @@ Public Class frmSetteiWZ1b
                 Exit Sub
 
             End If
-            Call TextCSVFile_Leave(TextCSVFile(0), New System.EventArgs())
+            Call TextCSVFile_Leave(TextCSVFile(3), New System.EventArgs())
             If TextCSVFile(3).SelectionLength > 0 Then
                 ComCSVFile(3).Focus()
                 Exit Sub
@@ -267,6 +267,7 @@ Public Class frmSetteiWZ1b
             modeFLG = MessageBox.Show(mdi2020.Instance, "簡単設定の内容を有効にして終了しますか", "簡単設定の終了", MessageBoxButtons.YesNoCancel)
             If modeFLG = 2 Then
                 eventArgs.Cancel = True
+                Me.Visible = True
                 Exit Sub
             End If
         End If

@@ -796,6 +796,7 @@ Partial Public Class frmSetteiWZ
             modeFLG = MessageBox.Show(mdi2020.Instance, "簡単設定の内容を有効にして終了しますか", "簡単設定の終了", MessageBoxButtons.YesNoCancel)
             If modeFLG = MsgBoxResult.Cancel Then
                 eventArgs.Cancel = True
+                Me.Visible = True
                 Exit Sub
             End If
 
