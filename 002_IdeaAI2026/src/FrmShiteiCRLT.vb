@@ -334,6 +334,7 @@ Public Class FrmShiteiCRLT
                 ButtonNext.Enabled = False
             ElseIf shiteiState > 4 Then
                 shiteiState = 4
+                ButtonNext.Enabled = False
             End If
         Else
             shiteiState = 1
