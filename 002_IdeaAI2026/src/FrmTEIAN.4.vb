@@ -113,6 +113,7 @@ Partial Public Class frmTEIAN
 
             ' Only the day selDD is searched, since the rule concerns subjects on the same day.
             nkjhkey = selDD
+            fsX = selHH
             If gintABC = 1 Then
                 If kzno > 0 Then
                     For gh = 1 To gintHour  ' 時限ループ
@@ -361,6 +362,7 @@ Partial Public Class frmTEIAN
                                                                             TeOSI(TeOSIMAX).intRR = 0
                                                                             n = 1
                                                                         End If
+                                                                        If n = 1 Then Exit For
                                                                     Next
                                                             End Select
                                                             If n = 1 Then Exit For
@@ -420,11 +422,16 @@ Partial Public Class frmTEIAN
                 ' holds the form height needed to show the overflow plus one row, and it is
                 ' applied once at the end.
                 If (i * sngS > Picture2.ClientSize.Height) Then
-                    frmY = Me.Height + sngS * (i + 1) - Picture2.ClientSize.Height
-                    Picture2.Height = Me.Height - 208 / GSngSysFntHRatio
+                    frmY = frmY + sngS * (i + 1) - Picture2.ClientSize.Height
+                    Picture2.Height = frmY - 208 / GSngSysFntHRatio
+                    Dim oldImg As Image = Picture2.Image
                     Picture2.Image = New Bitmap(Picture2.Width, Picture2.Height)
+                    If oldImg IsNot Nothing Then oldImg.Dispose()
                     Dim g2 As Graphics = Graphics.FromImage(Picture2.Image)
                     g2.DrawImage(bm, 0, 0, bm.Width, bm.Height)
+                    g2.Dispose()
+                    g.Dispose()
+                    bm.Dispose()
                     bm = DirectCast(Picture2.Image.Clone(), Bitmap)
                     g = Graphics.FromImage(bm)
                 End If
@@ -533,7 +540,7 @@ Partial Public Class frmTEIAN
                 For kk = 1 To TeOSI(m).intLEN
                     ' gh is the jFlg position for period kk of the block. One row is drawn for
                     ' each combination marked "○" there.
-                    gh = TeOSI(m).intJnum + kk - 1
+                    gh = TeOSI(m).intKnum + kk - 1
                     ' Day and period are written only on the first matching combination of each
                     ' period kk; vv marks that it is done.
                     vv = 0
@@ -544,11 +551,16 @@ Partial Public Class frmTEIAN
                             r1 = 0 : r2 = (i - 1) * sngS
 
                             If (i * sngS > Picture2.ClientSize.Height) Then
-                                frmY = Me.Height + sngS * (i + 1) - Picture2.ClientSize.Height
-                                Picture2.Height = Me.Height - 208 / GSngSysFntHRatio
+                                frmY = frmY + sngS * (i + 1) - Picture2.ClientSize.Height
+                                Picture2.Height = frmY - 208 / GSngSysFntHRatio
+                                Dim oldImg As Image = Picture2.Image
                                 Picture2.Image = New Bitmap(Picture2.Width, Picture2.Height)
+                                If oldImg IsNot Nothing Then oldImg.Dispose()
                                 Dim g2 As Graphics = Graphics.FromImage(Picture2.Image)
                                 g2.DrawImage(bm, 0, 0, bm.Width, bm.Height)
+                                g2.Dispose()
+                                g.Dispose()
+                                bm.Dispose()
                                 bm = DirectCast(Picture2.Image.Clone(), Bitmap)
                                 g = Graphics.FromImage(bm)
                             End If
@@ -682,7 +694,11 @@ Partial Public Class frmTEIAN
         TeOSIMAX = 0
 
         ' The panel gets a copy of bm, so later drawing on bm does not change what is shown.
+        g.Dispose()
+        Dim prevImg As Image = Picture2.Image
         Picture2.Image = DirectCast(bm.Clone(), Bitmap)
+        If prevImg IsNot Nothing Then prevImg.Dispose()
+        bm.Dispose()
         Picture2.Refresh()
         ' The form is resized only when overflow changed the needed height.
         If Me.Height <> frmY Then Me.Height = frmY

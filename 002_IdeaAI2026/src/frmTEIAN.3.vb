@@ -560,12 +560,17 @@ EXIT_FOR2:
 
                     '注意  ***透過が反映されないので、透過する前に描画をする
 
-                    intPictureSub2Height = Me.Height + ppp * (y + 1) - Me.Picture2.ClientSize.Height    '+画面とpicture2との空いたところ
-                    Me.Picture2.Height = Me.Height - 208 / Define.GSngSysFntHRatio
+                    intPictureSub2Height = intPictureSub2Height + ppp * (y + 1) - Me.Picture2.ClientSize.Height    '+画面とpicture2との空いたところ
+                    Me.Picture2.Height = intPictureSub2Height - 208 / Define.GSngSysFntHRatio
 
+                    Dim oldImg As Image = Me.Picture2.Image
                     Me.Picture2.Image = New Bitmap(Me.Picture2.Width, Me.Picture2.Height)
+                    If oldImg IsNot Nothing Then oldImg.Dispose()
                     Dim g = Graphics.FromImage(Me.Picture2.Image)
                     g.DrawImage(bmP2, 0, 0, bmP2.Width, bmP2.Height)
+                    g.Dispose()
+                    grp2.Dispose()
+                    bmP2.Dispose()
                     bmP2 = CType(Me.Picture2.Image.Clone, Bitmap)
                     grp2 = Graphics.FromImage(bmP2)
 
@@ -751,12 +756,17 @@ EXIT_FOR2:
 
                                 '注意  ***透過が反映されないので、透過する前に描画をする
 
-                                intPictureSub2Height = Me.Height + ppp * (y + 1) - Me.Picture2.ClientSize.Height    '+画面とpicture2との空いたところ
-                                Me.Picture2.Height = Me.Height - 208 / Define.GSngSysFntHRatio
+                                intPictureSub2Height = intPictureSub2Height + ppp * (y + 1) - Me.Picture2.ClientSize.Height    '+画面とpicture2との空いたところ
+                                Me.Picture2.Height = intPictureSub2Height - 208 / Define.GSngSysFntHRatio
 
+                                Dim oldImg As Image = Me.Picture2.Image
                                 Me.Picture2.Image = New Bitmap(Me.Picture2.Width, Me.Picture2.Height)
+                                If oldImg IsNot Nothing Then oldImg.Dispose()
                                 Dim g = Graphics.FromImage(Me.Picture2.Image)
                                 g.DrawImage(bmP2, 0, 0, bmP2.Width, bmP2.Height)
+                                g.Dispose()
+                                grp2.Dispose()
+                                bmP2.Dispose()
                                 bmP2 = CType(Me.Picture2.Image.Clone, Bitmap)
                                 grp2 = Graphics.FromImage(bmP2)
 
@@ -922,7 +932,11 @@ EXIT_FOR2:
 
         ' Resetting TeOSIMAX empties the list for the next call; TenaLV keeps the copy.
         TeOSIMAX = 0
+        grp2.Dispose()
+        Dim prevImg As Image = Me.Picture2.Image
         Me.Picture2.Image = bmP2.Clone
+        If prevImg IsNot Nothing Then prevImg.Dispose()
+        bmP2.Dispose()
         Me.Picture2.Refresh()
         ' The form height changes only when a line passed the bottom of the panel.
         If Me.Height <> intPictureSub2Height Then
