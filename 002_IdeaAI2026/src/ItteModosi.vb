@@ -323,7 +323,7 @@ Module ItteModosi
             ' The array grows to ItteKNUM + 1 before the counter moves, so the write below stays
             ' in range.
             ReDim Preserve ItteK(ItteKNUM + 1) '作業領域を1件増加
-            For j = 0 To ItteK.Length - 1
+            For j = ItteKNUM + 1 To ItteK.Length - 1
                 ItteK(j).Initialize() '作業領域を初期化
             Next
             If i = 1 Then sItteCLEAR()
@@ -1364,7 +1364,7 @@ err_:   '作業領域を超えた場合
                     ItteKNUM = ItteKNUM - idx2 + 1
                     ReDim Preserve ItteK(ItteKNUM)
                     For j = 0 To ItteKNUM
-                        ItteK(j).Initialize()
+                        If ItteK(j).gintGakko Is Nothing Then ItteK(j).Initialize()
                     Next
                     cnt = 0
                 End If
@@ -1384,7 +1384,7 @@ err_:   '作業領域を超えた場合
                     ItteONUM = ItteONUM - idx2 + 1
                     ReDim Preserve ItteO(ItteONUM)
                     For j = 0 To ItteONUM
-                        ItteO(j).Initialize()
+                        If ItteO(j).gintOPTKam Is Nothing Then ItteO(j).Initialize()
                     Next
                     cnt = 0
                 End If
@@ -1410,8 +1410,8 @@ err_:   '作業領域を超えた場合
                     ReDim Preserve ItteC(ItteCNUM)
                     ReDim Preserve ItteC1(ItteCNUM)
                     For j = 0 To ItteCNUM
-                        ItteC(j).Initialize()
-                        ItteC1(j).Initialize()
+                        If ItteC(j).Class_Renamed.iOPT.iNM Is Nothing Then ItteC(j).Initialize()
+                        If ItteC1(j).DDHH Is Nothing Then ItteC1(j).Initialize()
                     Next
                     cnt = 0
                 End If
@@ -1433,8 +1433,8 @@ err_:   '作業領域を超えた場合
                     ReDim Preserve ItteR(ItteRNUM)
                     ReDim Preserve ItteR1(ItteRNUM)
                     For j = 0 To ItteRNUM
-                        ItteR(j).Initialize()
-                        ItteR1(j).Initialize()
+                        If ItteR(j).Room.iOPT.iNM Is Nothing Then ItteR(j).Initialize()
+                        If ItteR1(j).DDHH Is Nothing Then ItteR1(j).Initialize()
                     Next
                     cnt = 0
                 End If
@@ -1457,8 +1457,8 @@ err_:   '作業領域を超えた場合
                     ReDim Preserve ItteL(ItteLNUM)
                     ReDim Preserve ItteL1(ItteLNUM)
                     For j = 0 To ItteLNUM
-                        ItteL(j).Initialize()
-                        ItteL1(j).Initialize()
+                        If ItteL(j).Lesson.iOPT.iNM Is Nothing Then ItteL(j).Initialize()
+                        If ItteL1(j).DDHH Is Nothing Then ItteL1(j).Initialize()
                     Next
                     cnt = 0
                 End If
@@ -1481,8 +1481,8 @@ err_:   '作業領域を超えた場合
                     ReDim Preserve ItteT(ItteTNUM)
                     ReDim Preserve ItteT1(ItteTNUM)
                     For j = 0 To ItteTNUM
-                        ItteT(j).Initialize()
-                        ItteT1(j).Initialize()
+                        If ItteT(j).Teach.iOPT.iNM Is Nothing Then ItteT(j).Initialize()
+                        If ItteT1(j).DDHH Is Nothing Then ItteT1(j).Initialize()
                     Next
                     cnt = 0
                 End If
@@ -1503,7 +1503,7 @@ err_:   '作業領域を超えた場合
                     ItteSNUM = ItteSNUM - idx2 + 1
                     ReDim Preserve ItteS(ItteSNUM)
                     For j = 0 To ItteSNUM
-                        ItteS(j).Initialize()
+                        If ItteS(j).Sentaku.iOPT Is Nothing Then ItteS(j).Initialize()
                     Next
                     cnt = 0
                 End If
@@ -1524,7 +1524,7 @@ err_:   '作業領域を超えた場合
                     ItteJNUM = ItteJNUM - idx2 + 1
                     ReDim Preserve ItteJ(ItteJNUM)
                     For j = 0 To ItteJNUM
-                        ItteJ(j).Initialize()
+                        If ItteJ(j).JUGYO.iOPT Is Nothing Then ItteJ(j).Initialize()
                     Next
                     cnt = 0
                 End If
