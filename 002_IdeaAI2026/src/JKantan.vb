@@ -689,10 +689,10 @@ Module JKantan
         End If
 
         If gintSJyugyo > 0 Then
-            For j = 1 To HnSENTAKU(0).intNum
-                Dim tmpMax As Integer = HnSENTAKU(j).intCRLTMAX
+            For j = 1 To gintSJyugyo
+                Dim tmpMax As Integer = Sentaku(j).intCRLTMAX
                 For m = 1 To tmpMax
-                    If HnSENTAKU(j).CRLT(m).intT = TT Then
+                    If Sentaku(j).CRLT(m).intT = TT Then
                         cHOURcount = cHOURcount + 1
                         Exit For
                     End If
@@ -2331,10 +2331,14 @@ L0:
             Exit Sub
         End If
 
-        ItteModosi.sItteCLEAR()
-
         ' CShort throws on text that is not a number or that lies outside the Short range.
-        rcnt = CShort(wkNum)
+        Try
+            rcnt = CShort(wkNum)
+        Catch ex As Exception
+            Exit Sub
+        End Try
+
+        ItteModosi.sItteCLEAR()
 
         ' One loop walks both classes and rooms up to the larger count. Example: 12 classes and 15
         ' rooms run 1 to 15.
