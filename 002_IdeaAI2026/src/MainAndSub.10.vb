@@ -21,8 +21,10 @@ Partial Module MainAndSub
         On Error Resume Next '途中でエラーがあっても進む
 
         '作り直す場合は変数を初期化する
-        ReDim InClass2020(1)
-        InitTbINand2(InClass2020)
+        If gintClass = 0 Then
+            ReDim InClass2020(1)
+            InitTbINand2(InClass2020)
+        End If
 
         ' Rooms are wiped only when none exist yet. Otherwise new rooms are appended after the
         ' current ones.
@@ -37,7 +39,7 @@ Partial Module MainAndSub
         '作り直さない
         ReDim Preserve Class_Renamed(gintClass)
         ' Existing classes are kept, and new ones are numbered on from the current gintClass.
-        ' InClass2020 above is rebuilt from scratch on every call.
+        ' InClass2020 above is rebuilt from scratch only when no classes exist yet.
         InitTbClass(Class_Renamed)
 
         For I = 1 To 3
