@@ -130,8 +130,8 @@ Partial Module MainAndSub
         comb1.Items.Clear()
         comb1.Items.Insert(0, "")
         j = 0
-        ' With no teachers, the list holds only the blank item and the combo stays disabled.
-        If gintTeach <= 0 Then Exit Sub
+        ' With no teachers, the list holds only the blank item and the combo's enabled state is restored.
+        If gintTeach <= 0 Then comb1.Enabled = wTF : Exit Sub
         ' Item 0 is always blank. Teacher 1's value goes to index 1 even when it is blank, and
         ' later non-blank values are added only if they are not already listed. For example, the
         ' values "A", "", "B", "A" give the list "", "A", "B" with j = 2.
@@ -186,7 +186,7 @@ Partial Module MainAndSub
         comb1.Items.Clear()
         comb1.Items.Insert(0, "")
         j = 0
-        If gintLesson <= 0 Then Exit Sub
+        If gintLesson <= 0 Then comb1.Enabled = wTF : Exit Sub
         ' This follows the same rules as sComb1Set, using Lesson(k).strZoku2 and gintLesson.
         For k = 1 To gintLesson
             If k = 1 Then
@@ -425,7 +425,7 @@ Partial Module MainAndSub
         comb3.Items.Clear()
         comb3.Items.Insert(0, "")
         j = 0
-        If gintTeach <= 0 Then Exit Sub
+        If gintTeach <= 0 Then comb3.Enabled = wTF : Exit Sub
         ' This follows the same rules as sComb1Set, using Teach(k).strZoku4.
         For k = 1 To gintTeach
             If k = 1 Then
