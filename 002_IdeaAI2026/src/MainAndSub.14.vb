@@ -58,7 +58,7 @@ Partial Module MainAndSub
                     JUGYO(JJ).intDnum(i) = JUGYO(JJ).intDnum(i + k)
                     JUGYO(JJ).intHnum(i) = JUGYO(JJ).intHnum(i + k)
                     JUGYO(JJ).intNKJH(i).intHOPT = JUGYO(JJ).intNKJH(i + k).intHOPT
-                    JUGYO(JJ).intNKJH(i).intJnum = JUGYO(JJ).intNKJH(i + k).intJnum - k
+                    JUGYO(JJ).intNKJH(i).intJnum = JUGYO(JJ).intNKJH(i + k).intJnum - 1
                 Else
                     JUGYO(JJ).intDnum(i) = 0
                     JUGYO(JJ).intHnum(i) = 0
