@@ -41,7 +41,7 @@ Partial Module MainAndSub
                         End Select
                         If strBuf = "" Then
                             strBuf = strLName
-                        ElseIf VB.InStr(1, strBuf, VB.Trim(strLName)) <= 0 Then
+                        ElseIf VB.InStr(1, "、" & strBuf & "、", "、" & VB.Trim(strLName) & "、") <= 0 Then
                             strBuf = strBuf & "、" & strLName
                         End If
                     End If
@@ -58,7 +58,7 @@ Partial Module MainAndSub
                         End Select
                         If strBuf = "" Then
                             strBuf = strLName
-                        ElseIf VB.InStr(1, strBuf, VB.Trim(strLName)) <= 0 Then
+                        ElseIf VB.InStr(1, "、" & strBuf & "、", "、" & VB.Trim(strLName) & "、") <= 0 Then
                             strBuf = strBuf & "、" & strLName
                         End If
                     End If
@@ -75,7 +75,7 @@ Partial Module MainAndSub
                         End Select
                         If strBuf = "" Then
                             strBuf = strLName
-                        ElseIf VB.InStr(1, strBuf, VB.Trim(strLName)) <= 0 Then
+                        ElseIf VB.InStr(1, "、" & strBuf & "、", "、" & VB.Trim(strLName) & "、") <= 0 Then
                             strBuf = strBuf & "、" & strLName
                         End If
                     End If
