@@ -388,11 +388,11 @@ Partial Module MainAndSub
         ' gintDay = 0 the default is 0.
         ViewXpT3V = GetSetting("ideaAI2026T", "SIZE", "ViewXpTV", gintDay * 200)
         If ViewXpTV = 0 Then
-            ViewXpTV = ViewXpTV
+            ViewXpTV = ViewXpT3V
             SaveSetting("ideaAI2026T", "SIZE", "ViewXpTV3", ViewXpTV)
         End If
         If ViewXFTV = 0 Then
-            ViewXFTV = ViewXFTV
+            ViewXFTV = GetSetting("ideaAI2026T", "SIZE", "ViewXFTV", 0)
             SaveSetting("ideaAI2026T", "SIZE", "ViewXFTV3", ViewXFTV)
         End If
         If ViewXpT3V = 0 Then
@@ -636,9 +636,11 @@ Partial Module MainAndSub
         Dim bitmap1 As New Bitmap(Cursors.Default.Size.Width, Cursors.Default.Size.Height)
         Dim g1 As Graphics = System.Drawing.Graphics.FromImage(bitmap1)
         g1.DrawImage(CURico.ToBitmap(), 0, 0, Cursors.Default.Size.Width, Cursors.Default.Size.Height)
+        g1.Dispose()
 
         ''<Change>拡張子.ICOのIconはWindowsXP以降でないとカーソルに出来ない為
         CurBring = New System.Windows.Forms.Cursor(bitmap1.GetHicon())
+        bitmap1.Dispose()
     End Sub
 
 End Module
