@@ -390,6 +390,7 @@ Partial Module MainAndSub
                         ' "名前を付けて保存"ダイアログボックスを表示
                         If mdi2020.Instance.CmnDialogSave.ShowDialog(mdi2020.Instance) <> Windows.Forms.DialogResult.Cancel Then
 
+                            mdi2020.Instance.CmnDialogOpen.FileName = mdi2020.Instance.CmnDialogSave.FileName
                             fstrGetPathName = mdi2020.Instance.CmnDialogSave.FileName
                         Else
                             fstrGetPathName = ""
@@ -421,9 +422,12 @@ Partial Module MainAndSub
                         mdi2020.Instance.CmnDialogOpen.ShowReadOnly = False   '読み取り専用チェックボックスをオフ
                         ' "ファイルを開く"ダイアログボックスを表示
 
-                        mdi2020.Instance.CmnDialogOpen.ShowDialog()
-                        mdi2020.Instance.CmnDialogSave.FileName = mdi2020.Instance.CmnDialogOpen.FileName
-                        fstrGetPathName = mdi2020.Instance.CmnDialogOpen.FileName
+                        If mdi2020.Instance.CmnDialogOpen.ShowDialog() <> Windows.Forms.DialogResult.Cancel Then
+                            mdi2020.Instance.CmnDialogSave.FileName = mdi2020.Instance.CmnDialogOpen.FileName
+                            fstrGetPathName = mdi2020.Instance.CmnDialogOpen.FileName
+                        Else
+                            fstrGetPathName = ""
+                        End If
 
                     ' No DefaultExt is set in this branch, so the one left by the previous call
                     ' applies to a name typed without an extension.
@@ -447,9 +451,12 @@ Partial Module MainAndSub
                         mdi2020.Instance.CmnDialogOpen.ShowReadOnly = False   '読み取り専用チェックボックスをオフ
                         ' "ファイルを開く"ダイアログボックスを表示
 
-                        mdi2020.Instance.CmnDialogOpen.ShowDialog()
-                        mdi2020.Instance.CmnDialogSave.FileName = mdi2020.Instance.CmnDialogOpen.FileName
-                        fstrGetPathName = mdi2020.Instance.CmnDialogOpen.FileName
+                        If mdi2020.Instance.CmnDialogOpen.ShowDialog() <> Windows.Forms.DialogResult.Cancel Then
+                            mdi2020.Instance.CmnDialogSave.FileName = mdi2020.Instance.CmnDialogOpen.FileName
+                            fstrGetPathName = mdi2020.Instance.CmnDialogOpen.FileName
+                        Else
+                            fstrGetPathName = ""
+                        End If
 
                         '============================================================>
 
@@ -708,8 +715,12 @@ Partial Module MainAndSub
                         mdi2020.Instance.CmnDialogSave.OverwritePrompt = True
 
                         ' "名前を付けてファイルを保存"ダイアログボックスを表示
-                        mdi2020.Instance.CmnDialogSave.ShowDialog()
-                        fstrGetPathName = mdi2020.Instance.CmnDialogSave.FileName
+                        If mdi2020.Instance.CmnDialogSave.ShowDialog() <> Windows.Forms.DialogResult.Cancel Then
+                            mdi2020.Instance.CmnDialogOpen.FileName = mdi2020.Instance.CmnDialogSave.FileName
+                            fstrGetPathName = mdi2020.Instance.CmnDialogOpen.FileName
+                        Else
+                            fstrGetPathName = ""
+                        End If
 
 
                     ' DefaultExt appends .html to a bare name, while .htm remains selectable from
