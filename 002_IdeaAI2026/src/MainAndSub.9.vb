@@ -275,7 +275,7 @@ Partial Module MainAndSub
                     ' From the 32nd group on, each new group overwrites gstrColor(32) and takes
                     ' colour 32.
                     If k < 32 Then k = k + 1
-                    gstrColor(k) = Lesson(i).strZoku2
+                    gstrColor(k) = Trim(Lesson(i).strZoku2)
                     Lesson(i).lngColor = glngColorTBL(k)
                 End If
             End If
@@ -323,7 +323,7 @@ Partial Module MainAndSub
 
                 If Teach(i).lngColor = 0 Then
                     If k < 32 Then k = k + 1
-                    gstrColor(k) = Teach(i).strZoku2
+                    gstrColor(k) = Trim(Teach(i).strZoku2)
                     Teach(i).lngColor = glngColorTBL(k)
                 End If
             End If
