@@ -102,7 +102,7 @@ Partial Public Class PrnFrm1
 
         On Error Resume Next
         For iCnt = 1 To gintTeach
-            If Sno <= gintPrnOptTeach(iCnt).iJUN Then
+            If Sno > 0 And Sno < gintPrnOptTeach(iCnt).iJUN Then
                 If gintPrnOptTeach(iCnt).iJUN > 0 Then
                     gintPrnOptTeach(iCnt).iJUN = gintPrnOptTeach(iCnt).iJUN - 1
                     Me.txtSenPrin(iCnt).Text = CStr(gintPrnOptTeach(iCnt).iJUN)
@@ -174,7 +174,7 @@ Partial Public Class PrnFrm1
         If Me.Combo1.SelectedIndex > 1 And Combo1.Enabled = True Then
             iFLG = 0
             For iCnt = 1 To gintTeach        '科・ｺﾒﾝﾄがマッチしたらチェックをつける
-                If InStr(1, Teach(iCnt).strZoku2, Trim(FandS.CMBGetItemString(Combo1, Combo1.SelectedIndex)), CompareMethod.Text) > 0 Then
+                If chkSenPrn1(iCnt).Enabled AndAlso InStr(1, Teach(iCnt).strZoku2, Trim(FandS.CMBGetItemString(Combo1, Combo1.SelectedIndex)), CompareMethod.Text) > 0 Then
                     chkSenPrn1(iCnt).CheckState = System.Windows.Forms.CheckState.Checked
                     iFLG = 1
                 End If
@@ -194,7 +194,7 @@ Partial Public Class PrnFrm1
             Dim iCnt As Integer
             ' Same rule as Combo1, applied to strZoku1.
             For iCnt = 1 To gintTeach        '学年がマッチしたらチェックをつける
-                If InStr(1, Teach(iCnt).strZoku1, Trim(FandS.CMBGetItemString(Combo2, Combo2.SelectedIndex)), CompareMethod.Text) > 0 Then
+                If chkSenPrn1(iCnt).Enabled AndAlso InStr(1, Teach(iCnt).strZoku1, Trim(FandS.CMBGetItemString(Combo2, Combo2.SelectedIndex)), CompareMethod.Text) > 0 Then
                     chkSenPrn1(iCnt).CheckState = System.Windows.Forms.CheckState.Checked
                 End If
             Next iCnt
@@ -216,7 +216,7 @@ Partial Public Class PrnFrm1
         If Me.Combo3.SelectedIndex > 1 And Combo3.Enabled = True Then
             iFLG = 0
             For iCnt = 1 To gintTeach        '校務がマッチしたらチェックをつける
-                If InStr(1, Teach(iCnt).strZoku4, Trim(FandS.CMBGetItemString(Combo3, Combo3.SelectedIndex)), CompareMethod.Text) > 0 Then
+                If chkSenPrn1(iCnt).Enabled AndAlso InStr(1, Teach(iCnt).strZoku4, Trim(FandS.CMBGetItemString(Combo3, Combo3.SelectedIndex)), CompareMethod.Text) > 0 Then
                     chkSenPrn1(iCnt).CheckState = System.Windows.Forms.CheckState.Checked
                     iFLG = 1
                 End If
@@ -629,7 +629,7 @@ Partial Public Class PrnFrm1
         If tCount = 0 AndAlso Array.TrueForAll(chkSenPrn1, Function(ByVal cb As System.Windows.Forms.CheckBox) As Boolean
                                                                Return cb.CheckState = System.Windows.Forms.CheckState.Unchecked
                                                            End Function) Then
-            If chkSenPrn1.Length > 2 Then
+            If chkSenPrn1.Length > 2 AndAlso chkSenPrn1(1).Enabled Then
                 '全てがどれもチェックされていないとき、で、中身がある時に初期値設定
                 gintPrnTjunMax = 0
                 chkSenPrn1(1).CheckState = System.Windows.Forms.CheckState.Checked
@@ -861,6 +861,8 @@ Partial Public Class PrnFrm1
         Else
             If Val(txtSenPrin(Index).Text) > gintPrnTjunMax Then
                 txtSenPrin(Index).Text = CStr(gintPrnTjunMax)
+            ElseIf Val(txtSenPrin(Index).Text) < 1 Then
+                txtSenPrin(Index).Text = "1"
             End If
             Call gintPrnOptTeachR(Index)
         End If
@@ -1016,6 +1018,7 @@ subSenseiJyunPut_ERROR:
 
         End Select
 
+        If wkFSG > 0 Then FileClose(wkFSG)
         MoveFLG = False
     End Function
 
@@ -1043,6 +1046,7 @@ subSenseiJyunPut_ERROR:
         On Error GoTo subSenseiJyunGet_ERROR
 
         Dim wkFSG As Integer
+subSenseiJyunGet_OPEN:
         wkFSG = FreeFile()
         FileOpen(wkFSG, sFilename, OpenMode.Input)
 
@@ -1126,7 +1130,9 @@ subSenseiJyunGet_ERROR:
                 'ＴＪｕｎＤ　ＡＴＡ：がない場合
                 gstrDESTPATH = gstrDataFileName
                 If MessageBox.Show(mdi2020.Instance, "ファイルが壊れているか、先生順テキストファイルではありません。", "エラー", MessageBoxButtons.RetryCancel, MessageBoxIcon.Warning) = DialogResult.Retry Then
-                    Resume
+                    FileClose(wkFSG)
+                    subSenseiJyunGet = 0
+                    Resume subSenseiJyunGet_OPEN
                 End If
                 Application.DoEvents()
 
@@ -1155,6 +1161,7 @@ subSenseiJyunGet_ERROR:
 
         End Select
 
+        If wkFSG > 0 Then FileClose(wkFSG)
         MoveFLG = False
     End Function
 End Class

@@ -109,7 +109,7 @@ Partial Public Class PrnFrm2
         On Error Resume Next
 
         For i = 1 To Define.gintClass
-            If tmpJUN <= prin.gintPrnOptClass(i).iJUN Then
+            If tmpJUN > 0 And tmpJUN < prin.gintPrnOptClass(i).iJUN Then
                 If prin.gintPrnOptClass(i).iJUN > 0 Then
                     prin.gintPrnOptClass(i).iJUN = prin.gintPrnOptClass(i).iJUN - 1
                     txtSenPrin(i).Text = CStr(prin.gintPrnOptClass(i).iJUN)
@@ -452,7 +452,7 @@ Partial Public Class PrnFrm2
                                                            End Function) Then
             ' The array length counts the template at index 0, so this needs at least two classes.
             ' Resetting the maximum makes class 1 take order 1.
-            If chkSenPrn2.Length > 2 Then
+            If chkSenPrn2.Length > 2 AndAlso chkSenPrn2(1).Enabled Then
                 prin.gintPrnTjunMax = 0
                 chkSenPrn2(1).CheckState = CheckState.Checked
             End If
@@ -678,6 +678,8 @@ Partial Public Class PrnFrm2
             ' when the highest order is 5 gives 5.
             If Val(txtSenPrin(Index).Text) > prin.gintPrnTjunMax Then
                 txtSenPrin(Index).Text = CStr(prin.gintPrnTjunMax)
+            ElseIf Val(txtSenPrin(Index).Text) < 1 Then
+                txtSenPrin(Index).Text = "1"
             End If
 
             Call gintPrnOptClassR(Index)
