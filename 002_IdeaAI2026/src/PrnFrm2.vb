@@ -180,7 +180,7 @@ Partial Public Class PrnFrm2
             Select Case ansYN
                 Case System.Windows.Forms.DialogResult.OK
                     For ss = 1 To Define.gintClass
-                        If Trim(Define.Class_Renamed(ss).strZoku1) = Trim(FandS.CMBGetItemString(Combo2, Combo2.SelectedIndex)) Then
+                        If chkSenPrn2(ss).Enabled AndAlso Trim(Define.Class_Renamed(ss).strZoku1) = Trim(FandS.CMBGetItemString(Combo2, Combo2.SelectedIndex)) Then
                             chkSenPrn2(ss).CheckState = System.Windows.Forms.CheckState.Checked
                             prin.gintPrnOptClass(ss).FLG = 1
                         End If

@@ -86,7 +86,7 @@ Public Class PrnFrm5
         'エラーが起きた場合無視してください
         On Error Resume Next
         For i = 1 To gintRoom
-            If d <= gintPrnOptRoom(i).iJUN Then
+            If d > 0 And d < gintPrnOptRoom(i).iJUN Then
                 If gintPrnOptRoom(i).iJUN > 0 Then
                     gintPrnOptRoom(i).iJUN = gintPrnOptRoom(i).iJUN - 1
                     txtSenPrin(i).Text = gintPrnOptRoom(i).iJUN
@@ -154,7 +154,7 @@ Public Class PrnFrm5
                 Case System.Windows.Forms.DialogResult.OK
                     Dim i As Integer
                     For i = 1 To gintRoom
-                        If Trim(Room(i).strZoku1) = Trim(FandS.CMBGetItemString(Combo2, Combo2.SelectedIndex)) Then
+                        If chkSenPrn2(i).Enabled AndAlso Trim(Room(i).strZoku1) = Trim(FandS.CMBGetItemString(Combo2, Combo2.SelectedIndex)) Then
                             ' Checking the box goes through CheckStateChanged, which assigns the
                             ' order number.
                             chkSenPrn2(i).CheckState = System.Windows.Forms.CheckState.Checked
@@ -587,6 +587,8 @@ Public Class PrnFrm5
             ' A number past the end puts the room last. With a maximum of 5, typing 9 becomes 5.
             If Val(txtSenPrin(Index).Text) > gintPrnTjunMax Then
                 txtSenPrin(Index).Text = gintPrnTjunMax
+            ElseIf Val(txtSenPrin(Index).Text) < 1 Then
+                txtSenPrin(Index).Text = 1
             End If
             gintPrnOptRoomR((Index))
         End If
