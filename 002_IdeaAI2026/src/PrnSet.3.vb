@@ -145,9 +145,9 @@ Partial Public Class PrnSet
 		If sfin = False Then Exit Sub
         indexCmbSet1 = cmbPrnSet1.SelectedIndex
 
-		' Top is scaled but Left below is not. Example: index 10 gives Top CInt(2.54) = 3, while
+		' Top and Left below both take the index as is. Example: index 10 gives Top 10, and
 		' Left gets 10.
-		mdi2020.Instance.pdPrinter.DefaultPageSettings.Margins.Top = CInt(indexCmbSet1 * 0.254) '0.01inch
+		mdi2020.Instance.pdPrinter.DefaultPageSettings.Margins.Top = indexCmbSet1 '0.01inch
 
         gintRPriterTateyo = indexCmbSet1
 		' Stored per printer section, so each gstrPrtReg keeps its own offsets.
@@ -190,7 +190,7 @@ Partial Public Class PrnSet
 			Case 5 'ー
                 ' Zoom only shrinks while it is above 0.1, so one step cannot take it to zero or
                 ' below.
-                If PicPreview.Zoom > 0.1 Then
+                If Math.Round(PicPreview.Zoom, 2) > 0.1 Then
                     PicPreview.Zoom = PicPreview.Zoom - 0.1
                 End If
                 gDblPrintVZoom = PicPreview.Zoom
@@ -272,7 +272,7 @@ Partial Public Class PrnSet
         gstrRFontItalic = mdi2020.Instance.CmnDialogFont.Font.Italic
         gstrRFontStrike = mdi2020.Instance.CmnDialogFont.Font.Strikeout
         gstrRFontLine = mdi2020.Instance.CmnDialogFont.Font.Underline
-        If gintRFontSize Mod 0.25 = 0 Then
+        If gintRFontSize Mod 1 = 0 Then
             lblFontSET(3).Text = CInt(gintRFontSize).ToString & " ポイント"
         Else
             lblFontSET(3).Text = CStr(gintRFontSize).ToString & " ポイント"
@@ -333,7 +333,9 @@ Partial Public Class PrnSet
         mdi2020.Instance.CmnDialogPrint.AllowSomePages = False
         ' A saved paper size of 0 means none, so the dialog keeps its own default.
         If gintRPaperSize Then
-            mdi2020.Instance.CmnDialogPrint.PrinterSettings.DefaultPageSettings.PaperSize.RawKind = gintRPaperSize
+            For Each ps As System.Drawing.Printing.PaperSize In mdi2020.Instance.CmnDialogPrint.PrinterSettings.PaperSizes
+                If ps.RawKind = gintRPaperSize Then mdi2020.Instance.CmnDialogPrint.Document.DefaultPageSettings.PaperSize = ps
+            Next
         End If
         If mdi2020.Instance.CmnDialogPrint.ShowDialog(mdi2020.Instance) = System.Windows.Forms.DialogResult.Cancel Then
             gintDAME = 0
