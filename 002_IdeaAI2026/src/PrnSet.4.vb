@@ -108,6 +108,8 @@ Partial Public Class PrnSet
         If Trim(j) = gstrRDevName And gstrRDevName <> "" Then
             gstrRDevName = ""
             gintRPaperSize = PaperKind.A4
+            SaveSetting("ideaAI2026T", "Print" & gstrPrtReg, "DevName", "")
+            SaveSetting("ideaAI2026T", "Print" & gstrPrtReg, "PaperSize", gintRPaperSize)
         ElseIf gstrRDevName <> "" Then
             SaveSetting("ideaAI2026T", "Print", "ErrPrinter", CStr(gstrRDevName))
         End If
@@ -235,6 +237,7 @@ Partial Public Class PrnSet
         ' are added to slot 0. If slot 0 is still zero afterwards, every lesson is selected and
         ' slot 0 is set to the total.
         ReDim Preserve gintPrnOptSentaku(Define.gintSJyugyo + 1)
+        gintPrnOptSentaku(0) = 0
         For o = 1 To Define.gintSJyugyo
             If gintPrnOptSentaku(o) = 1 Then
                 gintPrnOptSentaku(0) = gintPrnOptSentaku(0) + 1
@@ -332,7 +335,7 @@ Partial Public Class PrnSet
         If ComboBitSmaller.Items.Contains(CInt((1 - GSngPrintBitSmaller) * 100).ToString) Then _
             ComboBitSmaller.SelectedItem = CInt((1 - GSngPrintBitSmaller) * 100).ToString
         lblFontSET(0).Text = gstrRFontName
-        If gintRFontSize Mod 0.25 = 0 Then
+        If gintRFontSize Mod 1 = 0 Then
             lblFontSET(3).Text = CInt(gintRFontSize).ToString & " ポイント"
         Else
             lblFontSET(3).Text = CStr(gintRFontSize).ToString & " ポイント"
