@@ -243,9 +243,9 @@ Partial Public Class PrnSet
 		' accepted as 12.
 		TextKeiMulti.Text = Trim(StrConv(TextKeiMulti.Text, VbStrConv.Narrow, 1041))
 		
-		' OrElse stops before CInt when the text is not numeric. An invalid value resets the field
+		' OrElse stops before CDbl when the text is not numeric. An invalid value resets the field
 		' to 1, and the preview is repainted either way.
-		If Not IsNumeric(TextKeiMulti.Text) OrElse Len(TextKeiMulti.Text) = 0 OrElse CInt(TextKeiMulti.Text) < 1 OrElse CInt(TextKeiMulti.Text) > 99 Then
+		If Not IsNumeric(TextKeiMulti.Text) OrElse Len(TextKeiMulti.Text) = 0 OrElse CDbl(TextKeiMulti.Text) < 1 OrElse CDbl(TextKeiMulti.Text) > 99 Then
 			System.Windows.Forms.MessageBox.Show(mdi2020.Instance, "倍率は１～９９の範囲で指定してください", "入力エラー", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Exclamation)
 			TextKeiMulti.Text = CStr(1)
 			TextKeiMulti.Focus()
@@ -285,13 +285,13 @@ Partial Public Class PrnSet
 			Exit Sub
 		End If
 		
-		' The "0" prefix keeps CInt working on the text. Out-of-range input is clamped, so "12"
+		' The text is read as a number for the range check. Out-of-range input is clamped, so "12"
 		' becomes 9 and "0" becomes 1, and in that case the preview is not repainted.
-		If TextLetter.Text = "" Or CInt("0" & TextLetter.Text) < 1 Or CInt("0" & TextLetter.Text) > 9 Then
+		If TextLetter.Text = "" OrElse CDbl(TextLetter.Text) < 1 OrElse CDbl(TextLetter.Text) > 9 Then
 			System.Windows.Forms.MessageBox.Show(mdi2020.Instance, "文字数は１～９の範囲で指定してください", "入力エラー", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Exclamation)
-			If CInt("0" & TextLetter.Text) > 9 Then
+			If CDbl(TextLetter.Text) > 9 Then
 				TextLetter.Text = CStr(9)
-			ElseIf CInt("0" & TextLetter.Text) < 1 Then 
+			ElseIf CDbl(TextLetter.Text) < 1 Then 
 				TextLetter.Text = CStr(1)
 			End If
 			TextLetter.Focus()
