@@ -11,6 +11,7 @@ Public Class REMOVEcrlfTextBox
             If buf.Contains(Chr(13)) OrElse buf.Contains(Chr(10)) Then
                 ' Quotes are dropped only in the same pass that strips line breaks.
                 Me.Text = buf.Replace(Chr(13), "").Replace(Chr(10), "").Replace("""", "")
+                Exit Sub
             End If
 
             If Me.Parent IsNot Nothing AndAlso buf.Contains(",") Then
@@ -50,7 +51,7 @@ Public Class REMOVEcrlfTextBox
             End If
         Catch ex As Exception
         End Try
-        ' When Text was rewritten above, the nested call has already raised this event once.
+        ' When Text was rewritten in the comma check, the nested call has already raised this event once.
         MyBase.OnTextChanged(e)
     End Sub
 
