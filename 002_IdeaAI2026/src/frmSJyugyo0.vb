@@ -394,7 +394,7 @@ Partial Public Class frmSJyugyo
             KeyAscii = 0
             TextRY1_Leave(TextRY1, New System.EventArgs())
         ElseIf KeyAscii = 27 Then
-            TextName.Text = Trim(Sentaku(SNo).JName(JNO))
+            TextRY1.Text = Sentaku(SNo).strName1
             TextRY1_Leave(TextRY1, New System.EventArgs())
         ElseIf KeyAscii = 34 Then
             ' A double quote is typed as an apostrophe.
@@ -429,7 +429,7 @@ Partial Public Class frmSJyugyo
             KeyAscii = 0
             TextRY2_Leave(TextRY2, New System.EventArgs())
         ElseIf KeyAscii = 27 Then
-            TextName.Text = Trim(Sentaku(SNo).JName(JNO))
+            TextRY2.Text = Sentaku(SNo).strName2
             TextRY2_Leave(TextRY2, New System.EventArgs())
         ElseIf KeyAscii = 34 Then
             KeyAscii = 39

@@ -74,8 +74,8 @@ Partial Public Class FrmSJyuAdd
             KeyAscii = 0
             TextRY1_Leave(TextRY1, New System.EventArgs()) '20170628
         ElseIf KeyAscii = 27 Then
-            ' Escape puts TextName back to the stored name of row JNO, then commits.
-            TextName.Text = Trim(wkSENTAKU.JName(JNO)) '20170628
+            ' Escape puts TextRY1 back to the stored strName1, then commits.
+            TextRY1.Text = wkSENTAKU.strName1 '20170628
             TextRY1_Leave(TextRY1, New System.EventArgs()) '20170628
         ElseIf KeyAscii = 34 Then '"
             KeyAscii = 39
@@ -106,7 +106,7 @@ Partial Public Class FrmSJyuAdd
             KeyAscii = 0
             TextRY2_Leave(TextRY2, New System.EventArgs()) '20170628
         ElseIf KeyAscii = 27 Then
-            TextName.Text = Trim(wkSENTAKU.JName(JNO)) '20170628
+            TextRY2.Text = wkSENTAKU.strName2 '20170628
             TextRY2_Leave(TextRY2, New System.EventArgs()) '20170628
         ElseIf KeyAscii = 34 Then '"
             KeyAscii = 39
