@@ -336,6 +336,7 @@ err_Renamed:
                 System.Windows.Forms.Application.DoEvents()
                 Err.Clear()
         End Select
+        CloseWriterQuietly(x)
         iw = False
     End Function
 

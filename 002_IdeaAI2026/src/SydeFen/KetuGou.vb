@@ -19,6 +19,7 @@ Partial Module ketugou
         ' ファイルが存在するフォルダを確認 
         If System.IO.Directory.Exists(IO.Path.GetDirectoryName(FileName)) = False Then
             MessageBox.Show(mdi2020.Instance, "保存先のフォルダを参照できません。指定しなおしてください。")
+            iv = False
             Exit Function
         End If
 
@@ -283,6 +284,7 @@ ErrorHandler:
                     ' location.
                     If FileName = "" Then ''2024.09.10
                         MessageBox.Show(mdi2020.Instance, "保存がキャンセルされました。", "アルファのＡＩ時間割 2026 Pro 体験版　", MessageBoxButtons.OK)
+                        funBunIdexFile = 1
                         iv = False ''2025.02.02
                         Exit Function ''2020.06.28
                     End If
@@ -299,11 +301,13 @@ ErrorHandler:
                 End If
             End If
             MessageBox.Show(mdi2020.Instance, "保存がキャンセルされました。", "アルファのＡＩ時間割 2026 Pro 体験版　", MessageBoxButtons.OK)
+            funBunIdexFile = 1
             iv = False
         Else
             funBunIdexFile = Err.Number
             If intEWCount < 5 Then ''2020.06.21
                 intEWCount = intEWCount + 1
+                funBunIdexFile = 0
                 ' Resume runs the failing statement again. intEWCount counts over the whole call,
                 ' not per statement, so five silent retries in total come before any message.
                 Resume
@@ -347,8 +351,17 @@ ErrorHandler:
                     ' The writer is closed so the file is released before control returns.
                     If Not sw Is Nothing Then sw.Close()
             End Select
+            CloseWriterQuietly(sw)
             iv = False
         End If
     End Function
+
+    Private Sub CloseWriterQuietly(ByVal sw As StreamWriter)
+        If sw Is Nothing Then Exit Sub
+        Try
+            sw.Close()
+        Catch
+        End Try
+    End Sub
 
 End Module
