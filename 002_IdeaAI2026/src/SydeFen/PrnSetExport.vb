@@ -105,9 +105,10 @@ Public Class PrnSetExport
                         cnt = Extract.Count
                     End If
                 Catch ex As Exception
-
+                    MessageBox.Show(mdi2020.Instance, ex.Message, "エクスポート")
+                    Exit Sub
                 End Try
-                ' If writing throws, the inner Catch leaves cnt at 0 and this message still shows.
+                ' If writing throws, the inner Catch shows the error and this message is not shown.
                 MessageBox.Show(mdi2020.Instance, "エクスポートが完了しました。" & vbCrLf & "データ行数：" & cnt.ToString, "エクスポート")
             Catch ex As Exception
             End Try
