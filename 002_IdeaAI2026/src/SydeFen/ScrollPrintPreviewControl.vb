@@ -49,6 +49,7 @@ jmp1:
         Static LOCK As Boolean
         Dim nStep As Integer = 10
         If nVal Mod 120 = 0 Then
+            Pos = FInf.GetValue(Me)
             If Pos.X + 10 < 0 Then
                 If Pos.X + 1 < 0 Then nStep = -1
             End If
@@ -104,7 +105,9 @@ jmp1:
         Refresh()
     End Sub
     Public Sub PINVP()
-        InvokePaint(Me, New PaintEventArgs(CreateGraphics, ClientRectangle))
+        Using g As Graphics = CreateGraphics()
+            InvokePaint(Me, New PaintEventArgs(g, ClientRectangle))
+        End Using
     End Sub
     ''' <summary>
     ''' The amounts are handed back adjusted. With Pos.X 50 and AmountX -100, Zoom 0.4 gives -40. At
