@@ -308,6 +308,7 @@ GintOptLearnType = 1 OrElse GintOptLearnType = 2 OrElse GintOptLearnType = 3, Gi
         gintSIKO = wkSIKO
 
 
+        Dim bolTimer2On As Boolean = frmMsg.Timer2.Enabled
         frmMsg.Timer2.Enabled = False
         frmMsg.Timer1.Enabled = False
         gintDAME = 0
@@ -318,7 +319,7 @@ GintOptLearnType = 1 OrElse GintOptLearnType = 2 OrElse GintOptLearnType = 3, Gi
             frmTenall2.Instance.Timer1.Enabled = False
         End If
 
-        If frmMsg.Timer2.Enabled = False Then
+        If bolTimer2On = False Then
             gTimeUp = 1
         Else
             gTimeUp = 0
@@ -393,7 +394,7 @@ GintOptLearnType = 1 OrElse GintOptLearnType = 2 OrElse GintOptLearnType = 3, Gi
 
         ' The cache is kept while it has gintSIKO + 5 levels and level 1 holds at least gintDay +
         ' 1 days.
-        If WKtariAR IsNot Nothing AndAlso WKtariAR.Length = gintSIKO + 5 AndAlso WKtariAR(1).Length - 1 >= gintDay Then
+        If WKtariAR IsNot Nothing AndAlso WKtariAR.Length = gintSIKO + 5 AndAlso WKtariAR(1).Length - 1 >= gintDay AndAlso WKtariAR(1)(0).Length - 1 >= gintHour Then
         Else
             ' Levels 0 to gintSIKO + 4 leave room for the raises gintSIKO gets during the search.
             ReDim Preserve WKtariAR(gintSIKO + 4)
@@ -789,6 +790,7 @@ next_hoel:
         Dim ochk As Integer
         Dim SKanon As Integer
         Dim oshite As Integer
+        Dim bolSikoUp As Boolean
         ochk = 0
         wkGCOUNTER = 0
         wkTeian = Tteian
@@ -1003,6 +1005,7 @@ next_hoel:
                                 oshite = iSTKCNT
                                 TenaLEVEL += 1
                                 iSTKCNT -= 1
+                                bolSikoUp = (iSTKCNT = 0 AndAlso TenaLEVEL >= gintSIKO AndAlso gintSIKO = giSikoBAK)
                                 ' This pops the last stacked lesson when the depth already reaches
                                 ' gintSIKO. CShort(True) * 3 is subtracted, which raises gintSIKO
                                 ' by 3, and only while it still equals giSikoBAK. Example:
@@ -1014,11 +1017,11 @@ next_hoel:
                                 End If
                                 STeianGoNext2(wkjjS, i2, 0, Automode, True)
                                 ' Adding CShort(True) * 3 lowers gintSIKO by 3 and undoes the
-                                ' raise above. It runs only when the stack is empty again and
-                                ' gintSIKO is above giSikoBAK.
+                                ' raise above. It runs only when the stack is empty again,
+                                ' gintSIKO is above giSikoBAK and the raise above was made.
                                 If iSTKCNT = 0 AndAlso giSikoBAK < gintSIKO Then
                                     IsISTKTry = False
-                                    gintSIKO += CShort(gintSIKO <> giSikoBAK) * 3
+                                    gintSIKO += CShort(bolSikoUp) * 3
                                 End If
                                 iSTKCNT = oshite
                                 If SwitchTeNA Then TELVL(TenaLEVEL) = wkjjJ
