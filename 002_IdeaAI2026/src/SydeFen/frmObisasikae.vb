@@ -757,6 +757,7 @@ NextLoop9:
 		If modeFLG = 1 Then
 			modeFLG = MessageBox.Show(mdi2020.Instance, "帯スライド処理を行いますか", "終了", MessageBoxButtons.YesNoCancel)
 			If modeFLG = 2 Then
+				modeFLG = 1
 				eventArgs.Cancel = True
 				Exit Sub
 			End If
@@ -997,14 +998,14 @@ NextLoop9:
 		End If
 		Call Picture1_Paint()
 
-		' Cells with codes 1, 9 or 57 are renumbered in day-then-period order from gintObiStart,
+		' Cells with codes 1, 9, 17 or 57 are renumbered in day-then-period order from gintObiStart,
 		' wrapping to 1 after gintObiMax.
 		If Windows.Forms.DialogResult.Yes = MessageBox.Show(mdi2020.Instance, "帯の番号をスタート番号から振りなおしますか？", "確認", MessageBoxButtons.YesNo) Then
 			ObiNum = gintObiStart
 			For i = 1 To gintObiDay
 				For j = 1 To gintObiHour
 					Select Case pintKihon.iNM(i, j)
-						Case 1, 9, 57
+						Case 1, 9, 17, 57
 							kk = 0
 							For dd = 1 To gintDay
 								For hh = 1 To gintHour
@@ -1189,6 +1190,7 @@ NextLoop9:
 			Next i
 		Next j
 
+		g.Dispose()
 		Picture1.Refresh()
 	End Sub
 
