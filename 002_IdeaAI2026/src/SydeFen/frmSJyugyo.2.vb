@@ -79,7 +79,7 @@ Partial Public Class frmSJyugyo
 			' If the slot already holds a lesson, BKNUM is the lesson placed at this day and
 			' period, or 1 if none matches. Otherwise BKNUM comes from the selected column.
 			' Columns from 8 onward map to lessons from 1 onward, so column 10 gives lesson 3.
-			If Define.Sentaku(SNo).iOPT(XX, YY) > 1 And Define.Sentaku(SNo).iOPT(XX, YY) <> 9 Then
+			If Define.Sentaku(SNo).iOPT(XX, YY) > 1 And Define.Sentaku(SNo).iOPT(XX, YY) <> 9 And Define.Sentaku(SNo).iOPT(XX, YY) <> 57 Then
 				BKNUM = 1
 				For pt = 1 To Define.Sentaku(SNo).numMAX
 					If Define.Sentaku(SNo).intDnum(pt) = XX And Define.Sentaku(SNo).intHnum(pt) = YY Then
@@ -346,12 +346,16 @@ Partial Public Class frmSJyugyo
 			' The flag stops a repaint from starting another repaint.
 			If Not PreventDoublePainted Then
 				Me.PreventDoublePainted = True
-				Call sfrmPaintALLnMe(Me, False)
-				Call frmSJyugyo_Paint(Me)
-				Me.PreventDoublePainted = False
+				Try
+					Call sfrmPaintALLnMe(Me, False)
+					Call frmSJyugyo_Paint(Me)
+				Finally
+					Me.PreventDoublePainted = False
+				End Try
 			End If
 			
 		Catch ex As Exception
+			System.Windows.Forms.MessageBox.Show(mdi2020.Instance, ex.Message, "確定授業の配置エラー", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Exclamation)
 		End Try
 		
 	End Sub
