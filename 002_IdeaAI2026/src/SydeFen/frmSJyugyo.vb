@@ -20,7 +20,7 @@ Partial Public Class frmSJyugyo
         Dim i, j, jj, jjj, js, str1 As Integer
         If Rowin = 0 Then Exit Sub
         Try
-            If jj > Sentaku(SNo).numMAX Then
+            If Colin - 7 > Sentaku(SNo).numMAX Then
                 MessageBox.Show(mdi2020.Instance, "指定した単位数を超えています", "警告", MessageBoxButtons.OK, MessageBoxIcon.Stop)
                 Exit Sub
             End If
@@ -117,7 +117,7 @@ Partial Public Class frmSJyugyo
                 Case 1  '名称
                     If (grdSJyu(Colin, Rowin).Value = "") Then
                         ' An empty name cell defaults to the previous lesson's name.
-                        If JNO > 1 And Trim(Sentaku(SNo).JName(JNO - 1)) <> "" Then TextName.Text = Trim(Sentaku(SNo).JName(JNO - 1))
+                        If JNO > 1 And Trim(Sentaku(SNo).JName(JNO - 1)) <> "" Then TextName.Text = Trim(Sentaku(SNo).JName(JNO - 1)) Else TextName.Text = ""
                     Else
                         TextName.Text = grdSJyu(Colin, Rowin).Value
                     End If
@@ -192,25 +192,22 @@ Partial Public Class frmSJyugyo
                     TxtintG.Top = grdSJyu.Top + grdSJyu.GetCellDisplayRectangle(Colin, Rowin, False).Top
                     TxtintG.Left = grdSJyu.Left + grdSJyu.GetCellDisplayRectangle(Colin, Rowin, False).Left
                     If 15 * TxtintG.Width < grdSJyu.Columns(5).Width Then TxtintG.Width = grdSJyu.Columns(5).Width + 6
+                    TxtintG.Text = Sentaku(SNo).CRLT(JNO).intG
                     TxtintG.Visible = True
-                    If Sentaku(SNo).CRLT(JNO).intR > 0 Then
-                        TxtintG.Text = Sentaku(SNo).CRLT(JNO).intG
-                    End If
                     TxtintG.Focus()
                 Case 6
                 ' Columns 8 to 39 are the 32 slot columns.
                 Case 8 To 39                      '通常の○☆の表示
-                    TesuCNT = TesuCNT + 1 : ItteCount = ItteCount + 1
-                    gintUpdateFlg = 1
-                    sItteS(SNo)
                     i = Colin - 7
                     ' A slot past numMAX is not toggled.
                     If i > Sentaku(SNo).numMAX Then
                         i = Sentaku(SNo).numMAX
-                        JNO = i
 
                         Exit Sub
                     End If
+                    TesuCNT = TesuCNT + 1 : ItteCount = ItteCount + 1
+                    gintUpdateFlg = 1
+                    sItteS(SNo)
                     With Sentaku(SNo).CRLT(JNO)
                         ' The mark toggles between "○" and a full-width space.
                         If Mid(.jFlg, jj, 1) = "○" Then
