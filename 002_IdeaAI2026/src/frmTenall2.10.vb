@@ -403,6 +403,7 @@ Partial Public Class frmTenall2
                 Next
                 Pic1.Refresh()
                 ' A drag move exits here, so the tooltip is not updated while dragging.
+                GRP1.Dispose()
                 Nakami = False
                 Exit Sub
             End If
@@ -417,6 +418,7 @@ Partial Public Class frmTenall2
         intLesx = Int(X / (Pic3.Width / iNokoriDisp))
         If Nstart + intLesx > NOKORI(0).intNum Then '授業の存在しないところをマウスしたとき
             ToolTip1.SetToolTip(Pic3, "")
+            GRP1.Dispose()
             Nakami = False
             Exit Sub
         End If
@@ -444,6 +446,7 @@ Partial Public Class frmTenall2
         End If
         ' Pending messages run here; the Nakami guard keeps them from re-entering this handler.
         System.Windows.Forms.Application.DoEvents()
+        GRP1.Dispose()
         Nakami = False
 
     End Sub

@@ -214,7 +214,7 @@ Partial Public Class frmTenav2
             TeDDS.sTC = 2
 
             ' The row index is range-checked before it is used as a subscript into vRoomNo.
-            If (1 - curOptLesyMS - Ystart) * CBool(curOptLesyMS) > gintRoom Then
+            If (1 - curOptLesyMS - Ystart) * CBool(curOptLesyMS) > vRoomNo(0, 0) Then
                 Call sTeTCRTClear(TeDDS)
                 Exit Sub
             End If

@@ -162,7 +162,7 @@ Partial Public Class frmTenav2
 				tRESNO = (1 - curOptLesyM - Ystart) * CShort(curOptLesyM <> 0)
 				' Only the upper bound of the row is checked here. The room number taken from
 				' vRoomNo is range-checked next.
-				If tRESNO > gintRoom Then
+				If tRESNO > vRoomNo(0, 0) Then
 					'移動先選択が存在しない場合
 					sTeTCRTClear(TeDDD)
 					Pic1.Enabled = True

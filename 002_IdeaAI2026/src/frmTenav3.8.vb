@@ -286,6 +286,7 @@ Partial Public Class frmTenav3
                     End If
 
                     ' A drag step ends here, so the tooltip is not updated while dragging.
+                    c4.Dispose()
                     vu = False
                     Exit Sub
                 End If
@@ -538,6 +539,7 @@ Here2:
                 Call Application.DoEvents()
             End If
         End If
+        c4.Dispose()
         vu = False
     End Sub
 

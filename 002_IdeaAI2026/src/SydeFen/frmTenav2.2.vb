@@ -256,6 +256,7 @@ Partial Public Class frmTenav2
 
                 Dim y1a As Integer = ((1 - curOptLesyM - Ystart) * CInt(curOptLesyM <> 0))
                 Dim c2 As Integer = y1a '（まだ使用していない）
+                If _Option1_2.Checked = True Then R2b = vRoomNo(1, y1a)
                 ' sTC picks whether teacher, class or room is compared with the pointer row when
                 ' choosing between PictIcnDrg2 and PictIcnDrg.
                 If (TeDDS.sTC = 0 And (TeDDS.sTT <> y1a)) Or (TeDDS.sTC = 1 And (TeDDS.sCC <> c2)) Or (TeDDS.sTC = 2 And (TeDDS.sRR <> R2b)) Then
@@ -285,6 +286,7 @@ Partial Public Class frmTenav2
                 Pic1.Refresh()
                 My.Application.DoEvents()
                 ' ve must be cleared here, since this exit skips the reset at the end.
+                gs.Dispose()
                 ve = False
                 Exit Sub
             End If
@@ -375,7 +377,7 @@ Partial Public Class frmTenav2
 
         Else
             ' ve is cleared before leaving, as at every exit after the guard.
-            If y1b > gintRoom Then ve = False : Exit Sub
+            If y1b > vRoomNo(0, 0) Then gs.Dispose() : ve = False : Exit Sub
 
             ' Several rows can belong to one room. vRoomNo(1, row) gives the room, and vRoomNo(2,
             ' row) gives which entry of the cell's IntNKJH_AR this row shows.
@@ -451,6 +453,7 @@ Partial Public Class frmTenav2
                 System.Windows.Forms.Application.DoEvents()
             End If
         End If
+        gs.Dispose()
         ve = False
 
     End Sub
