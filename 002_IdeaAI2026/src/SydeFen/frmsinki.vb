@@ -68,7 +68,7 @@ Partial Public Class frmsinki
                     ToolTip1.SetToolTip(_Label2_9, gstrtmp2)
                 End If
                 _Label2_9.Text = gstrtmp
-                If Trim(strold) <> "" AndAlso gstrtmp <> strold Then
+                If Trim(strold) <> "" AndAlso Trim(gstrtmp2) <> Trim(strold) Then
                     strcount = "," & Trim(strold)
                 End If
                 ' In modes 0 and 2 only the label changes; GSTRLHRname and the saved setting stay
