@@ -92,10 +92,9 @@ Partial Public Class mdi2020
         popCCUT.Enabled = True
         popCINS.Text = "新規挿入"
         cutCFLG = 0
-        ' Only a cut can change the number; intNum is then used as an index into InClass2020 and
-        ' that entry is reset before renumbering.
+        ' Only a cut can change the number; the held data are then reset before renumbering.
         If Class_Renamed(popCINDEX).intNum <> intNO Then
-            InClass2020(Class_Renamed(popCINDEX).intNum) = New TblIN2020(True)  '格納されているクラスを初期化
+            popInClass = New TblIN2020(True)  '格納されているクラスを初期化
             ReNumClass(False)
         End If
         sfrmPaintALL()
@@ -570,9 +569,8 @@ Partial Public Class mdi2020
         popLINS.Text = "新規挿入"
         cutLFLG = 0
 
-        ' popLesson.intNum is used as an index into InLesson2020, and this reset runs for both a
-        ' copy and a cut.
-        InLesson2020(popLesson.intNum) = New TblIN2020(True)   '旧ブースデータを初期化
+        ' The held data are reset for both a copy and a cut.
+        popInLesson = New TblIN2020(True)   '旧ブースデータを初期化
 
 
         ReNumLesson()

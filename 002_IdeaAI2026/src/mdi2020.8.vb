@@ -238,7 +238,7 @@ ERR1:
 
         End If
 
-        InRoom2020(popROOM.intNum) = New TblIN2020(True)
+        popInROOM = New TblIN2020(True)
 
         popRCUT.Enabled = True
         popRINS.Text = "新規挿入"

@@ -184,7 +184,7 @@ Partial Public Class mdi2020
         popTCUT.Enabled = True
         popTINS.Text = "新規挿入"
         cutTFLG = 0
-        InTeach2020(popTeach.intNum) = New TblIN2020(True)
+        popInTeach = New TblIN2020(True)
         ReNumTeach()
         sfrmPaintALL()
         UpdateTJAJS()
