@@ -269,7 +269,7 @@ Partial Public Class mdi2020
             Case -5 To -1
                 fmLOG.Instance.Text1.Text = fmLOG.Instance.Text1.Text & vbNewLine & "時間割作成を終了しました" & vbNewLine
                 If gintGuideMSG = 0 Then
-                    MessageBox.Show(Instance, "時間割作成を終了しました" _
+                    EndRTN = MessageBox.Show(Instance, "時間割作成を終了しました" _
                                     , "時間割作成")
                 Else
                     EndRTN = 6
@@ -646,6 +646,7 @@ Partial Public Class mdi2020
                 MenuIttebar.Text = "-"
             End If
             menuItteModosi.Enabled = True
+            menuIttecls.Enabled = True
             MenuItteModoshiFirst.Enabled = True
 
         Else
