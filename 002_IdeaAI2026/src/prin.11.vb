@@ -23,10 +23,6 @@ Partial Module prin
         ' False overwrites any existing file, and the text is encoded as Shift-JIS.
         GObjTextWriter = New System.IO.StreamWriter(s, False, System.Text.Encoding.GetEncoding("shift-jis"))
 
-        ' FileErr covers only the open. An error while writing rows goes to the caller and leaves
-        ' the writer open.
-        On Error GoTo 0
-
         GObjTextWriter.WriteLine("＜残り駒＞")
         GObjTextWriter.WriteLine("""授業ＩＤ"",""選択授業"",""先生名"",""科目名"",""クラス名"",""教室名""")
 
@@ -74,6 +70,7 @@ Partial Module prin
         GObjTextWriter.WriteLine("""残り駒の総合計数"",""" & CStr(gintNOKORI))
 
         GObjTextWriter.Close()
+        On Error GoTo 0
 
         If GBolTextFile Then
 
@@ -84,8 +81,8 @@ Partial Module prin
         Exit Sub
 
 FileErr:
-        ' Codes 70, 68 and 71 offer Retry. Every other code, and Cancel, only reports the error
-        ' and leaves the sub with no file written.
+        ' Codes 70, 68 and 71 offer Retry. Every other code, and Cancel, only reports the error,
+        ' closes the writer and leaves the sub.
         Select Case Err.Number
             Case 53
                 MessageBox.Show(mdi2020.Instance, "指定されたファイルが見つかりません。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -97,18 +94,14 @@ FileErr:
                 MessageBox.Show(mdi2020.Instance, "ディスクの空き容量が不足しています。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Case 70
                 If MessageBox.Show(mdi2020.Instance, "ディスクに書き込みできません。", "エラー", MessageBoxButtons.RetryCancel, MessageBoxIcon.Exclamation) = System.Windows.Forms.DialogResult.Retry Then
-                    ' Resume runs the StreamWriter construction again, so Retry tries to open the
-                    ' file once more.
+                    ' Resume runs the failed statement (the StreamWriter construction or a write)
+                    ' again.
                     Resume
-                Else
-                    Exit Sub
                 End If
 
             Case 68, 71
                 If MessageBox.Show(mdi2020.Instance, "ディスクの準備ができていません。", "エラー", MessageBoxButtons.RetryCancel, MessageBoxIcon.Exclamation) = System.Windows.Forms.DialogResult.Retry Then
                     Resume
-                Else
-                    Exit Sub
                 End If
 
             Case 75, 76
@@ -116,6 +109,7 @@ FileErr:
             Case Else
                 MessageBox.Show(mdi2020.Instance, "保存の作業中にエラーが起きました。エラー原因を取り除いて、やり直してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Select
+        If GObjTextWriter IsNot Nothing Then GObjTextWriter.Close()
 
     End Sub
 
@@ -139,10 +133,6 @@ FileErr:
         On Error GoTo FileErr
 
         FileOpen(intFILE, s, OpenMode.Output)
-
-        ' As in the first version, only FileOpen is covered. A later error goes to the caller and
-        ' leaves the file number open.
-        On Error GoTo 0
 
         ' WriteLine puts each string in quotes and separates the fields with commas. Trim removes
         ' surrounding spaces, which the first version keeps.
@@ -186,6 +176,7 @@ FileErr:
         WriteLine(intFILE, "残り駒の総合計数", gintNOKORI)
 
         FileClose(intFILE)
+        On Error GoTo 0
 
         If GBolTextFile Then
 
@@ -208,16 +199,12 @@ FileErr:
             Case 70
                 If MessageBox.Show(mdi2020.Instance, "ディスクに書き込みできません。", "エラー", MessageBoxButtons.RetryCancel, MessageBoxIcon.Exclamation) = Windows.Forms.DialogResult.Retry Then
                     Resume
-                Else
-                    Exit Sub
                 End If
 
             Case 68, 71
                 If MessageBox.Show(mdi2020.Instance, "ディスクの準備ができていません。", "エラー", MessageBoxButtons.RetryCancel, MessageBoxIcon.Exclamation) = Windows.Forms.DialogResult.Retry Then
-                    ' Resume runs FileOpen again with the same file number.
+                    ' Resume runs the failed statement again with the same file number.
                     Resume
-                Else
-                    Exit Sub
                 End If
 
             Case 75, 76
@@ -225,6 +212,7 @@ FileErr:
             Case Else
                 MessageBox.Show(mdi2020.Instance, "保存の作業中にエラーが起きました。エラー原因を取り除いて、やり直してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Select
+        FileClose(intFILE)
 
     End Sub
 

@@ -44,11 +44,9 @@ Partial Module prin
         msg = fName
 
         fn = FreeFile()
-        ' The handler covers only FileOpen. After On Error GoTo 0, a failure in a later write goes
-        ' to the caller instead of these messages.
+        ' The handler covers FileOpen and the writes up to FileClose.
         On Error GoTo ErrorHandler3
         FileOpen(fn, msg, OpenMode.Output)
-        On Error GoTo 0
         WriteLine(fn, "＜先生の授業時間割＞")
 
         ' The cell and label arrays hold indexes 0 to 16, so gintDay must not exceed 16.
@@ -257,6 +255,7 @@ Partial Module prin
         End If
 
         FileClose(fn)
+        On Error GoTo 0
         ' The completion message appears only when GBolTextFile is True; the file is closed either
         ' way.
         If GBolTextFile = True Then
@@ -277,13 +276,13 @@ ErrorHandler3:
                 MessageBox.Show(mdi2020.Instance, "ディスクの空き容量が不足しています。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Case 70  ' 書き込みが禁止されている
                 If MessageBox.Show(mdi2020.Instance, "ディスクに書き込みできません。", "エラー", MessageBoxButtons.RetryCancel, MessageBoxIcon.Exclamation) = Windows.Forms.DialogResult.Retry Then
-                    ' Resume runs the failed FileOpen again. Choosing Cancel ends the sub with no
-                    ' file opened.
+                    ' Resume runs the failed statement again. Choosing Cancel closes the file and
+                    ' ends the sub.
                     Resume
                 End If
             Case 68, 71  ' その他の存在しないデバイスエラー
                 If MessageBox.Show(mdi2020.Instance, "ディスクの準備ができていません。", "エラー", MessageBoxButtons.RetryCancel, MessageBoxIcon.Exclamation) = Windows.Forms.DialogResult.Retry Then
-                    ' Retry reruns FileOpen as above; Cancel ends the sub with nothing written.
+                    ' Retry reruns the failed statement as above; Cancel ends the sub.
                     Resume
                 End If
             Case 75, 76  ' パス名/デバイスが存在しない
@@ -291,6 +290,7 @@ ErrorHandler3:
             Case Else
                 MessageBox.Show(mdi2020.Instance, "保存の作業中にエラーが起きました。エラー原因を取り除いて、やり直してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Select
+        FileClose(fn)
     End Sub
 
     '*******************************************************************************
@@ -332,10 +332,9 @@ ErrorHandler3:
 
 
         fn = FreeFile()
-        ' As in the plain version, only FileOpen is covered by the handler.
+        ' As in the plain version, FileOpen and the writes are covered by the handler.
         On Error GoTo ErrorHandler3
         FileOpen(fn, msg, OpenMode.Output)
-        On Error GoTo 0
         WriteLine(fn, "＜先生の授業時間割＞")
 
         ReDim CH1(16)
@@ -539,6 +538,7 @@ ErrorHandler3:
         End If
 
         FileClose(fn)
+        On Error GoTo 0
         If GBolTextFile = True Then
             MessageBox.Show(mdi2020.Instance, printEnd, "終了", MessageBoxButtons.OK)
         End If
@@ -568,6 +568,7 @@ ErrorHandler3:
             Case Else
                 MessageBox.Show(mdi2020.Instance, "保存の作業中にエラーが起きました。エラー原因を取り除いて、やり直してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Select
+        FileClose(fn)
     End Sub
 #End Region
 

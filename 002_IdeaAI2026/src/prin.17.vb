@@ -38,13 +38,12 @@ Partial Module prin
 		End If
 		
 		intFileNo = FreeFile
-        ' Only FileOpen is covered by this handler. After it, On Error GoTo 0 lets any write error
-        ' propagate to the caller with the file still open.
+        ' FileOpen and the writes up to FileClose are covered by this handler, which closes the
+        ' file.
         On Error GoTo err_Renamed
 		
 		FileOpen(intFileNo, strFname, OpenMode.Output)
 		
-        On Error GoTo 0
 		PrintLine(intFileNo, "<html>")
 		PrintLine(intFileNo, "<head>")
 		PrintLine(intFileNo, "<Title>＜クラスの授業時間割＞</Title>")
@@ -181,6 +180,7 @@ Cont:
 		PrintLine(intFileNo, "</html>")
 		
 		FileClose(intFileNo)
+        On Error GoTo 0
 		
 		If GBolTextFile Then
             Call MessageBox.Show(mdi2020.Instance, printEnd, "終了")
@@ -203,8 +203,8 @@ err_Renamed:
                 MessageBox.Show(mdi2020.Instance, "ディスクの空き容量が不足しています。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Case 70
                 If MessageBox.Show(mdi2020.Instance, "ディスクに書き込みできません。", "エラー", MessageBoxButtons.RetryCancel, MessageBoxIcon.Warning) = Windows.Forms.DialogResult.Retry Then 'やり直し
-                    ' Resume runs FileOpen again. Cancel, like every other case, leaves the sub
-                    ' without creating the page.
+                    ' Resume runs the failed statement again. Cancel, like every other case,
+                    ' leaves the sub.
                     Resume
                 End If
             Case 68, 71
@@ -216,5 +216,6 @@ err_Renamed:
             Case Else
                 MessageBox.Show(mdi2020.Instance, "保存の作業中にエラーが起きました。エラー原因を取り除いて、やり直してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Select
+        FileClose(intFileNo)
     End Sub
 End Module

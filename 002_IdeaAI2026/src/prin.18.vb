@@ -66,9 +66,7 @@ Partial Module prin
 
         On Error GoTo ErrTrap
         FileOpen(j, Filename, OpenMode.Output)
-        ' Errors while writing the frameset are not trapped here. The handler is turned on
-        ' again before the menu page is opened and stays on for the class pages.
-        On Error GoTo 0
+        ' The handler stays on for the frameset, the menu page and the class pages.
         'フレームセットファイル
         PrintLine(j, "<html>")
         PrintLine(j, "<head>")
@@ -291,6 +289,7 @@ ErrTrap:
             Case Else
                 System.Windows.Forms.MessageBox.Show(mdi2020.Instance, "保存の作業中にエラーが起きました。エラー原因を取り除いて、やり直してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Select
+        FileClose(j)
     End Sub
 #End Region
 

@@ -42,8 +42,6 @@ Partial Module prin
 
         FileOpen(intFileNo, strFileName, OpenMode.Output)
 
-        On Error GoTo 0
-
         PrintLine(intFileNo, "<html>")
         PrintLine(intFileNo, "<head>")
         PrintLine(intFileNo, "<Title>＜教室の授業時間割＞</Title>")
@@ -213,6 +211,7 @@ Partial Module prin
         PrintLine(intFileNo, "</body>")
         PrintLine(intFileNo, "</html>")
         FileClose(intFileNo)
+        On Error GoTo 0
 
         ' Only when GBolTextFile is set does the user get a notice that the file is finished.
         If GBolTextFile = True Then
@@ -242,13 +241,11 @@ Err_Renamed:
 
             Case 70
 
-                ' Only codes 70, 68 and 71 offer Retry; every other code shows its message and
-                ' leaves without creating the file.
+                ' Only codes 70, 68 and 71 offer Retry; every other code shows its message,
+                ' closes the file and leaves.
                 If MessageBox.Show(mdi2020.Instance, "ディスクに書き込みできません。", "エラー", MessageBoxButtons.RetryCancel, MessageBoxIcon.Exclamation) =
                         System.Windows.Forms.DialogResult.Retry Then
                     Resume
-                Else
-                    Exit Sub
                 End If
 
             Case 68, 71
@@ -256,8 +253,6 @@ Err_Renamed:
                 If MessageBox.Show(mdi2020.Instance, "ディスクの準備ができていません。", "エラー", MessageBoxButtons.RetryCancel, MessageBoxIcon.Exclamation) =
                         System.Windows.Forms.DialogResult.Retry Then
                     Resume
-                Else
-                    Exit Sub
                 End If
 
             Case 75, 76
@@ -269,6 +264,7 @@ Err_Renamed:
                 MessageBox.Show(mdi2020.Instance, "保存の作業中にエラーが起きました。エラー原因を取り除いて、やり直してください。", "エラー", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Exclamation)
 
         End Select
+        FileClose(intFileNo)
 
     End Sub
 

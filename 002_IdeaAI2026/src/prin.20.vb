@@ -54,13 +54,11 @@ Partial Module prin
         wkintFileNum = FreeFile()
 
 
-        ' Only FileOpen is covered by printError. Resume there re-runs FileOpen. Errors raised
-        ' later while writing are not caught here and go to the caller.
+        ' FileOpen and the writes up to FileClose are covered by printError. Resume there
+        ' re-runs the failed statement.
         On Error GoTo printError
 
         FileOpen(wkintFileNum, wkstrFileName, OpenMode.Output)
-
-        On Error GoTo 0
 
         '印刷出力
         PrintLine(wkintFileNum, "<html>")
@@ -237,6 +235,7 @@ Partial Module prin
 
         ' ファイルをクローズ
         FileClose(wkintFileNum)
+        On Error GoTo 0
         ' The completion message appears only when GBolTextFile is set. The file is written either
         ' way.
         If GBolTextFile Then
@@ -266,7 +265,6 @@ printError:
                 If MessageBox.Show(mdi2020.Instance, "ディスクの準備ができていません。", "エラー", MessageBoxButtons.RetryCancel, MessageBoxIcon.Exclamation) = DialogResult.Retry Then
                     Resume
                 End If
-                Exit Sub
             Case 75, 76                     ' パスまたはファイル名が無効
                 MessageBox.Show(mdi2020.Instance, "パスまたはフォルダが無効です。" _
                   & "ディスクに書き込みできません。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -274,6 +272,7 @@ printError:
                 MessageBox.Show(mdi2020.Instance, "保存の作業中にエラーが起きました。" _
                     & "エラー原因を取り除いて、やり直してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Select
+        FileClose(wkintFileNum)
 
     End Sub
 

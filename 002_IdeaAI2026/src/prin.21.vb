@@ -71,11 +71,9 @@ Partial Module prin
 
             '// OPEN
             FNO = FreeFile()
-            ' The handler covers only the open. Errors while writing the frame lines are not sent
-            ' to label 2.
+            ' The handler covers the open and the writes up to FileClose.
             On Error GoTo 2
             FileOpen(FNO, FileName, OpenMode.Output)
-            On Error GoTo 0
 
             PrintLine(FNO, "<html>")
             PrintLine(FNO, "<head>")
@@ -91,6 +89,7 @@ Partial Module prin
 
             '// CLOSE
             FileClose(FNO)
+            On Error GoTo 0
 
             '//メニューの作成
             FileName = DrvNAME & "\" & Ext1 & "000." & Ext2
@@ -99,7 +98,6 @@ Partial Module prin
             FNO = FreeFile()
             On Error GoTo 2
             FileOpen(FNO, FileName, OpenMode.Output)
-            On Error GoTo 0
 
             PrintLine(FNO, "<html>")
             PrintLine(FNO, "<head>")
@@ -131,6 +129,7 @@ Partial Module prin
 
             '// CLOSE
             FileClose(FNO)
+            On Error GoTo 0
 
             '//２００２．５．１０
             SNO = 0
@@ -312,6 +311,7 @@ Partial Module prin
             Case Else
                 MessageBox.Show(mdi2020.Instance, "保存の作業中にエラーが起きました。エラー原因を取り除いて、やり直してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Select
+        FileClose(FNO)
     End Sub
 
     '//****************************************************************

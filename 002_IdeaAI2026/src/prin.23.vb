@@ -42,10 +42,9 @@ Partial Module prin
 
         Path = i
         w = FreeFile()
-        ' Only FileOpen is covered by the handler, so errors from later writes pass to the caller.
+        ' FileOpen and the writes up to FileClose are covered by the handler.
         On Error GoTo ProgramErr
         FileOpen(w, Path, OpenMode.Output)
-        On Error GoTo 0
         WriteLine(w, "＜クラスの授業時間割一覧＞")
 
 
@@ -194,6 +193,7 @@ Partial Module prin
 
 
         FileClose(w)
+        On Error GoTo 0
         If GBolTextFile = True Then
             MessageBox.Show(mdi2020.Instance, printEnd, "終了")
         End If
@@ -210,8 +210,7 @@ ProgramErr:
                 MessageBox.Show(mdi2020.Instance, "ディスクの空き容量が不足しています。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Case 70
                 If MessageBox.Show(mdi2020.Instance, "ディスクに書き込みできません。", "エラー", MessageBoxButtons.RetryCancel, MessageBoxIcon.Exclamation) = Windows.Forms.DialogResult.Retry Then
-                    ' Resume re-runs the failed statement, which can only be FileOpen; Cancel
-                    ' leaves without an open file.
+                    ' Resume re-runs the failed statement; Cancel closes the file and leaves.
                     Resume
                 End If
             Case 68, 71
@@ -223,6 +222,7 @@ ProgramErr:
             Case Else
                 MessageBox.Show(mdi2020.Instance, "保存の作業中にエラーが起きました。エラー原因を取り除いて、やり直してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Select
+        FileClose(w)
     End Sub
 #End Region
 

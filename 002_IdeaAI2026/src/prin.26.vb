@@ -51,13 +51,11 @@ Partial Module prin
         strS2 = txtFileName
         FP = FreeFile()
 
-        ' The trap covers only FileOpen. Resume in the handler retries the open, and errors after
-        ' this point are not handled here.
+        ' The trap covers FileOpen and the writes up to FileClose. Resume in the handler retries
+        ' the failed statement.
         On Error GoTo Err_sav
 
         FileOpen(FP, strS2, OpenMode.Output)
-
-        On Error GoTo 0
 
         WriteLine(FP, "＜クラスの授業時間割一覧＞")
         Write(FP, "ｸﾗｽ名 ")
@@ -214,6 +212,7 @@ Partial Module prin
         Next d作業
 
         FileClose(FP)
+        On Error GoTo 0
         ' The completion message appears only when GBolTextFile is set.
         If GBolTextFile = True Then
             MessageBox.Show(mdi2020.Instance, printEnd, "終了")
@@ -249,8 +248,7 @@ Err_sav:
             Case 70
                 If MessageBox.Show(mdi2020.Instance, "ディスクに書き込みできません。", "エラー",
                     MessageBoxButtons.RetryCancel, MessageBoxIcon.Warning) = System.Windows.Forms.DialogResult.Retry Then
-                    ' Retries FileOpen. Cancel falls through and leaves the sub with nothing
-                    ' written.
+                    ' Retries the failed statement. Cancel falls through and leaves the sub.
                     Resume
                 End If
 
@@ -270,6 +268,7 @@ Err_sav:
                      MessageBoxButtons.OK, MessageBoxIcon.Warning)
 
         End Select
+        FileClose(FP)
 
     End Sub
 

@@ -26,11 +26,9 @@ Partial Module prin
         If (gintCLetters = 6) Then intLetters = 99
         [short] = FreeFile()
 
-        ' Only FileOpen is trapped. After On Error GoTo 0, write errors go to the caller.
+        ' FileOpen and the writes up to FileClose are trapped.
         On Error GoTo ErrorHandler
         FileOpen([short], StrF, OpenMode.Output)
-
-        On Error GoTo 0
 
         WriteLine([short], "＜先生の授業時間割一覧＞")
 
@@ -214,6 +212,7 @@ Partial Module prin
             Next HH
         Next DD
         FileClose([short])
+        On Error GoTo 0
         If GBolTextFile = True Then
             MessageBox.Show(mdi2020.Instance, printEnd, "終了")
         End If
@@ -235,8 +234,7 @@ ErrorHandler:
 
             Case 70
                 If MessageBox.Show(mdi2020.Instance, "ディスクに書き込みできません。", "エラー", System.Windows.Forms.MessageBoxButtons.RetryCancel, MessageBoxIcon.Exclamation) = System.Windows.Forms.DialogResult.Retry Then
-                    ' Resume repeats the failing statement, which can only be FileOpen, so Retry
-                    ' tries the open again.
+                    ' Resume repeats the failing statement, the open or a write.
                     Resume
                 End If
 
@@ -251,6 +249,7 @@ ErrorHandler:
             Case Else
                 MessageBox.Show(mdi2020.Instance, "保存の作業中にエラーが起きました。エラー原因を取り除いて、やり直してください。", "エラー", System.Windows.Forms.MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Select
+        FileClose([short])
     End Sub
 
 

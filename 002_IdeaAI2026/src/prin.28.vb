@@ -354,10 +354,9 @@ ERR_TAG02:
         End If
         FName = ChkStr
         wF = FreeFile()
-        ' Only FileOpen is routed to ERR_TAG. Errors from the writes below go to the caller.
+        ' FileOpen and the writes below are routed to ERR_TAG.
         On Error GoTo ERR_TAG
         FileOpen(wF, FName, OpenMode.Output)
-        On Error GoTo 0
         ' WriteLine writes comma-separated fields, with strings in double quotes.
         WriteLine(wF, "＜先生毎の授業設定＞")
         If WKintPrnOptTeach(0).iNum > 0 Then
@@ -425,6 +424,7 @@ ERR_TAG02:
         WriteLine(wF, "合計時間", JTime)
         Cnt1 = 0
         FileClose(wF)
+        On Error GoTo 0
         If GBolTextFile Then
             MessageBox.Show(mdi2020.Instance, printEnd, "終了")
         End If
@@ -441,8 +441,7 @@ ERR_TAG:
                 MessageBox.Show(mdi2020.Instance, "ディスクの空き容量が不足しています。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Case 70         'ディスクは書込み禁止です。
                 If MessageBox.Show(mdi2020.Instance, "ディスクに書き込みできません。", "エラー", MessageBoxButtons.RetryCancel, MessageBoxIcon.Exclamation) = System.Windows.Forms.DialogResult.Retry Then
-                    ' Retry re-runs FileOpen. The other cases end the export without writing to
-                    ' the file.
+                    ' Retry re-runs the failed statement. The other cases end the export.
                     Resume
                 End If
             Case 68, 71     'デバイスが準備されていません。ドアが開いています。
@@ -454,6 +453,7 @@ ERR_TAG:
             Case Else           'その他のエラー
                 MessageBox.Show(mdi2020.Instance, "保存の作業中にエラーが起きました。エラー原因を取り除いて、やり直してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Select
+        FileClose(wF)
     End Sub
 
 

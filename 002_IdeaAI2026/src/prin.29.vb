@@ -409,10 +409,9 @@ PrintExit:
         ' FreeFile supplies a file number not already open.
         hch = FreeFile()
 
-        ' Only FileOpen is covered. After On Error GoTo 0, write errors are not caught here.
+        ' FileOpen and the writes up to FileClose are covered.
         On Error GoTo ErrorHandler
         FileOpen(hch, fp, OpenMode.Output)
-        On Error GoTo 0
         WriteLine(hch, "＜クラス毎の授業設定＞")
         If WKintPrnOptClass(0).iNum > 0 Then
             For k = 1 To WKintPrnOptClass(0).iNum
@@ -499,6 +498,7 @@ PrintExit:
         jj = 0
 
         FileClose(hch)
+        On Error GoTo 0
 
 
         If GBolTextFile Then
@@ -523,8 +523,8 @@ ErrorHandler:
                 If MessageBox.Show(mdi2020.Instance, "ディスクに書き込みできません。", _
                     "エラー", MessageBoxButtons.RetryCancel, _
                     MessageBoxIcon.Exclamation) = System.Windows.Forms.DialogResult.Retry Then
-                    ' Resume here runs FileOpen again. Errors that offer only OK, and Cancel on
-                    ' 70, 68 or 71, end the routine with nothing written.
+                    ' Resume here runs the failed statement again. Errors that offer only OK, and
+                    ' Cancel on 70, 68 or 71, end the routine.
                     Resume
                 End If
             Case 68, 71
@@ -544,6 +544,7 @@ ErrorHandler:
                 "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
         End Select
+        FileClose(hch)
     End Sub
     '---------------------------
 

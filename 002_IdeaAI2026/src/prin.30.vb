@@ -262,10 +262,9 @@ prnSenOptEnd:
 
         Dim DEV As String = sFILE
         intAx = FreeFile()
-        ' The handler covers only FileOpen. Errors from the writes below are not caught here.
+        ' The handler covers FileOpen and the writes below.
         On Error GoTo prnSenOptFerr
         FileOpen(intAx, DEV, OpenMode.Output)
-        On Error GoTo 0
 
         ' WriteLine writes its arguments as comma-separated fields, with strings in quotes.
         WriteLine(intAx, "＜選択授業毎の授業設定＞")
@@ -317,6 +316,7 @@ prnSenOptEnd:
         Next intBx
 
         FileClose(intAx)
+        On Error GoTo 0
         ' The finish message appears only when GBolTextFile is set.
         If GBolTextFile Then
             MessageBox.Show(mdi2020.Instance, printEnd, "終了")
@@ -336,8 +336,8 @@ prnSenOptFerr:
             Case 70
                 If MessageBox.Show(mdi2020.Instance, "ディスクに書き込みできません。", "エラー", MessageBoxButtons.RetryCancel, MessageBoxIcon.Warning) _
                    = DialogResult.Retry Then
-                    ' Resume retries FileOpen. Cases without a retry show their message and end
-                    ' the save with no file open.
+                    ' Resume retries the failed statement. Cases without a retry show their message
+                    ' and end the save.
                     Resume
                 End If
             Case 68, 71
@@ -350,6 +350,7 @@ prnSenOptFerr:
             Case Else
                 MessageBox.Show(mdi2020.Instance, "保存の作業中にエラーが起きました。エラー原因を取り除いて、やり直してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Select
+        FileClose(intAx)
     End Sub
 
 End Module

@@ -34,10 +34,9 @@ Partial Module prin
 		'------------------------------------------------------------
 		strD = strFile
 		intI = FreeFile()
-		' The error trap covers only the open. Resume in the handler runs FileOpen again.
+		' The error trap covers the open and the writes. Resume runs the failed statement again.
 		On Error GoTo Err_Renamed
 		FileOpen(intI, strD, OpenMode.Output)
-		On Error GoTo 0
 
 		WriteLine(intI, "＜教室の授業時間割一覧＞")
 
@@ -234,6 +233,7 @@ Partial Module prin
 		End If
 
 		FileClose(intI)
+		On Error GoTo 0
 
         ' The completion message appears only when GBolTextFile is True.
         If GBolTextFile = True Then
@@ -265,6 +265,7 @@ Err_Renamed:
 			Case Else
 				MessageBox.Show(mdi2020.Instance, "保存の作業中にエラーが起きました。エラー原因を取り除いて、やり直してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 		End Select
+		FileClose(intI)
 	End Sub
 
 

@@ -51,12 +51,10 @@ Partial Module prin
         fname = FPath
 
 
-        ' Only FileOpen is routed to ErrOpen. The handler is switched off again right after, so
-        ' failing writes are not reported as open errors.
+        ' FileOpen and the writes up to FileClose are routed to ErrOpen.
         FNum = FreeFile()
         On Error GoTo ErrOpen
         FileOpen(FNum, fname, OpenMode.Output)
-        On Error GoTo 0
         ' Write puts each value in double quotes and separates values with commas. WriteLine ends
         ' the row.
         WriteLine(FNum, "＜教室の授業時間割一覧＞")
@@ -198,9 +196,9 @@ Partial Module prin
             Next y
         Next x
 
-        ' The file is closed only on the success path, because ErrOpen is reached only before the
-        ' file exists.
+        ' ErrOpen closes the file on the error path.
         FileClose(FNum)
+        On Error GoTo 0
         If GBolTextFile = True Then
             MessageBox.Show(mdi2020.Instance, printEnd, "終了")
         End If
@@ -219,8 +217,7 @@ ErrOpen:
             Case 61
                 MessageBox.Show(mdi2020.Instance, "ディスクの空き容量が不足しています。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Case 70
-                ' Retry uses Resume to run FileOpen again, and Cancel leaves without writing
-                ' anything.
+                ' Retry uses Resume to run the failed statement again, and Cancel leaves.
                 If MessageBox.Show(mdi2020.Instance, "ディスクに書き込みできません。", "エラー", MessageBoxButtons.RetryCancel, MessageBoxIcon.Warning) = Windows.Forms.DialogResult.Retry Then Resume
             Case 68, 71
                 If MessageBox.Show(mdi2020.Instance, "ディスクの準備ができていません。", "エラー", MessageBoxButtons.RetryCancel, MessageBoxIcon.Warning) = Windows.Forms.DialogResult.Retry Then Resume
@@ -229,6 +226,7 @@ ErrOpen:
             Case Else
                 MessageBox.Show(mdi2020.Instance, "保存の作業中にエラーが起きました。エラー原因を取り除いて、やり直してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Select
+        FileClose(FNum)
     End Sub
     ''' <summary>
     ''' Youbi is the first day drawn on this page, and gintPageYobiSu days fit on one page.

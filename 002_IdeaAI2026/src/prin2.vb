@@ -37,11 +37,9 @@ Partial Module prin
         ' FreeFile returns a file number not currently in use, so this export does not collide
         ' with other open files.
         j = FreeFile()
-        ' Only FileOpen is covered by ErrHand. The On Error GoTo 0 right after it means errors
-        ' while writing rows are not handled here.
+        ' FileOpen and the writes up to FileClose are covered by ErrHand.
         On Error GoTo ErrHand
         FileOpen(j, tstr, OpenMode.Output)
-        On Error GoTo 0
 
         WriteLine(j, "＜クラスの授業時間割＞")
 
@@ -158,13 +156,14 @@ Partial Module prin
         End If
 
         FileClose(j)
+        On Error GoTo 0
         '保存完了の表示
         If GBolTextFile = True Then MessageBox.Show(mdi2020.Instance, printEnd, "終了")
 
         Exit Sub
 ErrHand:
-        ' These are Visual Basic runtime error numbers raised by FileOpen. Only 70 and 68/71 offer
-        ' Retry; the rest only report the error and end the sub.
+        ' These are Visual Basic runtime error numbers raised by FileOpen or a write. Only 70 and
+        ' 68/71 offer Retry; the rest only report the error and end the sub.
         Select Case Err().Number
             Case 53 '指定されたファイルが見つかりません
                 MessageBox.Show(mdi2020.Instance, "指定されたファイルが見つかりません。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -177,9 +176,8 @@ ErrHand:
 
             Case 70 'ディスクに書き込みできません (プリンタの場合は “印刷しようとしているファイル または 印刷しようとしているファイルの作成に使用するディレクトリ に書き込みできません” と表示されます)
                 If MessageBox.Show(mdi2020.Instance, "ディスクに書き込みできません。", "エラー", MessageBoxButtons.RetryCancel, MessageBoxIcon.Exclamation) = System.Windows.Forms.DialogResult.Retry Then
-                    ' Resume runs FileOpen again, since it is the only statement the handler
-                    ' covers. On Cancel the Select ends and the sub exits; no file was opened, so
-                    ' there is nothing to close.
+                    ' Resume runs the failed statement again. On Cancel the Select ends, the file
+                    ' is closed and the sub exits.
                     Resume
                 End If
             Case 68, 71 'ディスクの準備ができていません
@@ -192,6 +190,7 @@ ErrHand:
             Case Else
                 MessageBox.Show(mdi2020.Instance, "保存の作業中にエラーが起きました。エラー原因を取り除いて、やり直してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Select
+        FileClose(j)
 
     End Sub
     ''' <summary>
@@ -230,7 +229,6 @@ ErrHand:
         j = FreeFile()
         On Error GoTo ErrHand
         FileOpen(j, tstr, OpenMode.Output)
-        On Error GoTo 0
 
         WriteLine(j, "＜クラスの授業時間割＞")
 
@@ -341,6 +339,7 @@ ErrHand:
         End If
 
         FileClose(j)
+        On Error GoTo 0
         '保存完了の表示
         If GBolTextFile = True Then MessageBox.Show(mdi2020.Instance, printEnd, "終了")
 
@@ -371,6 +370,7 @@ ErrHand:
             Case Else
                 MessageBox.Show(mdi2020.Instance, "保存の作業中にエラーが起きました。エラー原因を取り除いて、やり直してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Select
+        FileClose(j)
 
     End Sub
 End Module

@@ -33,7 +33,6 @@ Partial Module prin
         intA = FreeFile()
         On Error GoTo OutPutError
         FileOpen(intA, strText, OpenMode.Output)
-        On Error GoTo 0
 
         WriteLine(intA, "＜先生の授業時間割一覧＞")
 
@@ -209,6 +208,7 @@ Partial Module prin
         End If
 
         FileClose(intA)
+        On Error GoTo 0
 
         ' The completion message appears only when GBolTextFile is set. The file is written either
         ' way.
@@ -242,8 +242,7 @@ OutPutError:
 
                 If MessageBox.Show(mdi2020.Instance, "ディスクに書き込みできません。", "エラー",
                             MessageBoxButtons.RetryCancel, MessageBoxIcon.Exclamation) = CType(DialogResult.Retry, System.Windows.Forms.DialogResult) Then
-                    ' Resume runs FileOpen again, because it is the only statement this handler
-                    ' covers.
+                    ' Resume runs the statement that raised the error again.
                     Resume
                 End If
 
@@ -265,6 +264,7 @@ OutPutError:
                             "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
         End Select
+        FileClose(intA)
     End Sub
 
     Public Sub prnTeaKekaRanM(ByRef PPEV As System.Drawing.Printing.PrintPageEventArgs _
@@ -320,7 +320,7 @@ OutPutError:
         PrintXY = PrintXY + kaishiSNG + PrintBSSize
         gBakFontSize = PFont.Size
         While PFont.Size * (Len(gstrTitles) + 12) * 1 > PPEV.PageBounds.Width * 0.8
-            PFont = New System.Drawing.Font(PFont.FontFamily, PFont.Size * 0.8F, PFont.Style)
+            ReplacePFont(New System.Drawing.Font(PFont.FontFamily, PFont.Size * 0.8F, PFont.Style))
         End While
         gHEADFontSize = PFont.Size
 
@@ -341,7 +341,7 @@ OutPutError:
                 e.DrawString(gintPrintPage & "ページ", PFont, PBrush, PrintXY.X, PrintXY.Y)
             End If
         End If
-        PFont = New System.Drawing.Font(PFont.FontFamily, gBakFontSize, PFont.Style)
+        ReplacePFont(New System.Drawing.Font(PFont.FontFamily, gBakFontSize, PFont.Style))
 
         intA = 0
         If gintOBIFLG <= 0 Then
@@ -376,11 +376,11 @@ OutPutError:
         ' same length replaces it when gintNNoPage is on and gintNNoPageT is off.
         If gintLetters > 2 Then
 
-            PFont = New System.Drawing.Font(PFont.FontFamily, gBakFontSize, PFont.Style)
+            ReplacePFont(New System.Drawing.Font(PFont.FontFamily, gBakFontSize, PFont.Style))
             If gintNNoPage = 0 Or (gintNNoPage <> 0 And gintNNoPageT <> 0) Then e.DrawString("先生名", PFont, PBrush, PrintXY.X, PrintXY.Y)
             If gintNNoPage <> 0 And gintNNoPageT = 0 Then e.DrawString("　　　", PFont, PBrush, PrintXY.X, PrintXY.Y)
 
-            PFont = New System.Drawing.Font(PFont.FontFamily, gBakFontSize, PFont.Style)
+            ReplacePFont(New System.Drawing.Font(PFont.FontFamily, gBakFontSize, PFont.Style))
 
         End If
         'ここに土計、日計、月計
@@ -414,6 +414,12 @@ OutPutError:
             Next intB
         Next intC
 
+    End Sub
+
+    Private Sub ReplacePFont(ByVal newFont As Font)
+        Dim oldFont As Font = PFont
+        PFont = newFont
+        If oldFont IsNot Nothing AndAlso oldFont IsNot newFont Then oldFont.Dispose()
     End Sub
 
 End Module

@@ -38,11 +38,10 @@ Partial Module prin
 		strFNAME = strPath
 		
 		j = FreeFile()
-		' Only FileOpen runs under this handler. Retry on errors 70, 68 and 71 resumes at
-		' FileOpen, and errors raised later while writing are not caught here.
+		' FileOpen and the writes up to FileClose run under this handler. Retry on errors 70, 68
+		' and 71 resumes at the failed statement.
 		On Error GoTo Err_Renamed
 		FileOpen(j, strFNAME, OpenMode.Output)
-		On Error GoTo 0
 		
 		'タイトル印字
 		WriteLine(j, "＜教室の授業時間割＞")
@@ -140,6 +139,7 @@ Partial Module prin
 			Next ii
 		End If
 		FileClose(j)
+		On Error GoTo 0
 		' The completion message appears only when GBolTextFile is set.
 		If GBolTextFile Then
 			MessageBox.Show(mdi2020.Instance, printEnd, "終了")
@@ -160,7 +160,7 @@ Err_Renamed:
 					Resume
 				End If
 			' Retry is offered only for 70, 68 and 71. Every other code shows a message and leaves
-			' the sub without writing the file.
+			' the sub.
 			Case 68, 71
 				If MessageBox.Show(mdi2020.Instance, "ディスクの準備ができていません。", "エラー", MessageBoxButtons.RetryCancel, MessageBoxIcon.Exclamation) = DialogResult.Retry Then
 					Resume
@@ -170,6 +170,7 @@ Err_Renamed:
 			Case Else
 				MessageBox.Show(mdi2020.Instance, "保存の作業中にエラーが起きました。エラー原因を取り除いて、やり直してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 		End Select
+		FileClose(j)
 	End Sub
 
 	'   授業振替時間を印字(教室)2020.05.14
@@ -207,7 +208,6 @@ Err_Renamed:
 		j = FreeFile()
 		On Error GoTo Err_Renamed
 		FileOpen(j, strFNAME, OpenMode.Output)
-		On Error GoTo 0
 		
 		'タイトル印字
 		WriteLine(j, "＜教室の授業時間割＞")
@@ -312,6 +312,7 @@ Err_Renamed:
 			Next ii
 		End If
 		FileClose(j)
+		On Error GoTo 0
 		If GBolTextFile Then
 			MessageBox.Show(mdi2020.Instance, printEnd, "終了")
 		End If
@@ -339,5 +340,6 @@ Err_Renamed:
 			Case Else
 				MessageBox.Show(mdi2020.Instance, "保存の作業中にエラーが起きました。エラー原因を取り除いて、やり直してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 		End Select
+		FileClose(j)
 	End Sub
 End Module
