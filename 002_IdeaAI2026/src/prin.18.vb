@@ -115,11 +115,13 @@ Partial Module prin
 
             WKintW = WKintPrnOptClass(i1).iNum
 
+            If gintPrnOptClass(WKintW).FLG = 1 Then
             k = k + 1
 
             ' The page number is k padded to three digits, so 7 gives "007". Above 999 only
             ' the last three digits remain, so 1000 gives "000".
             PrintLine(j, "<A href=""" & WKstrS1 & Microsoft.VisualBasic.Right("000" & Trim(CStr(k)), 3) & "." & WKstrExt & """ target=""mainA"">" & Microsoft.VisualBasic.Trim(Class_Renamed(WKintW).strName) & "</A><br>")
+            End If
 
         Next i1
 

@@ -9,8 +9,8 @@ Imports System.IO.Path
 Partial Module prin
     ''' <summary>
     ''' Writes the frame page to the chosen path, then a menu page numbered 000 and one page per
-    ''' room whose FLG is 1, numbered from 001, all in the same folder. Only failures to open a file
-    ''' reach Err_Renamed.
+    ''' room whose FLG is 1, numbered from 001, all in the same folder. Failures to open or write a
+    ''' file reach Err_Renamed, which closes it.
     ''' </summary>
     Public Sub prnRomKekaDispHFr()
         '機能：教室授業情報画面のHTML出力処理を行う。
@@ -65,11 +65,9 @@ Partial Module prin
         'HTMLフォルダのHTMLのファイルをOPENにする。
         strFF = Ret
         i = FreeFile()
-        ' Only the open is routed to the handler. After On Error GoTo 0, an error while writing
-        ' passes to the caller.
+        ' The open and the writes up to FileClose are routed to the handler.
         On Error GoTo Err_Renamed
         FileOpen(i, strFF, OpenMode.Output)
-        On Error GoTo 0
         'フレームの出力
         PrintLine(i, "<html>")
         PrintLine(i, "<head>")
@@ -84,13 +82,13 @@ Partial Module prin
         PrintLine(i, "</frameset>")
         PrintLine(i, "</html>")
         FileClose(i)
+        On Error GoTo 0
 
         'メニュー画面の出力
         strEE = strPath_ga & "\" & strFileGen & "000." & strFileExt
         i = FreeFile()
         On Error GoTo Err_Renamed
         FileOpen(i, strEE, OpenMode.Output)
-        On Error GoTo 0
         PrintLine(i, "<html>")
         PrintLine(i, "<head>")
         PrintLine(i, "<Title>＜教室の授業時間割＞</Title>")
@@ -103,12 +101,14 @@ Partial Module prin
         xxout = ""
         For K = 1 To WKintPrnOptRoom(0).iNum
             intCol = WKintPrnOptRoom(K).iNum
+            If gintPrnOptRoom(intCol).FLG = 1 Then
             intCount = intCount + 1
             ' Right("000" & n, 3) pads 7 to "007" and 12 to "012". From 1000 on, only the last
-            ' three digits remain, so 1000 becomes "000", the menu page's name. This count
-            ' includes every listed room, while the page loop below counts only rooms whose FLG is
+            ' three digits remain, so 1000 becomes "000", the menu page's name. Like the page
+            ' loop below, this count includes only rooms whose FLG is
             ' 1.
             PrintLine(i, "<A href=""" & strFileGen & Right("000" & Trim(CStr(intCount)), 3) & "." & strFileExt & """ target=""mainA"">" & Trim(Room(intCol).strName) & "</A><br>")
+            End If
         Next K
         PrintLine(i, "<br>")
         Print(i, "　<A href=""" & gstrHTMLHome & """target=""_top"">戻る</A><br><p>")
@@ -116,6 +116,7 @@ Partial Module prin
         PrintLine(i, "</body>")
         PrintLine(i, "</html>")
         FileClose(i)
+        On Error GoTo 0
 
         intCount = 0
         xxout = ""
@@ -155,7 +156,6 @@ Partial Module prin
                 i = FreeFile()
                 On Error GoTo Err_Renamed
                 FileOpen(i, strEE, OpenMode.Output)
-                On Error GoTo 0
 
                 PrintLine(i, "<html>")
                 PrintLine(i, "<head>")
@@ -234,6 +234,7 @@ Partial Module prin
                 PrintLine(i, "</body>")
                 PrintLine(i, "</html>")
                 FileClose(i)
+                On Error GoTo 0
                 'HTML出力ここまで
 
 
@@ -264,7 +265,7 @@ Err_Renamed:
                 MessageBox.Show(mdi2020.Instance, "ディスクの空き容量が不足しています。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 ' エラーメッセージを表示し中止する
             Case 70 ' 書き込みが禁止されています。
-                ' Choosing Retry runs the failed FileOpen again. Choosing Cancel ends the routine.
+                ' Choosing Retry runs the failed statement again. Choosing Cancel ends the routine.
                 If MessageBox.Show(mdi2020.Instance, "ディスクに書き込みできません。", "エラー", MessageBoxButtons.RetryCancel, MessageBoxIcon.Exclamation) = DialogResult.Retry Then Resume
             ' 処理を再開する
             Case 68, 71 ' デバイスが見つかりません。ドライブの準備ができていません。
@@ -277,5 +278,6 @@ Err_Renamed:
                 MessageBox.Show(mdi2020.Instance, "保存の作業中にエラーが起きました。エラー原因を取り除いて、やり直してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 ' エラーメッセージを表示し中止する
         End Select
+        FileClose(i)
     End Sub
 End Module
