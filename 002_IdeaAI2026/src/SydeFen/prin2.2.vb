@@ -30,6 +30,7 @@ Partial Module prin2
 
 		'時間割印字
 		Pxx = PFont.Size
+		Dim InFont As Font = PFont
 
 		gintPrintPage = 1
 
@@ -73,12 +74,16 @@ Partial Module prin2
 					PrintXY.Y = XA
 					'一行開ける
 					PrintXY = PrintXY + PrintBSSize
+					Dim OldFont As Font = PFont
 					PFont = New Font(PFont.FontFamily, gintIFontSize * PMRatio, PFont.Style)
+					If OldFont IsNot InFont Then OldFont.Dispose()
 					' Shrinks the font by 1% until the estimated title width fits between the
 					' margins. For 20pt, 30 characters and 627 units free: 20*30*1.1=660 is too
 					' wide, and about six steps bring it under 627. An empty title skips the loop.
 					Do While PFont.Size * Len(gstrTitles) * 1.1 > PPEV.PageBounds.Width - 2 * PPEV.PageSettings.Margins.Left
+						OldFont = PFont
 						PFont = New Font(PFont.FontFamily, PFont.Size * 0.99F, PFont.Style)
+						OldFont.Dispose()
 					Loop
 					' Kept so the total and the comment use the title size, not the cell size.
 					gHEADFontSize = PFont.Size
