@@ -293,8 +293,8 @@ Module TENAOSI
                                             ' only when both the kind and the number are non-"0".
                                             If IDX4 = 0 OrElse (strWKs3.Length > 1 AndAlso strWKs3(0) <> "0" AndAlso strWKs3(1) <> "0") Then
                                                 If IDX4 + 1 > TenatblV_Shitei(IDX).Length Then
-                                                    ' The inner list grows by one slot per stored pair.
-                                                    ReDim Preserve TenatblV_Shitei(IDX)(TenatblV_Shitei(IDX).Length)
+                                                    ' The inner list grows so that index IDX4 fits.
+                                                    ReDim Preserve TenatblV_Shitei(IDX)(IDX4)
                                                 End If
                                                 TenatblV_Shitei(IDX)(IDX4).crltVkind = CInt(strWKs3(0))
                                                 TenatblV_Shitei(IDX)(IDX4).crltNumV = CInt(strWKs3(1))
@@ -554,7 +554,6 @@ Module TENAOSI
                     ' The old attributes are restored for the removal, so it clears the cells the
                     ' block actually occupied before the edit.
                     Define.JUGYO(JJ).CRLT(0) = wkJ(0).CRLT(0).Clones
-                    AIgogo.sJOutTujyo(wkTeian.intNum, wkTeian.intJnum, wkTeian.intLEN, DD, HH)
                     Define.JUGYO(JJ).intDnum(o) = 0
                     Define.JUGYO(JJ).intHnum(o) = 0
                     ' An intHOPT below 19 goes through sJOutTujyo/sJSetTujyo; 19 and above goes
@@ -1204,7 +1203,7 @@ Module TENAOSI
                     For TT = 1 To Define.gintTeach
                         For CRIDX = 1 To Define.Sentaku(SS).intCRLTMAX
                             If Define2.InTeach2020(TT).DDHH(DD)(HH).IntNumZero = 0 And TT = Define.Sentaku(SS).CRLT(CRIDX).intT Then
-                                wkCnt(0).iNM(DD, HH) = wkCnt(0).iNM(DD, HH) + 1
+                                wkCnt(1).iNM(DD, HH) = wkCnt(1).iNM(DD, HH) + 1
                                 Exit For
                             End If
                         Next
@@ -1241,6 +1240,7 @@ Module TENAOSI
                 Next
                 TenaTBL1(0).DDx = TblCnt
                 TenaTBL1(0).HHx = TblCnt
+                TblCnt = 0
                 Randomize()
                 For DD = FirstCnt To TblCnt
                     If Rnd() > 0.77 Then
@@ -1654,7 +1654,7 @@ Module TENAOSI
                     ItteModosi.sItteS(TeOSI(i).intNum)
                     If TeOSI(i).intSDD > 0 AndAlso TeOSI(i).intSHH > 0 Then
                         tmpLight = TeOSI(i).intSHH + TeOSI(i).intJnum - TeOSI(i).intKnum
-                        AIgogo.sJOutTujyo2(TeOSI(i).intNum, TeOSI(i).intJnum, TeOSI(i).intLEN, TeOSI(i).intSDD, TeOSI(i).intSHH)
+                        AIgogo.sJOutTujyo2(TeOSI(i).intNum, TeOSI(i).intJnum, TeOSI(i).intLEN, TeOSI(i).intSDD, tmpLight)
                     End If
                     For J = TeOSI(i).intJnum To TeOSI(i).intJnum + TeOSI(i).intLEN - 1
                         Define.Sentaku(TeOSI(i).intNum).intDnum(J) = TeOSI(i).intDDD
@@ -1662,7 +1662,7 @@ Module TENAOSI
                     Next
                     If TeOSI(i).intDDD > 0 AndAlso TeOSI(i).intDHH > 0 Then
                         tmpLight = TeOSI(i).intDHH + TeOSI(i).intJnum - TeOSI(i).intKnum
-                        AIgogo.sJSetTujyo2(TeOSI(i).intNum, TeOSI(i).intJnum, TeOSI(i).intLEN, TeOSI(i).intDDD, TeOSI(i).intDHH)
+                        AIgogo.sJSetTujyo2(TeOSI(i).intNum, TeOSI(i).intJnum, TeOSI(i).intLEN, TeOSI(i).intDDD, tmpLight)
                     End If
                 End If
             End If
