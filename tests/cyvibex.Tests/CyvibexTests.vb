@@ -391,6 +391,10 @@ Public Class CyvibexTests
         Dim t1 = Cy.basFileN.GDateTimeKihon(1)(1)
         Assert.Equal(Cy.basFileN.GDateTimeStart.TimeOfDay, t1.DateFrom.TimeOfDay)
         Assert.Equal(Cy.basFileN.GTimeSpanKihonJugyoTime, t1.DateTo - t1.DateFrom)
+        ' a click at the calendar's right edge opens that Sunday
+        Dim cal = Cy.My.MyProject.Forms.frmCalSet, r = Enumerable.Range(0, 6).First(Function(i) Cy.basFileN.CalendarGrid(6, i) > 0)
+        Assert.True(WithDialog(Sub() GetType(Cy.frmCalSet).GetMethod("picCalender_MouseDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(cal, New Object() {cal.picCalender, New MouseEventArgs(MouseButtons.Left, 1, cal.picCalender.Width - 1, CInt(cal.picCalender.Height / 7 * (r + 1.28)), 0)}),
+                               Function(fm) TypeOf fm Is Cy.frmCalChilSet, Sub(fm) DirectCast(fm, Cy.frmCalChilSet)._ComOkCancel_1.PerformClick()))
         Dim frm As Form = Cy.My.MyProject.Forms.frmCalSet
         frm.Close()
     End Sub
@@ -765,6 +769,12 @@ Public Class CyvibexTests
         Assert.True(ps.Visible)
         ps.cmbPrnSet1.SelectedIndex = ps.cmbPrnSet1.Items.Count - 1
         Dim wanted = CShort(ps.cmbPrnSet1.SelectedItem)
+        ' a divisor changed before switching the output mode there and back is kept
+        Dim was = ps.NumericUpDown1.Value, mode = If(ps.RadioB_Jisuu.Checked, ps.RadioB_Jisuu, ps.RadioB_Hunsuu)
+        ps.NumericUpDown1.Value = 7
+        Call If(mode Is ps.RadioB_Jisuu, ps.RadioB_Hunsuu, ps.RadioB_Jisuu).PerformClick() : mode.PerformClick()
+        Assert.Equal(7D, ps.NumericUpDown1.Value)
+        ps.NumericUpDown1.Value = was
         ps._comPrnSetOK_0.PerformClick()
         Assert.False(ps.Visible)
         Assert.Equal(wanted, Cy.basFileN.gintRPriterTateyo)
@@ -850,6 +860,21 @@ Public Class CyvibexTests
         Dim hi = PasteInDay(f, New Date(2025, 4, 7), Function(d) d.DGV_Times, 1, 4, "9:50", after:=Sub(g) shown = g(1, 4).Value)
         Assert.Equal("09:50", shown)
         Assert.Equal(New TimeSpan(9, 50, 0), Cy.basFileN.ActualRecords(hi).CL(2).DateJigenFromTo(1).DateTo.TimeOfDay)
+        ' an end time set with the time picker alone (1組, period 1 of 4/8) is saved by OK
+        f.ToolStripMenuItem15.PerformClick() ' 授業実績入力
+        Dim cal = Cy.My.MyProject.Forms.frmCalSet
+        hi = Cy.frmKikan3.DayIndex(New Date(2025, 4, 8))
+        Assert.True(WithDialog(Sub() ClickDay(cal, hi), Function(fm) TypeOf fm Is Cy.frmCalChilSet2,
+                               Sub(fm)
+                                   Dim d = DirectCast(fm, Cy.frmCalChilSet2)
+                                   d.TabJisseki.SelectedTab = d.TabT
+                                   GetType(Cy.frmCalChilSet2).GetMethod("DGV_Times_CellMouseDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(d, New Object() {d.DGV_Times, New DataGridViewCellMouseEventArgs(1, 2, 0, 0, New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0))})
+                                   d.DateTimePickerTo.Value = d.DateTimePickerTo.Value.Date.AddHours(10)
+                                   d.DGV_Times.Focus() ' leaves the picker
+                                   d._ComOkCancel_0.PerformClick()
+                               End Sub))
+        cal._ComOkCancel_0.PerformClick()
+        Assert.Equal(New TimeSpan(10, 0, 0), Cy.basFileN.ActualRecords(hi).CL(1).DateJigenFromTo(1).DateTo.TimeOfDay)
     End Sub
 
     ''' <summary>
@@ -928,6 +953,10 @@ Public Class CyvibexTests
             Assert.Equal(fn, GetSetting(Cy.basCommonN.gconstCyviBexRegName, "Recent", "1", ""))
         Next
         Assert.StartsWith("2025,", File.ReadAllLines(Path.Combine(Dir, "saveas2025.idj"), Text.Encoding.GetEncoding("shift_jis"))(0))
+        Cy.filedefine.gintUpdateFlg = 1 ' a Save As cancelled in the file dialog leaves the changes unsaved
+        Assert.True(WithDialog(Sub() f.ToolStripMenuItem5.PerformClick(), AddressOf IsFileDialog))
+        Assert.Equal(CShort(1), Cy.filedefine.gintUpdateFlg)
+        Cy.filedefine.gintUpdateFlg = 0
     End Sub
 
     ''' <summary>クラスの授業実績一覧 draws its cell texts: Mono leaves out a line taller than the row, so the rows follow the line as drawn.</summary>
