@@ -128,6 +128,8 @@ Public Class CyvibexTests
         ' a holiday in the summer, set through the bulk holiday dialog's code
         Cy.frmKikan3.SetHolidays(New Date(2025, 7, 22), New Date(2025, 7, 23), "夏休み")
         Dim fn As String = Path.Combine(Dir, "nenkan2025.idjx")
+        Dim d1 As Short = Cy.frmKikan3.DayIndex(New Date(2025, 4, 7))
+        Cy.basFileN.ActualRecords(d1).JikanFile = TimetableFile ' a recorded day keeps the name of its timetable
         If File.Exists(fn) Then File.Delete(fn)
         Cy.basFileN.gstrNDestName = fn
         f.FileItemClick(2) ' 上書き保存
@@ -136,6 +138,7 @@ Public Class CyvibexTests
         ' forget the year, then open the file again from the recent list (the saved file is entry 1)
         Cy.basFileN.gintNENDO = 0
         ReDim Cy.basFileN.Nenkan(366)
+        Cy.basFileN.ActualRecords(d1).JikanFile = ""
         Dim t = CloseDialogs()
         Try
             f.RECENTopen(1)
@@ -147,6 +150,7 @@ Public Class CyvibexTests
         Dim hi As Short = Cy.frmKikan3.DayIndex(New Date(2025, 7, 22))
         Assert.Equal("夏休み", Trim(New String(Cy.basFileN.Nenkan(hi).strMemo)))
         Assert.Equal(CShort(9), Cy.basFileN.Nenkan(hi).intJigen(0))
+        Assert.Equal(TimetableFile, Cy.basFileN.ActualRecords(d1).JikanFile)
         Assert.Contains("nenkan2025.idjx", f.Text)
     End Sub
 
@@ -224,6 +228,8 @@ Public Class CyvibexTests
         NewYear("2024")
         Dim f = StartProgram()
         Cy.frmKikan3.SetHolidays(New Date(2024, 8, 1), New Date(2024, 8, 1), "学校閉庁日")
+        Dim d1 As Short = Cy.frmKikan3.DayIndex(New Date(2024, 4, 8))
+        Cy.basFileN.ActualRecords(d1).JikanFile = TimetableFile
         Dim idj As String = Path.Combine(Dir, "nenkan2024.idj")
         Dim idn As String = Path.Combine(Dir, "keikaku2024.idn")
         For Each fn In {idj, idn}
@@ -236,12 +242,14 @@ Public Class CyvibexTests
         For Each fn In {idj, idn}
             Cy.basFileN.gintNENDO = 0
             ReDim Cy.basFileN.Nenkan(366)
+            Cy.basFileN.ActualRecords(d1).JikanFile = ""
             Cy.basFileN.gstrNDestName = fn
             Cy.fileout.gstrDESTPATH = fn
             WithDialog(Sub() Cy.basFileN.subGetNewNFile(), Function(fm) False)
             Assert.Equal(CShort(2024), Cy.basFileN.gintNENDO)
             Assert.Equal("学校閉庁日", Trim(New String(Cy.basFileN.Nenkan(hi).strMemo)))
             Assert.Equal("1組", Trim(Cy.basFileN.strCname(1)))
+            Assert.Equal(TimetableFile, Cy.basFileN.ActualRecords(d1).JikanFile)
         Next
         ' a plan file (.idn) opened from the recent list is kept as records under .idjx
         Cy.basCommonN.subPutRecentFiles(idn)
@@ -803,7 +811,7 @@ Public Class CyvibexTests
         Cy.basFileN.InitDateTimeKihon()
         Cy.basFileN.GTimeSpanBetweenAR(1) = TimeSpan.FromMinutes(10)
         Dim b As New Cy.FrmBetweenAR
-        Dim v1 As Object = Nothing, v2 As Object = Nothing
+        Dim v1 As Object = Nothing, v2 As Object = Nothing, v3 As Object = Nothing
         WithDialog(Sub() b.ShowDialog(), Function(fm) fm Is b,
                    Sub(fm)
                        Clipboard.SetText("abc" & vbCrLf & "15")
@@ -812,9 +820,17 @@ Public Class CyvibexTests
                        b.DGV_BetweenAR.PasteData(b.DGV_BetweenAR.COPY_PASTE_MODE)
                        v1 = b.DGV_BetweenAR(0, 1).Value
                        v2 = b.DGV_BetweenAR(0, 2).Value
+                       ' a second line wider than the grid's one column is cut to it
+                       Clipboard.SetText("20" & vbCrLf & "25" & vbTab & "30")
+                       b.DGV_BetweenAR.ClearSelection()
+                       b.DGV_BetweenAR.CurrentCell = b.DGV_BetweenAR(0, 3)
+                       b.DGV_BetweenAR(0, 3).Selected = True
+                       b.DGV_BetweenAR.PasteData(b.DGV_BetweenAR.COPY_PASTE_MODE)
+                       v3 = b.DGV_BetweenAR(0, 4).Value
                    End Sub)
         Assert.Equal(10.0, CDbl(v1)) ' "abc" is no gap: the stored 10 minutes come back
         Assert.Equal("15", CStr(v2))
+        Assert.Equal("25", CStr(v3))
     End Sub
 
     <Fact>
@@ -855,6 +871,20 @@ Public Class CyvibexTests
         Assert.Equal(New TimeSpan(8, 40, 0), Cy.basFileN.GDateTimeKihon(1)(1).DateFrom.TimeOfDay)
         Assert.Equal(DateTime.MinValue, Cy.basFileN.GDateTimeKihon(1)(1).DateTo)
         Assert.NotEqual(DateTime.MinValue, Cy.basFileN.GDateTimeKihon(1)(2).DateTo)
+        ' one day's times, as the day dialog's class column opens them: laid out, and in the period-column view a later day's row opens no picker
+        Dim one As New Cy.FrmKihonDateTime With {.wkInt_Youbi = 0}
+        one.wkKihonTime = New Cy.basFileN.FromToDateTime(1)() {Nothing, CType(Cy.basFileN.GDateTimeKihon(1).Clone, Cy.basFileN.FromToDateTime())}
+        one.wkREFTime = New Cy.basFileN.FromToDateTime(1)() {Nothing, Nothing}
+        Dim col0Hidden As Boolean
+        Assert.True(WithDialog(Sub() one.ShowDialog(), Function(fm) fm Is one,
+                               Sub(fm)
+                                   col0Hidden = Not one.DGV_KihonDT.Columns(0).Visible
+                                   one.RadioBOptViewVH1.Checked = True
+                                   Assert.Equal(Cy.filedefine.gintHMAX + 1, one.DGV_KihonDT.ColumnCount)
+                                   GetType(Cy.FrmKihonDateTime).GetMethod("DGV_KihonDT_CellMouseDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(one, New Object() {one.DGV_KihonDT, New DataGridViewCellMouseEventArgs(1, 4, 0, 0, New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0))})
+                                   one.ButtonOK.PerformClick()
+                               End Sub))
+        Assert.True(col0Hidden)
         ' the day dialog's time grid: an end time pasted on its last row (2組) is shown and stored
         Dim shown As Object = Nothing
         Dim hi = PasteInDay(f, New Date(2025, 4, 7), Function(d) d.DGV_Times, 1, 4, "9:50", after:=Sub(g) shown = g(1, 4).Value)
@@ -957,6 +987,14 @@ Public Class CyvibexTests
         Assert.True(WithDialog(Sub() f.ToolStripMenuItem5.PerformClick(), AddressOf IsFileDialog))
         Assert.Equal(CShort(1), Cy.filedefine.gintUpdateFlg)
         Cy.filedefine.gintUpdateFlg = 0
+        ' a file that cannot be written (its folder is gone): the user is told, and the data stay unsaved
+        For Each ext In {".idj", ".idjx"}
+            Dim bad As String = Path.Combine(Dir, "nofolder", "saveas2025" & ext), ok As Boolean = True
+            Cy.filedefine.gintUpdateFlg = 1
+            Assert.True(WithDialog(Sub() ok = Cy.basFileN.NboolOpenWriteFile(bad), AddressOf IsMessageBox), bad)
+            Assert.False(ok)
+            Assert.Equal(CShort(1), Cy.filedefine.gintUpdateFlg)
+        Next
     End Sub
 
     ''' <summary>クラスの授業実績一覧 draws its cell texts: Mono leaves out a line taller than the row, so the rows follow the line as drawn.</summary>
@@ -965,8 +1003,13 @@ Public Class CyvibexTests
         NewYear("2025")
         Dim f = StartProgram()
         RecordALesson(New Date(2025, 4, 7))
+        ' 1組's 国語 again in period 2, with 先生2: a second lesson in the same subject column
+        Dim c1 As Integer = Array.IndexOf(Cy.basFileN.strCname, "1組"), kokugo As Integer = Array.IndexOf(Cy.basFileN.strLname, "国語")
+        Cy.basFileN.ActualRecords(Cy.frmKikan3.DayIndex(New Date(2025, 4, 7))).CL(c1).Lnum(2) = CShort(kokugo)
+        Cy.basFileN.ActualRecords(Cy.frmKikan3.DayIndex(New Date(2025, 4, 7))).CL(c1).Tnum(2) = CShort(Array.IndexOf(Cy.basFileN.strTname, "先生2"))
         f.ToolStripMenuItem22.PerformClick()
         Dim g = Cy.My.MyProject.Forms.ClassResultsForm.ClassGrid
+        Assert.Equal(Trim(CStr(g(1, c1).Value)), Trim(CStr(g(1 + kokugo, c1).Value))) ' the cell holds both lessons, as the class total does
         Using bmp As New Drawing.Bitmap(g.Width, g.Height)
             g.DrawToBitmap(bmp, New Drawing.Rectangle(0, 0, g.Width, g.Height))
             For Each cell In {g(0, 0), g(1, 0), g(0, 1), g(1, 1)}  ' クラス, 合計, 1組, its total
