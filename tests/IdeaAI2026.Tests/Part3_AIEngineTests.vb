@@ -94,6 +94,39 @@ Public Class Part3_AIEngineTests
         If occT.ContainsKey(203) Then Assert.DoesNotContain(1, occT(203))
     End Sub
 
+    ''' <summary>
+    ''' A 2-period piece whose second period falls on a period its subject forbids (L2 kept off 水2) may not start at 水1:
+    ''' the checks of the next move (FCJTHR2020Next), of the placement (FCJTHR2020Auto) and of an elective (FCSTHR2020Next) block it.
+    ''' A teacher kept from running on into another grade may not follow an elective of another grade's class.
+    ''' </summary>
+    <Fact>
+    Public Sub BlockChecks_BlockForbiddenPeriodsAndOtherGradeRuns()
+        SyncLock lockObj
+            TestTimetable.Make() : created = False
+            Lesson(2).iOPT.iNM(3, 2) = 99
+            Dim grid = Function() Enumerable.Range(0, gintDay + 1).Select(Function(d) Enumerable.Range(0, gintHour + 1).Select(Function(h) New AI2020.INMSet(True)).ToArray()).ToArray()
+            Dim nx = grid(), au = grid(), se = grid()
+            Dim t As New TENAOSI.tblTEIAN With {.intSJ = 1, .intNum = 2, .intJnum = 1, .intKnum = 1, .intLEN = 2}
+            With JUGYO(2).CRLT(0)                                    ' C1 L2 R1 T2
+                AI2020.FCJTHR2020Next(t, 3, 2, nx, 2, .intC, .intR, .intL, .intT, 1, 1)
+                AI2020.FCJTHR2020Auto(t, 3, 2, au, 2, .intC, .intR, .intL, .intT, 1, 1)
+            End With
+            t.intSJ = 0 : t.intNum = 1                                ' S1 (L1/L2)
+            With Sentaku(1)
+                AI2020.FCSTHR2020Next(t, 3, 2, se, 1, 1, 1, .JCCdict(1), .JRRdict(1), .JLLdict(1), .JTTdict(1))
+            End With
+            Assert.True(nx(3)(1).BolAR(11), "next move")
+            Assert.Equal(-1, CInt(au(3)(1).RType))
+            Assert.True(se(3)(1).BolAR(11), "elective")
+            Assert.Equal(0, CInt(au(3)(3).RType))                    ' 水3-4 stays open
+            Teach(1).optSameGakunen = 1                              ' 違う学年連続なし: T1 teaches S1 (C3, 2年) at 水1, so not C1 (1年) at 水2
+            AIgogo.sJSetTujyo2(1, 1, 1, 3, 1)
+            Dim g = grid()
+            AI2020.FCJTHR2020Next(New TENAOSI.tblTEIAN With {.intSJ = 1, .intNum = 1, .intJnum = 2, .intKnum = 2, .intLEN = 1}, 3, 1, g, 1, 1, 1, 1, 1, 2, 2)
+            Assert.True(g(3)(2).BolAR(43), "other grade next to a group")
+        End SyncLock
+    End Sub
+
     <Fact>
     Public Sub Undo_GivesBackTheTimetable_RedoGivesTheEditBack()
         CreateOnce()
@@ -113,6 +146,18 @@ Public Class Part3_AIEngineTests
         Assert.Equal(0, CInt(JUGYO(2).intDnum(1)))
         '元に戻しておく
         mdi2020.Instance.menuItteModosi_Click(Nothing, EventArgs.Empty)
+        '基本情報（学校）を2手続けて変えても、2手戻すと1手目の前に戻る
+        Dim gakko = gintGakkoAR.Clone()
+        gintGakkoAR(1) = 1
+        For p As Integer = 1 To 2
+            ItteModosi.TesuCNT += 1 : ItteModosi.ItteCount += 1
+            ItteModosi.sItteK()
+            gintGakkoAR(1) += 1
+        Next
+        mdi2020.Instance.menuItteModosi_Click(Nothing, EventArgs.Empty)
+        mdi2020.Instance.menuItteModosi_Click(Nothing, EventArgs.Empty)
+        Assert.Equal(1, gintGakkoAR(1))
+        gintGakkoAR = gakko
         MainAndSub.sJSSETALL(True)
     End Sub
 
@@ -189,6 +234,7 @@ Public Class Part3_AIEngineTests
             ketugou.BunGDay(1) = 1 : ketugou.BunGDay(2) = 2 : ketugou.BunGDay(3) = 3 : ketugou.BunGDay(0) = 3
             Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "part3_split.idex")
             ketugou.sbunGM(ketugou.BunMDay, 0)
+            AutoCloseDialogs(Sub() Assert.Equal(1, ketugou.funBunIdeFile(IO.Path.Combine(IO.Path.GetTempPath(), "part3_no_dir", "x.idex")))) ' 保存先のフォルダがない
             Assert.Equal(0, ketugou.funBunIdeFile(path))
             ketugou.sbunGM(ketugou.BunGDay, 1)
             ketugou.sbunMGcopy()
