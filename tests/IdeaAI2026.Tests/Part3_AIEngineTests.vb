@@ -127,6 +127,56 @@ Public Class Part3_AIEngineTests
         End SyncLock
     End Sub
 
+    ''' <summary>
+    ''' 先生の拘束時間：午前と午後にまたがる日は、その日の最後の駒まで数え、昼休みを除く設定なら1時間を引いて上限と比べる
+    ''' </summary>
+    <Fact>
+    Public Sub TeacherSpanLimit_CountsTheLastPieceAndTakesTheLunchBreakOff()
+        SyncLock lockObj
+            CreateOnce()
+            For Each k In Enumerable.Range(1, gintJyugyo)
+                For Each j In Enumerable.Range(1, JUGYO(k).numMAX)
+                    Dim t = JUGYO(k).CRLT(0).intT, d = CInt(JUGYO(k).intDnum(j))
+                    If d = 0 Then Continue For
+                    Dim hs = Enumerable.Range(1, gintHour).Where(Function(h) InTeach2020(t).DDHH(d)(h).IntNumZero > 0).ToList()
+                    If hs.First() > gintHiruyasumi OrElse hs.Last() <= gintHiruyasumi OrElse JUGYO(k).intHnum(j) <> hs.Last() Then Continue For
+                    Dim keep = Teach(t).Clones()
+                    Dim te As New TENAOSI.tblTEIAN With {.intSJ = 1, .intNum = k, .intJnum = CShort(j), .intKnum = CShort(j), .intLEN = 1, .intDDD = CShort(d), .intDHH = CShort(hs.Last())}
+                    Dim hy As AIgogo.tblHYOUKA, flags As New List(Of Integer)
+                    For Each lunchOff In {0, 1}
+                        Teach(t).optMAX = 99 : Teach(t).optMAXKousoku = hs.Last() - hs.First() : Teach(t).optMAXKousokuHiruyasumi = lunchOff
+                        AIgogo.fWatchJ(te, hy)
+                        flags.Add(hy.iDMAXFLG)
+                    Next
+                    Teach(t) = keep
+                    Assert.Equal({1, 0}, flags)         'one period over the limit; with the lunch break taken off, within it
+                    Return
+                Next
+            Next
+            Assert.True(False, "no teacher day across the lunch break")
+        End SyncLock
+    End Sub
+
+    ''' <summary>
+    ''' 帯スライド（menuObiSASIKAE）：駒を動かして閉じ、「キャンセル」と答えてからもう一度閉じても、また尋ねる
+    ''' </summary>
+    <Fact>
+    Public Sub BandSlide_ClosingAgainAfterCancelAsksAgain()
+        SyncLock lockObj
+            CreateOnce()
+            ketugou.gintObiDay = gintDay : ketugou.gintObiHour = gintHour
+            Dim f As New frmObisasikae
+            f.Show()
+            Invoke(f, "subSwapKihon")                                 'what a drop on the grid does first
+            For Each round In {1, 2}
+                Assert.Equal("帯スライド処理を行いますか;", Answered(Sub() f.Close(), reply:=DialogResult.Cancel))
+                Assert.False(f.IsDisposed)
+            Next
+            Answered(Sub() f.Close(), reply:=DialogResult.No)
+            Assert.True(f.IsDisposed)
+        End SyncLock
+    End Sub
+
     <Fact>
     Public Sub Undo_GivesBackTheTimetable_RedoGivesTheEditBack()
         CreateOnce()
@@ -618,7 +668,9 @@ Public Class Part3_AIEngineTests
                                                      c.comNext.PerformClick()
                                                      Return True
                                                  End Function
+            gintSIKO = 5
             AutoCloseDialogs(Sub() m.menuSHITEIs6_Click(Nothing, EventArgs.Empty), pick)
+            Assert.Equal(5, gintSIKO)                           'the search setting is put back
             Assert.True(Sentaku(1).intDnum(2) > 0, "elective not placed")
             Assert.Equal(0, CInt(JUGYO(2).intDnum(2)))          'regular lessons are left alone
             Assert.Equal(0, gintDAME)
