@@ -98,6 +98,23 @@ Public Class Part4_SettingFormsTests
     End Sub
 
     <Fact>
+    Public Sub Part4_DayOptions_AClearedLimitCellIsLeftAndAcceptStoresTheRest()
+        MakeTimetable()
+        CLOPT_DAYS_ONOFF = New CL_OPT_DAYS_ONOFF
+        Dim f As New FrmOPTDAYS
+        f.Show()
+        Dim g = f.DGV_OPTDAYS
+        g.CurrentCell = g(1, 1)
+        g.BeginEdit(True)
+        g.EditingControl.Text = ""
+        g.EndEdit()                                                       ' the user clears Monday's limit and leaves the cell
+        g(2, 1).Value = "4"
+        f.ButtonAccept.PerformClick()
+        Assert.Equal(4, CLOPT_DAYS_ONOFF.DIC_OPT_OPTREN_ONOFF(1))
+        f.Close()
+    End Sub
+
+    <Fact>
     Public Sub Part4_NewTimetable_DayNamesEditAndBandCheck()
         MakeTimetable()
         sinkiMODE = 0 : gintOBIFLG = -4

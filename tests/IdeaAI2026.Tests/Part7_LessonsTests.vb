@@ -597,6 +597,13 @@ Public Class Part7_LessonsTests
         Assert.Equal(1, Sentaku(1).CRLT(1).intL)
         Undo()
         Assert.Equal(3, Sentaku(1).intCRLTMAX)
+        Sentaku(1).bolGroupEnabled = True : Sentaku(1).CRLT(1).intG = 1 : Sentaku(1).CRLT(2).intG = 2 : Sentaku(1).CRLT(2).intR = 0
+        f.frmSJyugyo_Paint(f)                                             ' the group column shows
+        For Each r In {1, 2}                                              ' the group box opened on row 1, then on row 2 (no room)
+            f.grdSJyu.Focus() : f.grdSJyu.CurrentCell = f.grdSJyu(7, r)
+            Invoke(f, "grdSJyu_DblClick", 7, r)
+        Next
+        Assert.Equal("2", f.TxtintG.Text)
         f.Close()
     End Sub
 

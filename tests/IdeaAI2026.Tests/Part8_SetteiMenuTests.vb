@@ -41,6 +41,10 @@ Public Class Part8_SetteiMenuTests
         Room(1).strZoku1 = gstrNEN(1) : Room(1).strName = "1-1" : Room(2).strZoku1 = gstrNEN(2) : Room(2).strName = "2-1"
         Teach(1).strZoku1 = gstrNEN(1) : Teach(1).strZoku3 = "1-2"
         Teach(2).strZoku1 = gstrNEN(2)
+        Using a As New Answerer("x")                                       ' not a number: nothing changes
+            mdi2020.Instance.menuKantanN_Click(Nothing, EventArgs.Empty)
+        End Using
+        Assert.Equal("1-1", Trim(Class_Renamed(1).strName))
         Using a As New Answerer("1")
             mdi2020.Instance.menuKantanN_Click(Nothing, EventArgs.Empty)
         End Using
@@ -170,6 +174,20 @@ Public Class Part8_SetteiMenuTests
             Return a.seen
         End Using
     End Function
+
+    <Fact>
+    Public Sub Part8_QuickNamesFromTimetable_CancelAtTheCloseQuestionKeepsTheWindowShown()
+        TestTimetable.Make()
+        AutoReportWithoutMain()
+        Dim f As New frmSetteiWZ1b
+        Using a As New Answerer(button:=DialogResult.Cancel)
+            f.Show() : Application.DoEvents()
+            f.Close()                                                      ' the title bar's close button, then Cancel to the question
+            Assert.True(f.Visible)
+        End Using
+        f._ComMae_0.PerformClick()                                         ' its cancel button closes it and gives the main window back
+        Assert.True(mdi2020.Instance.Enabled)
+    End Sub
 
     <Fact>
     Public Sub Part8_QuickNamesFromTimetable_TakesClassesAndTeachersFromTheFile()
