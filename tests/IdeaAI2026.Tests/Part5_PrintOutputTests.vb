@@ -232,6 +232,30 @@ Public Class Part5_PrintOutputTests
         PrnSet1.Instance.Close()
     End Sub
 
+    ''' <summary>PrnFrm1: a rank typed as 0 puts the teacher first and the ranks stay 1..n; a file that is no teacher order is refused and let go of, so the order can be saved to it.</summary>
+    <Fact>
+    Public Sub TeacherOrder_PrnFrm1_ZeroRankAndRefusedFile()
+        MakeTimetable()
+        For i = 1 To Define.gintTeach : Define.Teach(i).intPRTJun = 0 : Next
+        Define.MESfmdcPrnFrm1 = 1
+        prin.gintPrnBANGO = 4 : prin.gstrComCapName = "Ｏ Ｋ"
+        Dim f = NewChild(Of PrnFrm1)(load:="fmdcPrnFrm1_Load")
+        Dim ranks = Function() Enumerable.Range(1, 4).Select(Function(i) f.txtSenPrin(i).Text).ToArray()
+        For Each i In {1, 2, 3} : f.chkSenPrn1(i).CheckState = CheckState.Checked : Next
+        f.txtSenPrin(3).Text = "0"
+        Invoke(f, "txtSenPrin_Leave", f.txtSenPrin(3), EventArgs.Empty)
+        Assert.Equal({"2", "3", "1", ""}, ranks())
+        f.chkSenPrn1(3).CheckState = CheckState.Unchecked
+        Assert.Equal({"1", "2", "", ""}, ranks())
+        File.WriteAllText(ScratchFile(), """x"",1" & vbCrLf)
+        Using New Answerer(button:=DialogResult.Cancel)
+            Invoke(f, "Command4_Click", f._Command4_1, EventArgs.Empty)      ' 順を読込: refused
+            Invoke(f, "Command4_Click", f._Command4_0, EventArgs.Empty)      ' 順を保存 to that file
+        End Using
+        f.Dispose()
+        Assert.StartsWith("""TJunDATA:"",2", File.ReadAllText(ScratchFile()))
+    End Sub
+
     <Fact>
     Public Sub Preview_PrnSet_ShowsTheClassTimetablePage()
         MakeTimetable()
@@ -258,6 +282,13 @@ Public Class Part5_PrintOutputTests
             Next
             Assert.True(ink > 100, "the preview page is blank")
         End Using
+        ' a letter count typed with a sign, or a multiplier too long for an Integer, is put in range
+        Using New BoxCloser()
+            f.TextLetter.Text = "-1" : Invoke(f, "TextLetter_Leave", f.TextLetter, EventArgs.Empty)
+            f.TextKeiMulti.Text = "99999999999" : Invoke(f, "TextKeiMulti_Leave", f.TextKeiMulti, EventArgs.Empty)
+        End Using
+        Assert.Equal("1", f.TextLetter.Text)
+        Assert.Equal("1", f.TextKeiMulti.Text)
         f.Hide()
     End Sub
 
