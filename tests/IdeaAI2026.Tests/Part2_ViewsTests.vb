@@ -268,4 +268,47 @@ Public Class Part2_ViewsTests
         f.Close()
         m.Visible = False                                                 ' the other tests start with the main window hidden
     End Sub
+
+    ''' <summary>A whole row copied by its header keeps its fields in their columns; pasted lines longer than the first,
+    ''' near the grid's right edge, are cut at its last column in each paste mode (issue 57).</summary>
+    <Fact>
+    Public Sub Grid_RowCopyAndLongerPastedLines_LandInTheirColumns()
+        Using f As New Form, g As New DBDataGridView
+            g.Columns.Add("a", "A") : g.Columns.Add(New DataGridViewCheckBoxColumn With {.HeaderText = "CB"}) : g.Columns.Add("c", "C")
+            g.RowCount = 3
+            g(0, 0).Value = "x" : g(1, 0).Value = True : g(2, 0).Value = "z"
+            f.Controls.Add(g) : f.Show()
+            g.ClearSelection() : g.Rows(0).Selected = True
+            Assert.Equal(vbTab & "x" & vbTab & "CB" & vbTab & "z", g.GetClipboardContent().GetText())   ' the row header's field comes first
+        End Using
+        Dim upd = gintUpdateFlg
+        For mode As Integer = 1 To 3
+            Using f As New Form, g As New DBDataGridView With {.ColumnCount = 9, .RowCount = 4}
+                f.Controls.Add(g) : f.Show()
+                g.ClearSelection() : g.CurrentCell = g(7, 0) : g(7, 0).Selected = True
+                Clipboard.SetText("a" & vbCrLf & "b,c,d")
+                g.PasteData(mode)
+                Assert.Equal("a,b,c", String.Join(",", g(7, 0).Value, g(7, 1).Value, g(8, 1).Value))
+                Assert.False(g.Pasting)
+            End Using
+        Next
+        gintUpdateFlg = upd
+    End Sub
+
+    ''' <summary>Splitting a block of two periods off a lesson numbers the blocks after it down by one (issue 57).</summary>
+    <Fact>
+    Public Sub SplitBlock_OfTwoPeriods_RenumbersTheLaterBlocksByOne()
+        SmallData()
+        gintJyugyo = 1 : ReDim JUGYO(2)
+        For i = 0 To 2 : JUGYO(i) = New TblAllJYUGYO(True) : Next
+        With JUGYO(1)
+            .CRLT(0).intC = 1 : .CRLT(0).intL = 1 : .CRLT(0).intT = 1 : .CRLT(0).intR = 1
+            .numMAX = 5
+            For j = 1 To 5 : .intNKJH(j).intJnum = {0, 1, 1, 2, 2, 3}(j) : .intNKJH(j).intKnum = j : Next
+        End With
+        Dim jj = 1, jn = 2
+        Assert.Equal(0, MainAndSub.fJSplit(jj, jn))
+        Assert.Equal("1,1,2", String.Join(",", JUGYO(1).intNKJH(1).intJnum, JUGYO(1).intNKJH(2).intJnum, JUGYO(1).intNKJH(3).intJnum))
+        Assert.Equal(2, JUGYO(2).numMAX)
+    End Sub
 End Class
