@@ -183,11 +183,9 @@ Module NenFileNEXT
             gintUpdateFlg = 0
             End Using
 
-        Catch ex As Exception
+        Finally
             isWriting = False
-            Throw
         End Try
-        isWriting = False
     End Sub
 
     ''' <summary>

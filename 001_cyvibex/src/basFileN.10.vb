@@ -5,7 +5,7 @@ Partial Module basFileN
     '行事・クラス名関連の追加（15.01.14）↓↓↓
 
     Private Sub subPutNewNFile()
-        ' The static guard drops nested calls. It is reset after the Try block so that an
+        ' The static guard drops nested calls. It is reset in the Finally block so that an
         ' exception does not leave it set.
         Static _putInProgress As Boolean
         If _putInProgress = True Then Exit Sub
@@ -90,11 +90,9 @@ Partial Module basFileN
             datafile.Close()
             End Using
             gintUpdateFlg = 0
-        Catch ex As Exception
+        Finally
             _putInProgress = False
-            Throw
         End Try
-        _putInProgress = False
     End Sub
 
     Public Function NboolOpenWriteFile(ByRef strDest As String) As Boolean
@@ -118,7 +116,6 @@ Partial Module basFileN
             gstrNDestName = wFileName
             _loadGuard = False
             NboolOpenWriteFile = False
-            gstrNDestName = wFileName
             Exit Function
         End If
         frmMsg.Show()

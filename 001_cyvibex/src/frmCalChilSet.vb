@@ -374,10 +374,6 @@ Friend Class frmCalChilSet
         Dim Y As Single = eventArgs.Y '値を渡す
 
         Dim shtCnt As Short
-        Dim gr As System.Drawing.Graphics
-
-        gr = System.Drawing.Graphics.FromImage(picDaySet.Image)
-        gr.Dispose()
 
         ' Each period column is 40 units wide before scaling, e.g. with ratio 1, X = 85 gives
         ' period 3. The top 16 pixels hold the period labels and ignore clicks.
@@ -435,9 +431,7 @@ Friend Class frmCalChilSet
             ' by GSngSysFntHRatio. The colours match the legend boxes.
             gr.FillRectangle(brushIJigen, CSng(((i - 1) * 40) + 2) / GSngSysFntHRatio, 16 / GSngSysFntHRatio, 36 / GSngSysFntHRatio, 34 / GSngSysFntHRatio)
 
-            Using grStr As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(picDaySet.Image)
-                Call PSTRMaker(CSng((i * 40) - 38) / GSngSysFntHRatio, 2 / GSngSysFntHRatio, Format(i, "#") & "時限", picDaySet.Font, System.Drawing.Color.Black, grStr)
-            End Using
+            Call PSTRMaker(CSng((i * 40) - 38) / GSngSysFntHRatio, 2 / GSngSysFntHRatio, Format(i, "#") & "時限", picDaySet.Font, System.Drawing.Color.Black, gr)
         Next i
         gr.Dispose()
 

@@ -708,12 +708,7 @@ Partial Friend Class frmCalChilSet2
         ReDisp()
         ' These date fields are assigned here and again when the day changes. Import and delete stamp every time they write
         ' with this date.
-        currentDay = workNenKan(workNenIndex).intNiti
-        currentMonthIndex = workNenKan(workNenIndex).intNenGetu
-        currentMonthNum = gintGETU(currentMonthIndex)
-        currentYear = gintNEN(currentMonthIndex)
-        ' currentYOBI is intYOBI + 1, so Monday is 1 by the weekday mapping in ComCal_Click.
-        currentYOBI = workNenKan(workNenIndex).intYOBI + 1
+        SetCurrentDay()
         ' The mouse back and forward buttons step days through XButton_Click.
         FandS.MouseUpComplete(Me, New MouseEventHandler(AddressOf XButton_Click))
         Grid1.Focus()
@@ -1128,15 +1123,21 @@ Partial Friend Class frmCalChilSet2
         AllDELflg = 1
         endType = 0
 
-        currentDay = workNenKan(workNenIndex).intNiti
-        currentMonthIndex = workNenKan(workNenIndex).intNenGetu
-        currentMonthNum = gintGETU(currentMonthIndex)
-        currentYear = gintNEN(currentMonthIndex)
-        currentYOBI = workNenKan(workNenIndex).intYOBI + 1
+        SetCurrentDay()
 
         ReDisp()
 
         Me.ResumeLayout(True)
+    End Sub
+
+    ''' <summary>The date fields of the day shown (workNenIndex), which import and delete stamp.</summary>
+    Private Sub SetCurrentDay()
+        currentDay = workNenKan(workNenIndex).intNiti
+        currentMonthIndex = workNenKan(workNenIndex).intNenGetu
+        currentMonthNum = gintGETU(currentMonthIndex)
+        currentYear = gintNEN(currentMonthIndex)
+        ' currentYOBI is intYOBI + 1, so Monday is 1 by the weekday mapping in ComCal_Click.
+        currentYOBI = workNenKan(workNenIndex).intYOBI + 1
     End Sub
 
     Private Sub combSET()
