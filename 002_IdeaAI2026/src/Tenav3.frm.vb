@@ -127,7 +127,7 @@ Partial Public Class frmTenav3
 
             ' Rows past the end of Tenav3tblVI draw nothing more; only the header background above
             ' remains.
-            If jj < 0 OrElse jj > Tenav3tblVICnt Then Exit Sub
+            If jj < 0 OrElse jj > Tenav3tblVICnt Then gray.Dispose() : myFont.Dispose() : Exit Sub
             ' o holds crltNumV for every row kind, so the limit checks below compare this same
             ' number with the count of the row's kind.
             o = Tenav3tblVI(jj).crltNumV
@@ -138,19 +138,19 @@ Partial Public Class frmTenav3
                 o = Tenav3tblVI(jj).crltNumV
 
                 ' Columns with s above 224 also draw nothing further.
-                If o > gintTeach Or s > 224 Then Exit Sub
+                If o > gintTeach Or s > 224 Then gray.Dispose() : myFont.Dispose() : Exit Sub
 
             ElseIf Tenav3tblVI(jj).crltVkind = 1 Then
                 x = Tenav3tblVI(jj).crltNumV
-                If o > gintClass Or s > 224 Then Exit Sub
+                If o > gintClass Or s > 224 Then gray.Dispose() : myFont.Dispose() : Exit Sub
 
             ElseIf Tenav3tblVI(jj).crltVkind = 2 Then
                 m = Tenav3tblVI(jj).crltNumV
-                If o > gintRoom Or s > 224 Then Exit Sub
+                If o > gintRoom Or s > 224 Then gray.Dispose() : myFont.Dispose() : Exit Sub
 
             ElseIf Tenav3tblVI(jj).crltVkind = 3 Then
                 y = Tenav3tblVI(jj).crltNumV
-                If o > gintLesson Or s > 224 Then Exit Sub
+                If o > gintLesson Or s > 224 Then gray.Dispose() : myFont.Dispose() : Exit Sub
 
             End If
             '******************************************************
@@ -168,11 +168,13 @@ Partial Public Class frmTenav3
                 gray.Color = Color.Black
                 GRP.DrawRectangle(gray, iXdiff, jYdiff, Xdiff, WidthNameY)
             End If
-            If j > Tenav3tblVICnt Then Exit Sub
+            If j > Tenav3tblVICnt Then gray.Dispose() : myFont.Dispose() : Exit Sub
             ' A negative column or row number gets a blank white cell with a gray border.
             If s < 0 Or o < 0 Then
                 PRFLMaker(GRP, iXdiff, jYdiff, iXdiff + Xdiff - aida, jYdiff + Ydiff - aida, QBColor(15))
                 PRLNMaker(GRP, iXdiff, jYdiff, iXdiff + Xdiff - aida, jYdiff + Ydiff - aida, QBColor(8), bsh)
+                gray.Dispose()
+                myFont.Dispose()
                 Exit Sub
             End If
 
@@ -259,6 +261,9 @@ Partial Public Class frmTenav3
                                         Exit For
                                     End If
                                 Next cc
+                                If cc > Sentaku(iSS).intCRLTMAX Then
+                                    cc = Sentaku(iSS).intCRLTMAX
+                                End If
                                 iCC = Sentaku(iSS).CRLT(cc).intC
                                 iRR_Renamed = Sentaku(iSS).CRLT(cc).intR
                                 iLL = Sentaku(iSS).CRLT(cc).intL
@@ -351,6 +356,9 @@ Partial Public Class frmTenav3
                                         Exit For
                                     End If
                                 Next cc
+                                If cc > Sentaku(iSS).intCRLTMAX Then
+                                    cc = Sentaku(iSS).intCRLTMAX
+                                End If
                                 iCC = Sentaku(iSS).CRLT(cc).intC
                                 iRR_Renamed = Sentaku(iSS).CRLT(cc).intR
                                 iLL = Sentaku(iSS).CRLT(cc).intL
@@ -561,6 +569,9 @@ Partial Public Class frmTenav3
                                             Exit For
                                         End If
                                     Next cc
+                                    If cc > Sentaku(iSS).intCRLTMAX Then
+                                        cc = Sentaku(iSS).intCRLTMAX
+                                    End If
                                     iCC = Sentaku(iSS).CRLT(cc).intC
                                     iRR_Renamed = Sentaku(iSS).CRLT(cc).intR
                                     iLL = Sentaku(iSS).CRLT(cc).intL
@@ -828,7 +839,8 @@ Partial Public Class frmTenav3
                     ' name and gintFontRatiov3 = 12 give 78 / 4 * 12 / 10.3 ≈ 22.7. A measured
                     ' width of 120 then gives WidthN = 120 / 80 * 1.1 = 1.65 and a final size of
                     ' about 13.8.
-                    Dim sizeTName As SizeF = GRP.MeasureString(Trim(Teach(o).strName), New Font(myFont.FontFamily, ((Xdiff - aida) * GSngSysFntHRatio / (Len(Trim(Teach(o).strName)) + 0) * gintFontRatiov3 / 10.3)))
+                    Dim sizeTName As SizeF = MeasureNameSize(GRP, Trim(Teach(o).strName), New Font(myFont.FontFamily, ((Xdiff - aida) * GSngSysFntHRatio / (Len(Trim(Teach(o).strName)) + 0) * gintFontRatiov3 / 10.3)))
+                    Dim oldFont As Font = myFont
                     Dim WidthN As Single = sizeTName.Width / Xdiff * 1.1 * miffR
                     ' The height ratio is doubled because the name gets only the top half of the
                     ' cell. The lower half holds the label drawn when iLcnt > 0.
@@ -856,6 +868,7 @@ Partial Public Class frmTenav3
                     Else
                         myFont = New Font(myFont.FontFamily, ((Xdiff - aida) * GSngSysFntHRatio / (Len(Trim(Teach(o).strName)) + 0) * gintFontRatiov3 / 10.3))
                     End If
+                    If oldFont IsNot myFont Then oldFont.Dispose()
                     GRPDrawstring(Trim(Teach(o).strName), GRP, myFont, Pic1.ForeColor, SngLeft, SngTop)
 
                     If iLcnt > 0 Then
@@ -876,7 +889,8 @@ Partial Public Class frmTenav3
                     End If
 
                     '******************************************************************
-                    Dim sizeTName As SizeF = GRP.MeasureString(Trim(Room(vRoomNo(1, o)).strName), New Font(myFont.FontFamily, Xdiff * GSngSysFntHRatio / (Len(Trim(Room(vRoomNo(1, o)).strName)) + 0.5) * gintFontRatiov3 / 13))
+                    Dim sizeTName As SizeF = MeasureNameSize(GRP, Trim(Room(vRoomNo(1, o)).strName), New Font(myFont.FontFamily, Xdiff * GSngSysFntHRatio / (Len(Trim(Room(vRoomNo(1, o)).strName)) + 0.5) * gintFontRatiov3 / 13))
+                    Dim oldFont As Font = myFont
                     Dim WidthN As Single = sizeTName.Width / Xdiff * 1.1 * miffR
                     Dim HeightN As Single = sizeTName.Height / Ydiff * 1.1 * 2 * miffR
                     If WidthN <= 1 Then WidthN = 1
@@ -899,6 +913,7 @@ Partial Public Class frmTenav3
                         myFont = New Font(myFont.FontFamily, Xdiff * GSngSysFntHRatio / (Len(Trim(Room(vRoomNo(1, o)).strName)) + 0.5) * gintFontRatiov3 / 13)
                     End If
                     '******************************************************************
+                    If oldFont IsNot myFont Then oldFont.Dispose()
                     GRPDrawstring(Trim(Room(m).strName), GRP, myFont, Pic1.ForeColor, SngLeft, SngTop)
 
                     If iLcnt > 0 Then
@@ -920,7 +935,8 @@ Partial Public Class frmTenav3
                     End If
 
                     '******************************************************************
-                    Dim sizeTName As SizeF = GRP.MeasureString(Trim(CLass_Renamed(x).strName), New Font(myFont.FontFamily, (CDbl(Xdiff) * CDbl(GSngSysFntHRatio) / (Len(Trim(CLass_Renamed(x).strName)) + 0.5) * CDbl(gintFontRatiov3) / 13)))
+                    Dim sizeTName As SizeF = MeasureNameSize(GRP, Trim(CLass_Renamed(x).strName), New Font(myFont.FontFamily, (CDbl(Xdiff) * CDbl(GSngSysFntHRatio) / (Len(Trim(CLass_Renamed(x).strName)) + 0.5) * CDbl(gintFontRatiov3) / 13)))
+                    Dim oldFont As Font = myFont
                     Dim WidthN As Single = sizeTName.Width / Xdiff * 1.1 * miffR
                     Dim HeightN As Single = sizeTName.Height / Ydiff * 1.1 * 2 * miffR
                     If WidthN <= 1 Then WidthN = 1
@@ -944,6 +960,7 @@ Partial Public Class frmTenav3
                     End If
                     '******************************************************************
 
+                    If oldFont IsNot myFont Then oldFont.Dispose()
                     GRPDrawstring(Trim(CLass_Renamed(x).strName), GRP, myFont, Pic1.ForeColor, SngLeft, SngTop)
 
                     If iLcnt > 0 Then
@@ -965,7 +982,8 @@ Partial Public Class frmTenav3
                     End If
 
                     '******************************************************************
-                    Dim sizeTName As SizeF = GRP.MeasureString(Trim(Lesson(y).strName), New Font(myFont.FontFamily, (CDbl(Xdiff) * CDbl(GSngSysFntHRatio) / (Len(Trim(Lesson(y).strName)) + 0.5) * CDbl(gintFontRatiov3) / 13)))
+                    Dim sizeTName As SizeF = MeasureNameSize(GRP, Trim(Lesson(y).strName), New Font(myFont.FontFamily, (CDbl(Xdiff) * CDbl(GSngSysFntHRatio) / (Len(Trim(Lesson(y).strName)) + 0.5) * CDbl(gintFontRatiov3) / 13)))
+                    Dim oldFont As Font = myFont
                     Dim WidthN As Single = sizeTName.Width / Xdiff * 1.1 * miffR
                     Dim HeightN As Single = sizeTName.Height / Ydiff * 1.1 * 2 * miffR
                     If WidthN <= 1 Then WidthN = 1
@@ -989,6 +1007,7 @@ Partial Public Class frmTenav3
                     End If
                     '******************************************************************
 
+                    If oldFont IsNot myFont Then oldFont.Dispose()
                     GRPDrawstring(Trim(Lesson(y).strName), GRP, myFont, Pic1.ForeColor, SngLeft, SngTop)
 
                     If iLcnt > 0 Then
@@ -1291,11 +1310,19 @@ Partial Public Class frmTenav3
             If TeBlue.sJJ = tenao.intNum And TeBlue.sSJ = tenao.intSJ And TeBlue.sJJ <> 0 And TeBlue.sjNUM = tenao.intJnum Then
                 PRLNMaker(GRP, iXdiff, jYdiff, iXdiff + Xdiff - bsh, jYdiff + Ydiff - bsh, RGB(0, 0, 255), bsh)
             End If
+            gray.Dispose()
 
         End If '**********************************************
+        myFont.Dispose()
 
 
     End Sub
+
+    Private Shared Function MeasureNameSize(ByVal g As Graphics, ByVal text As String, ByVal f As Font) As SizeF
+        Dim size As SizeF = g.MeasureString(text, f)
+        f.Dispose()
+        Return size
+    End Function
 
 
 End Class
