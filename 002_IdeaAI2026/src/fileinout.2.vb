@@ -136,7 +136,7 @@ Module fileinout
             ' Each record gets its own copy, so later edits to one record's options never reach
             ' another record or CLS_REF.
             Class_Renamed(gintClass).iOPT.iNM = clsNum.Clone()
-            Class_Renamed(gintClass).lngColor = clsCOLOR
+            If TypeOf CLS_REF Is tblClass OrElse n < 6 Then Class_Renamed(gintClass).lngColor = clsCOLOR
             ' Empty display names fall back to the name, and strName2 falls back to the name in
             ' half-width form.
             If Trim(Class_Renamed(gintClass).strName1) = "" Then Class_Renamed(gintClass).strName1 = Trim(Class_Renamed(gintClass).strName)
@@ -391,7 +391,7 @@ ERR_2:
             Lesson(gintLesson).intSchool = GintGakkoFLG
             '-------------------------------------------------------------------------------------
             Lesson(gintLesson).iOPT.iNM = lsnNum.Clone()   'add 1.4.2008
-            Lesson(gintLesson).lngColor = lsnCOLOR   'add 1.12.2008
+            If TypeOf LSN_REF Is tblLesson OrElse n < 7 Then Lesson(gintLesson).lngColor = lsnCOLOR   'add 1.12.2008
             '-------------------------------------------------------------------------------------
             If Trim(Lesson(gintLesson).strName1) = "" Then Lesson(gintLesson).strName1 = Trim(Lesson(gintLesson).strName)
             If Trim(Lesson(gintLesson).strName2) = "" Then Lesson(gintLesson).strName2 = StrConv(Trim(Lesson(gintLesson).strName), VbStrConv.Narrow, 1041)
