@@ -269,7 +269,7 @@ ErrorClose:
                     ' Cloned again so each room owns its option array rather than sharing the
                     ' caller's or gintKihon's.
                     Room(gintRoom).iOPT.iNM = intOpt.Clone()
-                    Room(gintRoom).lngColor = lngColor
+                    If TypeOf CLS_REF Is tblClass Then Room(gintRoom).lngColor = lngColor
                     '科目クラス列ロングネームの3行目が空欄の場合、科目クラス列ロングネームの1行目をもってくる
                     If Trim(Room(gintRoom).strName1) = "" Then Room(gintRoom).strName1 = Trim(Room(gintRoom).strName)
                     If Trim(Room(gintRoom).strName2) = "" Then Room(gintRoom).strName2 = StrConv(Trim(Room(gintRoom).strName), VbStrConv.Narrow, 1041)
@@ -292,11 +292,11 @@ ErrorClose:
                 ' At most four classes are listed in the prompt, followed by "...ほか".
                 If .ListClass.Count > 4 Then
                     Array.ForEach(CType(.ListClass.GetRange(0, 4).ToArray(GetType(tblClass)), tblClass()), AddressOf .AddList)
-                    .strTarget.Remove(.strTarget.Length - 2)
+                    .strTarget = .strTarget.Remove(.strTarget.Length - 1)
                     .strTarget = .strTarget & "...ほか"
                 Else
                     Array.ForEach(CType(.ListClass.ToArray(GetType(tblClass)), tblClass()), AddressOf .AddListAll)
-                    .strTarget.Remove(.strTarget.Length - 2)
+                    .strTarget = .strTarget.Remove(.strTarget.Length - 1)
                 End If
                 If MessageBox.Show(mdi2020.Instance, "教室に登録されていない以下のクラスを検出しました。教室に追加しますか？" _
                                    & vbCrLf & "対象：" & .strTarget, "追加の確認", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes Then
@@ -364,10 +364,10 @@ ErrorClose:
                 outString(2) = Trim(Room(j).strName1)
                 outString(3) = Trim(Room(j).strName2)
                 outString(4) = Trim(Room(j).strZoku1)
-                ' Fields 0 to 5 and 8 are at the positions subRoomGetPP reads them from.
+                ' Every field is at the position subRoomGetPP reads it from.
                 outString(5) = Trim(CStr(Room(j).intLEN))
-                outString(6) = Trim(Room(j).strZoku3)
-                outString(7) = Trim(Room(j).strZoku4)
+                outString(6) = Trim(Room(j).strZoku4)
+                outString(7) = Trim(Room(j).strZoku3)
                 outString(8) = CStr(Room(j).lngColor)
                 strdata = Join(outString, ",")
                 VB.FileSystem.PrintLine(intNextIndex, strdata)
