@@ -63,7 +63,7 @@ Partial Module fileinout
             Teach(gintTeach).strZoku6 = ""
             Teach(gintTeach).intRoom = 0
             ' Columns are: 0 name, 1 name1, 2 name2, 3 Zoku2, 4 Zoku1 (widened), 5 Zoku3, 6 Zoku4,
-            ' 7 to 9 keyword or free text, 10 Zoku6.
+            ' 7 to 9 keyword or free text, 10 Zoku6, 11 colour.
             If (pBufNum >= 0) Then
                 Teach(gintTeach).strName = pBuf(0)
                 If (pBufNum >= 1) Then
@@ -135,6 +135,8 @@ Partial Module fileinout
                                                         ' Column 10 replaces whatever columns 7 to 9 put
                                                         ' into strZoku6.
                                                         Teach(gintTeach).strZoku6 = pBuf(10)
+                                                        ' Column 11 is the colour that subTeachPut writes.
+                                                        If pBufNum >= 11 AndAlso Not TypeOf TEA_REF Is tblTeach Then Integer.TryParse(pBuf(11), sglColor)
                                                     End If
                                                 End If
                                             End If
@@ -198,7 +200,7 @@ Partial Module fileinout
                 sBuf(5) = Trim(Teach(iTeaNo).strZoku3)
                 sBuf(6) = Trim(Teach(iTeaNo).strZoku4)
                 sBuf(7) = Trim(Teach(iTeaNo).strZoku5)
-                sBuf(11) = Trim(Teach(iTeaNo).strZoku6)
+                sBuf(11) = CStr(Teach(iTeaNo).lngColor)
                 ' The value 常勤 is written as an empty column.
                 If sBuf(7) = "常勤" Then
                     sBuf(7) = ""
@@ -217,7 +219,7 @@ Partial Module fileinout
                 If Teach(iTeaNo).opt1JKN = 1 Then
                     sBuf(9) = sBuf(9) & "休憩不要"
                 End If
-                sBuf(10) = CStr(Teach(iTeaNo).lngColor)
+                sBuf(10) = Trim(Teach(iTeaNo).strZoku6)
 
                 sBufLine = Join(sBuf, ",")
 
