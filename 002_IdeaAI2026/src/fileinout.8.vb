@@ -273,7 +273,11 @@ Partial Module fileinout
                     Input(gFileNo, dum_LEN) : Input(gFileNo, Class_Renamed(ii).intLEN)
                     Input(gFileNo, Class_Renamed(ii).strZoku1) : Input(gFileNo, Class_Renamed(ii).strZoku2)
                     Input(gFileNo, Class_Renamed(ii).strZoku3) : Class_Renamed(ii).strZoku4 = ""
-                    Class_Renamed(ii).intRoom = dum_LEN + dum_Room
+                    If Mid(sReadFLG, 3, 1) = "R" Then
+                        Class_Renamed(ii).intRoom = dum_LEN + dum_Room
+                    Else
+                        Class_Renamed(ii).intRoom = 0
+                    End If
 
                     Input(gFileNo, Class_Renamed(ii).iLock)
                     Input(gFileNo, sBak)
@@ -595,6 +599,7 @@ Partial Module fileinout
                         Input(gFileNo, intGrp)
                         Input(gFileNo, intGrp2)
                         Input(gFileNo, sBak)
+                        Input(gFileNo, sBak)
                     Next
                     Input(gFileNo, dum_a)
                     For ij = 1 To dum_a
@@ -827,6 +832,9 @@ ERR_funGetIdeFile2:
                 gstrDESTPATH = gstrDataFileName
         End Select
 
+        If gFileNo <> 0 Then
+            FileClose(gFileNo)
+        End If
         il = False
     End Function
 
