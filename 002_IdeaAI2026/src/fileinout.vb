@@ -69,8 +69,8 @@ Partial Module fileinout
             tmpUBL = UBound(L)
             ' Rows of the list start at index 1, because the count is raised before each store.
             ' The over-limit message is shown once per load, guarded by iii.
-            If tmpUBL < 0 Then
-            ElseIf gintAtoBMAX >= 30 Then
+            If tmpUBL < 0 OrElse ss = "" Then
+            ElseIf gintAtoBMAX + If(tmpUBL > 1, tmpUBL, 1) > 30 Then
                 If iii = 0 Then
                     MessageBox.Show(owner:=mdi2020.Instance, text:="読み込める上限は３０です。これ以降は無視されます", caption:="上限を超えました", buttons:=MessageBoxButtons.OK, icon:=MessageBoxIcon.Asterisk)
                 End If
@@ -91,6 +91,7 @@ Partial Module fileinout
                         gstrAtoB(gintAtoBMAX + 1, 2) = L(2)
                         gintAtoBMAX = gintAtoBMAX + 1
                         If tmpUBL > 2 Then
+                            gintAtoBMAX = gintAtoBMAX - 1
                             gstrAtoB(gintAtoBMAX, 1) = L(0)
                             gstrAtoB(gintAtoBMAX + 1, 1) = L(1)
                             gstrAtoB(gintAtoBMAX + 2, 1) = L(2)
@@ -99,6 +100,7 @@ Partial Module fileinout
                             gstrAtoB(gintAtoBMAX + 2, 2) = L(3)
                             gintAtoBMAX = gintAtoBMAX + 2
                             If tmpUBL > 3 Then
+                                gintAtoBMAX = gintAtoBMAX - 2
                                 gstrAtoB(gintAtoBMAX, 1) = L(0)
                                 gstrAtoB(gintAtoBMAX + 1, 1) = L(1)
                                 gstrAtoB(gintAtoBMAX + 2, 1) = L(2)
