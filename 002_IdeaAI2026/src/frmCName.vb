@@ -51,6 +51,9 @@ Partial Public Class frmCName
 				Me.Close()
 			Case 1
 				'OK
+				If Not IsNumeric(Text1.Text) OrElse Val(Text1.Text) < 5 OrElse Val(Text1.Text) > 32000 Then
+					Exit Sub
+				End If
 				iMODE = 2
 				Me.DialogResult = System.Windows.Forms.DialogResult.OK
 				Me.Close()
