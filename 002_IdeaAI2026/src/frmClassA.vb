@@ -191,7 +191,7 @@ Partial Public Class frmClassA
 
                 ' Enlarging is allowed only while the tile width stays below the MDI parent's
                 ' width in the same units.
-                If (ViewXpC + gintDay * 20) < (15 * mdi2020.Instance.Width) Then
+                If (gintDay * 20 * (fonSZRate + 2)) < (15 * mdi2020.Instance.Width) Then
                     If (gintClass > 0 And gintClass > Pcount) Then
 
                     End If
@@ -324,6 +324,7 @@ CLAerr:
         Dim f As New FrmCRLT_DEL
         f.INT_DEL_CRLT_KIND = 1
         f.ShowDialog(mdi2020.Instance)
+        f.Dispose()
     End Sub
     Sub frmClassA_Paint(ByVal eventSender As Object) '_Form_Paint
         ' sFin stays False until the end of painting. Setting Check2 below, or resizing the form,
@@ -726,6 +727,7 @@ ERR11:
             GRPDrawstring(CStr(iInt) & " H", Gsource, Picture1(Index).Font, Picture1(Index).ForeColor, s1, s2)
             Picture1(Index).ForeColor = System.Drawing.ColorTranslator.FromOle(&H80000012)
         End If
+        Gsource.Dispose()
         jk = False
     End Sub
 End Class

@@ -213,9 +213,9 @@ Partial Public Class frmLessonA
           frmLessonA_Paint(Me)
         End If
       Case 2
-        ' Zoom in only while the tile plus 20 twips per day is narrower than the MDI parent
+        ' Zoom in only while the enlarged tile is narrower than the MDI parent
         ' (pixels x 15 gives twips).
-        If ViewXpL + gintDay * 20 < 15 * mdi2020.Instance.Width Then
+        If gintDay * 26 * (fonSZRate + 2) < 15 * mdi2020.Instance.Width Then
           If gintLesson > 0 And gintLesson > Pcount Then
             For Each II In Picture1
             Next II
@@ -567,6 +567,7 @@ Errorkun:
 #Enable Warning BC42016 ' 暗黙的な変換 'frmCurriculum_DEL' から 'FrmCRLT_DEL' への変換です。
     frmCurriculum_DEL.INT_DEL_CRLT_KIND = 3
     frmCurriculum_DEL.ShowDialog(mdi2020.Instance)
+    frmCurriculum_DEL.Dispose()
   End Sub
 
   Private Sub frmLessonA_Resize(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Resize

@@ -200,9 +200,9 @@ Partial Public Class frmRoomA
                 Call frmRoomA_Paint(Me)
                 System.Windows.Forms.Application.DoEvents()
             Case Is = 2 '拡大
-                ' Enlarging stops once a tile plus margins would reach the MDI window width, both
+                ' Enlarging stops once the enlarged tile would reach the MDI window width, both
                 ' measured in 1/15-pixel units.
-                If ViewXpR + gintDay * 20 >= 15 * mdi2020.Instance.Width Then Exit Sub
+                If gintDay * 22 * (fonSZRate + 2) >= 15 * mdi2020.Instance.Width Then Exit Sub
                 If gintRoom > 0 And gintRoom > Pcount Then
                     For Each cPic In Picture1
                     Next cPic
@@ -334,6 +334,7 @@ Load_Error:
         Dim Ufrm As New FrmCRLT_DEL
         Ufrm.INT_DEL_CRLT_KIND = 2
         Ufrm.ShowDialog(mdi2020.Instance)
+        Ufrm.Dispose()
     End Sub
     Public Sub frmRoomA_Paint(ByVal eventSender As System.Object)
         Dim iCNT As Integer

@@ -225,11 +225,11 @@ Partial Public Class frmTeachA
                 ViewYpT = (gintHour * 30.5 * fonSZRate + 30.5 * fonSZRate)
                 Call frmTeachA_Paint(Me)
                 System.Windows.Forms.Application.DoEvents()
-            ' Enlarging is allowed only while the tile plus gintDay * 20 stays below 15 times the
+            ' Enlarging is allowed only while the enlarged tile stays below 15 times the
             ' MDI parent width, both in twips.
             Case 2
                 '拡大
-                If ViewXpT + gintDay * 20 < 15 * mdi2020.Instance.Width Then
+                If gintDay * 30.5 * (fonSZRate + 2) < 15 * mdi2020.Instance.Width Then
                     If gintTeach > 0 And gintTeach > Pcount Then
                         For Each PicObj As System.Windows.Forms.PictureBox In Picture1
                         Next
@@ -622,6 +622,7 @@ ErrorHandler:
         Dim box = New FrmCRLT_DEL()
         box.INT_DEL_CRLT_KIND = CRLT_DEL_KIND.TEACHER
         box.ShowDialog(mdi2020.Instance)
+        box.Dispose()
     End Sub
 
     Private Sub Option1_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
