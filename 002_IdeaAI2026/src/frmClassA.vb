@@ -423,7 +423,7 @@ CLAerr:
         ' This snaps CurPoint to the start of a page. Example: with Pcount 24, CurPoint 25 stays
         ' 25 and CurPoint 1 stays 1. Without legacy paging it is always reset to 1.
         If Pcount > 1 Then
-            CurPoint = Int(CurPoint / Pcount) * Pcount + 1
+            CurPoint = Int((CurPoint - 1) / Pcount) * Pcount + 1
         End If
         If CurPoint > gintClass Or GBolUseLegacyUI = False Then CurPoint = 1
 

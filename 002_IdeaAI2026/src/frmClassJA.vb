@@ -257,8 +257,8 @@ ErrorHandler:
         End If
         fonSZW = fonSZ + 1
         ' Snaps CurPoint to the first item of its page. With Pcount 4, CurPoint 5 stays 5, because
-        ' Int(5/4)*4+1 = 5.
-        If Pcount > 1 Then CurPoint = Int(CurPoint / Pcount) * Pcount + 1
+        ' Int(4/4)*4+1 = 5.
+        If Pcount > 1 Then CurPoint = Int((CurPoint - 1) / Pcount) * Pcount + 1
         ' Without the legacy UI the view always starts at the first class.
         If CurPoint > gintClass OrElse Not GBolUseLegacyUI Then  ' カレントポイントがエリア外なら
             CurPoint = 1
@@ -463,6 +463,7 @@ frmClassJA_Paint_Exit:
         Y = fonSZ * 1.333 * 1.2
         '-------------------------
         GRPDrawstring("合計: " + CStr(Nnum) + " 時間", g, Picture1(Index).Font, Picture1(Index).ForeColor, X, Y)
+        g.Dispose()
     End Sub
 
 

@@ -217,9 +217,8 @@ Partial Public Class frmJohoV
 
         If Pcount > 1 Then
             ' Snaps CurPoint to the first slot of its page. With Pcount 6: 1 stays 1, 7 stays 7,
-            ' and 6 gives Int(6/6)*6+1 = 7, so a value on a page's last slot moves to the next
-            ' page.
-            CurPoint = Int(CurPoint / Pcount) * Pcount + 1
+            ' and 6 gives Int(5/6)*6+1 = 1.
+            CurPoint = Int((CurPoint - 1) / Pcount) * Pcount + 1
         End If
 
         If CurPoint > gintTeach Then

@@ -200,8 +200,8 @@ Public Class frmTestV
 			pYY = (ViewYpVT - fonSZW * 15 - 80) / gintHour / 15
 			If Pcount > 1 Then
 				' Moves CurPoint to the first slot of its page. Example: Pcount 6 and CurPoint 8
-				' give Int(8/6)*6+1 = 7.
-				CurPoint = (Int(CurPoint / Pcount) * Pcount) + 1
+				' give Int(7/6)*6+1 = 7.
+				CurPoint = (Int((CurPoint - 1) / Pcount) * Pcount) + 1
 			End If
 			If CurPoint > gintClass Then
 				CurPoint = 1
