@@ -92,15 +92,30 @@ Partial Public Class frmClassJS
 
                         grdJyu(1, tmp0).Value = Trim(Sentaku(j).strName)
 
-                        grdJyu(2, tmp0).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFFFFF)
-                        grdJyu(2, tmp0).Value = Trim(Teach(Sentaku(j).CRLT(i).intT).strName)
+                        If (Sentaku(j).CRLT(i).intT <= 0) Or (Sentaku(j).CRLT(i).intT > gintTeach) Then
+                            grdJyu(2, tmp0).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFC0FF)
+                            grdJyu(2, tmp0).Value = "未設定"
+                        Else
+                            grdJyu(2, tmp0).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFFFFF)
+                            grdJyu(2, tmp0).Value = Trim(Teach(Sentaku(j).CRLT(i).intT).strName)
+                        End If
 
 
-                        grdJyu(3, tmp0).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFFFFF)
-                        grdJyu(3, tmp0).Value = Trim(Lesson(Sentaku(j).CRLT(i).intL).strName)
+                        If (Sentaku(j).CRLT(i).intL <= 0) Or (Sentaku(j).CRLT(i).intL > gintLesson) Then
+                            grdJyu(3, tmp0).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFC0FF)
+                            grdJyu(3, tmp0).Value = "未設定"
+                        Else
+                            grdJyu(3, tmp0).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFFFFF)
+                            grdJyu(3, tmp0).Value = Trim(Lesson(Sentaku(j).CRLT(i).intL).strName)
+                        End If
 
-                        grdJyu(4, tmp0).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFFFFF)
-                        grdJyu(4, tmp0).Value = Trim(Room(Sentaku(j).CRLT(i).intR).strName)
+                        If (Sentaku(j).CRLT(i).intR <= 0) Or (Sentaku(j).CRLT(i).intR > gintRoom) Then
+                            grdJyu(4, tmp0).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFC0FF)
+                            grdJyu(4, tmp0).Value = "未設定"
+                        Else
+                            grdJyu(4, tmp0).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFFFFF)
+                            grdJyu(4, tmp0).Value = Trim(Room(Sentaku(j).CRLT(i).intR).strName)
+                        End If
 
                         n1 = 0
                         n2 = 0
@@ -296,9 +311,13 @@ Partial Public Class frmClassJS
             KeyAscii = 0
             ComboL_Leave(comboL, New System.EventArgs())
         ElseIf KeyAscii = 27 Then
-            ' Esc reloads the regular lesson's stored subject, so the Leave compare finds no
-            ' change for a regular row.
-            comboL.SelectedIndex = Jugyo(JNO).CRLT(0).intL
+            ' Esc reloads the row's stored subject, so the Leave compare finds no
+            ' change.
+            If SNo = 0 Then
+                comboL.SelectedIndex = Jugyo(JNO).CRLT(0).intL
+            Else
+                comboL.SelectedIndex = Sentaku(SNo).CRLT(JNO).intL
+            End If
             KeyAscii = 0
             ComboL_Leave(comboL, New System.EventArgs())
         End If
@@ -335,7 +354,7 @@ Partial Public Class frmClassJS
                         ' A subject with a default room also replaces the room setting.
                         If Lesson(comboL.SelectedIndex).intRoom > 0 Then
                             JUGYO(JNO).CRLT(0).intR = Lesson(comboL.SelectedIndex).intRoom
-                            grdJyu(J, i1).Value = Trim(Room(JUGYO(JNO).CRLT(0).intR).strName)
+                            grdJyu(4, i1).Value = Trim(Room(JUGYO(JNO).CRLT(0).intR).strName)
                         End If
 
                     End If
@@ -362,7 +381,7 @@ Partial Public Class frmClassJS
                         Sentaku(SNo).CRLT(JNO).intL = comboL.SelectedIndex
                         If Lesson(comboL.SelectedIndex).intRoom > 0 Then
                             Sentaku(SNo).CRLT(JNO).intR = Lesson(comboL.SelectedIndex).intRoom
-                            grdJyu(J, i1).Value = Trim(Room(Sentaku(SNo).CRLT(JNO).intR).strName)
+                            grdJyu(4, i1).Value = Trim(Room(Sentaku(SNo).CRLT(JNO).intR).strName)
                         End If
 
                     End If
@@ -469,7 +488,11 @@ Partial Public Class frmClassJS
             KeyAscii = 0
             comboR_Leave(comboR, New System.EventArgs())
         ElseIf KeyAscii = 27 Then
-            comboR.SelectedIndex = Jugyo(JNO).CRLT(0).intR
+            If SNo = 0 Then
+                comboR.SelectedIndex = Jugyo(JNO).CRLT(0).intR
+            Else
+                comboR.SelectedIndex = Sentaku(SNo).CRLT(JNO).intR
+            End If
             KeyAscii = 0
             comboR_Leave(comboR, New System.EventArgs())
         End If
@@ -525,7 +548,11 @@ Partial Public Class frmClassJS
             KeyAscii = 0
             comboT_Leave(comboT, New System.EventArgs())
         ElseIf KeyAscii = 27 Then
-            comboT.SelectedIndex = Jugyo(JNO).CRLT(0).intT
+            If SNo = 0 Then
+                comboT.SelectedIndex = Jugyo(JNO).CRLT(0).intT
+            Else
+                comboT.SelectedIndex = Sentaku(SNo).CRLT(JNO).intT
+            End If
             KeyAscii = 0
             comboT_Leave(comboT, New System.EventArgs())
         End If
@@ -549,7 +576,7 @@ Partial Public Class frmClassJS
                     sJchange(JNO, 4, Jugyo(JNO).CRLT(0).intT, comboT.SelectedIndex)
                     If comboT.SelectedIndex > 0 Then
                         Jugyo(JNO).CRLT(0).intT = comboT.SelectedIndex
-                        grdJyu(2, rNO).Value = Trim(CMBGetItemString(comboT, comboT.SelectedIndex))
+                        grdJyu(2, grdJyu.SelectedCells(0).RowIndex).Value = Trim(CMBGetItemString(comboT, comboT.SelectedIndex))
                     End If
                     sJSSETALL(False)
                     sfrmPaintALL()
@@ -968,7 +995,7 @@ Partial Public Class frmClassJS
                             ComboN.Left = grdJyu.Left + c8.Left
                             ComboN.Width = c8.Width
                             ComboN.Visible = True
-                            If Jugyo(JNO).numMAX > 0 Then ComboN.SelectedIndex = Jugyo(JNO).numMAX
+                            ComboN.SelectedIndex = Jugyo(JNO).numMAX
                             ComboN.Focus()
                         End If
 
