@@ -73,11 +73,11 @@ Partial Public Class frmJClassSEL
                     LblTeach.Text = LblTeach.Text & Trim(Define.Teach(prin.WKintPrnOptTeach(mm).iNum).strName) & "(" & Trim(Define.Lesson(prin.WKintPrnOptLesson(m1).iNum).strName) & LL & ")"
                 End If
             End If
-            If m1 < prin.WKintPrnOptLesson(0).iNum Then m1 = m1 + 1
             If MaxLtime <> MainAndSub.gintKTANI(prin.WKintPrnOptLesson(m1).iNum) Then
                 fMaxLtime = 1
                 If MaxLtime < MainAndSub.gintKTANI(prin.WKintPrnOptLesson(m1).iNum) Then MaxLtime = MainAndSub.gintKTANI(prin.WKintPrnOptLesson(m1).iNum)
             End If
+            If m1 < prin.WKintPrnOptLesson(0).iNum Then m1 = m1 + 1
         Next
     End Sub
 
@@ -88,9 +88,10 @@ Partial Public Class frmJClassSEL
     Private Sub sworkSet()
 
         ReDim prin.WKintPrnOptClass(Define.gintClass + 1)
-        If intTjunMax > 32 Then intTjunMax = 32
+        Dim jMax As Integer = intTjunMax
+        If jMax > 32 Then jMax = 32
         For mm As Integer = 1 To Define.gintClass
-            If mm <= intTjunMax Then
+            If mm <= jMax Then
                 For m As Integer = 1 To Define.gintClass
                     If prin.gintSenClass(m).iJUN = mm Then
                         prin.WKintPrnOptClass(mm) = prin.gintSenClass(m).Clones
@@ -103,8 +104,8 @@ Partial Public Class frmJClassSEL
                 prin.WKintPrnOptClass(mm).iNum = 0
             End If
         Next mm
-        If intTjunMax > Define.intTjunMaxMAX Then Define.intTjunMaxMAX = intTjunMax
-        prin.WKintPrnOptClass(0).iNum = intTjunMax
+        If jMax > Define.intTjunMaxMAX Then Define.intTjunMaxMAX = jMax
+        prin.WKintPrnOptClass(0).iNum = jMax
 
     End Sub
     ''' <summary>
@@ -252,10 +253,9 @@ Partial Public Class frmJClassSEL
                         closetype = 2
                         Me.Close()
                     Case Windows.Forms.DialogResult.Cancel, Windows.Forms.DialogResult.No
-                        ' The designer gives this button DialogResult Cancel, so on a modal form
-                        ' the click closes the form after this handler. closetype 3 lets
-                        ' FormClosing refuse that close.
-                        closetype = 3
+                        ' Load takes the designer's DialogResult Cancel off this button, so the
+                        ' form stays open.
+                        closetype = 2
                 End Select
 
             Case 2
@@ -301,6 +301,8 @@ Partial Public Class frmJClassSEL
         Dim rClient As System.Drawing.Rectangle
         Dim IsContained As Boolean
 
+        ' Under Mono a button with a DialogResult closes the dialog before its Click handler has asked; the handler closes it itself.
+        _comSenPrn1_1.DialogResult = System.Windows.Forms.DialogResult.None
         rClient = mdi2020.DesktopBounds
         ' Recenters only when the saved location lies outside the MDI window's bounds.
         IsContained = rClient.Contains(Me.Location)
@@ -482,6 +484,7 @@ Partial Public Class frmJClassSEL
             frmJyugyo.Instance.frmJyugyo_Paint(frmJyugyo.Instance, True)
             Exit Sub
         ElseIf closetype = 3 Then
+            closetype = 2
             eventArgs.Cancel = True
             Exit Sub
         End If
@@ -750,6 +753,8 @@ Partial Public Class frmJClassSEL
             ' Numbers above the last position are clamped to it.
             If Val(txtSenPrin(Index).Text) > intTjunMax Then
                 txtSenPrin(Index).Text = intTjunMax
+            ElseIf Val(txtSenPrin(Index).Text) < 1 Then
+                txtSenPrin(Index).Text = prin.gintSenClass(Index).iJUN
             End If
             gintSenClassR(Index)
         End If
