@@ -199,7 +199,7 @@ Partial Public Class frmJDHDel
                             ' down, so it never reaches the shifted tail.
                             JUGYO(N).numMAX = JUGYO(N).numMAX - 1
 
-                            Mid$(JUGYO(N).CRLT(0).jFlg, K, 1) = ""
+                            JUGYO(N).CRLT(0).jFlg = Mid$(JUGYO(N).CRLT(0).jFlg, 1, K - 1) & Mid$(JUGYO(N).CRLT(0).jFlg, K + 1)
                             JUGYO(N).CRLT(0).jFlg = JUGYO(N).CRLT(0).jFlg & "　"
 
                         End If
@@ -503,6 +503,8 @@ Partial Public Class frmJDHDel
 
         End If
 
+        GR.Dispose()
+
         sfrmPaintALLnMe(Me)
         Picture1_Paint(Picture1)
         Picture1.Refresh()
@@ -658,6 +660,7 @@ Partial Public Class frmJDHDel
 
             Next
         Next
+        GR.Dispose()
         System.Windows.Forms.Application.DoEvents()
 
     End Sub
