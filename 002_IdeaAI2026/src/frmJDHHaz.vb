@@ -228,6 +228,7 @@ Public Class frmJDHHaz
 				POLNMaker(g, (XOsize * (intX - 1)) + XGsize + Xsize, (YOsize * (intY - 1)) + YGsize, _
 				(XOsize * (intX - 1)) + XGsize, (YOsize * (intY - 1)) + YGsize + Ysize, RGB(255, 0, 0), DD)
 			End If
+			g.Dispose()
 
 			Picture1_Paint(Picture1)
 
@@ -328,6 +329,7 @@ Public Class frmJDHHaz
 				End If
 			Next j
 		Next i
+		g.Dispose()
 
 	End Sub
 
