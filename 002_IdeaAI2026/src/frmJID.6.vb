@@ -433,8 +433,8 @@ Partial Public Class frmJID
             intJflg(Index + 1) = intJflg(0) + 1
             intJflg(0) = intJflg(0) + 1
             txtJ(Index).Text = CStr(intJflg(0))
-        Else
-            ' Any other change removes this part's number C and closes the gap, moving every later
+        ElseIf Trim(txtJ(Index).Text) <> "" Then
+            ' Any other change to a numbered part removes its number C and closes the gap, moving every later
             ' position down one. With parts at 1, 2 and 3, clearing the part at 2 leaves the
             ' others at 1 and 2 and a count of 2.
             C = CShort("0" & txtJ(Index).Text)

@@ -104,7 +104,7 @@ Partial Public Class frmJID
 			intSflg(Index + 1) = intSflg(0) + 1
 			intSflg(0) = intSflg(0) + 1
 			txtS(Index).Text = CStr(intSflg(0))
-		Else
+		ElseIf Trim(txtS(Index).Text) <> "" Then
 			
 			' "0" is prefixed so an empty label converts to 0 rather than failing.
 			j = CShort("0" & txtS(Index).Text)
