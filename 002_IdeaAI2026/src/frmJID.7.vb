@@ -354,6 +354,8 @@ Partial Public Class frmJID
 		Dim i, wSpos As Integer
 		wSpos = e.RowIndex
 
+		' Row 0 holds the headings, not an entry.
+		If wSpos < 1 Then Exit Sub
 		If wSpos > gintAtoBMAX Then Exit Sub
 		If wSpos < gintAtoBMAX Then
 			For i = wSpos To gintAtoBMAX - 1
@@ -366,6 +368,7 @@ Partial Public Class frmJID
 		' CShort(True) is -1, so the count drops by one only when it is above 0 and never goes
 		' negative.
 		gintAtoBMAX = gintAtoBMAX + CShort(gintAtoBMAX > 0)
+		sJIDSave()
 		subgrdAtoB_Paint()
 
 	End Sub
