@@ -146,9 +146,9 @@ Partial Public Class frmJID
             TextLetter(index).Focus()
             Exit Sub
         End If
-        ' Prefixing "0" keeps the conversion from failing on an empty string; "5" becomes "05",
-        ' which is 5.
-        If TextLetter(index).Text = "" Or CShort("0" & TextLetter(index).Text) < 1 Or CShort("0" & TextLetter(index).Text) > 9 Then
+        ' The text is already known to be numeric, so the Double conversion cannot fail; any value
+        ' outside 1..9, including negative or very long numbers, gives the range error.
+        If TextLetter(index).Text = "" Or CDbl(TextLetter(index).Text) < 1 Or CDbl(TextLetter(index).Text) > 9 Then
             MessageBox.Show(mdi2020.Instance, "文字数は１～９の範囲で指定してください", "入力エラー", MessageBoxButtons.OK, MessageBoxIcon.Warning) 'エラーメッセージを表示
             TextLetter(index).Focus()
             Exit Sub
