@@ -56,7 +56,7 @@ Partial Public Class frmJSNenDSEL
                         closetype = 2
                         Me.Close()
                     Case System.Windows.Forms.DialogResult.Cancel, System.Windows.Forms.DialogResult.No
-                        closetype = -1
+                        closetype = 2
                 End Select
             Case 2 '全選択
                 ' Only grades that have lessons get ticked; the clear-all loop below also clears
@@ -86,6 +86,8 @@ Partial Public Class frmJSNenDSEL
         ReDim chkSenPrn1(-1)
         comSenPrn1 = New System.Windows.Forms.Button() _
             {_comSenPrn1_0, _comSenPrn1_1, _comSenPrn1_2, _comSenPrn1_3}
+        ' Under Mono a button with a DialogResult closes the dialog before its Click handler has asked; the handler closes it itself.
+        _comSenPrn1_1.DialogResult = System.Windows.Forms.DialogResult.None
 		
 		Me.Width = 6667
         If 15 * Me.Width > 15 * mdi2020.Instance.Width Then
@@ -184,7 +186,7 @@ Partial Public Class frmJSNenDSEL
 
         '開始
         If closetype = -1 Then
-            ' The user answered No to ending the dialog. This close is cancelled once and
+            ' closetype -1 marks a close that must not proceed. This close is cancelled once and
             ' closetype returns to 2, so a later close counts as a cancel.
             eventArgs.Cancel = True
             closetype = 2
