@@ -405,7 +405,8 @@ Public Class frmJyuSpecial
                 End If
                 wkHour = HiruyasumiJyugyoCount
             Case 1
-                ' gintHour must differ from HiruyasumiJyugyoCount, because Mod by zero throws.
+                ' No lesson is made when there are no afternoon periods, because Mod by zero throws.
+                If gintHour <= HiruyasumiJyugyoCount Then Exit Sub
                 If 32 Mod (gintHour - HiruyasumiJyugyoCount) = 0 Then
                     wkMax = 32
                 Else
@@ -424,10 +425,10 @@ Public Class frmJyuSpecial
         End Select
 
         ' The total is wkcount * wkHour; beyond wkMax it is split over several lessons. Example: 6
-        ' full days at wkHour 6 gives 36 > 30, so Int(36 / 30) + 1 = 2 lessons, with numMAX 30 and
+        ' full days at wkHour 6 gives 36 > 30, so Int(35 / 30) + 1 = 2 lessons, with numMAX 30 and
         ' 6.
         If Not (wkcount * wkHour) <= wkMax Then
-            JYUGYOCount = CInt(Int((wkcount * wkHour) / wkMax) + 1)
+            JYUGYOCount = CInt(Int((wkcount * wkHour - 1) / wkMax) + 1)
         Else
             JYUGYOCount = 1
         End If
