@@ -432,7 +432,7 @@ Partial Public Class frmJyugyo
             jJyu = grdJyu.SelectedCells.Item(0).RowIndex
             iCol = grdJyu.SelectedCells.Item(0).ColumnIndex
         Else
-            jJyu = 0
+            jJyu = gintJyugyo
             iCol = 0
         End If
 
