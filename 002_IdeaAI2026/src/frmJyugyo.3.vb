@@ -363,9 +363,9 @@ Partial Public Class frmJyugyo
             Exit Sub
         End If
         On Error Resume Next
-        ' Visible row count. For example, with grid height 200 and row height 250, Int(3000 / 250)
+        ' Visible row count. For example, with grid height 200 and row height 16, Int(200 / 16)
         ' - 1 = 11.
-        iJYUCount = Int((15 * grdJyu.Height) / grdJyu.Rows(0).Height) - 1
+        iJYUCount = Int(grdJyu.Height / grdJyu.Rows(0).Height) - 1
         ' Stored at 15 times the height. Load divides by 15 to restore it, so 7500 gives a height
         ' of 500.
         JyugyoYSize = 15 * Me.Height
