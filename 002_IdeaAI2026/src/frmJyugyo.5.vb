@@ -27,7 +27,7 @@ Partial Public Class frmJyugyo
 			BTNY = grdJyu.SelectedCells.Item(0).ColumnIndex
 		Else
 
-			If (GintMoveWithXButtonWheel > 0) AndAlso (grdJyu.SelectedCells.Count > 0) AndAlso (e.button = MouseButtons.XButton1) AndAlso (JNO > 0) AndAlso (JCNO > 0) AndAlso (JNO < gintJyugyo) Then
+			If (GintMoveWithXButtonWheel > 0) AndAlso (grdJyu.SelectedCells.Count > 0) AndAlso (e.button = MouseButtons.XButton1) AndAlso (JNO > 0) AndAlso (JCNO > 0) AndAlso (JNO <= gintJyugyo) Then
 
 				' The Leave handler of each visible editor runs before the selected row changes.
 				If comboC.Visible = True Then Call comboC_Leave(comboC, New System.EventArgs())
@@ -90,6 +90,7 @@ Partial Public Class frmJyugyo
 				If (JUGYO(JNO).CRLT(0).intC <> 0) And (JUGYO(JNO).CRLT(0).intR <> 0 Or gSPFlg2 >= 5) And (JUGYO(JNO).CRLT(0).intL <> 0) And (JUGYO(JNO).CRLT(0).intT <> 0 Or gSPFlg >= 5) Then
 				Else
 					MessageBox.Show(mdi2020.Instance, "授業を駒入れするために必要な設定項目が不足しています。設定を確認してください。", "イデアのＡＩ時間割 2026 Pro 体験版　")
+					Picture1.ResumeLayout()
 					Exit Sub
 				End If
 
@@ -167,6 +168,8 @@ Partial Public Class frmJyugyo
 
 									' Checks every period the block covers, skipping periods past
 									' gintHour.
+									sss = ""
+									tName2 = ""
 									For wTime As Integer = HH To (kousuu + HH - 1)
 										If wTime <= gintHour Then
 											If InClass2020(JUGYO(JNO).CRLT(0).intC).DDHH(DD)(wTime).IntNumZero > 0 Then
@@ -174,7 +177,6 @@ Partial Public Class frmJyugyo
 												' class clashes in this period go unreported; the
 												' teacher check below has no such exemption.
 												If JUGYO(JNO).intSpecialP <> 1 OrElse Not InClass2020(JUGYO(JNO).CRLT(0).intC).DDHH(DD)(wTime).HOPTsafeRoom(20, 1) Then
-													sss = ""
 													For ii = 1 To InClass2020(JUGYO(JNO).CRLT(0).intC).DDHH(DD)(wTime).IntNumZero
 														kakudannam = InClass2020(JUGYO(JNO).CRLT(0).intC).DDHH(DD)(wTime).IntNKJH_AR(ii).intNum
 
@@ -206,7 +208,6 @@ Partial Public Class frmJyugyo
 												End If
 											End If
 											If InTeach2020(JUGYO(JNO).CRLT(0).intT).DDHH(DD)(wTime).IntNumZero > 0 Then
-												tName2 = ""
 												For ii = 1 To InTeach2020(JUGYO(JNO).CRLT(0).intT).DDHH(DD)(wTime).IntNumZero
 													kakudannam = InTeach2020(JUGYO(JNO).CRLT(0).intT).DDHH(DD)(wTime).IntNKJH_AR(ii).intNum
 													Select Case InTeach2020(JUGYO(JNO).CRLT(0).intT).DDHH(DD)(wTime).IntNKJH_AR(ii).intHOPT
@@ -338,7 +339,7 @@ Partial Public Class frmJyugyo
 						For kosuu As Integer = 1 To (kousuu)
 							' Releasing subtracts 10 from every period of the block, so a code of
 							' 21 becomes 11, which a later click here treats as a removal.
-							JUGYO(JNO).iOPT(DD, HH + kosuu - 1) -= 10
+							JUGYO(JNO).iOPT(JUGYO(JNO).intDnum(num2 + kosuu - 1), JUGYO(JNO).intHnum(num2 + kosuu - 1)) -= 10
 							JUGYO(JNO).intNKJH(num2 + kosuu - 1).intHOPT -= 10
 						Next
 
@@ -356,8 +357,8 @@ Partial Public Class frmJyugyo
 				' Every action that reaches here redraws the whole timetable.
 				Call sJSSETALL(True) : Call sfrmPaintALL()
 
-				Picture1.ResumeLayout(True)
 			End If
+			Picture1.ResumeLayout(True)
 		End If
 
 	End Sub
