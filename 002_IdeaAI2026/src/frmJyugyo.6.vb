@@ -176,17 +176,22 @@ Partial Public Class frmJyugyo
                 If bNo > 0 Then
                     sx = xo
                     sy = yo
-                    gr.DrawString(CStr(bNo), Picture1.Font, New SolidBrush(Picture1.ForeColor), sx, sy)
+                    Using br As New SolidBrush(Picture1.ForeColor)
+                        gr.DrawString(CStr(bNo), Picture1.Font, br, sx, sy)
+                    End Using
                     ' Grid column 7 is lesson slot 1, so column JCNO is slot JCNO - 6. The slot
                     ' under the selected grid cell gets a blue frame.
                     If JCNO - 6 = bNo Then
-                        gr.DrawRectangle(New Pen(ColorTranslator.FromOle(RGB(0, 128, 255)), fPenW), xo, yo, Y, X)
+                        Using pn As New Pen(ColorTranslator.FromOle(RGB(0, 128, 255)), fPenW)
+                            gr.DrawRectangle(pn, xo, yo, Y, X)
+                        End Using
                     End If
                 End If
 
             Next
         Next
 
+        gr.Dispose()
         Picture1.ResumeLayout(False)
 
     End Sub
@@ -252,6 +257,7 @@ Partial Public Class frmJyugyo
                 End If
             Next            'Next x = 1 To 6
         Next           'Next y = 1 To 15
+        gr.Dispose()
 
     End Sub
 
@@ -274,7 +280,7 @@ Partial Public Class frmJyugyo
         yy = Int((Y + 1) / TySize)
 
         idx = ix + (yy * TxX)
-        If idx > 0 And idx <= gintTeach Then
+        If idx > 0 And idx <= gintTeach And ix <= TxX Then
             iSerch = idx
         Else
             MessageBox.Show(mdi2020.Instance, "先生の名前をクリックして下さい", "授業のサーチ", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -315,6 +321,7 @@ Partial Public Class frmJyugyo
                 End If
             Next            'Next x = 1 To 6
         Next           'Next y = 1 To 10
+        gr.Dispose()
 
     End Sub
     Private Sub TextName_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextName.KeyPress
