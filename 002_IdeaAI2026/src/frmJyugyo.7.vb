@@ -71,7 +71,7 @@ Partial Public Class frmJyugyo
                     If grdJyu.SelectedCells.Count > 0 Then
                         If JNO > 0 Then
                             If JCNO > 0 Then
-                                If JNO < Define.gintJyugyo Then
+                                If JNO <= Define.gintJyugyo Then
                                     If (System.Windows.Forms.Control.ModifierKeys And Keys.Shift) = Keys.Shift Then
                                         JNO += 1
                                         If JNO > Define.gintJyugyo Then JNO = Define.gintJyugyo
