@@ -241,6 +241,7 @@ Private Sub comboC_Leave(ByVal eventSender As System.Object, ByVal eventArgs As 
 		End If
 	End If
 	comboC.Visible = False
+	M = grdJyu.CurrentCell.RowIndex
 	If JUGYO(JNO).numMAX = 0 And JUGYO(JNO).CRLT(0).intC > 0 And GrdFlg = 0 And JNO = M Then
 		ComboN.Top = grdJyu.Top + grdJyu.GetCellDisplayRectangle(6, JNO, False).Top
 		ComboN.Left = grdJyu.Left + grdJyu.GetCellDisplayRectangle(6, JNO, False).Left
