@@ -100,7 +100,7 @@ Partial Public Class frmLessonA
                   ' After 32 distinct attributes, each further new one overwrites slot 32 and
                   ' shares its colour.
                   If mi < 32 Then mi = mi + 1
-                  gstrColor(mi) = Lesson(I).strZoku2
+                  gstrColor(mi) = Trim(Lesson(I).strZoku2)
                   Lesson(I).lngColor = glngColorTBL(mi)
                 End If
               End If
@@ -289,6 +289,7 @@ Partial Public Class frmLessonA
 Error_Renamed:
     Resume L0
 L0:
+    no = False
     MessageBox.Show(mdi2020.Instance, "メモリまたはディスク容量が不足してきました", "システムリソース不足")
   End Sub
 
@@ -504,7 +505,7 @@ Errorhandler:
     ' Snaps CurPoint to the start of a page of the current size: CurPoint 9 with Pcount 6 becomes
     ' 7.
     If Pcount > 1 Then
-      CurPoint = Int((CurPoint) / Pcount) * Pcount + 1
+      CurPoint = Int((CurPoint - 1) / Pcount) * Pcount + 1
     End If
     ' The new UI always starts at the first tile; a start past the last subject also falls back to
     ' 1.
@@ -899,6 +900,7 @@ Errorkun:
       ' An OLE value with the high bit set selects a system colour rather than an RGB value.
       Picture1(I).ForeColor = ColorTranslator.FromOle(&H80000012)
     End If
+    g.Dispose()
   End Sub
 
   Private Sub frmLessonA_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown

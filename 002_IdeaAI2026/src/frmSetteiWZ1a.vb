@@ -159,7 +159,7 @@ Public Class frmSetteiWZ1a
                     ' Beyond 32 groups the counter stays at 32, so every further group overwrites
                     ' gstrColor(32) and gets colour 32.
                     If USEcolNUM < 32 Then USEcolNUM = USEcolNUM + 1
-                    gstrColor(USEcolNUM) = Lesson(i).strZoku2
+                    gstrColor(USEcolNUM) = Trim(Lesson(i).strZoku2)
                     Lesson(i).lngColor = glngColorTBL(USEcolNUM)
                 End If
             End If
@@ -209,7 +209,7 @@ Public Class frmSetteiWZ1a
                 '使っていない色なら割り当てる
                 If Teach(i).lngColor = 0 Then
                     If USEcolNUM < 32 Then USEcolNUM = USEcolNUM + 1
-                    gstrColor(USEcolNUM) = Teach(i).strZoku2
+                    gstrColor(USEcolNUM) = Trim(Teach(i).strZoku2)
                     Teach(i).lngColor = glngColorTBL(USEcolNUM)
                 End If
             End If
