@@ -250,9 +250,8 @@ Partial Public Class frmLessonA
     Dim counter As Integer
     Dim I2 As Integer
     Dim II As Object
-    ' One form instance serves all matches, so several matches show the same window rather than
-    ' one each.
-    Dim mesForm As New frmLessonS
+    ' Each match gets its own detail window.
+    Dim mesForm As frmLessonS
     If gintLesson > 0 Then
       counter = 0
       MES = InhInputBox("検索する科目名称を入力してください" + vbCr + vbCr & "名称に検索文字列が含まれる科目の詳細設定ウインドウを開きます", "科目名称の検索", "", -1, -1)
@@ -275,6 +274,7 @@ Partial Public Class frmLessonA
                 End If
               End If
             Next II
+            mesForm = New frmLessonS
             mesForm.Show()
             mesForm.BringToFront()
           End If

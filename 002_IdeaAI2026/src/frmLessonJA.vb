@@ -80,7 +80,7 @@ Partial Public Class frmLessonJA
         On Error GoTo ERR_Renamed
 
         Dim stxt As String
-        Dim newL As New frmLessonJS
+        Dim newL As frmLessonJS
         Dim i, ii As Integer
         Dim frm As Object
         If gintLesson <= 0 Then
@@ -112,6 +112,7 @@ Partial Public Class frmLessonJA
                         End If
                     End If
                 Next
+                newL = New frmLessonJS()
                 newL.Show()
                 newL.BringToFront()
             End If
@@ -126,6 +127,7 @@ Partial Public Class frmLessonJA
 ERR_Renamed:
         Resume ERR_Show
 ERR_Show:
+        busy = False
         MessageBox.Show(mdi2020.Instance, "メモリまたはディスク容量が不足してきました", "システムリソース不足")
     End Sub
 
@@ -270,8 +272,8 @@ ERR_Renamed:
         pY = (ViewYpL2 - fonSZW) / 5
         pYY = (ViewYpL2 - fonSZW - 20) / 6
         ' This snaps CurPoint to the start of its page after the page size changes: 41 with a new
-        ' Pcount of 30 becomes Int(41 / 30) * 30 + 1 = 31.
-        If Pcount > 1 Then CurPoint = Int(CurPoint / Pcount) * Pcount + 1
+        ' Pcount of 30 becomes Int(40 / 30) * 30 + 1 = 31.
+        If Pcount > 1 Then CurPoint = Int((CurPoint - 1) / Pcount) * Pcount + 1
         If CurPoint > gintLesson OrElse Not GBolUseLegacyUI Then CurPoint = 1
         ' Zero is included so the tile array shrinks to none when no lessons remain.
         If gintLesson >= 0 Then
@@ -434,6 +436,7 @@ ERR_Renamed:
         gPntX = fonSZ
         gPntY = fonSZ * 1.333F * 1.2
         GRPDrawstring("合計: " & mSisu2 & " 時間", gghh, Picture1(mNOm).Font, Picture1(mNOm).ForeColor, gPntX, gPntY)
+        gghh.Dispose()
     End Sub
 
     Private Sub frmLessonJA_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
