@@ -285,7 +285,7 @@ Partial Class frmLessonOPTSel
         Me.Location = New System.Drawing.Point(4, 25)
         Me.Name = "frmLessonOPTSel"
         Me.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.WindowsDefaultBounds
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.WindowsDefaultLocation
         Me.Text = "科目個別オプション一括変更"
         Me.ResumeLayout(False)
         Me.PerformLayout()
