@@ -22,6 +22,7 @@ Partial Public Class frmLessonOPTSet
     Dim closetype As Short
     Dim WidthMax As Integer
     Dim iCHGFLG As Short 'ページ内容変更を検出
+    Dim iSAVFLG As Short
     Dim PagePer As Integer 'ページあたりの科目数
     Dim PageMax As Integer '表示ページ数
     Dim PageLow As Integer 'ページの最上位置
@@ -150,9 +151,10 @@ Partial Public Class frmLessonOPTSet
                         closetype = 2
                         Me.Close()
                     Case System.Windows.Forms.DialogResult.Cancel, System.Windows.Forms.DialogResult.No
-                        ' If this button's DialogResult still closes the form, FormClosing sees
-                        ' -1, cancels that one close and resets closetype to 2.
-                        closetype = -1
+                        ' Clearing DialogResult keeps this button from closing the form, and the
+                        ' display phase value keeps the title-bar prompt.
+                        Me.DialogResult = System.Windows.Forms.DialogResult.None
+                        closetype = 9
                 End Select
 
             Case 2 : '全選択
@@ -175,6 +177,7 @@ Partial Public Class frmLessonOPTSet
                 For i = fst To fin
                     If i > gintLesson Then Exit For
                     chkSenPrn1(i).Visible = False
+                    txtSenPrn1(i).Visible = False
                 Next i
                 PageNow = PageNow + 1
                 If PageMax < PageNow Then PageNow = 1
@@ -184,6 +187,7 @@ Partial Public Class frmLessonOPTSet
                 For i = fst To fin
                     If i > gintLesson Then Exit For
                     chkSenPrn1(i).Visible = True
+                    txtSenPrn1(i).Visible = (gintLesOptsel = 7)
                 Next i
                 System.Windows.Forms.Application.DoEvents()
         End Select
@@ -221,6 +225,8 @@ Partial Public Class frmLessonOPTSet
         txtSenPrn1(0) = TextBox1
       
         _comSenPrn1_5.Visible = False
+        ' Under Mono a button with a DialogResult closes the dialog before its Click handler has asked; the handler closes it itself.
+        _comSenPrn1_1.DialogResult = System.Windows.Forms.DialogResult.None
 
         TesuCNT = TesuCNT + 1
 
@@ -232,6 +238,9 @@ Partial Public Class frmLessonOPTSet
         Dim M As Short
         ReDim Preserve gintSenLesson(gintLesson)
 
+        ' A close without saving can leave the flags set; the font button below saves through them.
+        iCHGFLG = 0
+        iSAVFLG = 0
         'フォントサイズ設定
         gintFontRatioL = GetSetting("ideaAI2026T", "SIZE", "FontRatioL", "10")
         ' Setting Checked raises Option4_CheckedChanged, so a layout pass also runs here. A stored
@@ -380,6 +389,9 @@ Partial Public Class frmLessonOPTSet
                     End If
                 End If
             Catch ex As Exception
+                System.Windows.Forms.MessageBox.Show(mdi2020.Instance, "時限数は一日の時限数までの範囲で指定してください", "入力エラー")
+                Text_Sel(txtSenPrn1(Index))
+                Exit Sub
 
             End Try
         Else
@@ -410,12 +422,13 @@ Partial Public Class frmLessonOPTSet
             eventArgs.Cancel = True
             closetype = 2
         Else
-            ' Only a close in the display phase with unsaved edits asks first. Apply (1) and
+            ' Only a close in the display phase with unsaved or stored edits asks first. Apply (1) and
             ' confirmed cancel (2) skip the prompt.
-            If closetype = 9 And iCHGFLG <> 0 Then
+            If closetype = 9 And (iCHGFLG <> 0 Or iSAVFLG <> 0) Then
                 intRtn = System.Windows.Forms.MessageBox.Show(mdi2020.Instance, "個別オプションの変更をキャンセルしますか", "変更のキャンセル", System.Windows.Forms.MessageBoxButtons.YesNo)
                 Select Case intRtn
                     Case System.Windows.Forms.DialogResult.OK, System.Windows.Forms.DialogResult.Yes
+                        sItteModosi(True) '引数有知らせコンフィグレーションを戻す
                         closetype = 2
                     Case System.Windows.Forms.DialogResult.Cancel, System.Windows.Forms.DialogResult.No
                         eventArgs.Cancel = True
@@ -440,6 +453,7 @@ Partial Public Class frmLessonOPTSet
             ' width. Example: 100 subjects at ratio 10 give 6 columns, 6*1700/20*20+1668 = 11868,
             ' against 15*554 = 8310, so Int(1.43+1) = 2 pages.
             PageMax = Int(((Int(gintLesson / LowPer) + 1) * 1700 / LowPer * 20 + 1668) / (15 * Me.Width) + 1)
+            sSetOption() '状態の保存
             frmLessonOPTSet_Paint(Me)
         End If
     End Sub
@@ -464,7 +478,7 @@ Partial Public Class frmLessonOPTSet
                 Case 7
                     ' For option 7, if parsing fails, a checked box stores 2 and an unchecked one
                     ' stores 0.
-                    If chkSenPrn1(i).CheckState = System.Windows.Forms.CheckState.Checked AndAlso txtSenPrn1(i).Text <> "" Then
+                    If chkSenPrn1(i).CheckState = System.Windows.Forms.CheckState.Checked Then
                         If Integer.TryParse(txtSenPrn1(i).Text, Lesson(i).int2PDState) = False Then
                             Lesson(i).int2PDState = 2
                         End If
@@ -476,6 +490,7 @@ Partial Public Class frmLessonOPTSet
                 Case 8 : Lesson(i).int2PDEach = chkSenPrn1(i).CheckState
             End Select
         Next i
+        iSAVFLG = 1
         iCHGFLG = 0
         sfrmPaintALL()
         System.Windows.Forms.Application.DoEvents()

@@ -17,6 +17,7 @@ Partial Public Class frmTeachOPTSet
 	Dim WidthMax As Integer
 	'メニュー設定変更があるかどうか
 	Dim iCHGFLG As Short
+	Dim iSAVFLG As Short
     Dim PagePer As Integer
     Dim PageMax As Integer
     Dim PageLow As Integer
@@ -329,6 +330,7 @@ Partial Public Class frmTeachOPTSet
         ' 9 marks an open dialog with neither save nor cancel yet; FormClosing prompts only in
         ' this state when edits are pending.
         closetype = 9
+        iSAVFLG = 0
     End Sub
     Private Sub frmTeachOPTSetchkbox(ByVal firsttime As Boolean)
         Dim SenCNT As Short
@@ -406,9 +408,10 @@ Partial Public Class frmTeachOPTSet
         End If
         'メッセージ出力
         Try
-            If closetype = 9 And iCHGFLG <> 0 Then
+            If closetype = 9 And (iCHGFLG <> 0 Or iSAVFLG <> 0) Then
                 Select Case System.Windows.Forms.MessageBox.Show(mdi2020.Instance, "個別オプションの変更をキャンセルしますか", "変更のキャンセル", System.Windows.Forms.MessageBoxButtons.YesNo)
                     Case System.Windows.Forms.DialogResult.Yes, System.Windows.Forms.DialogResult.OK
+                        Call sItteModosi(True)
                         closetype = 2
                     Case System.Windows.Forms.DialogResult.No, System.Windows.Forms.DialogResult.Cancel
                         eventArgs.Cancel = True
@@ -575,6 +578,7 @@ Partial Public Class frmTeachOPTSet
 
             End Select
         Next SenCNT
+        iSAVFLG = 1
         iCHGFLG = 0
         Call sfrmPaintALL()
         System.Windows.Forms.Application.DoEvents()
