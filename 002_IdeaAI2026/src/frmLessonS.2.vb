@@ -406,8 +406,8 @@ Partial Public Class frmLessonS
         ' The minimum height is 5050 / GSngSysFntHRatio. 0.0666… is 1/15, so a ViewSXPic of 9000
         ' becomes 600 pixels.
         If ViewSYPic < 5050 / GSngSysFntHRatio Then ViewSYPic = CInt(5050 / GSngSysFntHRatio)
-        Me.Size = New System.Drawing.Size(CInt(0.06666666666666667 * ViewSXPic), CInt(0.06666666666666667 * ViewSYPic))
         If ViewSXPic < 6120 / GSngSysFntHRatio Then ViewSXPic = CInt(6120 / GSngSysFntHRatio)
+        Me.Size = New System.Drawing.Size(CInt(0.06666666666666667 * ViewSXPic), CInt(0.06666666666666667 * ViewSYPic))
 
         PicJ.Height = Picture1.Height
         PicY.Width = Picture1.Width

@@ -418,9 +418,9 @@ Partial Public Class frmRoomS
 
         If ViewSYPic < (5050 / GSngSysFntHRatio) Then ViewSYPic = (5050 / GSngSysFntHRatio)
         ' The size is 1/15 of the view values. With GSngSysFntHRatio 1, the minimum height 5050
-        ' gives 337 pixels. The width limit is applied only after the size is set.
-        Me.Size = New System.Drawing.Size(CInt(0.06666666666666667 * ViewSXPic), CInt(0.06666666666666667 * ViewSYPic))
+        ' gives 337 pixels.
         If ViewSXPic < (5640 / GSngSysFntHRatio) Then ViewSXPic = (5640 / GSngSysFntHRatio)
+        Me.Size = New System.Drawing.Size(CInt(0.06666666666666667 * ViewSXPic), CInt(0.06666666666666667 * ViewSYPic))
 
         PicJ.Height = Picture1.Height
 
