@@ -323,6 +323,7 @@ Partial Public Class frmLessonS
 
         cc = lNO
         If xp > 12 OrElse yp > 16 Then
+            ob = False
             Exit Sub
         End If
 
@@ -441,7 +442,9 @@ Partial Public Class frmLessonS
                     End Select
 
                     'こちらでは色の変更は不要
-                    Call PRcaMaker(ClsO(cNum), Graphics.FromImage(Picture1.Image), pXX * (xp - 1) + pXX * 0.05F, pYY * (yp - 1) + pYY * 0.05F, pX, pY)
+                    Using g As Graphics = Graphics.FromImage(Picture1.Image)
+                        Call PRcaMaker(ClsO(cNum), g, pXX * (xp - 1) + pXX * 0.05F, pYY * (yp - 1) + pYY * 0.05F, pX, pY)
+                    End Using
                     Call Picture1.Refresh()
                     cc = lNO
                     If gLessonAFLG = 1 Then
@@ -493,6 +496,8 @@ Partial Public Class frmLessonS
                 End If
                 Application.DoEvents()
             Catch ex As Exception
+                MessageBox.Show(mdi2020.Instance, ex.Message, "エラー")
+                Call Picture1.Refresh()
             End Try
         End If
     End Sub
