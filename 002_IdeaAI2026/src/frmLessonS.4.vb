@@ -192,6 +192,7 @@ Partial Public Class frmLessonS
                 End If
             Next iH
         Next iD
+        g.Dispose()
 
     End Sub
     ''' <summary>
@@ -206,6 +207,7 @@ Partial Public Class frmLessonS
         g = Graphics.FromImage(eventSender.Image)
         '
         Call PRcaMaker(ClsO(ii), g, 0, 0, eventSender.ClientRectangle.Width, eventSender.ClientRectangle.Height)
+        g.Dispose()
 
 
     End Sub
@@ -370,7 +372,7 @@ Partial Public Class frmLessonS
                 sItteL(lNO)
                 ' Maps Y to a 1-based period. With Height 300 and GintHour 6 each row is 50
                 ' pixels, so Y = 75 gives Int(74 / 50) + 1 = 2.
-                Dim iH As Integer = Int((Y - 1) / (PicJ.Height / GintHour)) + 1
+                Dim iH As Integer = Max(1, Int((Y - 1) / (PicJ.Height / GintHour)) + 1)
                 sKinseiCHGH(lNO, iH)
             End If
         End If
@@ -394,7 +396,7 @@ Partial Public Class frmLessonS
                 sItteL(lNO)
                 ' Maps X to a 1-based day. With width 500 and GintDay 5 each column is 100 pixels,
                 ' so X = 250 gives Int(249 / 100) + 1 = 3.
-                Dim iD As Integer = Int((X - 1) / (PicY.ClientRectangle.Width / GintDay)) + 1
+                Dim iD As Integer = Max(1, Int((X - 1) / (PicY.ClientRectangle.Width / GintDay)) + 1)
                 sKinseiCHGY(lNO, iD)
             End If
         End If

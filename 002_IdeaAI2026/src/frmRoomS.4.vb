@@ -441,7 +441,7 @@ Private Sub PicJ_MouseUp(eventSender As object, eventArgs As MouseEventArgs) Han
             ItteModosi.sItteR(rNO)
             ' Example: Height 280 and 14 periods give 20 px rows, so y 1 to 20 maps to period 1
             ' and y 45 maps to period 3.
-            DH = Int((y - 1) / (PicJ.Height / Define.gintHour)) + 1
+            DH = Math.Max(1, Int((y - 1) / (PicJ.Height / Define.gintHour)) + 1)
             sJyugyoCHGH(rNO, DH)
         End If
     End If
@@ -474,7 +474,7 @@ Private Sub PicY_MouseUp(eventSender As object, eventArgs As MouseEventArgs) Han
             ItteModosi.ItteCount = ItteModosi.ItteCount + 1
             ItteModosi.sItteR(rNO)
             ' Example: Width 350 and 7 days give 50 px columns, so x 120 maps to day 3.
-            DH = Int((x - 1) / (PicY.Width / Define.gintDay)) + 1
+            DH = Math.Max(1, Int((x - 1) / (PicY.Width / Define.gintDay)) + 1)
             sJyugyoCHGY(rNO, DH)
         End If
     End If

@@ -441,7 +441,7 @@ NNN:
                     sItteT(tNO)
                     ' With PicJ 120 high and gintHour 6, each period is 20 pixels. Y=45 gives
                     ' Int(44/20)+1 = 3. Y from 1 to Height maps onto periods 1 to gintHour.
-                    C1 = Int((Y - 1) / (PicJ.Height / gintHour)) + 1 '時限数をカウント
+                    C1 = Math.Max(1, Int((Y - 1) / (PicJ.Height / gintHour)) + 1) '時限数をカウント
                     sKinseiCHGH(tNO, C1)
                 End If
             End If
@@ -476,7 +476,7 @@ NNN:
                     sItteT(tNO)
                     ' The same mapping across the width: a PicY 250 wide with gintDay 5 has
                     ' 50-pixel days, so X=120 gives Int(119/50)+1 = 3.
-                    C1 = Int((X - 1) / (PicY.Width / gintDay)) + 1
+                    C1 = Math.Max(1, Int((X - 1) / (PicY.Width / gintDay)) + 1)
                     sKinseiCHGY(tNO, C1)
                 End If
             End If
