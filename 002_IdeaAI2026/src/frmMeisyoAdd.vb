@@ -139,7 +139,7 @@ Partial Public Class frmMeisyoAdd
                 ' 32, so every further new value overwrites slot 32 and shares glngColorTBL(32).
                 If Lesson(i2).lngColor = 0 Then
                     If CntColor < 32 Then CntColor = CntColor + 1
-                    gstrColor(CntColor) = Lesson(i2).strZoku2
+                    gstrColor(CntColor) = Trim(Lesson(i2).strZoku2)
                     Lesson(i2).lngColor = glngColorTBL(CntColor)
                 End If
             End If
@@ -190,7 +190,7 @@ Partial Public Class frmMeisyoAdd
                     ' Same cap as for subjects: past 32 distinct values, all new ones share slot
                     ' 32.
                     If CntColor < 32 Then CntColor = CntColor + 1
-                    gstrColor(CntColor) = Teach(i2).strZoku2
+                    gstrColor(CntColor) = Trim(Teach(i2).strZoku2)
                     Teach(i2).lngColor = glngColorTBL(CntColor)
                 End If
             End If
@@ -346,7 +346,7 @@ Partial Public Class frmMeisyoAdd
     End Sub
 
     Private Sub TextCSVFile_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles TextCSVFile.Leave
-        If _OptClass_2.Checked = True And Me.ActiveControl.Name = "ComTUGI" Then
+        If _OptClass_2.Checked = True And Me.ActiveControl Is _ComTUGI_0 Then
             If FileExists(TextCSVFile.Text) = False Then
                 '入力されたファイル名をチェックする
                 MessageBox.Show(mdi2020.Instance, "指定されたテキストデータファイルは、存在しないか現在使用できません。参照ボタンを使って、別のファイルを指定してください。", "ファイルのエラー")
@@ -356,7 +356,7 @@ Partial Public Class frmMeisyoAdd
     End Sub
 
     Private Sub TextJikanFile_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles TextJikanFile.Leave
-        If _OptClass_1.Checked = True And Me.ActiveControl.Name = "ComTUGI" Then
+        If _OptClass_1.Checked = True And Me.ActiveControl Is _ComTUGI_0 Then
             If FileExists(TextJikanFile.Text) = False Then
                 '入力されたファイル名をチェックする
                 MessageBox.Show(mdi2020.Instance, "指定された時間割データファイルは、存在しないか現在使用できません。参照ボタンを使って、別のファイルを指定してください。", "ファイルのエラー")
