@@ -4,8 +4,8 @@ Partial Public Class frmMersasikae
 	Inherits System.Windows.Forms.Form
 	''' <summary>
 	''' modeFLG is 0 to apply on close (OK), 1 when a slot was changed in the dialog so closing asks
-	''' first, and 2 to discard. After that question it holds the DialogResult: 6 Yes, 7 No, 2
-	''' Cancel.
+	''' first, and 2 to discard. After that question it holds the DialogResult: 6 Yes or 7 No, and
+	''' Cancel sets it back to 1.
 	''' </summary>
 	Dim modeFLG As Short '1=modeFLG 2=cancell ESCAPE OK
 	Dim updateFLG As Short 'Memo Set Flag 1=memoset
@@ -527,6 +527,7 @@ Partial Public Class frmMersasikae
 			If modeFLG = 2 Then
 				' Cancel in the message box keeps the form open.
 				e.Cancel = True
+				modeFLG = 1
 				Exit Sub
 			End If
 		End If
@@ -664,7 +665,7 @@ eventExitSub:
 		DropHH = Int(Y / YOsize) + 1
 		
 		' Dropping on the caught row, or below the last period, does nothing.
-		If (DropDD <> CatchDD Or DropHH <> CatchHH) And DropHH <= gintHour Then
+		If (DropDD <> CatchDD Or DropHH <> CatchHH) And DropHH >= 1 And DropHH <= gintHour Then
 		Else
 			CatchDD = 0
 			CatchHH = 0
@@ -952,6 +953,7 @@ eventExitSub:
 		Next I
 
 
+		pe.Dispose()
 	End Sub
 	
 	Private Sub Picture1_Resize(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Picture1.Resize
@@ -1042,7 +1044,7 @@ eventExitSub:
 		DropHH = 0
 		
 		' Dropping on the caught day, or right of the last day, does nothing.
-		If (DropDD <> CatchDD Or DropHH <> CatchHH) And DropDD <= gintDay Then
+		If (DropDD <> CatchDD Or DropHH <> CatchHH) And DropDD >= 1 And DropDD <= gintDay Then
 		Else
 			CatchDD = 0
 			CatchHH = 0
