@@ -415,6 +415,7 @@ Partial Public Class frmOption
             k = 2
 
             g = System.Drawing.Graphics.FromImage(Picture1.Image)
+            g.Dispose()
 
             ' Toggles the exception mark; any value other than 0 or 1 is cleared to 0.
             Select Case gintMASK.iNM(Xin, YIN)
@@ -469,6 +470,7 @@ Partial Public Class frmOption
                 End If
             Next
         Next
+        g.Dispose()
 
 
     End Sub
@@ -583,6 +585,7 @@ Partial Public Class frmOption
                 End If
             Next
         End If
+        g.Dispose()
 
     End Sub
     Private Sub PicJ_Paint()
@@ -623,6 +626,7 @@ Partial Public Class frmOption
                     End If
                 End If
             Next
+            g.Dispose()
 
         End If
 
