@@ -661,7 +661,7 @@ Partial Public Class frmOption
         If IsNumeric(Text1JKN.Text) Then
 
             ' The limit must be 1 to gintHour - 1. With 6 periods a day, 1 to 5 is accepted.
-            If Val(Text1JKN.Text) > 0 And Val(Text1JKN.Text) < gintHour Then
+            If Val(Text1JKN.Text) > 0 And Val(Text1JKN.Text) < gintHour AndAlso CInt(Val(Text1JKN.Text)) > 0 AndAlso CInt(Val(Text1JKN.Text)) < gintHour Then
                 gintOPT1JKN = Val(Text1JKN.Text)
             Else
                 MessageBox.Show(mdi2020.Instance, "時限数は１日の時限数より少ない範囲で指定してください", "入力エラー")

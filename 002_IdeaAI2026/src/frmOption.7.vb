@@ -23,7 +23,7 @@ Partial Public Class frmOption
         If IsNumeric(Me.TextDAY.Text) Then
             ' The accepted range is 1 to gintHour. With gintHour = 6, "6" is stored and "7" is
             ' rejected. A decimal such as "3.7" passes the check and CInt rounds it to 4.
-            If Val(Me.TextDAY.Text) > 0 And Val(Me.TextDAY.Text) <= gintHour Then
+            If Val(Me.TextDAY.Text) > 0 AndAlso Val(Me.TextDAY.Text) <= gintHour AndAlso CInt(Val(Me.TextDAY.Text)) > 0 Then
                 gintOPTMAX = CInt(Val(Me.TextDAY.Text))
             Else
                 System.Windows.Forms.MessageBox.Show(mdi2020.Instance, "時限数は１～一日の時限数までの範囲で指定してください", "入力エラー")
@@ -74,7 +74,7 @@ Partial Public Class frmOption
         If IsNumeric(Me.TextObi.Text) Then
             ' The upper bound is one less than the number of slots in a week. With 6 periods and 5
             ' days, 1 to 29 is accepted.
-            If Val(Me.TextObi.Text) > 0 And Val(Me.TextObi.Text) <= gintHour * gintDay - 1 Then
+            If Val(Me.TextObi.Text) > 0 And Val(Me.TextObi.Text) <= gintHour * gintDay - 1 AndAlso CInt(Val(Me.TextObi.Text)) > 0 Then
                 gintOBIFLG = CInt(Val(Me.TextObi.Text))
             Else
                 System.Windows.Forms.MessageBox.Show(mdi2020.Instance, "あける時限数は１～３２までの範囲で指定してください", "入力エラー")
@@ -115,7 +115,7 @@ Partial Public Class frmOption
         Me.TextRen.Text = StrConv(Me.TextRen.Text, VbStrConv.Narrow, 1041)
 
         If IsNumeric(Me.TextRen.Text) Then
-            If Val(Me.TextRen.Text) > 0 And Val(Me.TextRen.Text) <= gintHour Then
+            If Val(Me.TextRen.Text) > 0 And Val(Me.TextRen.Text) <= gintHour AndAlso CInt(Val(Me.TextRen.Text)) > 0 Then
                 gintOPTREN = CInt(Val(Me.TextRen.Text))
             Else
                 System.Windows.Forms.MessageBox.Show(mdi2020.Instance, "時限数は１～一日の時限数までの範囲で指定してください", "入力エラー")

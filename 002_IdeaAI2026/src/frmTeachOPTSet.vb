@@ -472,7 +472,7 @@ Partial Public Class frmTeachOPTSet
 		txtSenPrin(Index).Text = StrConv(txtSenPrin(Index).Text, VbStrConv.Narrow, &H411)
 		If IsNumeric(txtSenPrin(Index).Text) Then
 			' The accepted range is 1..gintHour inclusive.
-			If Val(txtSenPrin(Index).Text) > 0 And Val(txtSenPrin(Index).Text) <= gintHour Then
+			If Val(txtSenPrin(Index).Text) > 0 And Val(txtSenPrin(Index).Text) <= gintHour AndAlso CInt(Val(txtSenPrin(Index).Text)) > 0 Then
 			Else
 				MessageBox.Show(mdi2020.Instance, "時限数は１～一日の時限数までの範囲で指定してください", _
 							"入力エラー")
