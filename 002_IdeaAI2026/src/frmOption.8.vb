@@ -294,6 +294,7 @@ Partial Public Class frmOption
     Private Sub ButtonOpenShitei_Click(sender As Object, e As EventArgs) Handles ButtonOpenShitei.Click
         Dim open As New FrmSpecificTenaV3
         open.ShowDialog(mdi2020.Instance)
+        open.Dispose()
 
     End Sub
 
@@ -377,7 +378,7 @@ Partial Public Class frmOption
                 If gintSIKO <= 15 Then chuusyaku2 = ""
                 If GIntCPUFRQ >= 2500 AndAlso gintSIKO <= 16 Then chuusyaku2 = ""
             Case Is > 14
-                If gintSIKO < 10 Then chuusyaku1 = ""
+                If gintSIKO <= 10 Then chuusyaku1 = ""
                 If gintSIKO <= 16 Then chuusyaku2 = ""
                 If (GIntCPUFRQ > 3500 OrElse GIntRealCPUCores >= 16) AndAlso gintSIKO <= 18 Then chuusyaku2 = ""
         End Select

@@ -350,6 +350,7 @@ Private Sub MenuJSJclassInherit_Click(sender As Object, e As EventArgs) Handles 
                     Else
                         Dim FormSpecificTenaV3 As New FrmSpecificTenaV3
                         Call FormSpecificTenaV3.ShowDialog(Instance)
+                        FormSpecificTenaV3.Dispose()
                     End If
                 End If
             End If
