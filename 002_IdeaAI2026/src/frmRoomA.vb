@@ -426,7 +426,7 @@ Load_Error:
         pYY = 1 / 15 * (ViewYpR - fonSZW * 15 - 80) / gintHour
         ' This snaps CurPoint to the start of a page after Pcount changes. For example, CurPoint 7
         ' with Pcount 4 becomes 5.
-        If Pcount > 1 Then CurPoint = Int(CurPoint / Pcount) * Pcount + 1
+        If Pcount > 1 Then CurPoint = Int((CurPoint - 1) / Pcount) * Pcount + 1
         If CurPoint > gintRoom OrElse GBolUseLegacyUI = False Then CurPoint = 1
         Me.Text = "教室(施設)：" & "　" & gintRoom & "教室"
         If gintRoom >= 0 Then
@@ -732,6 +732,7 @@ Load_Error:
             Call GRPDrawstring(m & " H", kv, Picture1(Index).Font, Picture1(Index).ForeColor, X1, Y1)
             Picture1(Index).ForeColor = System.Drawing.ColorTranslator.FromOle(&H80000012)
         End If
+        kv.Dispose()
     End Sub
 
     ''' <summary>
