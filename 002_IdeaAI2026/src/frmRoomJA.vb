@@ -263,7 +263,7 @@ ErrHand:
         pYY = (ViewYpR2 - fonSZW - 20) / 6
         ' Snaps CurPoint to a page start. Example: with Pcount 35, CurPoint 40 becomes 36.
         If Pcount > 1 Then
-            CurPoint = Int(CurPoint / (Pcount)) * Pcount + 1
+            CurPoint = Int((CurPoint - 1) / (Pcount)) * Pcount + 1
         End If
         ' Out-of-range pages go back to the first page, and the scrolling layout always starts at
         ' room 1.
@@ -475,6 +475,7 @@ stQAErr:
         ffFLG = fonSZ
         SS = fonSZ * 1.333F * 1.2
         Call GRPDrawstring("合計: " & HM & " 時間", g, Picture1(index).Font, Picture1(index).ForeColor, ffFLG, SS)
+        g.Dispose()
 
     End Sub
 
