@@ -349,7 +349,9 @@ Partial Public Class frmRoomS
 a10:
                 ' Only this cell is redrawn, inset 5% from its corner. For example, pXX = 50 and
                 ' ix = 3 give x = 100 + 2.5 = 102.5.
-                PRcaMaker(ClsO(Room(rNO).iOPT.iNM(ix, iy)), System.Drawing.Graphics.FromImage(Picture1.Image), (pXX * (ix - 1)) + (pXX * 0.05F), (pYY * (iy - 1)) + (pYY * 0.05F), pX, pY)
+                Dim grPic1 As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(Picture1.Image)
+                PRcaMaker(ClsO(Room(rNO).iOPT.iNM(ix, iy)), grPic1, (pXX * (ix - 1)) + (pXX * 0.05F), (pYY * (iy - 1)) + (pYY * 0.05F), pX, pY)
+                grPic1.Dispose()
                 i = rNO
                 frmRoomS_Paint(Me)
                 ' sfrmPaintALLnMe repaints the other windows. The flag stops that repaint from
