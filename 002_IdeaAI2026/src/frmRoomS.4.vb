@@ -177,6 +177,7 @@ Public Sub Picture1_Paint(eventSender As object)
             End If
         Next
     Next
+    g.Dispose()
 
 End Sub
 
@@ -189,6 +190,7 @@ Private Sub Picture2_Paint(eventSender As object)
 
     g = Graphics.FromImage(eventSender.Image)
     FandS.PRcaMaker(Define.ClsO(JGY), g, 0, 0, eventSender.ClientRectangle.Width, eventSender.ClientRectangle.Height)
+    g.Dispose()
 
 End Sub
 
