@@ -70,8 +70,8 @@ Partial Public Class frmRoomS
                             d1 = -System.Math.Abs(Room(rNO).intRNoGakkouTime)
                         End If
                 End Select
-                Call AI2020.AllSJ_PrepareAI()
                 Room(rNO).intRNoGakkouTime = d1
+                Call AI2020.AllSJ_PrepareAI()
                 ' The option panel is usable only while the stored value is positive.
                 If Room(rNO).intRNoGakkouTime > 0 Then
                     PanelNoGakkouTime.Enabled = True
@@ -169,6 +169,7 @@ Partial Public Class frmRoomS
             Else
                 If CheckB_RNoGakunenTime.Checked Then Room(rNO).intRNoGakunenTime = 2 Else Room(rNO).intRNoGakunenTime = -2
             End If
+            Call AI2020.AllSJ_PrepareAI()
             sfrmPaintALL()
         End If
     End Sub
