@@ -221,6 +221,7 @@ Partial Public Class frmSJyugyo
             End If
             comboL.Visible = False
 
+            RowNow = grdSJyu.CurrentCellAddress.Y
             If Sentaku(SNo).CRLT(JNO).intC = 0 And GrdFlg = 0 And RowNow = JNO Then
                 comboC.Top = grdSJyu.Top + grdSJyu.GetCellDisplayRectangle(4, JNO, False).Top
                 comboC.Left = grdSJyu.Left + grdSJyu.GetCellDisplayRectangle(4, JNO, False).Left
@@ -432,12 +433,23 @@ Partial Public Class frmSJyugyo
         If sFin = False Then Exit Sub
 
         Dim I, K, J, H, oldmax As Integer
+        Dim flgALL As Boolean = True
         If SNo < 1 Then
             MessageBox.Show(mdi2020.Instance, "[新規]ボタンをクリックして、選択科目を登録して下さい", "選択科目が存在しません")
             Exit Sub
         End If
 
-        If ComboN.SelectedIndex <> Sentaku(SNo).numMAX Or Not ComboN.Text = "" Then
+        If ComboN.SelectedIndex <> Sentaku(SNo).numMAX Then
+            For I = 1 To Sentaku(SNo).intCRLTMAX
+                For J = 1 To Sentaku(SNo).numMAX
+                    If Sentaku(SNo).CRLT(I).jFlg(J - 1) = "○"c Then
+                        flgALL = False
+                        Exit For
+                    End If
+                Next J
+                If flgALL = False Then Exit For
+            Next I
+
             If ComboN.SelectedIndex = -1 And ComboN.Text <> "" Then
                 Dim numx As Integer
                 numx = Val(StrConv(ComboN.Text, VbStrConv.Narrow, 1041))
@@ -481,7 +493,7 @@ Partial Public Class frmSJyugyo
                 End If
                 For I = 1 To Sentaku(SNo).intCRLTMAX
                     If J <= K Then
-                        If J > oldmax Or oldmax > K Then
+                        If J > oldmax Or oldmax > K Or flgALL Then
                             Mid(Sentaku(SNo).CRLT(I).jFlg, J, 1) = "○"
                         End If
                     Else
@@ -505,6 +517,7 @@ Partial Public Class frmSJyugyo
                         (-J) * (J <= K)
                 End If
             Next J
+            Sentaku(SNo).CheckAndFixSENTAKU()
 
             For J = 1 To grdSJyu.RowCount - 1
                 grdSJyu(0, J).Value = ""
@@ -605,7 +618,7 @@ Partial Public Class frmSJyugyo
             grdSJyu(0, I).Value = ""
         Next I
         CMBSLeave(False)
-        If grdSJyu.RowCount > 1 AndAlso Not grdSJyu.SelectedCells IsNot Nothing Then _
+        If grdSJyu.RowCount > 1 AndAlso grdSJyu.SelectedCells.Count = 0 Then _
             grdSJyu.Item(1, 1).Selected = True
 
     End Sub
