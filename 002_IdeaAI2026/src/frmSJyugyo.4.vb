@@ -174,11 +174,15 @@ Partial Public Class frmSJyugyo
             Next
             If PreventDoublePainted = False Then
                 PreventDoublePainted = True
-                sfrmPaintALLnMe(Me, False)
-                frmSJyugyo_Paint(Me)
-                PreventDoublePainted = False
+                Try
+                    sfrmPaintALLnMe(Me, False)
+                    frmSJyugyo_Paint(Me)
+                Finally
+                    PreventDoublePainted = False
+                End Try
             End If
         Catch ex As Exception
+            MessageBox.Show(mdi2020.Instance, ex.Message)
         End Try
     End Sub
 
@@ -373,7 +377,7 @@ Partial Public Class frmSJyugyo
         Dim i As Integer
         Dim i1 As Integer
         ' With no current lesson, the name button creates a lesson instead.
-        If SNo < 0 And index = 0 Then SNo = 1 : index = 1
+        If SNo < 1 And index = 0 Then SNo = 1 : index = 1
         SelSentaku = SNo
         Select Case index
             Case 0
@@ -610,7 +614,7 @@ Partial Public Class frmSJyugyo
         For I = 1 To gintSJyugyo
             ' Finds where the current lesson landed after sorting, using its previous number in
             ' intNum.
-            If Sentaku(I).intNum = SNo Then SNo = I
+            If Sentaku(I).intNum = SNo Then SNo = I : Exit For
         Next
         ReNumSJyugyo(gintSJyugyo)
         SentakuCHG()
