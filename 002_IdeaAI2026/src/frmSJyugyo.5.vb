@@ -153,7 +153,7 @@ Partial Public Class frmSJyugyo
 
             ' The row count is brought back to intCRLTMAX + 2 before anything reads the grid,
             ' since intCRLTMAX may have changed.
-            If grdSJyu.RowCount <> Sentaku(SNo).intCRLTMAX + 2 Then grdSJyu.RowCount = Sentaku(SNo).intCRLTMAX + 2
+            If SNo >= 0 AndAlso grdSJyu.RowCount <> Sentaku(SNo).intCRLTMAX + 2 Then grdSJyu.RowCount = Sentaku(SNo).intCRLTMAX + 2
 
             ' sFin stays False until the repaint finishes, which keeps Resize from running partway
             ' through.
