@@ -210,7 +210,7 @@ Partial Public Class FrmSJyuAdd
                 Call sSchangeOnlyAdd(wkSENTAKU, 1, wkSENTAKU.CRLT(JNO).intC, comboC.SelectedIndex, JNO)
 
                 ' Choosing a class on a row past the last filled row extends intCRLTMAX to that
-                ' row. The loop starts at the old last row and marks positions 1 to numMAX of jFlg
+                ' row. The loop starts after the old last row and marks positions 1 to numMAX of jFlg
                 ' with "○". The Mid statement never lengthens a string, so jFlg must already be at
                 ' least numMAX characters long.
                 If JNO > wkSENTAKU.intCRLTMAX Then
@@ -218,7 +218,7 @@ Partial Public Class FrmSJyuAdd
                     tempcrltmax = wkSENTAKU.intCRLTMAX
                     wkSENTAKU.intCRLTMAX = JNO
 
-                    For i = tempcrltmax To wkSENTAKU.intCRLTMAX
+                    For i = tempcrltmax + 1 To wkSENTAKU.intCRLTMAX
                         For k As Integer = 1 To wkSENTAKU.numMAX
                             Mid(wkSENTAKU.CRLT(i).jFlg, k, 1) = "○"
                         Next k
@@ -316,7 +316,7 @@ Partial Public Class FrmSJyuAdd
                     tempcrltmax = wkSENTAKU.intCRLTMAX
                     wkSENTAKU.intCRLTMAX = JNO
 
-                    For row = tempcrltmax To wkSENTAKU.intCRLTMAX
+                    For row = tempcrltmax + 1 To wkSENTAKU.intCRLTMAX
                         For k As Integer = 1 To wkSENTAKU.numMAX
                             Mid(wkSENTAKU.CRLT(row).jFlg, k, 1) = "○"
                         Next k

@@ -340,12 +340,12 @@ Partial Public Class FrmSJyuAdd
                 Call sSchangeOnlyAdd(wkSENTAKU, 2, wkSENTAKU.CRLT(JNO).intR, comboR.SelectedIndex, JNO)
 
                 ' Choosing a value on the trailing row past the last one grows the row count. The
-                ' loop starts at the old last row and marks every lesson position on each row up
+                ' loop starts after the old last row and marks every lesson position on each row up
                 ' to JNO.
                 If JNO > wkSENTAKU.intCRLTMAX Then
                     X = wkSENTAKU.intCRLTMAX
                     wkSENTAKU.intCRLTMAX = JNO
-                    For S = X To wkSENTAKU.intCRLTMAX
+                    For S = X + 1 To wkSENTAKU.intCRLTMAX
                         For j = 1 To wkSENTAKU.numMAX
                             Mid(wkSENTAKU.CRLT(S).jFlg, j, 1) = "○"
                         Next j
@@ -520,7 +520,7 @@ Partial Public Class FrmSJyuAdd
                 If JNO > wkSENTAKU.intCRLTMAX Then
                     Y = wkSENTAKU.intCRLTMAX
                     wkSENTAKU.intCRLTMAX = JNO
-                    For S = Y To wkSENTAKU.intCRLTMAX
+                    For S = Y + 1 To wkSENTAKU.intCRLTMAX
                         For j = 1 To wkSENTAKU.numMAX
                             Mid(wkSENTAKU.CRLT(S).jFlg, j, 1) = "○"
                         Next j

@@ -536,14 +536,14 @@ Partial Public Class FrmSJyuAdd
             isEdited = True
             Dim i, j As Integer
 
-            ' Typing on a row past the last lesson extends the lesson count to that row. Rows from
+            ' Typing on a row past the last lesson extends the lesson count to that row. Rows after
             ' the old last row through JNO get "○" in every slot up to numMAX.
             If JNO > wkSENTAKU.intCRLTMAX Then '新しい授業を入力する場合
                 flgG = 1
                 If JNO > wkSENTAKU.intCRLTMAX Then
                     Dim TempMAX As Integer = wkSENTAKU.intCRLTMAX
                     wkSENTAKU.intCRLTMAX = JNO
-                    For i = TempMAX To wkSENTAKU.intCRLTMAX
+                    For i = TempMAX + 1 To wkSENTAKU.intCRLTMAX
                         For j = 1 To wkSENTAKU.numMAX
                             Mid(wkSENTAKU.CRLT(i).jFlg, j, 1) = "○"
                         Next

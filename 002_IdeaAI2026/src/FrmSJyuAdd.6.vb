@@ -43,7 +43,7 @@ Partial Public Class FrmSJyuAdd
         pinttama = TxtintG.Text
 
         If pinttama <> "" Then
-            If Integer.TryParse(pinttama, wkSotoNo) Then
+            If Integer.TryParse(pinttama, wkSotoNo) AndAlso wkSotoNo <= Short.MaxValue Then
 
                 CCNT = 1
 
@@ -72,8 +72,7 @@ Partial Public Class FrmSJyuAdd
                 grdSJyu.Item(7, JNO).Value = CStr(wkSotoNo)
 
                 For CRLT = 1 To wkSENTAKU.intCRLTMAX
-                    ' CType to Int16 throws OverflowException if a group number above 32767 was
-                    ' entered.
+                    ' Numbers above 32767 are dropped above, so the CType to Int16 cannot overflow.
                     If wkSENTAKU.CRLT(CRLT).intG > wkGroupMax Then wkGroupMax = CType(wkSENTAKU.CRLT(CRLT).intG, Int16)
                 Next CRLT
                 ' intGroupMax only rises here, so lowering a row's group never reduces it.

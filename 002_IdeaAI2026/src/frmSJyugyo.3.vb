@@ -88,7 +88,7 @@ Partial Public Class frmSJyugyo
                 ' class here, 2 in the room handler and 3 in the lesson handler.
                 Call sSchange(SNo, 1, Sentaku(SNo).CRLT(JNO).intC, comboC.SelectedIndex, JNO)
 
-                ' Editing a row past intCRLTMAX extends the row count. Rows from the old last row
+                ' Editing a row past intCRLTMAX extends the row count. Rows after the old last row
                 ' up to JNO get every slot marked.
                 If JNO > Sentaku(SNo).intCRLTMAX Then
 
@@ -96,7 +96,7 @@ Partial Public Class frmSJyugyo
                     intSTART = Sentaku(SNo).intCRLTMAX
                     Sentaku(SNo).intCRLTMAX = JNO
 
-                    For I = intSTART To Sentaku(SNo).intCRLTMAX
+                    For I = intSTART + 1 To Sentaku(SNo).intCRLTMAX
                         For K = 1 To Sentaku(SNo).numMAX
                             Mid(Sentaku(SNo).CRLT(I).jFlg, K, 1) = "○"
                         Next K
@@ -200,7 +200,7 @@ Partial Public Class frmSJyugyo
                     intSTART = Sentaku(SNo).intCRLTMAX
                     Sentaku(SNo).intCRLTMAX = JNO
 
-                    For I = intSTART To Sentaku(SNo).intCRLTMAX
+                    For I = intSTART + 1 To Sentaku(SNo).intCRLTMAX
                         For K = 1 To Sentaku(SNo).numMAX
                             Mid(Sentaku(SNo).CRLT(I).jFlg, K, 1) = "○"
                         Next K
@@ -573,7 +573,7 @@ Partial Public Class frmSJyugyo
                     intSTART = Sentaku(SNo).intCRLTMAX
                     Sentaku(SNo).intCRLTMAX = JNO
 
-                    For I = intSTART To Sentaku(SNo).intCRLTMAX
+                    For I = intSTART + 1 To Sentaku(SNo).intCRLTMAX
                         For K = 1 To Sentaku(SNo).numMAX
                             Mid(Sentaku(SNo).CRLT(I).jFlg, K, 1) = "○"
                         Next K

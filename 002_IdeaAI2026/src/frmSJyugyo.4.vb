@@ -132,12 +132,12 @@ Partial Public Class frmSJyugyo
                 gintUpdateFlg = 1
                 sItteS((SNo)) : sSchange((SNo), 4, Sentaku(SNo).CRLT(JNO).intT, comboT.SelectedIndex, JNO)
                 ' Row JNO past intCRLTMAX is the spare blank row. Editing it appends the row, and
-                ' its jFlg gets "○" in positions 1 to numMAX. The loop starts at the old last row,
-                ' which is marked again. Mid assignment never lengthens jFlg.
+                ' its jFlg gets "○" in positions 1 to numMAX. The loop starts after the old last row,
+                ' which keeps its marks. Mid assignment never lengthens jFlg.
                 If JNO > Sentaku(SNo).intCRLTMAX Then
                     GYONo = Sentaku(SNo).intCRLTMAX
                     Sentaku(SNo).intCRLTMAX = JNO
-                    For i1 = GYONo To Sentaku(SNo).intCRLTMAX
+                    For i1 = GYONo + 1 To Sentaku(SNo).intCRLTMAX
                         For K = 1 To Sentaku(SNo).numMAX
                             Mid(Sentaku(SNo).CRLT(i1).jFlg, K, 1) = "○"
                         Next K

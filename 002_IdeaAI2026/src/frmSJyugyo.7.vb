@@ -48,7 +48,7 @@ Partial Public Class frmSJyugyo
             If JNO > Sentaku(SNo).intCRLTMAX Then
                 Dim iMax As Integer = Sentaku(SNo).intCRLTMAX, i As Integer
                 Sentaku(SNo).intCRLTMAX = JNO
-                For i = iMax To Sentaku(SNo).intCRLTMAX
+                For i = iMax + 1 To Sentaku(SNo).intCRLTMAX
                     '選択授業構造体の中には未だ無い可能性を承知の上で指定し、
                     '時限ごとのフラグを書いていく
                     For intI = 1 To Sentaku(SNo).numMAX
@@ -103,14 +103,15 @@ Partial Public Class frmSJyugyo
                             grdSJyu(colNo, JNO).Value = ""
                         End If
                     Case 7
-                        ' TryParse writes straight into intG, so a failed parse leaves intG at 0
-                        ' as well as blanking the cell. A value above 32767 makes the CShort below
-                        ' throw.
-                        If Integer.TryParse(CStr(grdSJyu(colNo, JNO).Value), Sentaku(SNo).CRLT(JNO).intG) Then
+                        ' TryParse writes straight into intG, so a failed parse, or a value above
+                        ' 32767 that the CShort below cannot hold, leaves intG at 0 as well as
+                        ' blanking the cell.
+                        If Integer.TryParse(CStr(grdSJyu(colNo, JNO).Value), Sentaku(SNo).CRLT(JNO).intG) AndAlso Sentaku(SNo).CRLT(JNO).intG <= Short.MaxValue Then
                             If Sentaku(SNo).intGroupMax < Sentaku(SNo).CRLT(JNO).intG Then
                                 Sentaku(SNo).intGroupMax = CShort(Sentaku(SNo).CRLT(JNO).intG)
                             End If
                         Else
+                            Sentaku(SNo).CRLT(JNO).intG = 0
                             flgGroup = True
                             grdSJyu(colNo, JNO).Value = ""
                         End If
@@ -154,7 +155,7 @@ Partial Public Class frmSJyugyo
                 End Select
             End If
         Next
-        If flgKYOSHI OrElse flgKYOKAKU OrElse flgKAMOKU OrElse flgTANN OrElse flgDOW Then
+        If flgKYOSHI OrElse flgKYOKAKU OrElse flgKAMOKU OrElse flgTANN OrElse flgDOW OrElse flgGroup Then
             strResult = "クリップボードの中に、現在の設定にはない　"
             ' The flag names do not match their columns: flgKYOSHI is set by column 4 (comboC) and
             ' reported as class, and flgTANN is set by column 2 (comboT) and reported as teacher.
@@ -163,6 +164,7 @@ Partial Public Class frmSJyugyo
             If flgKAMOKU Then strResult += "科目・"
             If flgTANN Then strResult += "先生・"
             If flgDOW Then strResult += "単位数・"
+            If flgGroup Then strResult += "グループ・"
             strResult = strResult.Remove(strResult.Length - 1, 1) + "　がありました。" + vbCrLf + "一部の貼り付けが反映されませんでした。"
             MessageBox.Show(mdi2020.Instance, strResult, "コピー＆ペーストの失敗", MessageBoxButtons.OK)
         End If
@@ -379,12 +381,14 @@ Partial Public Class frmSJyugyo
         Dim strText As String = TxtintG.Text
         Dim jfi As Integer, jci As Integer, rnB As Integer, jMaxI As Integer
         Dim intGroupMax As Int16
+        If TxtintG.Visible = False Then Exit Sub
+        TxtintG.Visible = False
         Select Case strText
             Case ""
             Case Else
-                ' Blank, non-numeric or negative input is dropped without a step, and the editor
-                ' is still hidden.
-                If Integer.TryParse(strText, jfi) AndAlso jfi >= 0 Then
+                ' Blank, non-numeric, negative or above 32767 input is dropped without a step, and
+                ' the editor is still hidden.
+                If Integer.TryParse(strText, jfi) AndAlso jfi >= 0 AndAlso jfi <= Short.MaxValue Then
                     TesuCNT += 1
                     ItteCount += 1
                     rnB = 1

@@ -291,7 +291,7 @@ Partial Public Class frmSJyugyo
                     Sentaku(SNo).intCRLTMAX = JNO
                     ' New rows get "○" at every one of numMAX positions. The Mid statement never
                     ' lengthens a string, so jFlg must already be at least numMAX characters long.
-                    For i = FFLG To Sentaku(SNo).intCRLTMAX
+                    For i = FFLG + 1 To Sentaku(SNo).intCRLTMAX
                         For j = 1 To Sentaku(SNo).numMAX
                             Mid(Sentaku(SNo).CRLT(i).jFlg, j, 1) = "○"
                         Next
