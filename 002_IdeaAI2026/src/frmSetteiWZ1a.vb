@@ -34,7 +34,7 @@ Public Class frmSetteiWZ1a
         If pintRoomSEL = 1 Then
             ' When home rooms come from the class file, gintRoom was already zeroed before that
             ' read. Zeroing it again here would drop the rooms counted during the class read.
-            If chkRoomOP1.CheckState <> 1 Then
+            If chkRoomOP1.CheckState <> 1 Or pintClassSEL <> 1 Then
                 gintRoom = 0 '初めに初期化
             End If
             Call fileinout.subRoomGet(TextCSVFile(3).Text)
