@@ -179,9 +179,9 @@ Public Class frmTClassSEL
                 ret = MessageBox.Show(mdi2020.Instance, "クラスの設定を行わずにひとつ前の画面に戻りますか？", "試験時間割の作成", System.Windows.Forms.MessageBoxButtons.YesNo)
                 Select Case ret
                     Case System.Windows.Forms.DialogResult.No
-                        ' The button's DialogResult is Cancel, so the form can still close after
-                        ' this handler. closetype 3 makes FormClosing cancel that close.
-                        closetype = 3
+                        ' Load takes the designer's DialogResult Cancel off this button, so the
+                        ' form stays open.
+                        closetype = 2
                     ' 1 is OK and 6 is Yes.
                     Case 1, 6
                         closetype = 2
@@ -209,8 +209,8 @@ Public Class frmTClassSEL
                 If PageMax < PageNow Then PageNow = 1
                 For J = (PageNow - 1) * PagePer + 1 To PageNow * PagePer
                     If J > gintClass Then Exit For
-                    chkSenPrn3(J).Visible = True
-                    txtSenPrin(J).Visible = True
+                    chkSenPrn3(J).Visible = fChave(J)
+                    txtSenPrin(J).Visible = fChave(J)
                 Next J
                 Application.DoEvents()
 
@@ -220,6 +220,8 @@ Public Class frmTClassSEL
     End Sub
 
     Private Sub frmTClassSEL_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+        ' Under Mono a button with a DialogResult closes the dialog before its Click handler has asked; the handler closes it itself.
+        _comSenPrn1_1.DialogResult = System.Windows.Forms.DialogResult.None
         Call CheckBoxARM(chkSenPrn3, gintClass)
         Call TextBoxARM(txtSenPrin, gintClass)
         intTjunMax = 0
@@ -314,7 +316,7 @@ Public Class frmTClassSEL
                 chkSenPrn3(i).Visible = False
                 txtSenPrin(i).Visible = False
             End If
-            txtSenPrin(i).Text = prin.gintSenClass(i).iJUN
+            If prin.gintSenClass(i).iJUN > 0 Then txtSenPrin(i).Text = prin.gintSenClass(i).iJUN
             ' FLG 0 or 1 maps to Unchecked or Checked. On the first run the handler is attached
             ' only after this line, so setting the state does not renumber.
             chkSenPrn3(i).CheckState = prin.gintSenClass(i).FLG
@@ -361,6 +363,7 @@ Public Class frmTClassSEL
                 frmAutoReport.Instance.frmAutoReport_Paint(frmAutoReport.Instance)
             ElseIf closetype = 3 Then
                 eventArgs.Cancel = True
+                closetype = 2
                 Exit Sub
             Else
                 IntIgnoreNoCount = CheckB_IgnoreNoCount.CheckState
@@ -485,6 +488,7 @@ Public Class frmTClassSEL
             ' Orders above the last one are clamped. Example: with 5 classes ordered, typing 9
             ' gives 5.
             If Val(txtSenPrin(Index).Text) > intTjunMax Then txtSenPrin(Index).Text = intTjunMax
+            If Val(txtSenPrin(Index).Text) < 1 Then txtSenPrin(Index).Text = 1
             Call gintSenClassR(Index)
         End If
         Me.AcceptButton = _comSenPrn1_0
