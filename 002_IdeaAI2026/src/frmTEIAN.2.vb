@@ -42,6 +42,7 @@ Partial Public Class frmTEIAN
         X = 0 : Y = 0
         Picture2.ForeColor = Color.Black
         Call FandS.GRPDrawstring(sMes, myGraphics, Picture2.Font, Picture2.ForeColor, X, Y)
+        myGraphics.Dispose()
 
     End Sub
     Private Sub sSrtTeNA()
