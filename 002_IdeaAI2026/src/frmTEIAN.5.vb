@@ -683,6 +683,7 @@ Partial Public Class frmTEIAN
             Call GRPDrawstring("青色の部分が提案された候補です", g, Picture2.Font, Picture2.ForeColor, 0, 0)
             Call GRPDrawstring("クリックして選択して下さい", g, Picture2.Font, Picture2.ForeColor, 0, Picture2.Font.Size * 1.3 / gSngSysFntHRatio)
         End If
+        g.Dispose()
 		
 		If gintTEIANV = 1 Then
 			Me.Top = 0
