@@ -49,7 +49,7 @@ Partial Public Class frmTEIAN
         Dim Y As Single = eventArgs.Y
         'handles Picture1.MouseDown
 
-        DwnFlg = 1
+        If eventArgs.Button = Windows.Forms.MouseButtons.Left Then DwnFlg = 1
 
     End Sub
     Dim tn As Integer '可笑しな中止するかもしれないステップに使う　2017/10/26
@@ -224,7 +224,8 @@ EXITHANDLERDDDDD:
             Case Windows.Forms.MouseButtons.Left
                 ' DwnFlg is set only in Picture1_MouseDown, so a press that began outside the grid
                 ' does not count as a click.
-                If DwnFlg = 0 Or X < 0 Or Y < 0 Then
+                If DwnFlg = 0 Or X < 0 Or Y < 0 Or X >= Picture1.ClientSize.Width Or Y >= Picture1.ClientSize.Height Then
+                    DwnFlg = 0
                     Exit Sub
                 End If
                 ' Clearing the flag turns hover tooltips back on, and a second MouseUp without a
@@ -653,5 +654,6 @@ EXITHANDLER:
             ' The frame sits one pixel outside the drawn cell so it does not cover the cell fill.
             Call PRLNMaker(pb, X - 1, Y - 1, X + pX + 1, Y + pY + 1, RGB(0, 5, 255), 2)
         End If
+        pb.Dispose()
     End Sub
 End Class
