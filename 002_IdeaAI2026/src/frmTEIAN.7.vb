@@ -329,7 +329,9 @@ Partial Public Class frmTEIAN
         End Select
 
         ' Every reason-code case ends here. No list is drawn, the form is not resized, the linked
-        ' view is not updated, and busy is not cleared on this path.
+        ' view is not updated, and busy is cleared before leaving.
+        g.Dispose()
+        busy = False
         Exit Sub
 
 SKIPGO0:
@@ -1107,7 +1109,8 @@ SKIPGO0:
             Me.Height = pwsw
             CallFromP2 = False
         End If
-        ' busy is cleared only at the end of the list-drawing path.
+        ' busy is cleared at the end of the list-drawing path.
+        g.Dispose()
         busy = False
 
     End Sub
