@@ -211,6 +211,9 @@ Partial Public Class frmTenav2
         Pic1.Refresh()
     End Sub
 	
+    Private lastDblSender As Object = Nothing
+    Private lastDblTime As Date = Date.MinValue
+
     Private Sub Option2_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles _Option2_4.MouseClick, _Option2_3.MouseClick, _Option2_2.MouseClick, _Option2_1.MouseClick
         Static Eve As Boolean = False
         ' Each handler has its own static flag. Another event of the same kind that arrives while
@@ -251,8 +254,14 @@ Partial Public Class frmTenav2
     End Sub
 
     Private Sub Option2_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles _Option2_4.MouseDoubleClick, _Option2_3.MouseDoubleClick, _Option2_2.MouseDoubleClick, _Option2_1.MouseDoubleClick
+        ' One double-click can arrive here from several mouse events; only the first one acts.
+        If sender Is lastDblSender AndAlso (Date.UtcNow - lastDblTime).TotalMilliseconds <= System.Windows.Forms.SystemInformation.DoubleClickTime Then Exit Sub
+        lastDblSender = sender
+        lastDblTime = Date.UtcNow
         ' Tag must hold a value CInt can convert, or this throws.
         Option2_DblClick(CInt(sender.Tag))
+        ' The events left from the same double-click arrive when the name prompt closes.
+        lastDblTime = Date.UtcNow
     End Sub
 
 
