@@ -98,7 +98,7 @@ Partial Public Class frmTeachA
                                     If gstrMax < 32 Then
                                         gstrMax = gstrMax + 1
                                     End If
-                                    gstrColor(gstrMax) = Teach(i).strZoku2
+                                    gstrColor(gstrMax) = Trim(Teach(i).strZoku2)
                                     Teach(i).lngColor = glngColorTBL(gstrMax)
                                 End If
                             End If
@@ -271,7 +271,7 @@ Partial Public Class frmTeachA
         On Error GoTo ErrorHandler
         Dim i As String
         Dim j, k As Integer
-        Dim frmTeachSInstance As New frmTeachS
+        Dim frmTeachSInstance As frmTeachS
         If gintTeach > 0 Then
             j = 0
             i = InhInputBox("検索する先生名称を入力してください" & vbCr & vbCr & "名称に検索文字列が含まれる先生の詳細設定ウインドウを開きます",
@@ -297,6 +297,7 @@ Partial Public Class frmTeachA
                                 End If
                             End If
                         Next
+                        frmTeachSInstance = New frmTeachS
                         frmTeachSInstance.Show()
                         frmTeachSInstance.BringToFront()
                     End If
@@ -315,6 +316,7 @@ ErrorHandler:
         System.Windows.Forms.Application.DoEvents()
         Resume Retry1
 Retry1:
+        searching = False
         MessageBox.Show(mdi2020.Instance, "メモリまたはディスク容量が不足してきました", "システムリソース不足")
         System.Windows.Forms.Application.DoEvents()
     End Sub
@@ -531,9 +533,9 @@ ErrorHandler:
 
         If Pcount > 1 Then
             ' Snap CurPoint to a page start for the current Pcount, which changes on resize.
-            ' Example: Pcount 4 and CurPoint 7 give Int(7 / 4) * 4 + 1 = 5, a page covering 5 to
+            ' Example: Pcount 4 and CurPoint 7 give Int(6 / 4) * 4 + 1 = 5, a page covering 5 to
             ' 8.
-            CurPoint = Int(CurPoint / Pcount) * Pcount + 1
+            CurPoint = Int((CurPoint - 1) / Pcount) * Pcount + 1
         End If
         ' Outside legacy mode every tile sits in one scrolling panel, so paging always restarts at
         ' 1.
@@ -672,6 +674,7 @@ ErrorHandler:
         System.Windows.Forms.Application.DoEvents()
         Resume Retry2
 Retry2:
+        opening = False
         MessageBox.Show(mdi2020.Instance, "メモリまたはディスク容量が不足してきました", "システムリソース不足")
         System.Windows.Forms.Application.DoEvents()
     End Sub
@@ -949,6 +952,7 @@ Retry2:
             Call GRPDrawstring(NGCount & "h (" & T1 & "+" & T2 & ")", ggg, Picture1(Index).Font, Picture1(Index).ForeColor, TmpX, tmpY)
             Picture1(Index).ForeColor = System.Drawing.ColorTranslator.FromOle(&H80000012)
         End If
+        ggg.Dispose()
         painting = False
         System.Windows.Forms.Application.DoEvents()
     End Sub
