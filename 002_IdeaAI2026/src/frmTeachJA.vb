@@ -117,9 +117,6 @@ Partial Public Class frmTeachJA
 		Dim strSTR As String
 		Dim FLG, i As Integer
 		Dim Frm As Object
-		Dim frms As System.Windows.Forms.Form
-        frms = New frmTeachJS
-        Frm = frms
 
 		If gintTeach > 0 Then
 			FLG = 0
@@ -146,7 +143,7 @@ Partial Public Class frmTeachJA
                             End If
                         Next
 
-                        Frm = frms
+                        Frm = New frmTeachJS
                         Frm.Show()
                         Frm.BringToFront()
 
@@ -164,6 +161,7 @@ Partial Public Class frmTeachJA
         Resume ERR_MemAlloc_L1
         ERR_MemAlloc_L1:
         MessageBox.Show(mdi2020.Instance, "メモリまたはディスク容量が不足してきました", "システムリソース不足")
+        sm = False
     End Sub
 
     Private Sub _Command3_0_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _Command3_0.Click
@@ -362,8 +360,8 @@ Partial Public Class frmTeachJA
         pYY = (ViewYpT2 - fonSZW - 20) / 6
 
         ' Moves CurPoint to the first slot of a page of the current size. With CurPoint 36 and
-        ' Pcount shrunk to 20, Int(1.8) is 1, so the page starts at teacher 21.
-        If Pcount > 1 Then CurPoint = Int((CurPoint / Pcount)) * Pcount + 1
+        ' Pcount shrunk to 20, Int(1.75) is 1, so the page starts at teacher 21.
+        If Pcount > 1 Then CurPoint = Int(((CurPoint - 1) / Pcount)) * Pcount + 1
         ' The scrolling UI always starts from the first teacher. Legacy paging restarts at 1 if
         ' the page start is past the last teacher.
         If CurPoint > gintTeach OrElse GBolUseLegacyUI = False Then CurPoint = 1
@@ -591,6 +589,7 @@ Partial Public Class frmTeachJA
         x = fonSZ * 20 * 0.8 / 15
         y = fonSZ * 1.333F * 1.2
         Call GRPDrawstring("合計: " & i3 & " 時間", g, Picture1(Index).Font, Picture1(Index).ForeColor, x, y)
+        g.Dispose()
 
     End Sub
 
