@@ -130,7 +130,7 @@ Partial Public Class frmTeachKA
                 End If
             Case 2
                 ' Zoom-in stops once a tile would exceed the main window width.
-                If ViewXpTK + gintDay * 20 < 15 * mdi2020.Instance.Width Then
+                If ViewXpTK + gintDay * 40 < 15 * mdi2020.Instance.Width Then
                     If gintTeach > 0 And gintTeach > Pcount Then
                         Dim APicture As Object
                         For Each APicture In Picture1
@@ -289,9 +289,9 @@ ERDoCK:
         Pcount = XX * yy
         If Pcount > 1 Then
             ' Snaps CurPoint to a page start on the current grid. Example: Pcount 6 and CurPoint 9
-            ' from an older 4-per-page grid give Int(9/6)*6+1 = 7. A value already at 1+k*Pcount
+            ' from an older 4-per-page grid give Int((9-1)/6)*6+1 = 7. A value already at 1+k*Pcount
             ' stays put. With Pcount 1 every index is a page start.
-            CurPoint = Int(CurPoint / Pcount) * Pcount + 1
+            CurPoint = Int((CurPoint - 1) / Pcount) * Pcount + 1
         End If
         If CurPoint > gintTeach Then CurPoint = 1
         If gintTeach > 0 Then
@@ -359,7 +359,7 @@ Err_Renamed:
         End If
         Pcount = XX * yy
         If Pcount > 1 Then
-            CurPoint = Int(CurPoint / Pcount) * Pcount + 1
+            CurPoint = Int((CurPoint - 1) / Pcount) * Pcount + 1
         End If
         If CurPoint > gintTeach Then CurPoint = 1
         If gintTeach > 0 Then
@@ -439,6 +439,7 @@ Err_Renamed:
         PRcaMaker(ClsO(46), g, 5.866666666666666 / GSngSysFntHRatio + FormFont9 * 18, FormFont9 * 1.1, FormFont9, FormFont9)
 
         PRcaMaker(ClsO(4), g, 11.333333333333334 / GSngSysFntHRatio + FormFont9 * 24, FormFont9 * 1.1, FormFont9, FormFont9)
+        g.Dispose()
     End Sub
 
     Public Sub Picture1_DoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
@@ -473,6 +474,7 @@ Err_Renamed:
 K0SET:
         Resume K000
 K000:
+        st = False
         MessageBox.Show(mdi2020.Instance, "メモリまたはディスク容量が不足してきました", "システムリソース不足")
     End Sub
 
@@ -639,6 +641,7 @@ K000:
             If M = 41 And Hz2B = 1 Then M = 42
             PRcaMaker(ClsO(M), g, X, Y, pX, pY)
         Next D
+        g.Dispose()
         st = False
     End Sub
 
