@@ -233,10 +233,8 @@ Partial Public Class frmTeachOPTSet
             Case 1
                 Select Case System.Windows.Forms.MessageBox.Show(mdi2020.Instance, "個別オプションの一括設定・変更をキャンセルしますか", "設定・変更のキャンセル", System.Windows.Forms.MessageBoxButtons.YesNo)
                     Case System.Windows.Forms.DialogResult.No, System.Windows.Forms.DialogResult.Cancel
-                        ' closetype -1 makes FormClosing cancel the next close once and set
-                        ' closetype to 2. This button carries DialogResult.Cancel and is the
-                        ' form's CancelButton.
-                        closetype = -1
+                        ' The dialog stays open in the display phase, so a later close still asks.
+                        closetype = 9
                     Case System.Windows.Forms.DialogResult.Yes, System.Windows.Forms.DialogResult.OK
                         closetype = 2
                         Call sItteModosi(True)
@@ -258,10 +256,11 @@ Partial Public Class frmTeachOPTSet
             Case 4
                 Dim Ritem As Short
                 ' Page ranges are 1-based: with PagePer 40, page 2 covers teachers 41..80, cut off
-                ' at gintTeach. Only the checkboxes are toggled here.
+                ' at gintTeach. The checkboxes and their number boxes are toggled here.
                 For Ritem = CShort((PageNow - 1) * PagePer + 1) To CShort(PageNow * PagePer)
                     If Ritem > gintTeach Then Exit For
                     chkSenPrn1(Ritem).Visible = False
+                    txtSenPrin(Ritem).Visible = False
                 Next Ritem
                 PageNow = PageNow + 1
                 ' Moving past the last page wraps back to page 1.
@@ -271,6 +270,7 @@ Partial Public Class frmTeachOPTSet
                 For Ritem = CShort((PageNow - 1) * PagePer + 1) To CShort(PageNow * PagePer)
                     If Ritem > gintTeach Then Exit For
                     chkSenPrn1(Ritem).Visible = True
+                    txtSenPrin(Ritem).Visible = (gintTeaOptsel = 3 OrElse gintTeaOptsel = 4 OrElse gintTeaOptsel = 5 OrElse gintTeaOptsel = 6 OrElse gintTeaOptsel = 8 OrElse gintTeaOptsel = 10)
                 Next Ritem
         End Select
     End Sub
@@ -293,6 +293,8 @@ Partial Public Class frmTeachOPTSet
         Call TextBoxARM(txtSenPrin, gintTeach)
         txtSenPrin(0) = _txtSenPrin_0
         comSenPrn1(5).Visible = False '変更分ボタンを非表示
+        ' Under Mono a button with a DialogResult closes the dialog before its Click handler has asked; the handler closes it itself.
+        _comSenPrn1_1.DialogResult = System.Windows.Forms.DialogResult.None
         Call sItteT(0) : TesuCNT = TesuCNT + 1 : ItteCount = ItteCount + 1
         ' The font ratio persists via GetSetting and is 10 when missing.
         gintFontRatioT = Val(GetSetting("ideaAI2026T", "SIZE", "FontRatioT", 10))
@@ -309,6 +311,7 @@ Partial Public Class frmTeachOPTSet
 
         'チェックメイク
         Call sSetValue()
+        frmTeachOPTSet_Paint(Me)
         ''画面が表示されたら  
         If MESfrmTeachOPTSet = 0 Then
             gstrGuideMES(1) = "先生個別のオプションを一括して設定・変更します。" & vbCr & vbCr & _
@@ -327,6 +330,9 @@ Partial Public Class frmTeachOPTSet
         Me.Controls.AddRange(txtSenPrin)
         Handlers.ControlLeave(txtSenPrin, AddressOf txtSenPrin_Leave)
         Handlers.ControlKeyPress(txtSenPrin, AddressOf txtSenPrin_KeyPress)
+        For Each tbox As REMOVEcrlfTextBox In txtSenPrin
+            AddHandler tbox.TextChanged, AddressOf txtSenPrin_TextChanged
+        Next
         ' 9 marks an open dialog with neither save nor cancel yet; FormClosing prompts only in
         ' this state when edits are pending.
         closetype = 9
@@ -403,7 +409,7 @@ Partial Public Class frmTeachOPTSet
     Private Sub frmTeachOPTSet_FormClosing(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If closetype = -1 Then
             eventArgs.Cancel = True
-            closetype = 2
+            closetype = 9
             Exit Sub
         End If
         'メッセージ出力
@@ -449,7 +455,20 @@ Partial Public Class frmTeachOPTSet
                 txtSenPrin_Leave(txtSenPrin(Index), New System.EventArgs())
                 KeyAscii = 0
             Case System.Windows.Forms.Keys.Escape
-                txtSenPrin(Index).Text = System.Math.Abs(Teach(Index).optMAX)
+                Select Case gintTeaOptsel
+                    Case 4
+                        txtSenPrin(Index).Text = System.Math.Abs(Teach(Index).optMAXAM)
+                    Case 5
+                        txtSenPrin(Index).Text = System.Math.Abs(Teach(Index).optMAXPM)
+                    Case 6
+                        txtSenPrin(Index).Text = System.Math.Abs(Teach(Index).optMAXKousoku)
+                    Case 8
+                        txtSenPrin(Index).Text = System.Math.Abs(Teach(Index).optRENs)
+                    Case 10
+                        txtSenPrin(Index).Text = System.Math.Abs(Teach(Index).optNJKN)
+                    Case Else
+                        txtSenPrin(Index).Text = System.Math.Abs(Teach(Index).optMAX)
+                End Select
                 KeyAscii = 0
         End Select
         eventArgs.KeyChar = Chr(KeyAscii)
@@ -484,8 +503,11 @@ Partial Public Class frmTeachOPTSet
 		End If
 		
 	End Sub
+    Private Sub txtSenPrin_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+        iCHGFLG = 1
+    End Sub
     Private Sub sSetOption()
-        ' Nothing is written unless a checkbox changed since the last load or commit.
+        ' Nothing is written unless a checkbox or number box changed since the last load or commit.
         If iCHGFLG = 0 Then Exit Sub
         Dim SenCNT As Short
         For SenCNT = 1 To CShort(gintTeach)
