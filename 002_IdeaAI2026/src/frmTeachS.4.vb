@@ -316,9 +316,9 @@ NNN:
         Text1JKN.Text = StrConv(Text1JKN.Text, VbStrConv.Narrow, 1041)
         If Teach(tNO).optNJKN > 0 Then
             If IsNumeric(Text1JKN.Text) = True Then
-                ' Here 0 is accepted as well, up to gintHour-1, and only while the limit is
+                ' Accepted values are 1 to gintHour-1, checked only while the limit is
                 ' switched on (optNJKN > 0).
-                If Val(Text1JKN.Text) >= 0 And Val(Text1JKN.Text) < gintHour Then
+                If Val(Text1JKN.Text) > 0 And Val(Text1JKN.Text) < gintHour Then
                     Teach(tNO).optNJKN = CInt(Val(Text1JKN.Text))
                 Else
                     MessageBox.Show(mdi2020.Instance,
@@ -508,11 +508,10 @@ NNN:
     End Sub
 
     ''' <summary>
-    ''' Despite its name this handles TextChanged, so it checks every keystroke. Writing back the
-    ''' narrowed text raises TextChanged again only when the conversion changed the text. The nested
-    ''' call then sees text that is already narrow.
+    ''' This handles Leave and is also called when Enter is pressed, so the number is checked once
+    ''' the entry is finished rather than on every keystroke.
     ''' </summary>
-    Private Sub Text1JKN_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text1JKN.TextChanged
+    Private Sub Text1JKN_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text1JKN.Leave
         If (sFin = False) Then
             Exit Sub
         End If
