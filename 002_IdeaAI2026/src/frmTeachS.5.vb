@@ -96,8 +96,8 @@ Partial Public Class frmTeachS
         If ViewSYPic < 5050 / GSngSysFntHRatio Then ViewSYPic = 5050 / GSngSysFntHRatio
         ' 0.0666… is 1/15, converting twips to pixels at 15 twips per pixel. A height of 5050
         ' twips with a ratio of 1 gives 336.67, set as 337 pixels.
-        Me.Size = New System.Drawing.Size(0.06666666666666667 * ViewSXPic, 0.06666666666666667 * ViewSYPic)
         If ViewSXPic < 6120 / GSngSysFntHRatio Then ViewSXPic = 6120 / GSngSysFntHRatio
+        Me.Size = New System.Drawing.Size(0.06666666666666667 * ViewSXPic, 0.06666666666666667 * ViewSYPic)
         gintUpdateFlg = 1
         tNO = gintTNO
         lblTeach.Text = tNO
