@@ -245,6 +245,7 @@ Partial Public Class frmTeachS
 				Combo1.SelectedIndex = Teach(tNO).intRoom
 				Combo1.Enabled = True
 			Else
+				Combo1.Items.Clear()
 				Combo1.Items.Add("＊")
 				Combo1.Enabled = False
 			End If
