@@ -252,7 +252,7 @@ Partial Public Class frmTeachS
 					End If
 				End If
 			Catch e As Exception
-
+				MessageBox.Show(mdi2020.Instance, e.Message, "エラー")
 			End Try
             ' Pending repaints run while tf is still True, so clicks queued meanwhile are dropped.
             System.Windows.Forms.Application.DoEvents()
@@ -549,6 +549,7 @@ Partial Public Class frmTeachS
         Next tDD
 
         '---------------------------------------------------------------
+        pic.Dispose()
         Picture1.Refresh()
     End Sub
 End Class
