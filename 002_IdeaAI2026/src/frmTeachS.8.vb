@@ -15,8 +15,9 @@ Partial Public Class frmTeachS
         ' Graphics.FromImage throws on a null image.
         Dim iNO As Integer = eventSender.Tag
         FandS.ClsP(eventSender)
-        Dim pc2 As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(eventSender.Image)
-        FandS.PRcaMaker(ClsO(iNO), pc2, 0, 0, eventSender.ClientRectangle.Width, eventSender.ClientRectangle.Height)
+        Using pc2 As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(eventSender.Image)
+            FandS.PRcaMaker(ClsO(iNO), pc2, 0, 0, eventSender.ClientRectangle.Width, eventSender.ClientRectangle.Height)
+        End Using
 
     End Sub
 
