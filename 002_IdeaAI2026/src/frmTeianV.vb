@@ -58,8 +58,8 @@ Partial Public Class frmTeianV
 		Select Case Index
 			Case 0 'Command3(0)
                 ' Paging forward moves by Pcount entries while the new first entry is within
-                ' gintTeach. Paging back clamps at 1.
-                If CurPoint + Pcount <= gintTeach Then
+                ' TenatblVCnt. Paging back clamps at 1.
+                If CurPoint + Pcount <= TenatblVCnt Then
                     CurPoint = CurPoint + Pcount
                     frmTeianV_Paint(Me)
                 End If
@@ -184,8 +184,8 @@ Partial Public Class frmTeianV
 	''' sizes.
 	''' </summary>
 	Public Sub frmTeianV_Paint(ByVal eventSender As Object)
+        If RedPen IsNot Nothing Then RedPen.Dispose()
         RedPen = New Pen(Color.Red, PenWid)
-        Me.SuspendLayout()
 
         ' FormClosing sets XX to 0, so any Resize that arrives while the form closes stops here
         ' instead of rebuilding tiles.
@@ -196,6 +196,7 @@ Partial Public Class frmTeianV
         If tp Then Exit Sub
 
         tp = True
+        Me.SuspendLayout()
 
         XX = Int((15 * Me.Width - 60 / GSngSysFntHRatio) / (ViewXpT3V * 1.05))
         yy = Int((15 * Me.Height - 820 / GSngSysFntHRatio) / (ViewYpT3V * 1.05))
@@ -272,10 +273,10 @@ Partial Public Class frmTeianV
         If cSize < 2 Then cSize = 2
         If Pcount > 1 Then
             ' Snaps the first shown entry to a page start. With Pcount 6, CurPoint 9 becomes
-            ' Int(9/6)*6+1 = 7, and CurPoint 1 stays 1.
-            CurPoint = Int(CurPoint / Pcount) * Pcount + 1
+            ' Int(8/6)*6+1 = 7, and CurPoint 1 stays 1.
+            CurPoint = Int((CurPoint - 1) / Pcount) * Pcount + 1
         End If
-        If CurPoint > gintTeach Then CurPoint = 1
+        If CurPoint > TenatblVCnt Then CurPoint = 1
 
         ' Disposing a control also takes it off the form, so these loops clear the previous page.
         ' The ReDim below then starts every slot at Nothing and resizes the arrays to the current
@@ -615,6 +616,7 @@ Partial Public Class frmTeianV
                 Next bb
             End If
         Next cb
+        GX.Dispose()
         tq = False
     End Sub
     Private tq As Boolean
@@ -747,6 +749,7 @@ Partial Public Class frmTeianV
                 Next bb
             End If
         Next cb
+        GX.Dispose()
         tr = False
     End Sub
     Private tr As Boolean
@@ -890,6 +893,7 @@ Partial Public Class frmTeianV
 
             End If
         Next cb
+        GX.Dispose()
         ts = False
     End Sub
     Private ts As Boolean
@@ -1032,6 +1036,7 @@ Partial Public Class frmTeianV
                 Next bb
             End If
         Next cb
+        GX.Dispose()
         tt = False
     End Sub
     Private tt As Boolean
