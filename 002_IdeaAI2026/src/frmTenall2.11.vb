@@ -160,11 +160,22 @@ Partial Public Class frmTenall2
             End If
 
 
-            ' Any exception in this block is swallowed, so a failure midway leaves earlier entries
-            ' moved and the counters already incremented.
+            ' Any exception in this block is reported and the selection is cleared, but a failure
+            ' midway still leaves earlier entries moved and the counters already incremented.
             Exit Sub
         Catch ex As Exception
-
+            TeDDS.sCC = 0
+            TeDDS.sTT = 0
+            TeDDS.sRR = 0
+            TeDDS.sLL = 0
+            TeDDS.sTC = 0
+            TeDDD.sCC = 0
+            TeDDD.sTT = 0
+            TeDDD.sRR = 0
+            TeDDD.sTC = 0
+            Call sfrmPaintALL()
+            Call frmTenall2_Paint(Me)
+            MessageBox.Show(Me, ex.Message, "ＡＩ手直し", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
