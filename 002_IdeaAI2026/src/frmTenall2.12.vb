@@ -289,6 +289,7 @@ Partial Public Class frmTenall2
                         ' Ystart - 1 (row 3, Ystart 8 gives 10), and row 0 gives 0.
                         tt = (1 - bfm.curOptLesyM - bfm.Ystart) * CInt(bfm.curOptLesyM <> 0)
                         ll = tt
+                        If tt >= 1 AndAlso tt <= bfm.vRoomNo(0, 0) Then rr = bfm.vRoomNo(1, tt)
                         ' sTC selects which of sTT, sCC or sRR is compared with the pointed
                         ' row. PictIcnDrg2 is shown when they differ and PictIcnDrg when they
                         ' match.
