@@ -19,9 +19,9 @@ Partial Public Class frmTenall2
     Private Property Pic1Font() As Font
         Get
 
-            ' Until a font is assigned, each read builds a new Font from Pic1's font.
+            ' Until a font is assigned, each read returns Pic1's font.
             If Not pk1font Is Nothing Then Return pk1font
-            Return New System.Drawing.Font(Pic1.Font, Pic1.Font.Style)
+            Return Pic1.Font
 
         End Get
 
@@ -371,9 +371,10 @@ Partial Public Class frmTenall2
 
         nVal = wParam.ToInt64
         ' The high word of wParam is the signed wheel delta. Masking with &HFFFF drops the sign,
-        ' so +120 arrives as 120 and -120 arrives as 65416.
+        ' so +120 arrives as 120 and -120 arrives as 65416. Only the sign is passed on, as 120 to
+        ' scroll right and 1 to scroll left, the values the Shift wheel passes too.
         mVal = (nVal >> 16) And &HFFFF
-        ChangeHScroll(CInt(mVal), HB)
+        ChangeHScroll(If(mVal < &H8000, 120, 1), HB)
     End Sub
 
     Private Sub ChangeHScroll(ByVal nVal As Integer, ByRef HB As HScrollBar)

@@ -505,8 +505,9 @@ Partial Public Class frmTenav3
 
     End Sub
     Sub FireHScroll(ByVal wParam As System.IntPtr, ByVal lParam As IntPtr, ByRef HB As HScrollBar)
-        ' High word of wParam, 0 to 65535; wParam &H00780000 gives 120.
+        ' High word of wParam, 0 to 65535; wParam &H00780000 gives 120. Only its sign is passed
+        ' on, as 120 to scroll right and 1 to scroll left.
         Dim temp As Long = (CLng(wParam) >> 16) And &HFFFF&  '整数ではなく　long
-        ChangeHScroll(CInt(temp), HB)
+        ChangeHScroll(If(temp < &H8000, 120, 1), HB)
     End Sub
 End Class

@@ -60,7 +60,8 @@ Partial Public Class mdi2020
 		'オブジェクト座標で右へスクロールは0
 		'左へスクロールは65535で来る。なので120で割る
 		nVal = (wParam.ToInt64 >> 16) And &HFFFFL
-		ChangeHScroll(CInt(nVal))
+		' Only the sign is passed on: 120 for a right tilt, 1 for a left tilt (&H8000 and up).
+		ChangeHScroll(If(nVal < &H8000, 120, 1))
 	End Sub
 	Private Sub ChangeHScroll(nVal As Integer)
 		Try

@@ -990,10 +990,10 @@ Public Class PrnPICS
     Private Function FireHScroll(ByVal wParam As IntPtr, ByVal lParam As IntPtr) As Boolean
 
         ' The high word of wParam is the tilt-wheel delta. After the mask a negative delta arrives
-        ' unsigned, so -120 becomes 65416.
+        ' unsigned, so -120 becomes 65416. Only the sign is passed on, as 120 (right) or 1 (left).
         Dim nVal As Long = wParam.ToInt64() >> 16 And &HFFFF
         Dim wkLArgeC = PanelPic.HorizontalScroll.LargeChange
-        Return ChangeHScroll(nVal)
+        Return ChangeHScroll(If(nVal < &H8000, 120, 1))
 
 
     End Function

@@ -37,10 +37,10 @@ jmp1:
 
     End Sub
     Public Sub FireHScroll(ByVal wParam As IntPtr, ByVal lParam As IntPtr)
-        ' The high 16 bits are read unsigned. A value of 120 gives 120 Mod 120 = 0, the rightward
-        ' branch. A value of -120 arrives as 65416, and 65416 Mod 120 = 16, the leftward branch.
+        ' The high 16 bits are read unsigned, so -120 arrives as 65416. Only the sign is passed
+        ' on: 120 takes the rightward branch and 1 the leftward one.
         Dim nVal As Long = wParam.ToInt64 >> 16 And 65535
-        ChangeHScroll(nVal)
+        ChangeHScroll(If(nVal < &H8000, 120, 1))
     End Sub
 
     Private Sub ChangeHScroll(ByVal nVal As Integer)
