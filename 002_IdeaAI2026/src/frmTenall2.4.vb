@@ -159,7 +159,7 @@ Partial Public Class frmTenall2
 
         '保存値が無効の場合再計算
         If 15 * Me.Height - 2380 - Ydiff <= 0 Or Ydiff <= 2 Or Ydiff * 4 > Me.Height Then _
-            Ydiff = (Me.ClientRectangle.Height - 159) / (YMAX + 1.0F) / 15
+            Ydiff = (Me.ClientRectangle.Height - 159) / (YMAX + 1.0F)
         ' Gap is 4% of the row height, e.g. 1.2 for Ydiff 30.
         aida = Ydiff * 0.04 '4%タテ間隔設定
         ' Columns 0 to XMAX share the width minus about 43 pixels (650 / 15). Width 988 with XMAX
@@ -382,10 +382,10 @@ Partial Public Class frmTenall2
         End If
 
 
-        ReDesigner()
         ' ReDesigner returns at once while sFin is False, so resizes before this point do not
         ' redraw.
         sFin = True
+        ReDesigner()
 
         Pic1MSI = System.Windows.Forms.Cursors.Default
         Me.Enabled = True
@@ -437,6 +437,7 @@ Partial Public Class frmTenall2
                 Call Disp1(j1, j2, 0, g)
             Next
         Next
+        g.Dispose()
 
         Call Disp0(0)
 
@@ -517,6 +518,7 @@ Partial Public Class frmTenall2
                         Call Disp1(j1, j2, 0, g)
                     Next
                 Next
+                g.Dispose()
 
                 ' If the unplaced list shrank below the bar position, move to the last full page.
                 ' 25 lessons at 10 per page gives 16.
