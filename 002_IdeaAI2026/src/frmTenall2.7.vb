@@ -19,6 +19,7 @@ Partial Public Class frmTenall2
         Dim X As Single = eventArgs.X
         Dim Y As Single = eventArgs.Y
         Dim cs As Graphics = Graphics.FromImage(Pic1.Image)
+        Try
         MouseDowned = True
         Pic1DGI = PictIcnDrg
 
@@ -404,6 +405,9 @@ Partial Public Class frmTenall2
         For AA = 0 To XMAX
             Call Disp1(AA, curOptLesyM, 0, cs)
         Next AA
+        Finally
+            cs.Dispose()
+        End Try
     End Sub
 
 End Class
