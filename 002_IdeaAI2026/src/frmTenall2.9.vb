@@ -135,7 +135,7 @@ Partial Public Class frmTenall2
 					' Finds the Sentaku row for this teacher whose jFlg has "○" at the period
 					' position. Mid counts from 1.
 					For j = 1 To Sentaku(TeDDD.sJJ).intCRLTMAX
-						If TeDDD.sTT = Sentaku(TeDDD.sJJ).CRLT(j).intT And Mid(New String(Sentaku(TeDDD.sJJ).CRLT(j).jFlg), TeDDS.sKnum, 1) = "○" Then
+						If TeDDD.sTT = Sentaku(TeDDD.sJJ).CRLT(j).intT And Mid(New String(Sentaku(TeDDD.sJJ).CRLT(j).jFlg), TeDDD.sKnum, 1) = "○" Then
 							Exit For
 						End If
 					Next 
@@ -299,6 +299,7 @@ Partial Public Class frmTenall2
 			If fLessonMASKCheck(ITTE1, ITTE2, TeDDS.sKnum) > 0 OrElse fLessonMASKCheck(S2, s3, TeDDD.sKnum) > 0 OrElse Lesson(TeDDD.sLL).optMASK = 1 Then
 				MessageBox.Show(mdi2020.Instance, "科目マスクされています", "理由表示")
 				TeDDD.sLL = 0
+				sJSSETALL(True)
 				sTeTCRTClear(TeDDS)
 				Pic1.Enabled = True
 				Call frmTenall2_Paint(Me)
