@@ -67,7 +67,7 @@ Partial Public Class frmTenav2
 
 
         '横向きマウスホイールで上に動かしたとき
-        If nVal Mod 120 = 0 Then
+        If nVal < 32768 Then
             ' Forward steps are 10, 5 or 1 depending on Maximum. Each step is taken only if Value
             ' + LargeChange stays below Maximum afterwards, so a large step falls back to a
             ' smaller one near the end.
@@ -168,6 +168,7 @@ Partial Public Class frmTenav2
 
             Next i
         Next j
+        g2.Dispose()
 
         Pic1.Visible = True
     End Sub
@@ -191,6 +192,7 @@ Partial Public Class frmTenav2
                                     _Option1_2.Checked, Ystart, Xstart, vRoomNo), CType(g2, Graphics))
             Next i
         Next j
+        g2.Dispose()
 
     End Sub
 
@@ -335,7 +337,7 @@ Partial Public Class frmTenav2
             Case 0
                 Hiritu = Hiritu - 1
                 ij = w_sdiff * Hiritu / 5
-                Do While XMAX = Int((15 * Me.Width - 650) / ij - 1)
+                Do While XMAX = Int((15 * Me.Width - 650) / ij / 15 - 1)
                     Hiritu = Hiritu - 1
                     ij = w_sdiff * Hiritu / 5
                 Loop
@@ -465,7 +467,7 @@ Partial Public Class frmTenav2
         If YMAX < 0 Then
             YMAX = 0
         End If
-        Ydiff = Pic1.ClientRectangle.Height / YMAX
+        If YMAX > 0 Then Ydiff = Pic1.ClientRectangle.Height / YMAX
         Slider1.Enabled = False
         ' The reversed slider value is written only when it lies in range. Otherwise the slider is
         ' pinned to one end, chosen by gintJyugyo and gintSJyugyo.

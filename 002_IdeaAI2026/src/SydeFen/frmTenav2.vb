@@ -305,6 +305,7 @@ Partial Public Class frmTenav2
                 Disp1(i, j, 0, GRAPH)
             Next j
         Next i
+        GRAPH.Dispose()
 
         vb_Renamed = False
 
@@ -416,6 +417,7 @@ Partial Public Class frmTenav2
                     Disp1(i, j, 0, GRAPH)
                 Next j
             Next i
+            GRAPH.Dispose()
             For i = 0 To 8
                 iCTN(i) = 0
             Next i
