@@ -361,7 +361,7 @@ Partial Public Class frmTenall2
         sAA = Index.ToString
         sInp = InhInputBox("四文字以下で「ｸﾗｽ用」や「教師用」など分かり易い表示設定名を入力してください", "表示設定名変更", gstrItiranSettei(Index), -1, -1)
         lastDblTime = Date.UtcNow
-        If Not sInp = "" Then
+        If Not Trim(sInp) = "" Then
             Option2(Index).Text = Trim(sInp)
             Option2(Index).Font = NFontSize(Option2(Index).Font, 8 + (CShort(Len(Trim(sInp)) > 4) + CShort(Len(Trim(sInp)) > 6) + CShort(Len(Trim(sInp)) > 7)) * 0)
             gstrItiranSettei(Index) = Option2(Index).Text
@@ -377,7 +377,7 @@ Partial Public Class frmTenall2
         sAA = Index.ToString
         sInp = InhInputBox("四文字以下で「ｸﾗｽ用」や「教師用」など分かり易い表示設定名を入力してください", "表示設定名変更", gstrItiranSettei(Index), -1, -1)
         lastDblTime = Date.UtcNow
-        If Not sInp = "" Then
+        If Not Trim(sInp) = "" Then
             Option2(Index).Text = Trim(sInp)
             Option2(Index).Font = NFontSize(Option2(Index).Font, 8 + (CShort(Len(Trim(sInp)) > 4) + CShort(Len(Trim(sInp)) > 6) + CShort(Len(Trim(sInp)) > 7)) * 0)
             gstrItiranSettei(Index) = Option2(Index).Text

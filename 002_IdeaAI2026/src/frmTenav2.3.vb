@@ -155,7 +155,7 @@ Partial Public Class frmTenav2
     Private Sub Option2_DblClick(ByRef Index As Integer)
         sAA = Trim(CStr(Index))
         Dim ss = InhInputBox("四文字以下で「ｸﾗｽ用」や「教師用」など分かり易い表示設定名を入力してください", "表示設定名変更", gstrItiranSetteiv2(Index))
-        If ss <> "" Then
+        If Trim(ss) <> "" Then
             Option2(Index).Text = Trim(ss)
             Option2(Index).Font = NFontSize(Option2(Index).Font, 8 + (Len(Trim(ss)) > 3) + (Len(Trim(ss)) > 4) + (Len(Trim(ss)) > 5) * 0)
             gstrItiranSetteiv2(Index) = Option2(Index).Text
