@@ -129,7 +129,7 @@ Partial Public Class frmTenav2
 					' hour position. If the loop ends without Exit For, TBgetu is intCRLTMAX + 1,
 					' so the check below falls back to group 1.
 					For TBgetu = 1 To Sentaku(TeDDD.sJJ).intCRLTMAX
-						If TeDDD.sTT = Sentaku(TeDDD.sJJ).CRLT(TBgetu).intT And Mid(Sentaku(TeDDD.sJJ).CRLT(TBgetu).jFlg, TeDDS.sKnum, 1) = "○" Then
+						If TeDDD.sTT = Sentaku(TeDDD.sJJ).CRLT(TBgetu).intT And Mid(Sentaku(TeDDD.sJJ).CRLT(TBgetu).jFlg, TeDDD.sKnum, 1) = "○" Then
 							Exit For
 						End If
 					Next TBgetu
