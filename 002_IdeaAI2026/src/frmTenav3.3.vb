@@ -95,6 +95,7 @@ Partial Public Class frmTenav3
                 Disp1(i, ii, fRGuide(i, ii, TeDDS.sSJ, TeDDS.sJJ, True, Ystart, Xstart, vRoomNo), GR)
             Next
         Next
+        GR.Dispose()
         Me.Pic1.Visible = True
     End Sub
     Private Sub subYDisp(ByVal ivalue As Integer)
@@ -117,6 +118,7 @@ Partial Public Class frmTenav3
                 Disp1(i, ii, fRGuide(i, ii, TeDDS.sSJ, TeDDS.sJJ, True, Ystart, Xstart, vRoomNo), GR)
             Next
         Next
+        GR.Dispose()
         Me.Enabled = True
         Me.Pic1.Visible = True
     End Sub
@@ -227,7 +229,7 @@ Partial Public Class frmTenav3
                     Hiritu = 1
                 End If
                 ' Zoom-out is disabled once the columns that would fit exceed eight per day.
-                If Int((15 * Me.Width - 650) / Xdif - 1) > gintDay * 8 Then
+                If Int((15 * Me.Width - 650) / Xdif / 15 - 1) > gintDay * 8 Then
                     Command2(0).Enabled = False
                 End If
                 Command2(1).Enabled = True
@@ -575,6 +577,7 @@ Partial Public Class frmTenav3
                 Disp1(i, ii, 0, objGraphicsB)
             Next
         Next
+        objGraphicsB.Dispose()
         If ItteCount > 0 Then
             Command6.Enabled = True
         Else
