@@ -69,6 +69,9 @@ Partial Public Class frmTenav3
             ' lines.
             iLcnt = CInt(Check1(0).CheckState) + CInt(Check1(1).CheckState) + CInt(Check1(2).CheckState) + CInt(Check1(3).CheckState)
             If iLcnt = 0 Then
+                Vbar.Enabled = True
+                Hbar.Enabled = True
+                vs = False
                 Exit Sub
             End If
 
@@ -170,6 +173,7 @@ Partial Public Class frmTenav3
                     Disp1(j, m, 0, gr)
                 Next m
             Next j
+            gr.Dispose()
 
             For j = 0 To 8
                 iCTN(j) = 0
