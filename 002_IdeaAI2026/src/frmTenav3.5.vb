@@ -222,13 +222,12 @@ FORSUKIP:
                             If i > Sentaku(pno).intCRLTMAX Then
                                 i = Sentaku(pno).intCRLTMAX
                             End If
-                            ' Class and teacher come from the matched row i, but room and lesson
-                            ' are read from row 1 whichever row matched.
+                            ' Class, room, lesson and teacher all come from the matched row i.
                             Cls1 = Sentaku(pno).CRLT(i).intC '左側クラス確立
 
-                            Room = Sentaku(pno).CRLT(1).intR
+                            Room = Sentaku(pno).CRLT(i).intR
 
-                            LsnMain = Sentaku(pno).CRLT(1).intL
+                            LsnMain = Sentaku(pno).CRLT(i).intL
                             TeMain = Sentaku(pno).CRLT(i).intT
                             Cls = 0
                         End If
