@@ -174,6 +174,7 @@ Public Class FrmSpecificTenaV3
                             End If
                         End If
                     End If
+                    objFrmSPCrlt.Dispose()
                 End If
 
         End Select

@@ -94,6 +94,7 @@ Partial Public Class frmTenav3
             ' The count is the last index, so element 0 is not counted.
             Tenav3tblVICnt = Tenav3tblVI.Length - 1
         End If
+        frmShitei.Dispose()
 
         ' Runs even when the dialog was canceled.
         frmTenav3_Resize(Me, New EventArgs)
