@@ -1124,7 +1124,7 @@ Partial Public Class frmTenav3
                                 End If
 
                                 If gSPFlgS = 0 Or TeDDS.Shift = 0 Or TeDDS.sLL = TeDDD.sLL Or add = 0 Then
-                                    Call sJchange(CShort(TeDDS.sJJ), 2, CShort(TeDDS.sLL), CShort(TeDDD.sLL))
+                                    Call sJchange(CShort(TeDDS.sJJ), 3, CShort(TeDDS.sLL), CShort(TeDDD.sLL))
                                 Else
                                     Select Case TeDDS.Shift
                                         Case 1 '全ての指定部分業
@@ -1133,7 +1133,7 @@ Partial Public Class frmTenav3
 
                                             Call fJSplit2(TeDDS.sJJ, TeDDS.sKnum)
                                     End Select
-                                    Call sJchange(CShort(TeDDS.sJJ), 2, CShort(TeDDS.sLL), CShort(TeDDD.sLL))
+                                    Call sJchange(CShort(TeDDS.sJJ), 3, CShort(TeDDS.sLL), CShort(TeDDD.sLL))
                                 End If
                             Else
                                 TesuCNT = TesuCNT + 1
@@ -1177,15 +1177,15 @@ Partial Public Class frmTenav3
 
                                 End If
 
-                                If gSPFlgS = 0 Or TeDDS.Shift = 0 Or TeDDS.sRR = TeDDD.sRR Or add = 0 Then
+                                If gSPFlgS = 0 Or TeDDS.Shift = 0 Or TeDDS.sLL = TeDDD.sLL Or add = 0 Then
                                     If add = 0 And TeDDS.Shift <> 0 And gSPFlgS <> 0 Then
                                         If TeDDS.sLL = Sentaku(TeDDS.sJJ).CRLT(nJNO).intL Then
-                                            Call sSchange(TeDDS.sJJ, 2, TeDDS.sLL, TeDDD.sLL, nJNO)
+                                            Call sSchange(TeDDS.sJJ, 3, TeDDS.sLL, TeDDD.sLL, nJNO)
                                         End If
                                     Else
                                         For nJNO = 1 To Sentaku(TeDDS.sJJ).intCRLTMAX
                                             If TeDDS.sLL = Sentaku(TeDDS.sJJ).CRLT(nJNO).intL Then
-                                                Call sSchange(TeDDS.sJJ, 2, TeDDS.sLL, TeDDD.sLL, nJNO)
+                                                Call sSchange(TeDDS.sJJ, 3, TeDDS.sLL, TeDDD.sLL, nJNO)
                                             End If
                                         Next
 
@@ -1227,7 +1227,7 @@ Partial Public Class frmTenav3
                                                 End If
                                             End If
                                         Next
-                                        Call sSchange(TeDDS.sJJ, 2, TeDDS.sLL, TeDDD.sLL, Sentaku(TeDDS.sJJ).intCRLTMAX)
+                                        Call sSchange(TeDDS.sJJ, 3, TeDDS.sLL, TeDDD.sLL, Sentaku(TeDDS.sJJ).intCRLTMAX)
                                     End If
                                 End If
                             End If
