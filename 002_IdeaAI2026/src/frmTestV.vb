@@ -425,6 +425,7 @@ Public Class frmTestV
 				End If
 			Next
 		Next
+		g1.Dispose()
 		nesting = False
 		Application.DoEvents()
 	End Sub
