@@ -125,6 +125,7 @@ Partial Public Class frmTsuika
             Call sJSSETALL(False)
             Call sfrmPaintALL()
         Catch ex As Exception
+            MessageBox.Show(mdi2020.Instance, ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return -1
         End Try
         Return 1
@@ -190,7 +191,7 @@ Partial Public Class frmTsuika
         ' changes.
         ret = EditStruct(False)
         ' Setting Complete to True also sets gintUpdateFlg to 1.
-        Complete = True
+        If ret = 1 Then Complete = True
         Call VerifyOPTs_Lessons()
         ' For new data with a successful apply, the lesson setup screens may be opened, and this
         ' form closes either way.
@@ -384,23 +385,23 @@ Partial Public Class frmTsuika
 
                 Call subKamGetPP(tmpstr, rowL.Tag)
 
-            End If
-            If rowL.Cells(6).Value = True Then Lesson(gintLesson).intNOCount = 1
-            If rowL.Cells(7).Value = True Then Lesson(gintLesson).int2DayRun = 1
-            If rowL.Cells(8).Value = True Then Lesson(gintLesson).int2DayOnly2 = 1
-            If rowL.Cells(9).Value = True Then Lesson(gintLesson).int2DayWKEND = 1
-            If rowL.Cells(10).Value = True Then Lesson(gintLesson).intCareAFTN = 1
-            If rowL.Cells(11).Value = True Then Lesson(gintLesson).int2NoAFTN = 1
-            If rowL.Cells(12).Value = True Then Lesson(gintLesson).int2PDay = 1
-            ' An empty cell leaves int2PDState as it is. Text that does not parse as an integer
-            ' becomes 2.
-            If rowL.Cells(13).Value IsNot Nothing AndAlso rowL.Cells(13).Value <> "" Then
-                If Integer.TryParse(rowL.Cells(13).Value, Lesson(gintLesson).int2PDState) = False Then
-                    Lesson(gintLesson).int2PDState = 2
+                If rowL.Cells(6).Value = True Then Lesson(gintLesson).intNOCount = 1
+                If rowL.Cells(7).Value = True Then Lesson(gintLesson).int2DayRun = 1
+                If rowL.Cells(8).Value = True Then Lesson(gintLesson).int2DayOnly2 = 1
+                If rowL.Cells(9).Value = True Then Lesson(gintLesson).int2DayWKEND = 1
+                If rowL.Cells(10).Value = True Then Lesson(gintLesson).intCareAFTN = 1
+                If rowL.Cells(11).Value = True Then Lesson(gintLesson).int2NoAFTN = 1
+                If rowL.Cells(12).Value = True Then Lesson(gintLesson).int2PDay = 1
+                ' An empty cell leaves int2PDState as it is. Text that does not parse as an integer
+                ' becomes 2.
+                If rowL.Cells(13).Value IsNot Nothing AndAlso rowL.Cells(13).Value <> "" Then
+                    If Integer.TryParse(rowL.Cells(13).Value, Lesson(gintLesson).int2PDState) = False Then
+                        Lesson(gintLesson).int2PDState = 2
+                    End If
                 End If
+                If rowL.Cells(14).Value = True Then Lesson(gintLesson).int2PDEach = 1
+                If rowL.Cells(15).Value = True Then Lesson(gintLesson).intSpecialP = 1
             End If
-            If rowL.Cells(14).Value = True Then Lesson(gintLesson).int2PDEach = 1
-            If rowL.Cells(15).Value = True Then Lesson(gintLesson).intSpecialP = 1
 
         Next
         '共通のInLesson(マス別設定クラス）>>TblIN2020でマージする 

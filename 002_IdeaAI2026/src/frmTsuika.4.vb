@@ -121,10 +121,9 @@ Partial Public Class frmTsuika
                     subClassGetPP(DGVRow, 0, Nothing)
                 End If
 
-            End If
-
-            If rw.Cells(5).Value = True Then
-                Class_Renamed(gintClass).intSpecialP = 1
+                If rw.Cells(5).Value = True Then
+                    Class_Renamed(gintClass).intSpecialP = 1
+                End If
             End If
         Next
         ReDim Preserve InClass2020(gintClass + 1)
