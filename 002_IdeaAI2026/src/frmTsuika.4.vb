@@ -29,9 +29,8 @@ Partial Public Class frmTsuika
             ' Drops the leading comma that the concatenation above adds.
             DGVRow = DGVRow.Remove(0, 1)
             ' All-blank rows are not stored as rooms.
-            If Not DGVRow = ",,,,,,," Then
-                fileinout.subRoomGetPP(DGVRow, rw.Tag)
-            End If
+            If DGVRow = ",,,,,,," Then Continue For
+            fileinout.subRoomGetPP(DGVRow, rw.Tag)
             ' These texts must match the reverse mapping in DGVroomLoad. "オフ" gives a negative
             ' value and "オン" a positive one, and "違う" gives 1 while "同じ" gives 2. Any other
             ' text leaves the field unchanged.
@@ -224,7 +223,7 @@ Partial Public Class frmTsuika
         Else
             '選択されていないタブのTextとBackcolorを指定する
             bs = Brushes.Black
-            bb = New SolidBrush(SystemColors.Control)
+            bb = SystemBrushes.Control
         End If
 
         '背景を描く
