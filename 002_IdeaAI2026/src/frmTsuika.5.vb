@@ -126,8 +126,8 @@ Partial Public Class frmTsuika
                     ' column is cleared too, so no cell keeps a name that is about to be removed
                     ' from the list.
                     ElseIf .Item(CMB.Index, I).Value <> "" AndAlso CMB.Items.Contains(.Item(CMB.Index, I).Value) AndAlso Not Listed.Contains(.Item(CMB.Index, I).Value) Then
-                        .Item(CMB.Index, I).Value = .Item(CMB.Index, I).Style.NullValue
                         Del.Add(.Item(CMB.Index, I).Value)
+                        .Item(CMB.Index, I).Value = .Item(CMB.Index, I).Style.NullValue
                     End If
                 End If
             Next
@@ -476,7 +476,7 @@ Partial Public Class frmTsuika
                 End If
             Next
             If intCName = 0 Then
-                _CheckCLS_0.CheckState = CheckState.Checked
+                CheckKamoku(0).CheckState = CheckState.Checked
                 MessageBox.Show(mdi2020.Instance, "読み込む科目名セットをクリックして、チェックをつけてください。", "ファイル名が未入力")
                 CheckKamoku(0).Focus()
                 Exit Sub
