@@ -77,9 +77,10 @@ Partial Public Class frmTsuika
         ' numeric.
         Dim Index As Integer = CInt(eventSender.Tag)
 
-        ' A missing file only shows a message. Leave cannot cancel, so focus still moves on.
+        ' A missing file shows a message and selects the text. Leave cannot cancel, so focus still moves on.
         If FileExists(TextCSVFile(Index).Text) = False Then
             MessageBox.Show(mdi2020.Instance, "指定されたテキストデータファイルは、存在しないか現在使用できません。参照ボタンを使って、別のファイルを指定してください。", "ファイルのエラー")
+            TextCSVFile(Index).SelectAll()
             Exit Sub
         End If
 
@@ -93,6 +94,7 @@ Partial Public Class frmTsuika
 
         If FileExists(TextJikanFile(Index).Text) = False Then
             MessageBox.Show(mdi2020.Instance, "指定された時間割データファイルは、存在しないか現在使用できません。参照ボタンを使って、別のファイルを指定してください。", "ファイルのエラー")
+            TextJikanFile(Index).SelectAll()
             Exit Sub
         End If
     End Sub
@@ -292,7 +294,7 @@ Partial Public Class frmTsuika
     ''' </summary>
     Private Sub DGVteach_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles DGVteach.PreviewKeyDown, DGVclass.PreviewKeyDown, DGVroom.PreviewKeyDown, DGVLesson.PreviewKeyDown
 
-        If (e.KeyData And Keys.Back) = Keys.Back AndAlso (e.KeyData And Keys.Control) = Keys.Control Then
+        If (e.KeyData And Keys.KeyCode) = Keys.Back AndAlso (e.KeyData And Keys.Control) = Keys.Control Then
             If Not (e.KeyData And Keys.Shift) = Keys.Shift Then
                 Select Case sender.Name
                     Case "DGVclass"
