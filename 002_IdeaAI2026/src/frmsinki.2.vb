@@ -151,7 +151,7 @@ Partial Public Class frmsinki
 
                     If Define.sinkiMODE = 0 Or Define.sinkiMODE = 1 Then
                         'データベースに、最大情報を書き込む
-                        If CShort(_Text2_0.Text) <= 0 OrElse CShort(_Text2_0.Text) > 12 Then
+                        If VB.Val(_Text2_0.Text) <= 0 OrElse VB.Val(_Text2_0.Text) > 12 Then
                             _Text2_0.Text = "5"
                         End If
                         SaveSetting("ideaAI2026T", "USER", "NISSUU", VB.Val(_Text2_0.Text))
@@ -163,7 +163,7 @@ Partial Public Class frmsinki
                         Define.gstrDay = CType(pstrDay.Clone, String())
 
                         ' Periods have only a lower bound. A value of 0 or less falls back to 6.
-                        If CShort(_Text2_1.Text) <= 0 Then
+                        If VB.Val(_Text2_1.Text) <= 0 Then
                             '時限数の指定が異常であった場合
                             _Text2_1.Text = "6"
                         End If
@@ -326,10 +326,10 @@ Partial Public Class frmsinki
                                 ' at period 5 ends at period 7, so with 6 periods it is unplaced.
                                 If Define.JUGYO(i).intDnum(j) > Define.gintDay OrElse Define.JUGYO(i).intHnum(Define.JUGYO(i).intNKJH(j).intJnum) + x - 1 > Define.gintHour Then
                                     Define.JUGYO(i).iOPT(Define.JUGYO(i).intDnum(j), Define.JUGYO(i).intHnum(j)) = 0 'Init
-                                    ' Only the items from the block start up to j are cleared
-                                    ' here. Later members of the same block meet the same test
-                                    ' when j reaches them.
-                                    For e = Define.JUGYO(i).intNKJH(j).intJnum To j
+                                    ' Every item of the block, from the block start on, is
+                                    ' cleared here at once.
+                                    For e = Define.JUGYO(i).intNKJH(j).intJnum To Define.JUGYO(i).numMAX
+                                        If Define.JUGYO(i).intNKJH(e).intJnum <> Define.JUGYO(i).intNKJH(j).intJnum Then Continue For
                                         Define.JUGYO(i).iOPT(Define.JUGYO(i).intDnum(e), Define.JUGYO(i).intHnum(e)) = 0
                                         Define.JUGYO(i).intDnum(e) = 0
                                         Define.JUGYO(i).intHnum(e) = 0
@@ -379,7 +379,8 @@ Partial Public Class frmsinki
                                 If Define.Sentaku(i).intDnum(j) > Define.gintDay OrElse Define.Sentaku(i).intHnum(Define.Sentaku(i).intNKJH(j).intJnum) + x - 1 > Define.gintHour Then
 
                                     Define.Sentaku(i).iOPT(Define.Sentaku(i).intDnum(j), Define.Sentaku(i).intHnum(j)) = 0 ' Init
-                                    For e = Define.Sentaku(i).intNKJH(j).intJnum To j
+                                    For e = Define.Sentaku(i).intNKJH(j).intJnum To Define.Sentaku(i).numMAX
+                                        If Define.Sentaku(i).intNKJH(e).intJnum <> Define.Sentaku(i).intNKJH(j).intJnum Then Continue For
                                         Define.Sentaku(i).iOPT(Define.Sentaku(i).intDnum(e), Define.Sentaku(i).intHnum(e)) = 0
                                         Define.Sentaku(i).intDnum(e) = 0
                                         Define.Sentaku(i).intHnum(e) = 0
@@ -514,6 +515,7 @@ Partial Public Class frmsinki
 
                 End If
             Next e
+            g.Dispose()
         End If
     End Sub
 
@@ -541,6 +543,7 @@ Partial Public Class frmsinki
             Next e
             FandS.GRPDrawstring(s, g, PicJigen.Font, PicJigen.ForeColor, 0, 0)
         End If
+        g.Dispose()
 
     End Sub
 End Class
