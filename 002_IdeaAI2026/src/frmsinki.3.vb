@@ -90,6 +90,7 @@ Partial Public Class frmsinki
                 End Select
                 Dim g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(Picture1.Image)
                 PRcaMaker(ClsO(pintKihon.iNM(j, i)), g, menX * (j - 1) + menOX, menY * (i - 1) + menOY, workWidth, workHeight)
+                g.Dispose()
 
                 ' A full repaint follows the single-cell draw so that cell numbers are recounted
                 ' when numbering is on.
@@ -338,6 +339,7 @@ Partial Public Class frmsinki
         Dim ga As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(PicYoubi.Image)
         Dim gj As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(PicJ.Image)
         Dim gu As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(PicJigen.Image)
+        Try
 
         ' Converting to narrow width with the Japanese locale lets full-width digits pass
         ' IsNumeric.
@@ -410,6 +412,7 @@ Partial Public Class frmsinki
                         '校時
                         ClsP(PicJ)
                         ' ClsP disposed the images gj and gu were taken from: draw on the new ones.
+                        gj.Dispose() : gu.Dispose()
                         gj = System.Drawing.Graphics.FromImage(PicJ.Image) : gu = System.Drawing.Graphics.FromImage(PicJigen.Image)
                         ' Example: PicJ height 320 and 8 periods give 320 * 15 / 8 / 20 = 30. This
                         ' is then capped at three quarters of the width.
@@ -447,7 +450,7 @@ Partial Public Class frmsinki
                                 work_Width = (PicJ.Width * 15) - (work_Height * 20)
                                 GRPDrawstring(Microsoft.VisualBasic.Left(pstrHour(i), 1), gj, PicJ.Font, PicJ.ForeColor, work_Width, x_tmp)
                             End If
-                            GRPDrawstring(Trim(pstrHour(i)), gj, PicJigen.Font, PicJigen.ForeColor, work_Width, x_tmp)
+                            GRPDrawstring(Trim(pstrHour(i)), gu, PicJigen.Font, PicJigen.ForeColor, work_Width, x_tmp)
                             If i < Val(_Text2_1.Text) Then
                                 GRPDrawstring(",", gu, PicJigen.Font, PicJigen.ForeColor, work_Width, x_tmp)
                             End If
@@ -540,6 +543,12 @@ Partial Public Class frmsinki
         Picture1_Paint(Picture1)
 
         Application.DoEvents()
+        Finally
+            gy.Dispose()
+            ga.Dispose()
+            gj.Dispose()
+            gu.Dispose()
+        End Try
 
     End Sub
     Private Sub Text3_Enter(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles Text3.Enter
