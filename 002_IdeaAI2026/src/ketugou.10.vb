@@ -28,7 +28,8 @@ Partial Module ketugou
             DicMerTeach = New Dictionary(Of Integer, Integer)
             fmLOG.Instance.Show()
 
-            fmLOG.Instance.Text1.Text = "連結処理：" & vbNewLine & FileName & "を連結処理します" & vbNewLine
+            kv = "連結処理：" & vbNewLine & FileName & "を連結処理します" & vbNewLine
+            fmLOG.Instance.Text1.Text = kv
 
             '追加してつなげる時間割の日数を足しても１２日を超える場合中止にする
             If gintDay + MintDay > 12 Then
@@ -36,6 +37,7 @@ Partial Module ketugou
 
                 kv = kv & "連結する時間割の日数の合計が１２日をこえるため連結処理できません" & vbNewLine
                 kv = kv & "連結処理を打ち切ります" & vbNewLine
+                fmLOG.Instance.Text1.Text = kv
                 WFunJoinFile = 1
                 ' Reset here so a later merge can run.
                 iz = False
@@ -456,9 +458,8 @@ Partial Module ketugou
 
 
                     ' A found entry is still added as a new one when the counts summed here pass
-                    ' 32. Or evaluates both sides, so the Sentaku lookups run even for a new
-                    ' entry.
-                    If intCK > gintSJyugyo Or Sentaku(intCK).numMAX + Sentaku(i).numMAX > 32 Then
+                    ' 32. OrElse skips the Sentaku lookup for a new entry.
+                    If intCK > gintSJyugyo OrElse Sentaku(intCK).numMAX + MSentaku(i).numMAX > 32 Then
 
                         'クラスNoが置き換わっているので
                         MSentaku(i).CRLT = Array.ConvertAll(MSentaku(i).CRLT, Function(wkinside)
@@ -595,7 +596,7 @@ Partial Module ketugou
                         JUGYO(intT) = MJUGYO(i).Clones() 'クラスｋに該当クラスの名称と属性 ＊＊以下で変更あり＊＊＊
                         JUGYO(intT).intNum = gintJyugyo 'クラスkのクラス名を出す
 
-                        kv = kv & "授業 " & Trim(Teach(intMaxT).strName) & "先生の" & Trim(Class_Renamed(intMaxC).strName) & "クラスの" & Trim(JUGYO(intT).strName) & "を追加しました" & vbNewLine
+                        kv = kv & "授業 " & Trim(Teach(MJUGYO(i).CRLT(0).intT).strName) & "先生の" & Trim(Class_Renamed(MJUGYO(i).CRLT(0).intC).strName) & "クラスの" & Trim(JUGYO(intT).strName) & "を追加しました" & vbNewLine
                         ' Reset for the same reason as for Sentaku: the append below adds the
                         ' incoming entries onto 0.
                         JUGYO(intT).numMAX = 0
