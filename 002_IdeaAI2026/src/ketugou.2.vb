@@ -231,9 +231,9 @@ Partial Module ketugou
             MJUGYO(JyUGYO).iOPT(iD, iT) = MJUGYO(JyUGYO).intNKJH(p).intHOPT
             'クラス	
             kou = MInClass2020(Class1).DDHH(iD)(iT).IntNumZero + 1
-            ' Here the count stops at 9, so the 10th and every later placement all write entry 10
-            ' while IntNumZero stays at 9.
-            If kou > 9 Then kou = 10 Else MInClass2020(Class1).DDHH(iD)(iT).IntNumZero = kou
+            ' Same cap as for fixed lessons: the count stops at 10 and surplus placements
+            ' overwrite entry 10.
+            If kou > 10 Then kou = 10 Else MInClass2020(Class1).DDHH(iD)(iT).IntNumZero = kou
             MInClass2020(Class1).DDHH(iD)(iT).IntNKJH_AR(kou).intNum = JyUGYO
             MInClass2020(Class1).DDHH(iD)(iT).IntNKJH_AR(kou).intKnum = MJUGYO(JyUGYO).intNKJH(p).intKnum
             MInClass2020(Class1).DDHH(iD)(iT).IntNKJH_AR(kou).intJnum = Jnum
@@ -242,7 +242,7 @@ Partial Module ketugou
 
             'Room1　教室	
             kou = MInRoom2020(Room1).DDHH(iD)(iT).IntNumZero + 1
-            If kou > 9 Then kou = 10 Else MInRoom2020(Room1).DDHH(iD)(iT).IntNumZero = kou
+            If kou > 10 Then kou = 10 Else MInRoom2020(Room1).DDHH(iD)(iT).IntNumZero = kou
             MInRoom2020(Room1).DDHH(iD)(iT).IntNKJH_AR(kou).intNum = JyUGYO
             MInRoom2020(Room1).DDHH(iD)(iT).IntNKJH_AR(kou).intKnum = MJUGYO(JyUGYO).intNKJH(p).intKnum
             MInRoom2020(Room1).DDHH(iD)(iT).IntNKJH_AR(kou).intJnum = Jnum
@@ -250,7 +250,7 @@ Partial Module ketugou
 
             'Lesson1	科目
             kou = MInLesson2020(Lesson1).DDHH(iD)(iT).IntNumZero + 1
-            If kou > 9 Then kou = 10 Else MInLesson2020(Lesson1).DDHH(iD)(iT).IntNumZero = kou
+            If kou > 10 Then kou = 10 Else MInLesson2020(Lesson1).DDHH(iD)(iT).IntNumZero = kou
             MInLesson2020(Lesson1).DDHH(iD)(iT).IntNKJH_AR(kou).intNum = JyUGYO
             MInLesson2020(Lesson1).DDHH(iD)(iT).IntNKJH_AR(kou).intKnum = MJUGYO(JyUGYO).intNKJH(p).intKnum
             MInLesson2020(Lesson1).DDHH(iD)(iT).IntNKJH_AR(kou).intJnum = Jnum
@@ -258,7 +258,7 @@ Partial Module ketugou
 
             'Teach1	担当
             kou = MInTeach2020(Teach1).DDHH(iD)(iT).IntNumZero + 1
-            If kou > 9 Then kou = 10 Else MInTeach2020(Teach1).DDHH(iD)(iT).IntNumZero = kou
+            If kou > 10 Then kou = 10 Else MInTeach2020(Teach1).DDHH(iD)(iT).IntNumZero = kou
             MInTeach2020(Teach1).DDHH(iD)(iT).IntNKJH_AR(kou).intNum = JyUGYO
             MInTeach2020(Teach1).DDHH(iD)(iT).IntNKJH_AR(kou).intKnum = MJUGYO(JyUGYO).intNKJH(p).intKnum
             MInTeach2020(Teach1).DDHH(iD)(iT).IntNKJH_AR(kou).intJnum = Jnum
@@ -332,9 +332,9 @@ Partial Module ketugou
 
                     'クラス	
                     kou = MInClass2020(Class1).DDHH(iD)(iT).IntNumZero + 1
-                    ' Same as for regular lessons: the count stops at 9 and the 10th and later
-                    ' placements all land in entry 10.
-                    If kou > 9 Then kou = 10 Else MInClass2020(Class1).DDHH(iD)(iT).IntNumZero = kou
+                    ' Same as for regular lessons: the count stops at 10 and surplus placements
+                    ' overwrite entry 10.
+                    If kou > 10 Then kou = 10 Else MInClass2020(Class1).DDHH(iD)(iT).IntNumZero = kou
                     MInClass2020(Class1).DDHH(iD)(iT).IntNKJH_AR(kou).intNum = SNo
                     MInClass2020(Class1).DDHH(iD)(iT).IntNKJH_AR(kou).intKnum = MSentaku(SNo).intNKJH(p).intKnum
                     MInClass2020(Class1).DDHH(iD)(iT).IntNKJH_AR(kou).intJnum = Jnum
@@ -342,7 +342,7 @@ Partial Module ketugou
 
                     'Room1　教室	
                     kou = MInRoom2020(Room1).DDHH(iD)(iT).IntNumZero + 1
-                    If kou > 9 Then kou = 10 Else MInRoom2020(Room1).DDHH(iD)(iT).IntNumZero = kou
+                    If kou > 10 Then kou = 10 Else MInRoom2020(Room1).DDHH(iD)(iT).IntNumZero = kou
                     MInRoom2020(Room1).DDHH(iD)(iT).IntNKJH_AR(kou).intNum = SNo
                     MInRoom2020(Room1).DDHH(iD)(iT).IntNKJH_AR(kou).intKnum = MSentaku(SNo).intNKJH(p).intKnum
                     MInRoom2020(Room1).DDHH(iD)(iT).IntNKJH_AR(kou).intJnum = Jnum
@@ -350,7 +350,7 @@ Partial Module ketugou
 
                     'Lesson1	科目
                     kou = MInLesson2020(Lesson1).DDHH(iD)(iT).IntNumZero + 1
-                    If kou > 9 Then kou = 10 Else MInLesson2020(Lesson1).DDHH(iD)(iT).IntNumZero = kou
+                    If kou > 10 Then kou = 10 Else MInLesson2020(Lesson1).DDHH(iD)(iT).IntNumZero = kou
                     MInLesson2020(Lesson1).DDHH(iD)(iT).IntNKJH_AR(kou).intNum = SNo
                     MInLesson2020(Lesson1).DDHH(iD)(iT).IntNKJH_AR(kou).intKnum = MSentaku(SNo).intNKJH(p).intKnum
                     MInLesson2020(Lesson1).DDHH(iD)(iT).IntNKJH_AR(kou).intJnum = Jnum
@@ -358,7 +358,7 @@ Partial Module ketugou
 
                     'Teach1	担当
                     kou = MInTeach2020(Teach1).DDHH(iD)(iT).IntNumZero + 1
-                    If kou > 9 Then kou = 10 Else MInTeach2020(Teach1).DDHH(iD)(iT).IntNumZero = kou
+                    If kou > 10 Then kou = 10 Else MInTeach2020(Teach1).DDHH(iD)(iT).IntNumZero = kou
                     MInTeach2020(Teach1).DDHH(iD)(iT).IntNKJH_AR(kou).intNum = SNo
                     MInTeach2020(Teach1).DDHH(iD)(iT).IntNKJH_AR(kou).intKnum = MSentaku(SNo).intNKJH(p).intKnum
                     MInTeach2020(Teach1).DDHH(iD)(iT).IntNKJH_AR(kou).intJnum = Jnum
