@@ -384,8 +384,8 @@ Partial Module ketugou
                     For intJ = 1 To MSentaku(intI).numMAX
                         If MSentaku(intI).intDnum(intJ) > 0 AndAlso MSentaku(intI).intHnum(intJ) > 0 Then
                             For intK = 1 To MSentaku(intI).intCRLTMAX
-                                ' A row is tested only if its own jFlg has "○" at position intK.
-                                If Mid(New String(MSentaku(intI).CRLT(intK).jFlg), intK, 1) = "○" Then
+                                ' A row is tested only if its own jFlg has "○" at position intJ.
+                                If Mid(New String(MSentaku(intI).CRLT(intK).jFlg), intJ, 1) = "○" Then
                                     ' The day and hour are copied before any zeroing, so the
                                     ' teacher check below still tests the original slot after a
                                     ' class clash unplaces the piece.

@@ -886,7 +886,7 @@ Partial Module ketugou
                                     'IF  MSENTAKU.INTDNUM（JJ）とINTHNUM(JJ）が設定されている　つまり
                                     '　　使用禁止でない　かつ　重複するクラスがすでに配置されている
 
-                                    If Mid(New String(MSentaku(XClass).CRLT(dd).jFlg), dd, 1) = "○" Then
+                                    If Mid(New String(MSentaku(XClass).CRLT(dd).jFlg), jj, 1) = "○" Then
                                         intDAY = MSentaku(XClass).intDnum(jj)
                                         intHR = MSentaku(XClass).intHnum(jj)
                                         ii = CShort(MSentaku(XClass).CRLT(dd).intC)
