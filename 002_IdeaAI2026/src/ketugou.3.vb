@@ -429,7 +429,7 @@ Partial Module ketugou
                                         End If
 
                                         '重複処理　コマ読込の場合はコメント化
-                                        If gintOPTDbl = 1 Then
+                                        If gintOPTDbl = 1 AndAlso gintOPTMdbl <> 1 Then
                                             SaveMsg = SaveMsg & Trim(Class_Renamed(intCls).strName) & "クラスの" & Trim(gstrDay(intDay)) & Trim(gstrHour(intHor)) & "に" & Trim(MSentaku(intI).strName) & "がほかの授業と重複するので残り駒としました" & vbCrLf
                                             MSentaku(intI).intDnum(intJ) = 0  '駒を移動する
                                             MSentaku(intI).intHnum(intJ) = 0
@@ -442,7 +442,7 @@ Partial Module ketugou
                                                 Sentaku(intSTT).intNKJH(intJ).intHOPT -= 10 '10はコマ読込時に加算した固定されたコマに設定するためのもの　復元
                                             End If
 
-                                        Else
+                                        ElseIf gintOPTMdbl <> 1 Then
 
                                             SaveMsg = SaveMsg & Trim(Class_Renamed(intCls).strName) & "クラスの" & Trim(gstrDay(intDay)) & Trim(gstrHour(intHor)) & "に" & Trim(MSentaku(intI).strName) & "がほかの授業と重複しています" & vbCrLf
 
@@ -477,7 +477,7 @@ Partial Module ketugou
                                         End If
 
                                         '重複処理　コマ読込の場合はコメント化
-                                        If gintOPTDbl = 1 Then
+                                        If gintOPTDbl = 1 AndAlso gintOPTMdbl <> 1 Then
                                             SaveMsg = SaveMsg & Trim(Teach(intTch).strName) & "先生の" & Trim(gstrDay(intDay)) & Trim(gstrHour(intHor)) & "に" & Trim(MSentaku(intI).strName) & "がほかの授業と重複するので残り駒としました" & vbCrLf
                                             MSentaku(intI).intDnum(intJ) = 0  '駒を移動する
                                             MSentaku(intI).intHnum(intJ) = 0
@@ -490,7 +490,7 @@ Partial Module ketugou
                                                 Sentaku(intSTT).intNKJH(intJ).intHOPT -= 10 '10はコマ読込時に加算した固定されたコマに設定するためのもの　復元
                                             End If
 
-                                        Else
+                                        ElseIf gintOPTMdbl <> 1 Then
 
                                             SaveMsg = SaveMsg & Trim(Teach(intTch).strName) & "先生の" & Trim(gstrDay(intDay)) & Trim(gstrHour(intHor)) & "に" & Trim(MSentaku(intI).strName) & "がほかの授業と重複しています" & vbCrLf
 
@@ -643,7 +643,7 @@ Partial Module ketugou
                                 End If
 
                                 '重複処理　コマ読込の場合はコメント化
-                                If gintOPTDbl = 1 Then
+                                If gintOPTDbl = 1 AndAlso gintOPTMdbl <> 1 Then
                                     SaveMsg = SaveMsg & Trim(Class_Renamed(intCls).strName) & "クラスの" & Trim(gstrDay(intDay)) & Trim(gstrHour(intHor)) & "に" & strRST & "がほかの授業と重複するので残り駒としました" & vbCrLf
                                     MJUGYO(intI).intDnum(intJ) = 0  '駒を移動する
                                     MJUGYO(intI).intHnum(intJ) = 0
@@ -655,7 +655,7 @@ Partial Module ketugou
                                     If JUGYO(intJ2).intNKJH(intJ).intHOPT > 19 Then
                                         JUGYO(intJ2).intNKJH(intJ).intHOPT -= 10
                                     End If
-                                Else
+                                ElseIf gintOPTMdbl <> 1 Then
                                     SaveMsg = SaveMsg & Trim(Class_Renamed(intCls).strName) & "クラスの" & Trim(gstrDay(intDay)) & Trim(gstrHour(intHor)) & "に" & strRST & "がほかの授業と重複しています" & vbCrLf
 
                                 End If
@@ -691,7 +691,7 @@ Partial Module ketugou
                                 End If
 
                                 '重複処理　コマ読込の場合はコメント化
-                                If gintOPTDbl = 1 Then
+                                If gintOPTDbl = 1 AndAlso gintOPTMdbl <> 1 Then
                                     SaveMsg = SaveMsg & Trim(Teach(intTch).strName) & "先生の" & Trim(gstrDay(intDay)) & Trim(gstrHour(intHor)) & "に" & strRST & "がほかの授業と重複するので残り駒としました" & vbCrLf
                                     MJUGYO(intI).intDnum(intJ) = 0  '駒を移動する
                                     MJUGYO(intI).intHnum(intJ) = 0
@@ -703,7 +703,7 @@ Partial Module ketugou
                                     If JUGYO(intJ2).intNKJH(intJ).intHOPT > 19 Then
                                         JUGYO(intJ2).intNKJH(intJ).intHOPT -= 10
                                     End If
-                                Else
+                                ElseIf gintOPTMdbl <> 1 Then
                                     SaveMsg = SaveMsg & Trim(Teach(intTch).strName) & "先生の" & Trim(gstrDay(intDay)) & Trim(gstrHour(intHor)) & "に" & strRST & "がほかの授業と重複しています" & vbCrLf
 
                                 End If

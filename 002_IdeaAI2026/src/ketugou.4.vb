@@ -5,7 +5,7 @@ Partial Module ketugou
     ''' Merges the file into the loaded tables in this order: classes, rooms, subjects,
     ''' teachers, Sentaku records, then JUGYO records. Each step is logged to fmLOG. Rooms must
     ''' come before subjects because subject room numbers are translated through MRoom. Returns
-    ''' 1 when a load is already running, 55 when a folder or I/O error is not retried, and 0 in
+    ''' 1 when a load is already running, 55 when a folder, I/O or access error is not retried, and 0 in
     ''' every other case.
     ''' </summary>
     Public Function funMergeIdeFile(FileName As String) As Short
@@ -55,11 +55,12 @@ Partial Module ketugou
         e = 0
         Do
             Try
-                Dim srFl As StreamReader =
+                Using srFl As StreamReader =
                      New StreamReader(FileName, System.Text.Encoding.GetEncoding("shift_jis"), False, 1)
-                mojiretu = srFl.ReadToEnd()
-                srFl.Close()
-                srFl.Dispose()
+                    mojiretu = srFl.ReadToEnd()
+                    srFl.Close()
+                    srFl.Dispose()
+                End Using
                 ' Every double quote is removed before splitting, so a quoted field keeps its
                 ' text, but a comma inside quotes still splits it.
                 mojiretu = Replace(mojiretu, """", "")
@@ -96,6 +97,11 @@ Partial Module ketugou
                     GoTo goee1
                 ElseIf TypeOf (ex) Is UnauthorizedAccessException Then
                     '//続行②
+                    gstrDESTPATH = gstrDataFileName  'データファイルを表示
+                    MessageBox.Show(mdi2020.Instance, ex.Message.ToString,
+                        "ファイルアクセスエラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    e = 55
+                    GoTo goee1
                 Else
                     ' Inside a Catch, Err is filled from the caught exception, so these are VB
                     ' error numbers.
@@ -144,6 +150,7 @@ Partial Module ketugou
                             gstrDESTPATH = gstrDataFileName  'データファイルを表示
                             Err.Clear()
                     End Select
+                    GoTo goee1
                 End If
             End Try
             Exit Do
@@ -330,6 +337,8 @@ Partial Module ketugou
                 Else
                     KAKO_TXT = KAKO_TXT & "クラス " & Trim(Class_Renamed(sCN).strName) & "を見つけました" & vbCrLf
                 End If
+                ' As with rooms, intNum now holds the merged Class index.
+                MClass(XClass).intNum = sCN
             Next
             KAKO_TXT = KAKO_TXT & vbCrLf
             fmLOG.Instance.Text1.Text = KAKO_TXT
@@ -483,7 +492,7 @@ Partial Module ketugou
                 ' room loop. The range check just above keeps the MRoom index valid.
                 If MLesson(XClass).intRoom > 0 Then MLesson(XClass).intRoom = MRoom(MLesson(XClass).intRoom).intNum
 
-                MLesson(XClass).iOPT.iNM = fstrMiNMExpand(work1).iNM.Clone
+                MLesson(XClass).iOPT.iNM = fstrMiNMExpand(BUF_DAT(1)).iNM.Clone
                 ilColorJunCONV(MLesson(XClass).iOPT, MLesson(XClass).lngColor, MLesson(XClass).intPRTJun)
                 MLesson(XClass).intNOCount = MLesson(XClass).iOPT.iNM(0, 8)
 
@@ -726,6 +735,11 @@ Partial Module ketugou
                         MSentaku(XClass).CRLT(CRLTCNT).intT <= 0 Then
                             MSentaku(XClass).CRLT(CRLTCNT).intT = 0
                         End If
+                        ' Member numbers become the merged indices.
+                        If MSentaku(XClass).CRLT(CRLTCNT).intC > 0 Then MSentaku(XClass).CRLT(CRLTCNT).intC = MClass(MSentaku(XClass).CRLT(CRLTCNT).intC).intNum
+                        If MSentaku(XClass).CRLT(CRLTCNT).intR > 0 Then MSentaku(XClass).CRLT(CRLTCNT).intR = MRoom(MSentaku(XClass).CRLT(CRLTCNT).intR).intNum
+                        If MSentaku(XClass).CRLT(CRLTCNT).intL > 0 Then MSentaku(XClass).CRLT(CRLTCNT).intL = MLesson(MSentaku(XClass).CRLT(CRLTCNT).intL).intNum
+                        If MSentaku(XClass).CRLT(CRLTCNT).intT > 0 Then MSentaku(XClass).CRLT(CRLTCNT).intT = MTeach(MSentaku(XClass).CRLT(CRLTCNT).intT).intNum
                         ' Trimmed names longer than 16 characters are split by position on the
                         ' untrimmed text: 1 to 16, 17 to 32, then 33 onward. Example: a
                         ' 20-character name gives JName the first 16 characters and JName1 the
@@ -804,7 +818,7 @@ Partial Module ketugou
                 xSentaku = 0
                 ' The same index is tried first. Names, member count, period count and members
                 ' 1 to intCRLTMAX must all agree. Member row 0 is not compared, and members
-                ' are compared by the numbers read from the file.
+                ' are compared by their merged numbers.
                 If XClass <= gintSJyugyo AndAlso gintOPTMSAdd = 1 Then
                     If Sentaku(XClass).strName = MSentaku(XClass).strName _
                              AndAlso Sentaku(XClass).strName1 = MSentaku(XClass).strName1 _
@@ -857,7 +871,7 @@ Partial Module ketugou
                             xSentaku = gintSJyugyo + 1
                         End If
                     End If
-                Else
+                ElseIf XClass <> 0 Then
                     xSentaku = gintSJyugyo + 1
                 End If
 
@@ -923,11 +937,11 @@ Partial Module ketugou
                                                     & Trim(gstrHour(intHR)) & "に" & Trim(MSentaku(XClass).strName) & "がほかの授業と重複しています" & vbCrLf
                                                 End If
                                             End If
-                                            ' gintOPTDbl alone decides whether to unplace. Day
+                                            ' With gintOPTMdbl off, gintOPTDbl decides whether to unplace. Day
                                             ' and hour become 0 in both the file record and the
                                             ' newly added Sentaku entry. Otherwise the clash is
                                             ' only logged.
-                                            If gintOPTDbl = 1 Then
+                                            If gintOPTDbl = 1 AndAlso gintOPTMdbl <> 1 Then
                                                 KAKO_TXT = KAKO_TXT _
                                                 & Trim(Class_Renamed(ii).strName) & "クラスの" & Trim(gstrDay(intDAY)) _
                                                 & Trim(gstrHour(intHR)) & "に" & Trim(MSentaku(XClass).strName) & "がほかの授業と重複するので残り駒としました" & vbCrLf
@@ -937,7 +951,7 @@ Partial Module ketugou
                                                 Sentaku(xSentaku).intDnum(jj) = 0
                                                 Sentaku(xSentaku).intHnum(jj) = 0
                                                 If Sentaku(xSentaku).intNKJH(jj).intHOPT > 39 Then Sentaku(xSentaku).intNKJH(jj).intHOPT = Sentaku(xSentaku).intNKJH(jj).intHOPT - 10
-                                            Else
+                                            ElseIf gintOPTMdbl <> 1 Then
                                                 KAKO_TXT = KAKO_TXT _
                                                 & Trim(Class_Renamed(ii).strName) & "クラスの" & Trim(gstrDay(intDAY)) _
                                                 & Trim(gstrHour(intHR)) & "に" & Trim(MSentaku(XClass).strName) & "がほかの授業と重複しています" & vbCrLf
@@ -967,7 +981,7 @@ Partial Module ketugou
                                                     & Trim(gstrHour(intHR)) & "に" & Trim(MSentaku(XClass).strName) & "がほかの授業と重複しています" & vbCrLf
                                                 End If
                                             End If
-                                            If gintOPTDbl = 1 Then
+                                            If gintOPTDbl = 1 AndAlso gintOPTMdbl <> 1 Then
                                                 KAKO_TXT = KAKO_TXT _
                                                 & Trim(Teach(k).strName) & "先生の" & Trim(gstrDay(intDAY)) _
                                                 & Trim(gstrHour(intHR)) & "に" & Trim(MSentaku(XClass).strName) & "がほかの授業と重複するので残り駒としました" & vbCrLf
@@ -977,7 +991,7 @@ Partial Module ketugou
                                                 Sentaku(xSentaku).intDnum(jj) = 0
                                                 Sentaku(xSentaku).intHnum(jj) = 0
                                                 If Sentaku(xSentaku).intNKJH(jj).intHOPT > 39 Then Sentaku(xSentaku).intNKJH(jj).intHOPT = Sentaku(xSentaku).intNKJH(jj).intHOPT - 10
-                                            Else
+                                            ElseIf gintOPTMdbl <> 1 Then
                                                 KAKO_TXT = KAKO_TXT _
                                                 & Trim(Teach(k).strName) & "先生の" & Trim(gstrDay(intDAY)) _
                                                 & Trim(gstrHour(intHR)) & "に" & Trim(MSentaku(XClass).strName) & "がほかの授業と重複しています" & vbCrLf
@@ -1058,6 +1072,11 @@ Partial Module ketugou
                     MJUGYO(XClass).CRLT(0).intT <= 0 Then
                     MJUGYO(XClass).CRLT(0).intT = 0
                 End If
+                ' Member numbers become the merged indices.
+                If MJUGYO(XClass).CRLT(0).intC > 0 Then MJUGYO(XClass).CRLT(0).intC = MClass(MJUGYO(XClass).CRLT(0).intC).intNum
+                If MJUGYO(XClass).CRLT(0).intR > 0 Then MJUGYO(XClass).CRLT(0).intR = MRoom(MJUGYO(XClass).CRLT(0).intR).intNum
+                If MJUGYO(XClass).CRLT(0).intL > 0 Then MJUGYO(XClass).CRLT(0).intL = MLesson(MJUGYO(XClass).CRLT(0).intL).intNum
+                If MJUGYO(XClass).CRLT(0).intT > 0 Then MJUGYO(XClass).CRLT(0).intT = MTeach(MJUGYO(XClass).CRLT(0).intT).intNum
 
 
                 iline += 1
@@ -1121,11 +1140,11 @@ Partial Module ketugou
                                 Exit For
                             End If
                         Next
-                        If xJup = 0 Then
+                        If xJup = 0 AndAlso XClass <> 0 Then
                             xJup = gintJyugyo + 1
                         End If
                     End If
-                Else
+                ElseIf XClass <> 0 Then
                     xJup = gintJyugyo + 1
                 End If
 
@@ -1138,7 +1157,7 @@ Partial Module ketugou
                     xJup = gintJyugyo
                     JUGYO(xJup) = MJUGYO(XClass).Clones()
                     ' The single member row gives the class, room, subject and teacher used
-                    ' for the log and the clash checks. These are file numbers after range
+                    ' for the log and the clash checks. These are merged numbers after range
                     ' clearing.
                     ii = CShort(MJUGYO(XClass).CRLT(0).intC)
                     xx = CShort(MJUGYO(XClass).CRLT(0).intR)
@@ -1189,7 +1208,7 @@ Partial Module ketugou
                                             & Trim(Class_Renamed(ii).strName) & "クラスの" & Trim(gstrDay(intDAY)) & Trim(gstrHour(intHR)) & "に" & strWork & "がほかの授業と重複しています" & vbCrLf
                                         End If
                                     End If
-                                    If gintOPTDbl = 1 Then
+                                    If gintOPTDbl = 1 AndAlso gintOPTMdbl <> 1 Then
                                         KAKO_TXT = KAKO_TXT _
                                             & Trim(Class_Renamed(ii).strName) & "クラスの" & Trim(gstrDay(intDAY)) _
                                             & Trim(gstrHour(intHR)) & "に" & strWork & "がほかの授業と重複するので残り駒としました" & vbCrLf
@@ -1199,7 +1218,7 @@ Partial Module ketugou
                                         JUGYO(xJup).intDnum(jj) = 0
                                         JUGYO(xJup).intHnum(jj) = 0
                                         If JUGYO(xJup).intNKJH(jj).intHOPT > 19 Then JUGYO(xJup).intNKJH(jj).intHOPT = JUGYO(xJup).intNKJH(jj).intHOPT - 10
-                                    Else
+                                    ElseIf gintOPTMdbl <> 1 Then
                                         KAKO_TXT = KAKO_TXT _
                                         & Trim(Class_Renamed(ii).strName) & "クラスの" & Trim(gstrDay(intDAY)) _
                                                     & Trim(gstrHour(intHR)) & "に" & strWork & "がほかの授業と重複しています" & vbCrLf
@@ -1226,7 +1245,7 @@ Partial Module ketugou
                                             & Trim(Teach(k).strName) & "先生の" & Trim(gstrDay(intDAY)) & Trim(gstrHour(intHR)) & "に" & strWork & "がほかの授業と重複しています" & vbCrLf
                                         End If
                                     End If
-                                    If gintOPTDbl = 1 Then
+                                    If gintOPTDbl = 1 AndAlso gintOPTMdbl <> 1 Then
                                         KAKO_TXT = KAKO_TXT _
                                             & Trim(Teach(k).strName) & "先生の" & Trim(gstrDay(intDAY)) _
                                             & Trim(gstrHour(intHR)) & "に" & strWork & "がほかの授業と重複するので残り駒としました" & vbCrLf
@@ -1236,7 +1255,7 @@ Partial Module ketugou
                                         JUGYO(xJup).intDnum(jj) = 0
                                         JUGYO(xJup).intHnum(jj) = 0
                                         If JUGYO(xJup).intNKJH(jj).intHOPT > 19 Then JUGYO(xJup).intNKJH(jj).intHOPT = JUGYO(xJup).intNKJH(jj).intHOPT - 10
-                                    Else
+                                    ElseIf gintOPTMdbl <> 1 Then
                                         KAKO_TXT = KAKO_TXT _
                                         & Trim(Teach(k).strName) & "先生の" & Trim(gstrDay(intDAY)) _
                                                     & Trim(gstrHour(intHR)) & "に" & strWork & "がほかの授業と重複しています" & vbCrLf
@@ -1284,6 +1303,7 @@ Partial Module ketugou
             iu = False
             GC.Collect()
         Catch ex As Exception
+            fmLOG.Instance.ResumeLayout(True)
             GoTo goee0
         End Try
         ' On success iu is already cleared, so goee0 is skipped.
