@@ -90,6 +90,8 @@ Partial Friend Module ketugou
         MintDay = Bflg(0)
         For wI = 1 To 14
             MstrDay(wI) = ""
+        Next
+        For wI = 1 To 14
             ' A dropped day, with Bflg = 0, writes its name into index 0.
             MstrDay(Bflg(wI)) = gstrDay(wI)
         Next
@@ -101,6 +103,10 @@ Partial Friend Module ketugou
         For wI = 1 To 12
             For wJ = 0 To 16
                 MintKihon.iNM(wI, wJ) = 0
+            Next
+        Next
+        For wI = 1 To 12
+            For wJ = 0 To 16
                 If Bflg(wI) > 0 Then MintKihon.iNM(Bflg(wI), wJ) = gintKihon.iNM(wI, wJ)
             Next
         Next
@@ -119,6 +125,10 @@ Partial Friend Module ketugou
             For wJ = 1 To 12
                 For wS = 1 To 16
                     MClass(wI).iOPT.iNM(wJ, wS) = 0
+                Next
+            Next
+            For wJ = 1 To 12
+                For wS = 1 To 16
                     ' Reads from the source record, not the cleared copy, so a shift such as
                     ' Bflg(2) = 1 still gets old day 2's values even after row 2 of the copy has
                     ' been zeroed.
@@ -132,6 +142,10 @@ Partial Friend Module ketugou
             For wJ = 1 To 12
                 For wS = 1 To 16
                     MRoom(wI).iOPT.iNM(wJ, wS) = 0
+                Next
+            Next
+            For wJ = 1 To 12
+                For wS = 1 To 16
                     If Bflg(wJ) > 0 Then MRoom(wI).iOPT.iNM(Bflg(wJ), wS) = Room(wI).iOPT.iNM(wJ, wS)
                 Next
             Next
@@ -142,6 +156,10 @@ Partial Friend Module ketugou
             For wJ = 1 To 12
                 For wS = 1 To 16
                     MLesson(wI).iOPT.iNM(wJ, wS) = 0
+                Next
+            Next
+            For wJ = 1 To 12
+                For wS = 1 To 16
                     If Bflg(wJ) > 0 Then MLesson(wI).iOPT.iNM(Bflg(wJ), wS) = Lesson(wI).iOPT.iNM(wJ, wS)
                 Next
             Next
@@ -152,6 +170,10 @@ Partial Friend Module ketugou
             For wJ = 1 To 12
                 For wS = 1 To 16
                     MTeach(wI).iOPT.iNM(wJ, wS) = 0
+                Next
+            Next
+            For wJ = 1 To 12
+                For wS = 1 To 16
                     If Bflg(wJ) > 0 Then MTeach(wI).iOPT.iNM(Bflg(wJ), wS) = Teach(wI).iOPT.iNM(wJ, wS)
                 Next
             Next
@@ -162,6 +184,10 @@ Partial Friend Module ketugou
             For wJ = 1 To 12
                 For wS = 1 To 16
                     MSentaku(wI).iOPT(wJ, wS) = 0
+                Next
+            Next
+            For wJ = 1 To 12
+                For wS = 1 To 16
                     If Bflg(wJ) > 0 Then MSentaku(wI).iOPT(Bflg(wJ), wS) = Sentaku(wI).iOPT(wJ, wS)
                 Next
             Next
@@ -234,6 +260,10 @@ Partial Friend Module ketugou
             For wJ = 1 To 12
                 For wS = 1 To 16
                     MJUGYO(wI).iOPT(wJ, wS) = 0
+                Next
+            Next
+            For wJ = 1 To 12
+                For wS = 1 To 16
                     If Bflg(wJ) > 0 Then MJUGYO(wI).iOPT(Bflg(wJ), wS) = JUGYO(wI).iOPT(wJ, wS)
                 Next
             Next
