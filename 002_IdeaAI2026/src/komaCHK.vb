@@ -84,12 +84,12 @@ Module komaCHK
                     End If
                 End If
                 wS11 = ""
+                w6 = 1
                 For w4 = 0 To gintSJyugyo
                     ' The marker string holds one mark per period: 33 full-width spaces, with
                     ' position w3 set to "○" when that period counts. Periods beyond 33 have
                     ' no mark.
                     wS12 = StrDup(33, "　")
-                    w6 = 1
                     w8 = 0
                     wFrom = 0
                     w13 = 0
@@ -593,32 +593,32 @@ Module komaCHK
                             End If
                         End If
                     End If
-                Next
-                ' With gintONAJIJS on, the elective total w7 is compared alone; with it off,
-                ' w10 + w7 is compared.
-                If (gintONAJIJS > 0) Then
-                    If w7 > gintDay Then
-                        fmLOG.Text1.Text = fmLOG.Text1.Text & "●クラス（" & Trim(Class_Renamed(w15).strName) & "）の" & wS12 & "の選択合同展開ＴＴ授業の合計が" & w7 & "時間あります。現在のままでは、「同じ日に授業できない科目がある」のオプション設定があるために残り駒になる授業が出ます" & vbCrLf
-                        returnCode = 3
-                    End If
-                Else
-                    If gintONAJIJS = 0 Then
-                        If w10 + w7 > gintDay Then
-                            If wS10 = "" Then
-                                fmLOG.Text1.Text = fmLOG.Text1.Text & "●クラス（" & Trim(Class_Renamed(w15).strName) & "）の" & wS12 & "の選択合同展開ＴＴ授業の合計が" & w7 & "時間あります。現在のままでは、「同じ日に授業できない科目がある」のオプション設定があるために残り駒になる授業が出ます" & vbCrLf
-                                returnCode = 3
-                            Else
-                                If (wS12 = "") Then
-                                    fmLOG.Text1.Text = fmLOG.Text1.Text & "●クラス（" & Trim(Class_Renamed(w15).strName) & "）の" & wS10 & "の授業の合計が" & w10 & "時間あります。現在のままでは、「同じ日に授業できない科目がある」のオプション設定があるために残り駒になる授業が出ます" & vbCrLf
+                    ' With gintONAJIJS on, the elective total w7 is compared alone; with it off,
+                    ' w10 + w7 is compared.
+                    If (gintONAJIJS > 0) Then
+                        If w7 > gintDay Then
+                            fmLOG.Text1.Text = fmLOG.Text1.Text & "●クラス（" & Trim(Class_Renamed(w15).strName) & "）の" & wS12 & "の選択合同展開ＴＴ授業の合計が" & w7 & "時間あります。現在のままでは、「同じ日に授業できない科目がある」のオプション設定があるために残り駒になる授業が出ます" & vbCrLf
+                            returnCode = 3
+                        End If
+                    Else
+                        If gintONAJIJS = 0 Then
+                            If w10 + w7 > gintDay Then
+                                If wS10 = "" Then
+                                    fmLOG.Text1.Text = fmLOG.Text1.Text & "●クラス（" & Trim(Class_Renamed(w15).strName) & "）の" & wS12 & "の選択合同展開ＴＴ授業の合計が" & w7 & "時間あります。現在のままでは、「同じ日に授業できない科目がある」のオプション設定があるために残り駒になる授業が出ます" & vbCrLf
                                     returnCode = 3
                                 Else
-                                    fmLOG.Text1.Text = fmLOG.Text1.Text & "●クラス（" & Trim(Class_Renamed(w15).strName) & "）の科目（" & Trim(Lesson(w14).strName) & "）の" & wS10 & "の授業と選択合同展開ＴＴ授業" & wS12 & "の授業の合計が" & w7 + w10 & "時間あります。現在のままでは、「同じ日に授業できない科目がある」のオプション設定があるために残り駒になる授業が出ます" & vbCrLf
-                                    returnCode = 3
+                                    If (wS12 = "") Then
+                                        fmLOG.Text1.Text = fmLOG.Text1.Text & "●クラス（" & Trim(Class_Renamed(w15).strName) & "）の" & wS10 & "の授業の合計が" & w10 & "時間あります。現在のままでは、「同じ日に授業できない科目がある」のオプション設定があるために残り駒になる授業が出ます" & vbCrLf
+                                        returnCode = 3
+                                    Else
+                                        fmLOG.Text1.Text = fmLOG.Text1.Text & "●クラス（" & Trim(Class_Renamed(w15).strName) & "）の科目（" & Trim(Lesson(w14).strName) & "）の" & wS10 & "の授業と選択合同展開ＴＴ授業" & wS12 & "の授業の合計が" & w7 + w10 & "時間あります。現在のままでは、「同じ日に授業できない科目がある」のオプション設定があるために残り駒になる授業が出ます" & vbCrLf
+                                        returnCode = 3
+                                    End If
                                 End If
                             End If
                         End If
                     End If
-                End If
+                Next
                 ' DoEvents runs once per subject and class, so the form can repaint and take
                 ' input during the long scan. Any handler that runs here can see fmLOG only
                 ' partly written.
@@ -688,6 +688,7 @@ Module komaCHK
             ' Lines are appended to the copy wChecklog inside the parallel body. The copy is
             ' written back to fmLOG once Parallel.For has returned, on the calling thread.
             Dim wChecklog As String = fmLOG.Text1.Text
+            Dim wLogLock As New Object()
             ' The upper bound of Parallel.For is exclusive, so gintLesson + 1 covers subjects
             ' 1 through gintLesson. The order of log lines from different subjects depends on
             ' scheduling.
@@ -747,11 +748,11 @@ Module komaCHK
                                                             End If
                                                         Next
                                                         If wC = 1 AndAlso wT = 1 AndAlso wL = 1 Then
-                                                            For wD = 1 To Sentaku(w).numMAX
+                                                            For wP As Integer = 1 To Sentaku(w).numMAX
                                                                 ' This uses the same idiom as tnum: cnum grows by
                                                                 ' one for each period of elective w whose intJnum
                                                                 ' equals intKnum.
-                                                                cnum = cnum - (Sentaku(w).intNKJH(wD).intJnum = Sentaku(w).intNKJH(wD).intKnum)
+                                                                cnum = cnum - (Sentaku(w).intNKJH(wP).intJnum = Sentaku(w).intNKJH(wP).intKnum)
                                                             Next
                                                             If wKA = "" Then
                                                                 wKA = wKA & Trim(Sentaku(w).strName)
@@ -761,34 +762,36 @@ Module komaCHK
                                                         End If
                                                     Next
 
-                                                    If (gintONAJIJS > 0) Then
-                                                        ' A warning needs two conditions: the teacher has
-                                                        ' fewer countable days than gintDay, and more
-                                                        ' periods than those days. Example: gintDay 5, l = 3
-                                                        ' and tnum 4 warn; l = 5 never warns.
-                                                        If tnum > l AndAlso gintDay > l Then
-                                                            wChecklog = wChecklog & "●先生（" & Trim(Teach(i).strName) & "）の、クラス（" & Trim(Class_Renamed(c).strName) & "）、科目（" & Trim(Lesson(LL).strName) & "）の授業の合計が" & tnum & "時間あります。先生の授業できる日数が少ないため、「一日に同じ授業を二度しない」オプション設定があるために残り駒になる授業が出ます" & vbCrLf
-                                                        End If
-                                                        If cnum > l AndAlso gintDay > l Then
-                                                            wChecklog = wChecklog & "●先生（" & Trim(Teach(i).strName) & "）の、クラス（" & Trim(Class_Renamed(c).strName) & "）の科目（" & Trim(Lesson(LL).strName) & "）の選択合同展開ＴＴ授業（" & wKA & "）の授業の合計が" & cnum & "時間あります。先生の授業できる日数が少ないため、「一日に同じ授業を二度しない」オプション設定があるために残り駒になる授業が出ます" & vbCrLf
-                                                        End If
-                                                    Else
-                                                        If gintONAJIJS = 0 Then
-                                                            ' With gintONAJIJS off, regular and elective periods
-                                                            ' share the same l days.
-                                                            If tnum + cnum > l AndAlso gintDay > l Then
-                                                                If tnum = 0 Then
-                                                                    wChecklog = wChecklog & "●クラス（" & Trim(Class_Renamed(c).strName) & "）の科目（" & Trim(Lesson(LL).strName) & "）の選択合同展開ＴＴ授業（" & wKA & "）の授業の合計が" & cnum & "時間あります。現在のままでは、「一日に同じ授業を二度しない」オプション設定があるために残り駒になる授業が出ます" & vbCrLf
-                                                                Else
-                                                                    If wKA = "" Then
-                                                                        wChecklog = wChecklog & "●先生（" & Trim(Teach(i).strName) & "）の、クラス（" & Trim(Class_Renamed(c).strName) & "）、科目（" & Trim(Lesson(LL).strName) & "）の授業の合計が" & tnum & "時間あります。先生の授業できる日数が少ないため、「一日に同じ授業を二度しない」オプション設定があるために残り駒になる授業が出ます" & vbCrLf
+                                                    SyncLock wLogLock
+                                                        If (gintONAJIJS > 0) Then
+                                                            ' A warning needs two conditions: the teacher has
+                                                            ' fewer countable days than gintDay, and more
+                                                            ' periods than those days. Example: gintDay 5, l = 3
+                                                            ' and tnum 4 warn; l = 5 never warns.
+                                                            If tnum > l AndAlso gintDay > l Then
+                                                                wChecklog = wChecklog & "●先生（" & Trim(Teach(i).strName) & "）の、クラス（" & Trim(Class_Renamed(c).strName) & "）、科目（" & Trim(Lesson(LL).strName) & "）の授業の合計が" & tnum & "時間あります。先生の授業できる日数が少ないため、「一日に同じ授業を二度しない」オプション設定があるために残り駒になる授業が出ます" & vbCrLf
+                                                            End If
+                                                            If cnum > l AndAlso gintDay > l Then
+                                                                wChecklog = wChecklog & "●先生（" & Trim(Teach(i).strName) & "）の、クラス（" & Trim(Class_Renamed(c).strName) & "）の科目（" & Trim(Lesson(LL).strName) & "）の選択合同展開ＴＴ授業（" & wKA & "）の授業の合計が" & cnum & "時間あります。先生の授業できる日数が少ないため、「一日に同じ授業を二度しない」オプション設定があるために残り駒になる授業が出ます" & vbCrLf
+                                                            End If
+                                                        Else
+                                                            If gintONAJIJS = 0 Then
+                                                                ' With gintONAJIJS off, regular and elective periods
+                                                                ' share the same l days.
+                                                                If tnum + cnum > l AndAlso gintDay > l Then
+                                                                    If tnum = 0 Then
+                                                                        wChecklog = wChecklog & "●クラス（" & Trim(Class_Renamed(c).strName) & "）の科目（" & Trim(Lesson(LL).strName) & "）の選択合同展開ＴＴ授業（" & wKA & "）の授業の合計が" & cnum & "時間あります。現在のままでは、「一日に同じ授業を二度しない」オプション設定があるために残り駒になる授業が出ます" & vbCrLf
                                                                     Else
-                                                                        wChecklog = wChecklog & "●先生（" & Trim(Teach(i).strName) & "）の、クラス（" & Trim(Class_Renamed(c).strName) & "）の科目（" & Trim(Lesson(LL).strName) & "）の授業と選択合同展開ＴＴ授業（" & wKA & "）の授業の合計が" & cnum + tnum & "時間あります。先生の授業できる日数が少ないため、「一日に同じ授業を二度しない」オプション設定があるために残り駒になる授業が出ます" & vbCrLf
+                                                                        If wKA = "" Then
+                                                                            wChecklog = wChecklog & "●先生（" & Trim(Teach(i).strName) & "）の、クラス（" & Trim(Class_Renamed(c).strName) & "）、科目（" & Trim(Lesson(LL).strName) & "）の授業の合計が" & tnum & "時間あります。先生の授業できる日数が少ないため、「一日に同じ授業を二度しない」オプション設定があるために残り駒になる授業が出ます" & vbCrLf
+                                                                        Else
+                                                                            wChecklog = wChecklog & "●先生（" & Trim(Teach(i).strName) & "）の、クラス（" & Trim(Class_Renamed(c).strName) & "）の科目（" & Trim(Lesson(LL).strName) & "）の授業と選択合同展開ＴＴ授業（" & wKA & "）の授業の合計が" & cnum + tnum & "時間あります。先生の授業できる日数が少ないため、「一日に同じ授業を二度しない」オプション設定があるために残り駒になる授業が出ます" & vbCrLf
+                                                                        End If
                                                                     End If
                                                                 End If
                                                             End If
                                                         End If
-                                                    End If
+                                                    End SyncLock
                                                 Next
 
                                             End Sub)
@@ -897,12 +900,12 @@ Module komaCHK
         w1hour = jLen
         w1 = iH
         w2 = iH + jLen - 1
-        ' This walks back from iH itself while the teacher's cells carry 10-13, 20-23, 30-33
+        ' This walks back from the hour before iH while the teacher's cells carry 10-13, 20-23, 30-33
         ' or 40-43. Each such cell adds one to w1hour and moves w1 to the earliest hour
         ' reached. A cell coded 0, 1, 90, 91 or 99 ends the walk, and any other code neither
         ' counts nor stops it.
         If (iH > 1) Then
-            For w3 = iH To 1 Step -1
+            For w3 = iH - 1 To 1 Step -1
                 Select Case Teach(JuCRLT.intT).iOPT.iNM(iD, w3)
                     Case 20, 21, 22, 23, 40, 41, 42, 43
                         w1hour = w1hour + 1
@@ -2717,6 +2720,13 @@ Module komaCHK
                                     InClass2020(w6).DDHH(w3)(w2).IntNKJH_AR(w5).intHOPT = InClass2020(w6).DDHH(w3)(w2).IntNKJH_AR(w11(w5)).intHOPT
                                 Next
                             End If
+                            For w5 = w11(0) + 1 To InClass2020(w6).DDHH(w3)(w2).IntNumZero
+                                InClass2020(w6).DDHH(w3)(w2).IntNKJH_AR(w5).intNum = 0
+                                InClass2020(w6).DDHH(w3)(w2).IntNKJH_AR(w5).intKnum = 0
+                                InClass2020(w6).DDHH(w3)(w2).IntNKJH_AR(w5).intJnum = 0
+                                InClass2020(w6).DDHH(w3)(w2).IntNKJH_AR(w5).intHOPT = Class_Renamed(w6).iOPT.iNM(w3, w2)
+                            Next
+                            InClass2020(w6).DDHH(w3)(w2).IntNumZero = w11(0)
                         End If
                     End If
                     If (0 < w7) Then
@@ -2744,6 +2754,13 @@ Module komaCHK
                                     InRoom2020(w7).DDHH(w3)(w2).IntNKJH_AR(w5).intHOPT = InRoom2020(w7).DDHH(w3)(w2).IntNKJH_AR(w11(w5)).intHOPT
                                 Next
                             End If
+                            For w5 = w11(0) + 1 To InRoom2020(w7).DDHH(w3)(w2).IntNumZero
+                                InRoom2020(w7).DDHH(w3)(w2).IntNKJH_AR(w5).intNum = 0
+                                InRoom2020(w7).DDHH(w3)(w2).IntNKJH_AR(w5).intKnum = 0
+                                InRoom2020(w7).DDHH(w3)(w2).IntNKJH_AR(w5).intJnum = 0
+                                InRoom2020(w7).DDHH(w3)(w2).IntNKJH_AR(w5).intHOPT = 0
+                            Next
+                            InRoom2020(w7).DDHH(w3)(w2).IntNumZero = w11(0)
                         End If
                     End If
                     If (0 < w8) Then
@@ -2771,6 +2788,13 @@ Module komaCHK
                                     InLesson2020(w8).DDHH(w3)(w2).IntNKJH_AR(w5).intHOPT = InLesson2020(w8).DDHH(w3)(w2).IntNKJH_AR(w11(w5)).intHOPT
                                 Next
                             End If
+                            For w5 = w11(0) + 1 To InLesson2020(w8).DDHH(w3)(w2).IntNumZero
+                                InLesson2020(w8).DDHH(w3)(w2).IntNKJH_AR(w5).intNum = 0
+                                InLesson2020(w8).DDHH(w3)(w2).IntNKJH_AR(w5).intKnum = 0
+                                InLesson2020(w8).DDHH(w3)(w2).IntNKJH_AR(w5).intJnum = 0
+                                InLesson2020(w8).DDHH(w3)(w2).IntNKJH_AR(w5).intHOPT = 0
+                            Next
+                            InLesson2020(w8).DDHH(w3)(w2).IntNumZero = w11(0)
                         End If
                     End If
                     If (0 < w10) Then
@@ -2798,6 +2822,13 @@ Module komaCHK
                                     InTeach2020(w10).DDHH(w3)(w2).IntNKJH_AR(w5).intHOPT = InTeach2020(w10).DDHH(w3)(w2).IntNKJH_AR(w11(w5)).intHOPT
                                 Next
                             End If
+                            For w5 = w11(0) + 1 To InTeach2020(w10).DDHH(w3)(w2).IntNumZero
+                                InTeach2020(w10).DDHH(w3)(w2).IntNKJH_AR(w5).intNum = 0
+                                InTeach2020(w10).DDHH(w3)(w2).IntNKJH_AR(w5).intKnum = 0
+                                InTeach2020(w10).DDHH(w3)(w2).IntNKJH_AR(w5).intJnum = 0
+                                InTeach2020(w10).DDHH(w3)(w2).IntNKJH_AR(w5).intHOPT = 0
+                            Next
+                            InTeach2020(w10).DDHH(w3)(w2).IntNumZero = w11(0)
                         End If
                     End If
                 End If
@@ -2889,6 +2920,13 @@ Module komaCHK
                                         InClass2020(w6).DDHH(w3)(w2).IntNKJH_AR(w5).intHOPT = InClass2020(w6).DDHH(w3)(w2).IntNKJH_AR(w11(w5)).intHOPT
                                     Next
                                 End If
+                                For w5 = w11(0) + 1 To InClass2020(w6).DDHH(w3)(w2).IntNumZero
+                                    InClass2020(w6).DDHH(w3)(w2).IntNKJH_AR(w5).intNum = 0
+                                    InClass2020(w6).DDHH(w3)(w2).IntNKJH_AR(w5).intKnum = 0
+                                    InClass2020(w6).DDHH(w3)(w2).IntNKJH_AR(w5).intJnum = 0
+                                    InClass2020(w6).DDHH(w3)(w2).IntNKJH_AR(w5).intHOPT = Class_Renamed(w6).iOPT.iNM(w3, w2)
+                                Next
+                                InClass2020(w6).DDHH(w3)(w2).IntNumZero = w11(0)
                             End If
                         End If
                         If (0 < w7) Then
@@ -2914,6 +2952,13 @@ Module komaCHK
                                         InRoom2020(w7).DDHH(w3)(w2).IntNKJH_AR(w5).intHOPT = InRoom2020(w7).DDHH(w3)(w2).IntNKJH_AR(w11(w5)).intHOPT
                                     Next
                                 End If
+                                For w5 = w11(0) + 1 To InRoom2020(w7).DDHH(w3)(w2).IntNumZero
+                                    InRoom2020(w7).DDHH(w3)(w2).IntNKJH_AR(w5).intNum = 0
+                                    InRoom2020(w7).DDHH(w3)(w2).IntNKJH_AR(w5).intKnum = 0
+                                    InRoom2020(w7).DDHH(w3)(w2).IntNKJH_AR(w5).intJnum = 0
+                                    InRoom2020(w7).DDHH(w3)(w2).IntNKJH_AR(w5).intHOPT = 0
+                                Next
+                                InRoom2020(w7).DDHH(w3)(w2).IntNumZero = w11(0)
                             End If
                         End If
                         If (0 < w8) Then
@@ -2939,6 +2984,13 @@ Module komaCHK
                                         InLesson2020(w8).DDHH(w3)(w2).IntNKJH_AR(w5).intHOPT = InLesson2020(w8).DDHH(w3)(w2).IntNKJH_AR(w11(w5)).intHOPT
                                     Next
                                 End If
+                                For w5 = w11(0) + 1 To InLesson2020(w8).DDHH(w3)(w2).IntNumZero
+                                    InLesson2020(w8).DDHH(w3)(w2).IntNKJH_AR(w5).intNum = 0
+                                    InLesson2020(w8).DDHH(w3)(w2).IntNKJH_AR(w5).intKnum = 0
+                                    InLesson2020(w8).DDHH(w3)(w2).IntNKJH_AR(w5).intJnum = 0
+                                    InLesson2020(w8).DDHH(w3)(w2).IntNKJH_AR(w5).intHOPT = 0
+                                Next
+                                InLesson2020(w8).DDHH(w3)(w2).IntNumZero = w11(0)
                             End If
                         End If
                         If (0 < w9) Then
@@ -2964,6 +3016,13 @@ Module komaCHK
                                         InTeach2020(w9).DDHH(w3)(w2).IntNKJH_AR(w5).intHOPT = InTeach2020(w9).DDHH(w3)(w2).IntNKJH_AR(w11(w5)).intHOPT
                                     Next
                                 End If
+                                For w5 = w11(0) + 1 To InTeach2020(w9).DDHH(w3)(w2).IntNumZero
+                                    InTeach2020(w9).DDHH(w3)(w2).IntNKJH_AR(w5).intNum = 0
+                                    InTeach2020(w9).DDHH(w3)(w2).IntNKJH_AR(w5).intKnum = 0
+                                    InTeach2020(w9).DDHH(w3)(w2).IntNKJH_AR(w5).intJnum = 0
+                                    InTeach2020(w9).DDHH(w3)(w2).IntNKJH_AR(w5).intHOPT = 0
+                                Next
+                                InTeach2020(w9).DDHH(w3)(w2).IntNumZero = w11(0)
                             End If
                         End If
                     End If
