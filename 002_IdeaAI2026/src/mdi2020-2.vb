@@ -19,13 +19,13 @@ Partial Public Class mdi2020
         Dim CRLNumP, SENNumP, CRLCP, CRLRP, CRLLP, CRLTP, DWK1 As Integer
         Dim CrlMSG As String
 
-        Instance.MainMenu1.Enabled = False
         Try
             ' With gintDAME above zero, the whole run is skipped and control jumps straight to the
-            ' end of the sub.
+            ' end of the sub, leaving the menu and the running job's flags as they are.
             If gintDAME > 0 Then
                 GoTo TERMN1
             End If
+            Instance.MainMenu1.Enabled = False
             Call subEnabledAll(False)
 
             ' Called before any lesson is moved.
@@ -272,8 +272,17 @@ TERMN:
             Call subEnabledAll(True)
             Call sfrmPaintALL()
         Catch ex As Exception
+            frmMsg.Instance.Timer4.Enabled = False
+            frmMsg.Instance.Close()
+            gintCHUDAN = 0
+            gintDAME = 0
+            Me.Timer1.Enabled = False
+            If frmTenall2.Instance.Visible Then frmTenall2.Instance.TimerP = False
+            Me.Enabled = True
+            Instance.MainMenu1.Enabled = True
             Call subEnabledAll(True)
             Call sfrmPaintALL()
+            MessageBox.Show(Instance, ex.Message, "赤駒自動振替")
         End Try
 TERMN1:
 
