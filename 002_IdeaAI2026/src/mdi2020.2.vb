@@ -149,11 +149,14 @@ Partial Public Class mdi2020
 		' because it overwrites slots 1 to 10.
 		menuClassJM = New System.Windows.Forms.ToolStripMenuItem() {New System.Windows.Forms.ToolStripMenuItem, New System.Windows.Forms.ToolStripMenuItem, New System.Windows.Forms.ToolStripMenuItem, New System.Windows.Forms.ToolStripMenuItem, New System.Windows.Forms.ToolStripMenuItem, New System.Windows.Forms.ToolStripMenuItem, New System.Windows.Forms.ToolStripMenuItem, New System.Windows.Forms.ToolStripMenuItem, New System.Windows.Forms.ToolStripMenuItem, New System.Windows.Forms.ToolStripMenuItem, New System.Windows.Forms.ToolStripMenuItem}
 		HNDmake()
-		' Any exception skips the remaining steps silently, leaving ClientofMDI unset and tilt
-		' scrolling inactive.
+		' Each step runs in its own Try, so an exception in one step does not skip the others.
 		Try
 
 			subGetRecentFiles()
+		Catch ex As Exception
+
+		End Try
+		Try
 			Dim L As Integer
 			Dim T As Integer
 			T = GetSetting("ideaAI2026T", "Rect", "top", 0)
@@ -178,8 +181,16 @@ Partial Public Class mdi2020
 			If Me.WindowState = System.Windows.Forms.FormWindowState.Minimized Then
 				Me.WindowState = System.Windows.Forms.FormWindowState.Normal
 			End If
+		Catch ex As Exception
+
+		End Try
+		Try
 
 			subMenuSET()
+		Catch ex As Exception
+
+		End Try
+		Try
 
 			' WndProc and the scroll helpers send their messages to this client window.
 			For Each Ctl In Me.Controls
