@@ -241,6 +241,7 @@ Partial Public Class mdi2020
 
         Dim Jtype, SameTJ As Integer
         TesuCNT = TesuCNT + 1 : ItteCount = ItteCount + 1
+        gintUpdateFlg = 1
         ItteModosi.sItteJ(0) : ItteModosi.sItteS(0)
 
         Dim i, j, r, nokoriCnt As Integer
@@ -518,6 +519,7 @@ Partial Public Class mdi2020
         ' メニュー：「設定」「小数クラス・教室の設定」
         Try
             Call MainAndSub.subUNLoadAll() 'main2004 を終了する
+            If System.Windows.Forms.Application.OpenForms.Count <> 1 Then Exit Sub
             frmSetteiWZ1b.Instance.ShowDialog(Me) 'クラス名や教室名の設定
         Catch ex As Exception
         End Try
