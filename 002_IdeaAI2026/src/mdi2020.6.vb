@@ -506,6 +506,7 @@ Partial Public Class mdi2020
             updateCJAJS()
 
         Catch ex As Exception
+			MessageBox.Show(Instance, ex.Message, "エラー")
 		End Try
 	End Sub
 	Public Sub popCDEL_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles popCDEL.Click
