@@ -132,7 +132,7 @@ Partial Module prin
                 PrintXY = PrintXY + kaishiSNG + PrintBSSize
                 g.DrawString("先生名　　　", PFont, PBrush, PrintXY.X, PrintXY.Y)
 
-                PrintXY.X = gintzahyoX * 1
+                PrintXY.X = gintzahyoX * 20
                 PrintXY.Y = gintzahyoY * h
                 PrintXY = PrintXY + kaishiSNG + PrintBSSize
                 g.DrawString("科目名　", PFont, PBrush, PrintXY.X, PrintXY.Y)
@@ -258,7 +258,7 @@ Partial Module prin
                         PrintXY = PrintXY + kaishiSNG + PrintBSSize
                         g.DrawString("先生名　　　", PFont, PBrush, PrintXY.X, PrintXY.Y)
 
-                        PrintXY.X = gintzahyoX * 1
+                        PrintXY.X = gintzahyoX * 20
                         PrintXY.Y = gintzahyoY * h
                         PrintXY = PrintXY + kaishiSNG + PrintBSSize
                         g.DrawString("科目名　", PFont, PBrush, PrintXY.X, PrintXY.Y)
@@ -356,7 +356,7 @@ Partial Module prin
                         Call prnTColorSet(g, NOKORI(iii).intT)
                         g.DrawString(Trim(Teach(NOKORI(iii).intT).strName2), PFont, PBrush, PrintXY.X, PrintXY.Y)
 
-                        PrintXY.X = gintzahyoX * 1
+                        PrintXY.X = gintzahyoX * 20
                         PrintXY.Y = gintzahyoY * h
                         PrintXY = PrintXY + kaishiSNG + PrintBSSize
                         Call prnLColorSet(g, NOKORI(iii).intL)
@@ -448,7 +448,7 @@ Partial Module prin
                         Call prnTColorSet(g, NOKORI(iii).intT)
                         g.DrawString(Trim(Teach(NOKORI(iii).intT).strName2), PFont, PBrush, PrintXY.X, PrintXY.Y)
 
-                        PrintXY.X = gintzahyoX * 1
+                        PrintXY.X = gintzahyoX * 20
                         PrintXY.Y = gintzahyoY * h
                         PrintXY = PrintXY + kaishiSNG + PrintBSSize
                         Call prnLColorSet(g, NOKORI(iii).intL)
