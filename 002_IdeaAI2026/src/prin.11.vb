@@ -67,7 +67,7 @@ Partial Module prin
         Next
 
         ' The total comes from gintNOKORI, not from the number of rows written.
-        GObjTextWriter.WriteLine("""残り駒の総合計数"",""" & CStr(gintNOKORI))
+        GObjTextWriter.WriteLine("""残り駒の総合計数"",""" & CStr(gintNOKORI) & """")
 
         GObjTextWriter.Close()
         On Error GoTo 0
