@@ -376,7 +376,9 @@ Partial Module prin
                     Next
                     ' FontBI may set bold or italic for one slot, so the style goes back to
                     ' Regular before the next slot.
+                    Dim oldPFont As Font = PFont
                     PFont = New Font(PFont.FontFamily, PFont.Size, FontStyle.Regular)
+                    oldPFont.Dispose()
                 Next
             Next
             If gintPrintNaname = 0 Then

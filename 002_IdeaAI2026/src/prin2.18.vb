@@ -402,7 +402,9 @@ Partial Module prin2
 
                         ' Goes back to regular style so the style set for this cell does not carry
                         ' into the next cell.
+                        Dim oldPFont As Font = PFont
                         PFont = New Font(PFont.FontFamily, PFont.SizeInPoints, FontStyle.Regular)
+                        oldPFont.Dispose()
 
                     End If
                 Next x
