@@ -409,10 +409,14 @@ ErrorHandler3:
                                 CH4(tt) = sPH + "×"
                             End If
 
-                            PFont = New Font(PFont.FontFamily, PFont.SizeInPoints, FontStyle.Regular)
+                            If PFont.Style <> FontStyle.Regular OrElse PFont.Unit <> GraphicsUnit.Point Then
+                                PFont = New Font(PFont.FontFamily, PFont.SizeInPoints, FontStyle.Regular)
+                            End If
                             ' Same formatter choice as the plain version, applied only to the
-                            ' compared slots.
-                            If InTeach2020(tj).DDHH(tt)(ti1).IntNKJH_AR(1).intHOPT < 29 Then
+                            ' compared slots with an IntNumZero of 1 or more; others keep ×.
+                            If InTeach2020(tj).DDHH(tt)(ti1).IntNumZero < 1 Then
+                                ' × set above is kept.
+                            ElseIf InTeach2020(tj).DDHH(tt)(ti1).IntNKJH_AR(1).intHOPT < 29 Then
                                 CH1(tt) = fstrJL(InTeach2020(tj).DDHH(tt)(ti1))
                                 CH2(tt) = fstrJC(InTeach2020(tj).DDHH(tt)(ti1))
                                 CH3(tt) = fstrJR(InTeach2020(tj).DDHH(tt)(ti1))

@@ -281,9 +281,7 @@ ErrHand:
                                 strT1(iDay) = prin.sPH & "×"
                                 strR1(iDay) = prin.sPH & "×"
                                 strB1(iDay) = prin.sPH & "×"
-
-                            End If
-                            If (InClass2020(o).DDHH(iDay)(iHH).IntNKJH_AR(1).intHOPT < 29) Then
+                            ElseIf (InClass2020(o).DDHH(iDay)(iHH).IntNKJH_AR(1).intHOPT < 29) Then
                                 strL1(iDay) = prin.fstrJL(InClass2020(o).DDHH(iDay)(iHH))
                                 strT1(iDay) = prin.fstrJT(InClass2020(o).DDHH(iDay)(iHH))
                                 strR1(iDay) = prin.fstrJR(InClass2020(o).DDHH(iDay)(iHH))
