@@ -412,6 +412,7 @@ CONTINUE1:
 				Ponyu = PrintXY.X
 				Ponyu1 = PrintXY.Y
 				Ponyu2 = PFont.Size
+				Dim PFontOrg As Font = PFont
 				
 				If gintLetters * 2 > Len(Fname) Then
 					PFont = New Font(PFont.FontFamily, Ponyu2 * gintLetters / Len(Fname), PFont.Style)
@@ -430,7 +431,8 @@ CONTINUE1:
 				End If
 				
 				' Restores the original size so that the next cell starts from it.
-				PFont = New Font(PFont.FontFamily, Ponyu2, PFont.Style)
+				PFont.Dispose()
+				PFont = PFontOrg
 				
 			Else
 				.DrawString(fstrMoji(Fname, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
