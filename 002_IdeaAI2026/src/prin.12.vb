@@ -84,7 +84,9 @@ Partial Module prin
                 ' shrinks by 1% until that fits between the margins. For example, a size 20 font
                 ' with 30 characters gives 660. An empty title skips the loop.
                 Do While PFont.Size * Len(gstrTitles) * 1.1 > (PPEV.PageBounds.Width - (2 * PPEV.PageSettings.Margins.Left))
-                    PFont = New Font(PFont.FontFamily, CSng(PFont.Size * 0.99), PFont.Style)
+                    Dim oldFont As Font = PFont
+                    PFont = New Font(oldFont.FontFamily, CSng(oldFont.Size * 0.99), oldFont.Style)
+                    oldFont.Dispose()
                 Loop
                 ' This size is kept so the totals line at the foot of the grid is drawn at heading
                 ' size.

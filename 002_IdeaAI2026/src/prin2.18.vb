@@ -91,7 +91,9 @@ Partial Module prin2
                 ' side margins. Example: width 827, margins 100 and a 20-character title leave
                 ' 627, so the size must reach 28.5 or less. An empty title skips the loop.
                 Do While PFont.Size * Len(gstrTitles) * 1.1 > (PPEV.PageBounds.Width - (2 * PPEV.PageSettings.Margins.Left))
-                    PFont = New Font(PFont.FontFamily, PFont.Size * 0.99F, PFont.Style)
+                    Dim oldFont As Font = PFont
+                    PFont = New Font(oldFont.FontFamily, oldFont.Size * 0.99F, oldFont.Style)
+                    oldFont.Dispose()
                 Loop
 
                 ' Kept so the total line below is drawn at the title size.
