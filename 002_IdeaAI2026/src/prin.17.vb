@@ -57,11 +57,12 @@ Partial Module prin
 		'クラス名の表示
 		intColumnCnt = 0
 		strNowClass = ""
-        ' Entry 0 holds the count, and entries 1 to count hold class indexes. This top list links
-        ' every entry, whatever its FLG.
+        ' Entry 0 holds the count, and entries 1 to count hold class indexes. This top list counts
+        ' every entry, but links only those with FLG = 1.
         For kNum = 1 To WKintPrnOptClass(0).iNum
             intClass = WKintPrnOptClass(kNum).iNum
             intHed2ClassPageCnt = intHed2ClassPageCnt + 1
+            If gintPrnOptClass(intClass).FLG <> 1 Then Continue For
 
             ' Links start a new paragraph after 10 entries or when strZoku1 changes, so classes
             ' sharing strZoku1 stay together.

@@ -60,6 +60,7 @@ Partial Module prin
             ' DR counts every listed room, including those without a table. It decides whether the
             ' list is repeated at the bottom.
             DR = DR + 1
+            If gintPrnOptRoom(intRoom2).FLG <> 1 Then Continue For
             ' A new paragraph starts after 10 links or when strZoku1 changes. Because strRoom2
             ' starts empty, the first room opens a paragraph unless its strZoku1 is empty.
             If intW2 >= 10 Or strRoom2 <> Room(intRoom2).strZoku1 Then
@@ -96,7 +97,7 @@ Partial Module prin
 
         For intRoom = 1 To WKintPrnOptRoom(0).iNum
             intRoom2 = WKintPrnOptRoom(intRoom).iNum
-            ' Only rooms with FLG = 1 get a table; the top list still links every room.
+            ' Only rooms with FLG = 1 get a table and a link in the top list.
             If gintPrnOptRoom(intRoom2).FLG = 1 Then
 
                 intR = 0
