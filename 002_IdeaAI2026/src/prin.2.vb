@@ -76,7 +76,7 @@ Partial Module prin
                                     ' gintLetters. Later names are reduced by fstrHead, using the
                                     ' separator found between the first two differing names.
                                     For j As Integer = 1 To Sentaku(inum).intCRLTMAX
-                                        If VB.Mid$(Sentaku(inum).CRLT(j).jFlg, ps1, 1) = "○" And tmpCls <> Trim(Class_Renamed(Sentaku(inum).CRLT(j).intC).strName) Or stmp = 2 Then
+                                        If VB.Mid$(Sentaku(inum).CRLT(j).jFlg, ps1, 1) = "○" And (tmpCls <> Trim(Class_Renamed(Sentaku(inum).CRLT(j).intC).strName) Or stmp = 2) Then
                                             ' strSepa is computed once per call, from the previous
                                             ' class name and the current one. Every later elective
                                             ' in the same cell reuses that separator.
@@ -133,7 +133,7 @@ Partial Module prin
                                     Next j
                                 Else
                                     For j As Integer = 1 To Sentaku(inum).intCRLTMAX
-                                        If VB.Mid$(Sentaku(inum).CRLT(j).jFlg, ps1, 1) = "○" And tmpCls <> Trim(Class_Renamed(Sentaku(inum).CRLT(j).intC).strName) Or stmp = 2 Then
+                                        If VB.Mid$(Sentaku(inum).CRLT(j).jFlg, ps1, 1) = "○" And (tmpCls <> Trim(Class_Renamed(Sentaku(inum).CRLT(j).intC).strName1) Or stmp = 2) Then
                                             If strSepa = "" And tmpCls <> "" Then strSepa = fstrSepa(tmpCls, Class_Renamed(Sentaku(inum).CRLT(j).intC).strName1)
                                             If strBAK = "" Then
                                                 tmpW = fstrMoji(Class_Renamed(Sentaku(inum).CRLT(j).intC).strName1, gintLetters, 1)
@@ -177,7 +177,7 @@ Partial Module prin
                                     Next j
                                 Else
                                     For j As Integer = 1 To Sentaku(inum).intCRLTMAX
-                                        If VB.Mid$(Sentaku(inum).CRLT(j).jFlg, ps1, 1) = "○" And tmpCls <> Trim(Class_Renamed(Sentaku(inum).CRLT(j).intC).strName) Or stmp = 2 Then
+                                        If VB.Mid$(Sentaku(inum).CRLT(j).jFlg, ps1, 1) = "○" And (tmpCls <> Trim(Class_Renamed(Sentaku(inum).CRLT(j).intC).strName2) Or stmp = 2) Then
                                             If strSepa = "" And tmpCls <> "" Then strSepa = fstrSepa(tmpCls, Class_Renamed(Sentaku(inum).CRLT(j).intC).strName2)
                                             If strBAK = "" Then
                                                 tmpW = fstrMoji(Class_Renamed(Sentaku(inum).CRLT(j).intC).strName2, gintLetters, 1)

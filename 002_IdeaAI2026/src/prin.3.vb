@@ -71,11 +71,10 @@ Partial Module prin
                                 Else
                                     'クラス合併モード
                                     For cnt = 1 To Sentaku(wNum).intCRLTMAX
-                                        ' And is evaluated before Or, so when bmae = 2 the row is
-                                        ' taken without checking its ○ flag or bufa. bmae is set
-                                        ' to 1 inside, so this applies to the first row after a
-                                        ' normal lesson only.
-                                        If Mid(Sentaku(wNum).CRLT(cnt).jFlg, wKnum, 1) = "○" And bufa <> Trim(Room(Sentaku(wNum).CRLT(cnt).intR).strName) Or bmae = 2 Then
+                                        ' A row needs its ○ flag. When bmae = 2 it is taken
+                                        ' without checking bufa. bmae is set to 1 inside, so this
+                                        ' applies to the first row after a normal lesson only.
+                                        If Mid(Sentaku(wNum).CRLT(cnt).jFlg, wKnum, 1) = "○" And (bufa <> Trim(Room(Sentaku(wNum).CRLT(cnt).intR).strName) Or bmae = 2) Then
                                             ' wR is worked out only once per call, from the first
                                             ' printed name and the current one. Later rows reuse
                                             ' it.
@@ -136,9 +135,9 @@ Partial Module prin
                                 Else
                                     'クラス合併モード
                                     For cnt = 1 To Sentaku(wNum).intCRLTMAX
-                                        ' Same precedence as the full form: bmae = 2 admits the
-                                        ' first row regardless of its ○ flag.
-                                        If Mid(Sentaku(wNum).CRLT(cnt).jFlg, wKnum, 1) = "○" And bufa <> Trim(Room(Sentaku(wNum).CRLT(cnt).intR).strName) Or bmae = 2 Then
+                                        ' As in the full form, bmae = 2 admits the first ○ row
+                                        ' whatever bufa holds.
+                                        If Mid(Sentaku(wNum).CRLT(cnt).jFlg, wKnum, 1) = "○" And (bufa <> Trim(Room(Sentaku(wNum).CRLT(cnt).intR).strName1) Or bmae = 2) Then
                                             If wR = "" And bufa <> "" Then wR = fstrSepa(bufa, Room(Sentaku(wNum).CRLT(cnt).intR).strName1)
                                             If buf = "" Then
                                                 bwr = fstrMoji(Room(Sentaku(wNum).CRLT(cnt).intR).strName1, gintLetters, 1)
@@ -181,9 +180,9 @@ Partial Module prin
                                     Next cnt
                                 Else
                                     For cnt = 1 To Sentaku(wNum).intCRLTMAX
-                                        ' Same precedence as the full form: bmae = 2 admits the
-                                        ' first row regardless of its ○ flag.
-                                        If Mid(Sentaku(wNum).CRLT(cnt).jFlg, wKnum, 1) = "○" And bufa <> Trim(Room(Sentaku(wNum).CRLT(cnt).intR).strName) Or bmae = 2 Then
+                                        ' As in the full form, bmae = 2 admits the first ○ row
+                                        ' whatever bufa holds.
+                                        If Mid(Sentaku(wNum).CRLT(cnt).jFlg, wKnum, 1) = "○" And (bufa <> Trim(Room(Sentaku(wNum).CRLT(cnt).intR).strName2) Or bmae = 2) Then
                                             If wR = "" And bufa <> "" Then wR = fstrSepa(bufa, Room(Sentaku(wNum).CRLT(cnt).intR).strName2)
                                             If buf = "" Then
                                                 bwr = fstrMoji(Room(Sentaku(wNum).CRLT(cnt).intR).strName2, gintLetters, 1)
