@@ -18,7 +18,6 @@ Partial Module prin
         Dim intNTeaNum As Integer
 
         On Error GoTo PRERR
-        On Error GoTo 0
 
         Dim x As Integer, y As Integer
         Dim intNumH As Integer

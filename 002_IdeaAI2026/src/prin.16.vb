@@ -12,7 +12,6 @@ Partial Module prin
                               ByRef ViewPage As Integer)
 
         On Error GoTo cError
-        On Error GoTo 0
 
         Dim i As Graphics, tmp As Single, mojiretu As String, str1 As String
         Dim OX As Integer, OY As Integer, ii As Integer, iw As Integer

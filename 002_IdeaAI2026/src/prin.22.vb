@@ -15,8 +15,8 @@ Partial Module prin
     ''' </summary>
     Public Sub prnClsKekaRan(ByRef PPEV As PrintPageEventArgs, ByRef ViewPage As Integer)
         Dim PG As Graphics = PPEV.Graphics
-        On Error GoTo PrinterError
         On Error GoTo 0
+        On Error GoTo PrinterError
         ' PF keeps the caller's font size so an early exit can restore it.
         Dim PF As Single = PFont.Size
         Dim B As Integer

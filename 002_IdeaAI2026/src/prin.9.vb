@@ -211,7 +211,6 @@ Partial Module prin
     '印刷の初期設定
     Public Function prnInit(ByRef PPEV As System.Drawing.Printing.PrintPageEventArgs) As Integer
         On Error GoTo ErrorPrint
-        On Error GoTo 0
 
         PrintXY.X = 0
         PrintXY.Y = 0
