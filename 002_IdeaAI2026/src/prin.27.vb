@@ -315,7 +315,7 @@ ErrorHandler:
         ' and each pass cuts the size by a fifth. Page width 850 (limit 680) and a 60-character
         ' title: size 10 gives 720, shrinks to 8, giving 576.
         Do While PFont.Size * (Len(gstrTitles) + 12) * 1 > PPEV.PageBounds.Width * 0.8
-            PFont = New Font(PFont.FontFamily, PFont.Size * 0.8!, PFont.Style)
+            SetPFont(New Font(PFont.FontFamily, PFont.Size * 0.8!, PFont.Style))
         Loop
         gHEADFontSize = PFont.Size
         '見出し印刷
@@ -339,7 +339,7 @@ ErrorHandler:
                 g.DrawString(gintPrintPage & "ページ", PFont, PBrush, PrintXY.X, PrintXY.Y)
             End If
         End If
-        PFont = New Font(PFont.FontFamily, gBakFontSize, PFont.Style)
+        SetPFont(New Font(PFont.FontFamily, gBakFontSize, PFont.Style))
 
         PrintXY.X = 1
         ' More than one line per period makes the header band one gintzahyoY taller.
@@ -354,14 +354,14 @@ ErrorHandler:
         ' place.
         If gintLetters > 2 Then
             '「先生名」表記
-            PFont = New Font(PFont.FontFamily, gBakFontSize, PFont.Style)
+            SetPFont(New Font(PFont.FontFamily, gBakFontSize, PFont.Style))
             If gintNNoPage = 0 Or gintNNoPage <> 0 And gintNNoPageT <> 0 Then
                 g.DrawString("先生名", PFont, PBrush, PrintXY.X, PrintXY.Y)
             Else
                 g.DrawString("　　　", PFont, PBrush, PrintXY.X, PrintXY.Y)
             End If
 
-            PFont = New Font(PFont.FontFamily, gBakFontSize, PFont.Style)
+            SetPFont(New Font(PFont.FontFamily, gBakFontSize, PFont.Style))
         End If
         '「計」表記
         If iYoubibi > 1 Then
@@ -419,6 +419,12 @@ ErrorHandler:
 
             Next x2
         Next yf
+    End Sub
+
+    Private Sub SetPFont(ByVal newFont As Font)
+        Dim oldFont As Font = PFont
+        PFont = newFont
+        If oldFont IsNot Nothing AndAlso oldFont IsNot newFont Then oldFont.Dispose()
     End Sub
 
     '印刷開始座標
