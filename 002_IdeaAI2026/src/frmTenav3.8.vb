@@ -177,7 +177,7 @@ Partial Public Class frmTenav3
                 ' Redraws when the cell differs from curOptLesxMS/curOptLesyMS, or when the
                 ' pointer has moved more than 10 pixels in X plus Y from (Xon, Yon). Moving from
                 ' (100, 50) to (106, 55) is 11 and counts.
-                If curOptLesxM <> curOptLesxMS Or curOptLesyM <> curOptLesyMS Or X > (15 * Pic1.Width) - (Xdiff / 1.2) Or Y > (15 * Pic1.Height) - (Ydiff / 1.2) Or
+                If curOptLesxM <> curOptLesxMS Or curOptLesyM <> curOptLesyMS Or X > Pic1.Width - (Xdiff / 1.2) Or Y > Pic1.Height - (Ydiff / 1.2) Or
                         Math.Abs(Xon - X) + Math.Abs(Yon - Y) > 10 Then   '前と比較して変化しているので表示する
 
                     '現移動　ドラッグマウス変更

@@ -182,7 +182,7 @@ Partial Public Class frmTenav2
         If TeDDS.sCC <> 0 And TeDDS.sLL <> 0 And aButton = 1 Then
             ' The drag starts once the pointer reaches another cell, or has moved more than 10
             ' pixels in X plus Y from Xon, Yon. For example, 6 across and 5 down makes 11.
-            If (curOptLesxM <> curOptLesxMS) Or (curOptLesyM <> curOptLesyMS) Or (X1 > 15 * Pic1.Width - Xdiff / 1.2) Or (Y1 > 15 * Pic1.Height - Ydiff / 1.2) Or Math.Abs(Xon - X1) + Math.Abs(Yon - Y1) > 10 Then
+            If (curOptLesxM <> curOptLesxMS) Or (curOptLesyM <> curOptLesyMS) Or (X1 > Pic1.Width - Xdiff / 1.2) Or (Y1 > Pic1.Height - Ydiff / 1.2) Or Math.Abs(Xon - X1) + Math.Abs(Yon - Y1) > 10 Then
 
                 TeachTeNaMode = 2 '通常状態
                 TEACHTeNA.intSJ = TeDDS.sSJ
