@@ -55,7 +55,7 @@ Partial Public Class frmTEIAN
 
         i = sTeianO.intLEN : k = sTeianO.intNum
         m = sTeianO.intNum : p = sTeianO.intJnum
-        zz = sTeianO.intKnum
+        zz = sTeianO.intJnum
         w = sTeianO.intLEN
         ' マッピング
         If sTeianO.intSJ = 1 Then

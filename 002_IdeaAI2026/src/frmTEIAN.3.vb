@@ -286,7 +286,7 @@ EXIT_FOR:
         ElseIf sTeianO.intSJ = 2 Then
             ' In an elective group, each CRLT row brings its own class x, room j and teacher ff.
             ' Each row is checked over the group's consecutive periods.
-            Dim Itr As Integer = sTeianO.intKnum
+            Dim Itr As Integer = sTeianO.intJnum
             Dim Is_N As Integer = sTeianO.intNum
             For ci = 1 To Define.Sentaku(Is_N).intCRLTMAX
                 '連続の数繰り返して授業を入れる
