@@ -247,6 +247,36 @@ Public Class Part2_ViewsTests
     End Sub
 
     ''' <summary>
+    ''' 関連情報表示（frmTenav3）：科目の行の駒を別の科目の行へドラッグして「変更しますか」に「はい」と答えると、その授業の科目が変わり教室はそのまま（issue 59）
+    ''' </summary>
+    <Fact>
+    Public Sub RelatedList_DragAPieceOntoAnotherSubjectRow_ChangesTheSubject()
+        Dim m As mdi2020 = mdi2020.Instance
+        Dim f = RightClickPiece(2, 2)
+        gintDAME = 0                                                      ' as the creation's menu (TENAOSINEXT) leaves it
+        gintSPv3 = 1
+        m.pop1Kanren.PerformClick()                                       ' 関連情報表示
+        m.PopITIRAN.Close()
+        Dim v = Application.OpenForms.OfType(Of frmTenav3)().Single()
+        v.Tenav3tblVI = New TENAOSI.TenaTBL(2) {}                         ' the rows as 表示設定 leaves them: subjects L2 and L1
+        v.Tenav3tblVI(1).crltVkind = 3 : v.Tenav3tblVI(1).crltNumV = 2
+        v.Tenav3tblVI(2).crltVkind = 3 : v.Tenav3tblVI(2).crltNumV = 1
+        SetF(v, "Tenav3tblVICnt", 2)
+        Invoke(v, "frmTenav3_Resize", v, EventArgs.Empty)
+        Dim p = Enumerable.Range(v.Xstart, v.XMAX).First(Function(n) InLesson2020(2).DDHH(intNarabiD(n))(intNarabiH(n)).IntNKJH_AR(1).intNum = 2 AndAlso InLesson2020(2).DDHH(intNarabiD(n))(intNarabiH(n)).IntNKJH_AR(1).intHOPT = 10)
+        Dim x = CInt((p - v.Xstart + 1.5) * v.Xdiff)
+        Invoke(v.Pic1, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, x, CInt((2 - v.Ystart + 0.5) * v.Ydiff), 0))   ' the piece on L2's row
+        Using New Answerer(button:=DialogResult.Yes)                      ' 変更しますか？ → はい
+            Invoke(v.Pic1, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, x, CInt((3 - v.Ystart + 0.5) * v.Ydiff), 0))   ' dropped on L1's row
+        End Using
+        Assert.Equal(1, JUGYO(2).CRLT(0).intL)
+        Assert.Equal(1, JUGYO(2).CRLT(0).intR)                            ' the room stays R1
+        v.Close() : f.Close()
+        gintSPv3 = 0
+        m.Visible = False
+    End Sub
+
+    ''' <summary>
     ''' 駒書き換え（製品版の右クリック項目 pop1Kakikae）：通常授業の駒では、その授業（JUGYO）の教室と先生が変わる
     ''' </summary>
     <Fact>
