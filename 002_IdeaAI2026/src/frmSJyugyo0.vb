@@ -27,6 +27,7 @@ Partial Public Class frmSJyugyo
 
         Const drawwidth As Single = 2
 
+        Dim gX As Graphics = Nothing
         Try
             ' JCNO is a grid column index. Columns 8 to 39 map to entries 1 to 32 through JCNO -
             ' 7, so it is raised to 8 to keep that index at 1 or more.
@@ -38,7 +39,7 @@ Partial Public Class frmSJyugyo
             '切換に対応
             Call FandS.ClsP(Picture1)
 
-            Dim gX As Graphics = Graphics.FromImage(Picture1.Image)
+            gX = Graphics.FromImage(Picture1.Image)
 
             If SNo <= 0 Then Exit Sub
             If gintDay = 0 Or gintHour = 0 Then Exit Sub
@@ -177,7 +178,7 @@ Partial Public Class frmSJyugyo
 
                         For x = S4 To S0
                             ' Only entries whose jFlg has "○" inside S4..S0 have their teacher
-                            ' checked.
+                            ' checked, once per entry.
                             If Mid(CStr(Sentaku(SNo).CRLT(m).jFlg), x, 1) = "○" Then
                                 If Sentaku(SNo).CRLT(m).intT > 0 Then
                                     Select Case Teach(Sentaku(SNo).CRLT(m).intT).iOPT.iNM(i, j)
@@ -208,6 +209,7 @@ Partial Public Class frmSJyugyo
                                         Next
                                     End If
                                 End If
+                                Exit For
                             End If
                         Next
                     Next
@@ -230,6 +232,8 @@ Partial Public Class frmSJyugyo
             Picture1.Refresh()
 
         Catch ex As Exception
+        Finally
+            If gX IsNot Nothing Then gX.Dispose()
         End Try
 
     End Sub
@@ -410,13 +414,13 @@ Partial Public Class frmSJyugyo
     End Sub
 
     Private Sub TextRY1_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles TextRY1.Leave
-        ' The trimmed text is compared, but the raw text is stored. The snapshot is taken before
-        ' the change so undo gets the old name.
+        ' The trimmed text is compared and stored. The snapshot is taken before the change so
+        ' undo gets the old name.
         If Trim(TextRY1.Text) <> Sentaku(SNo).strName1 Then
             TesuCNT = TesuCNT + 1 : ItteCount = ItteCount + 1
             gintUpdateFlg = 1
             Call sItteS(SNo)
-            Sentaku(SNo).strName1 = TextRY1.Text
+            Sentaku(SNo).strName1 = Trim(TextRY1.Text)
         End If
         ' Focus moves on to the second name box.
         TextRY2.Focus()
@@ -448,7 +452,7 @@ Partial Public Class frmSJyugyo
             TesuCNT = TesuCNT + 1 : ItteCount = ItteCount + 1
             gintUpdateFlg = 1
             Call sItteS(SNo)
-            Sentaku(SNo).strName2 = TextRY2.Text
+            Sentaku(SNo).strName2 = Trim(TextRY2.Text)
         End If
     End Sub
 
