@@ -488,7 +488,7 @@ Partial Public Class frmSetteiWZ
                         End If
                     Next i
                     If ichki = 0 Then
-                        CheckCLS(0).CheckState = CheckState.Checked
+                        CheckKamoku(0).CheckState = CheckState.Checked
                         System.Windows.Forms.MessageBox.Show(mdi2020.Instance, "読み込む科目名セットをクリックして、チェックをつけてください。", "ファイル名が未入力")
                         CheckKamoku(0).Focus()
                         Exit Sub
@@ -796,6 +796,7 @@ Partial Public Class frmSetteiWZ
             modeFLG = MessageBox.Show(mdi2020.Instance, "簡単設定の内容を有効にして終了しますか", "簡単設定の終了", MessageBoxButtons.YesNoCancel)
             If modeFLG = MsgBoxResult.Cancel Then
                 eventArgs.Cancel = True
+                modeFLG = 1
                 Me.Visible = True
                 Exit Sub
             End If
