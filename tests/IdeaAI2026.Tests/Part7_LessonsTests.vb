@@ -377,6 +377,11 @@ Public Class Part7_LessonsTests
             f.grdJyu.FirstDisplayedScrollingRowIndex = 0
             f.Command10.PerformClick()
             Assert.Equal(7, f.grdJyu.FirstDisplayedScrollingRowIndex)
+            JUGYO(7).CRLT(0).intR = 4 : JUGYO(12).CRLT(0).intT = 0          ' now only the last lesson has an unset field
+            f.grdJyu.ClearSelection() : f.grdJyu.FirstDisplayedScrollingRowIndex = 1
+            f.Command10.PerformClick()                                    ' nothing selected: every lesson is checked
+            Assert.Equal(12, f.grdJyu.FirstDisplayedScrollingRowIndex)
+            Assert.Equal(1, d.Boxes)
         End Using
         f.Close()
     End Sub
@@ -580,6 +585,13 @@ Public Class Part7_LessonsTests
         Dim m As mdi2020 = mdi2020.Instance
         Dim f As frmSJyugyo = ElectivesWindow()
         f.ComboS.SelectedIndex = 1                                        ' S1
+        Sentaku(1).CRLT(2).jFlg(0) = "　"c                                ' row 2 takes part in period 2 only
+        f.grdSJyu.ClearSelection() : f.grdSJyu(2, 3).Value = "T3" : f.grdSJyu(2, 3).Selected = True
+        Invoke(f, "grdSJyu_Pasted")                                       ' a teacher pasted on the row below the last
+        Assert.Equal(3, Sentaku(1).intCRLTMAX) : Assert.Equal(3, Sentaku(1).CRLT(3).intT)
+        Assert.Equal("　○", New String(Sentaku(1).CRLT(2).jFlg, 0, 2))     ' row 2 keeps its marks
+        Assert.Equal("○○", New String(Sentaku(1).CRLT(3).jFlg, 0, 2))
+        Undo()
         Dim rightClick = Sub(row As Integer)
                              f.grdSJyu.ClearSelection() : f.grdSJyu.Item(2, row).Selected = True
                              Invoke(f, "grdSJyu_CellMouseUp", f.grdSJyu, New DataGridViewCellMouseEventArgs(2, row, 3, 3, New MouseEventArgs(MouseButtons.Right, 1, 3, 3, 0)))

@@ -221,6 +221,7 @@ Public Class Part8_SetteiMenuTests
     <Fact>
     Public Sub Part8_DirectInput_GridEditsAndNewRowsAreApplied()
         TestTimetable.Make()
+        Room(4).intNoGakunenRenzoku = 1 : Room(4).intRNoGakunenTime = 2    ' the last room's settings
         Using a As New Answerer()
             Dim f = OpenTsuika()
             f.DGVLesson.Rows(0).Cells(1).Value = "国語"                    ' rename L1
@@ -233,6 +234,8 @@ Public Class Part8_SetteiMenuTests
         Assert.Equal("国語", Trim(Lesson(1).strName)) : Assert.Equal(4, gintLesson)
         Assert.Equal(5, gintTeach) : Assert.Equal("T5", Trim(Teach(5).strName))
         Assert.Equal(1, JUGYO(1).CRLT(0).intL)
+        Assert.Equal(4, gintRoom)                                          ' the grid's empty entry row leaves the last room as it was
+        Assert.Equal(1, Room(4).intNoGakunenRenzoku) : Assert.Equal(2, Room(4).intRNoGakunenTime)
     End Sub
 
     <Fact>
@@ -431,6 +434,9 @@ Public Class Part8_SetteiMenuTests
         TestTimetable.Make()
         AutoReportWithoutMain()
         JUGYO(2).intDnum(1) = 2 : JUGYO(2).intHnum(1) = 6                  ' a piece in period 6
+        For j As Integer = 1 To 3                                          ' J5's three pieces: one block in periods 4 to 6 of Wednesday
+            JUGYO(5).intNKJH(j).intJnum = 1 : JUGYO(5).intDnum(j) = 3 : JUGYO(5).intHnum(j) = CShort(3 + j)
+        Next
         sinkiMODE = 1                                                      ' menuJName: 基本設定の変更
         Dim f = NewSinki()
         Assert.Equal("基本設定の変更", f.Text)
@@ -444,6 +450,7 @@ Public Class Part8_SetteiMenuTests
         Assert.Equal(5, gintHour)
         Assert.Equal(3, gintClass) : Assert.Equal(12, gintJyugyo)         ' the data stays
         Assert.Equal(0, CInt(JUGYO(2).intHnum(1)))                         ' the piece in period 6 is unplaced
+        Assert.Equal({0, 0, 0}, {CInt(JUGYO(5).intHnum(1)), CInt(JUGYO(5).intHnum(2)), CInt(JUGYO(5).intHnum(3))})   ' and the whole block that ran into it
         Assert.Equal(1, CInt(JUGYO(1).intHnum(1)))                         ' the fixed piece stays
     End Sub
 
