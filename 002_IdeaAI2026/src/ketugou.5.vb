@@ -260,7 +260,7 @@ err_Renamed:
         ' Access denial offers saving to the desktop instead. The chosen path is stored in
         ' gstrDataPathName and gstrDataFileName, so later saves use it.
         If TypeOf Err.GetException Is System.UnauthorizedAccessException Then
-            If MessageBox.Show(mdi2020.Instance, "このフォルダにアクセス権限がありません。" & vbCrLf & "保存先を変更しますか？") = Windows.Forms.DialogResult.OK Then
+            If MessageBox.Show(mdi2020.Instance, "このフォルダにアクセス権限がありません。" & vbCrLf & "保存先を変更しますか？", "", MessageBoxButtons.OKCancel) = Windows.Forms.DialogResult.OK Then
                 gstrDataFileName = System.IO.Path.GetFileName(FileName)
                 gstrDataPathName = System.Environment.GetFolderPath(System.Environment.SpecialFolder.Desktop) & "\"
                 FileName = fstrGetPathName(-2, System.IO.Path.Combine(gstrDataPathName, gstrDataFileName))
