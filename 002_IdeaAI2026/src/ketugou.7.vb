@@ -43,14 +43,15 @@ Partial Module ketugou
 		Do 
 			Try
 				'読み込みモード
-				Dim sr As New System.IO.StreamReader(FileName, System.Text.Encoding.GetEncoding("shift_jis"), False, 1)
+				Using sr As New System.IO.StreamReader(FileName, System.Text.Encoding.GetEncoding("shift_jis"), False, 1)
 				
-				'データを全て読み込む
-				strWork = sr.ReadToEnd
+					'データを全て読み込む
+					strWork = sr.ReadToEnd
 
-				'閉じる
-				sr.Close()
-				sr.Dispose()
+					'閉じる
+					sr.Close()
+					sr.Dispose()
+				End Using
 				'改行ごとに分割
 				'UPGRADE_WARNING: Replace の動作が、Visual Basic 6.0 のアプリケーションへのアップグレード時に変わりました。 詳細についてはクリックしてください
 				strWork = Replace(strWork, ChrW(34), "")
@@ -1016,6 +1017,7 @@ K112:
 				Try
 					HSAVE = FreeFile()
 					FileOpen(HSAVE, FileName, OpenMode.Input)
+					FileClose(HSAVE)
 				Catch ex2 As Exception
 					
 				End Try
