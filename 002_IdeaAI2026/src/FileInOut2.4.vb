@@ -88,6 +88,7 @@ Partial Public Module FileInOut2
                 ' エラー補足
             Catch ex As Exception ' エラー処理
                 OpenFLGxsubFH = False
+                If objStreamReader IsNot Nothing Then objStreamReader.Dispose()
 
                 '**********************************************
                 ' 読み込みエラー(存在しないファイルが指定された)

@@ -40,11 +40,12 @@ Retry_LOAD:
         '--iex古い形式を読み込む（Shift-JIS)
         Try
             'シフト JIS で開く
-            Dim sr As StreamReader = New StreamReader(FileName, System.Text.Encoding.GetEncoding("shift_jis"), False, 1)
-            '末尾まで読み込む
-            dLine = sr.ReadToEnd()
-            sr.Close()
-            sr.Dispose()
+            Using sr As StreamReader = New StreamReader(FileName, System.Text.Encoding.GetEncoding("shift_jis"), False, 1)
+                '末尾まで読み込む
+                dLine = sr.ReadToEnd()
+                sr.Close()
+                sr.Dispose()
+            End Using
 
             ' Quotes are removed everywhere before splitting, so a quoted field that contains
             ' a comma still splits into two fields. LF is dropped and records are split on CR,
