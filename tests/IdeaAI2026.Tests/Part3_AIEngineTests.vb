@@ -299,6 +299,14 @@ Public Class Part3_AIEngineTests
                 Next
             Next
             Assert.Equal(placedThuFri, placed)
+            ' Days that swap places keep their names (a day moved to a later place was blanked).
+            Dim day1 = gstrDay(1), day2 = gstrDay(2)
+            Array.Clear(ketugou.BunMDay, 0, ketugou.BunMDay.Length)
+            ketugou.BunMDay(1) = 2 : ketugou.BunMDay(2) = 1 : ketugou.BunMDay(0) = 2
+            ketugou.sbunGM(ketugou.BunMDay, 0)
+            Assert.Equal(0, ketugou.funBunIdeFile(path))
+            Assert.Equal(0, fileinout.funGetIdeFile(path))
+            Assert.Equal(day2, gstrDay(1)) : Assert.Equal(day1, gstrDay(2))
             created = False
         End SyncLock
     End Sub

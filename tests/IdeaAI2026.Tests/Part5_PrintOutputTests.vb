@@ -61,6 +61,38 @@ Public Class Part5_PrintOutputTests
         Assert.Equal(1, prin.gintFileflg)
     End Sub
 
+    ''' <summary>
+    ''' クラス名・教室名・科目名・先生名出力 (32 to 35) read back by the name import (subClassGet, subRoomGet,
+    ''' subKamGet, subTeachGet): each colour and field comes back where it was (issue 59).
+    ''' </summary>
+    <Fact>
+    Public Sub TextOutput_NamesReadBack_KeepTheirColoursAndFields()
+        MakeTimetable()
+        Define.Class_Renamed(1).lngColor = 255
+        Define.Room(1).lngColor = 65280 : Define.Room(1).strZoku3 = "担当" : Define.Room(1).strZoku4 = "属性"
+        Define.Lesson(1).lngColor = 128
+        Define.Teach(1).lngColor = 16711680 : Define.Teach(1).strZoku6 = "備考"
+        Dim c = Define.gintClass, l = Define.gintLesson, t = Define.gintTeach
+        PrnSet1.Instance.OutputFile(32)
+        Using New BoxCloser()                                             ' the classes have no rooms of their names: No
+            fileinout.subClassGet(ScratchFile(), 0)
+        End Using
+        Assert.Equal(255, Define.Class_Renamed(c + 1).lngColor)
+        PrnSet1.Instance.OutputFile(33)
+        Array.Clear(Define.Room, 0, Define.Room.Length) : Define.gintRoom = 0  ' a room already there by name is not read again
+        fileinout.subRoomGet(ScratchFile())
+        Assert.Equal(65280, Define.Room(1).lngColor)
+        Assert.Equal("担当", Define.Room(1).strZoku3) : Assert.Equal("属性", Define.Room(1).strZoku4)
+        PrnSet1.Instance.OutputFile(34)
+        fileinout.subKamGet(ScratchFile())
+        Assert.Equal(128, Define.Lesson(l + 1).lngColor)
+        PrnSet1.Instance.OutputFile(35)
+        fileinout.subTeachGet(ScratchFile())
+        Assert.Equal("備考", Define.Teach(t + 1).strZoku6)
+        Assert.Equal(16711680, Define.Teach(t + 1).lngColor)
+        PrnSet1.Instance.Close()
+    End Sub
+
     <Fact>
     Public Sub TextOutput_TeacherTimetable_OneBlockPerTeacher()
         MakeTimetable()

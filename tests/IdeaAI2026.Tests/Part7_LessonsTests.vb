@@ -414,6 +414,13 @@ Public Class Part7_LessonsTests
         Assert.Equal(3, f.grdAtoB.RowCount - 1)
         sJIDLoad()                                                        ' it was saved in the settings too
         Assert.Equal("RS", gstrAtoB(2, 2))
+        Using New Driver(DialogResult.Yes)
+            IO.File.WriteAllLines(file, {"国語=KOKU", "", "理科=社会=物理=RS"})  ' a blank line; three keys with one value
+            f.ComGet.PerformClick()
+        End Using
+        Assert.Equal(4, gintAtoBMAX)                                      ' the blank line gives no row
+        Assert.Equal({"国語", "理科", "社会", "物理"}, {gstrAtoB(1, 1), gstrAtoB(2, 1), gstrAtoB(3, 1), gstrAtoB(4, 1)})
+        Assert.Equal("RS", gstrAtoB(2, 2))
         f.Close()
     End Sub
 
