@@ -455,6 +455,34 @@ Public Class Part7_LessonsTests
         For Each x As Form In New Form() {c, r, l, t} : x.Close() : Next
     End Sub
 
+    ''' <summary>
+    ''' The class's lesson details (frmClassJS, as frmClassJA's double-click opens it) for C3 (issue 59): Esc in the room
+    ''' editor of the elective row S1-2 keeps its room, and the hours editor opened on a lesson of 0 hours after
+    ''' another lesson's, left untouched, keeps the 0 hours.
+    ''' </summary>
+    <Fact>
+    Public Sub Part7_ClassLessonsDetail_EscAndAnUntouchedEditorKeepTheRowsValues()
+        Make()
+        Dim sj = ElectivesWindow(), jg = LessonsGrid()                    ' a double-click on a row shows its elective or lesson there
+        gintCNO = 3 : MESfrmClassJS = 1
+        Dim f As frmClassJS = NewChild(Of frmClassJS)()
+        Dim row = Function(col6 As String, col7 As String) Enumerable.Range(1, f.grdJyu.RowCount - 1).First(
+                      Function(i) CStr(f.grdJyu.Item(6, i).Value) = col6 AndAlso CStr(f.grdJyu.Item(7, i).Value) = col7)
+        f.grdJyu_DblClick(4, row("2", "1"))                               ' 教室 of S1-2 (R4)
+        Invoke(f, "comboR_KeyPress", f.comboR, New KeyPressEventArgs(ChrW(27)))
+        Assert.Equal(4, Sentaku(1).CRLT(2).intR)
+        f.grdJyu_DblClick(5, row("11", ""))                               ' 単位数 of J11 (2 hours): set to 未設定
+        f.ComboN.SelectedIndex = 0
+        Invoke(f, "ComboN_Leave", f.ComboN, EventArgs.Empty)
+        Assert.Equal(0, JUGYO(11).numMAX)
+        f.grdJyu_DblClick(5, row("9", ""))                                ' J9 (3 hours), left as it is
+        Invoke(f, "ComboN_Leave", f.ComboN, EventArgs.Empty)
+        f.grdJyu_DblClick(5, row("11", ""))                               ' J11 again, left as it is
+        Invoke(f, "ComboN_Leave", f.ComboN, EventArgs.Empty)
+        Assert.Equal(3, JUGYO(9).numMAX) : Assert.Equal(0, JUGYO(11).numMAX)
+        f.Close() : jg.Close() : sj.Close()
+    End Sub
+
     ' ---------------- issue 7: special operations ----------------
 
     Private Shared Function Pick(Of T As Form)(ByVal act As Action(Of T)) As Func(Of Form, Boolean)
