@@ -307,6 +307,26 @@ Public Class Part6_MastersTests
         f.Close() : m.Hide()
     End Sub
 
+    ''' <summary>検索 in the teacher and subject lists opens a details window for each teacher or subject whose name holds the text (issue 59).</summary>
+    <Fact>
+    Public Sub Part6_NameSearch_OpensADetailsWindowForEachMatch()
+        Dim m = MainShown()
+        TestTimetable.Make()
+        MESfrmTeachS = 1 : MESfrmLessonS = 1                               ' the guides were shown already
+        Dim t = ShownList(Of frmTeachA)(m.menuTeach), l = ShownList(Of frmLessonA)(m.menuLesson)
+        Using New Answerer(answer:="T")
+            t.Command6.PerformClick()                                      ' 検索 "T": T1 to T4
+        End Using
+        Using New Answerer(answer:="L")
+            l.Command6.PerformClick()                                      ' 検索 "L": L1 to L4
+        End Using
+        Dim teachers = m.MdiChildren.OfType(Of frmTeachS)().ToArray(), subjects = m.MdiChildren.OfType(Of frmLessonS)().ToArray()
+        Assert.Equal({"1", "2", "3", "4"}, teachers.Select(Function(d) d.LblTeach.Text).OrderBy(Function(x) x))
+        Assert.Equal({"1", "2", "3", "4"}, subjects.Select(Function(d) d.lblLesson.Text).OrderBy(Function(x) x))
+        For Each d As Form In teachers.Cast(Of Form).Concat(subjects) : d.Close() : Next
+        t.Close() : l.Close() : m.Hide()
+    End Sub
+
     <Fact>
     Public Sub Part6_InfoView_TheMenuClosesAndOpensTheOneInformationWindow()
         Dim m = MainShown()
