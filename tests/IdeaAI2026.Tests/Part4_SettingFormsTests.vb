@@ -92,6 +92,13 @@ Public Class Part4_SettingFormsTests
         f.TextDAY.Text = "４"
         Invoke(f, "TextDAYs_Leave", f.TextDAY, EventArgs.Empty)
         Assert.Equal(4, Teach(1).optMAX)
+        Using w As New Answerer()                                        ' the periods-in-a-row box: typing a new number asks nothing until it is left (issue 59)
+            f.Text1JKN.Text = ""
+            f.Text1JKN.Text = "3"
+            Invoke(f, "Text1JKN_Leave", f.Text1JKN, EventArgs.Empty)
+            Assert.Empty(w.seen)
+        End Using
+        Assert.Equal(3, Teach(1).optNJKN)
         f.Command4.PerformClick()
         Assert.Equal("2", f.lblTeach.Text)
         f.Close()
