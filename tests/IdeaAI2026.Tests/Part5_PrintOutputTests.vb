@@ -136,7 +136,38 @@ Public Class Part5_PrintOutputTests
         Assert.Contains("C1", html)
         Assert.Contains("index.html", html)
         Assert.Contains("size=""+1""", html)
+        ' a class in the list but left unticked by an earlier choice gets no page, and no link to it above
+        prin.gintPrnOptClass(2).FLG = 0
+        prin.CDLinsatu()
+        html = ReadScratch()
+        Assert.Contains("<A href=""#C1"">", html)
+        Assert.DoesNotContain("<A href=""#C2"">", html)
         PrnSet2.Instance.Close()
+    End Sub
+
+    <Fact>
+    Public Sub TextOutput_RemainingPieces_TotalLineIsClosed()
+        MakeTimetable()
+        ' 残り駒 (6) to a file: the unplaced periods, then the total
+        prin.GBolPrinter = True : prin.gintFileflg = 1 : prin.gintPrnBANGO = 6
+        prin.CDLinsatu()
+        Dim lines = File.ReadAllLines(ScratchFile(), Sjis)
+        Assert.Equal("""残り駒の総合計数"",""" & Define.gintNOKORI & """", lines.Last())
+    End Sub
+
+    <Fact>
+    Public Sub TextOutput_ChangedTeacherTimetable_MarksEmptiedSlot()
+        MakeTimetable()
+        ' the state at opening holds the fixed piece at 月1; then it is taken out
+        For t As Integer = 1 To Define.gintTeach : Define2.HnTeach2020(t) = Define.tINClones(Define2.InTeach2020(t)) : Next
+        Define.JUGYO(1).intDnum(1) = 0 : Define.JUGYO(1).intHnum(1) = 0 : Define.JUGYO(1).intNKJH(1).intHOPT = 10
+        MainAndSub.sJSSETALL(True)
+        ' what PrnFrm1's OK does for the changed teachers' file (19): 月1 of T1 is a changed slot, now empty
+        prin.GBolPrinter = True : prin.gintFileflg = 1 : prin.gintPrnBANGO = 19
+        prin.CDLinsatu()
+        Dim txt = ReadScratch()
+        Dim block = txt.Substring(txt.IndexOf("T1"""), txt.IndexOf("T2""") - txt.IndexOf("T1"""))
+        Assert.Contains("×", block)
     End Sub
 
     <Fact>
