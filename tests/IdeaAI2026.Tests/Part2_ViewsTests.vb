@@ -341,4 +341,21 @@ Public Class Part2_ViewsTests
         Assert.Equal("1,1,2", String.Join(",", JUGYO(1).intNKJH(1).intJnum, JUGYO(1).intNKJH(2).intJnum, JUGYO(1).intNKJH(3).intJnum))
         Assert.Equal(2, JUGYO(2).numMAX)
     End Sub
+
+    ''' <summary>
+    ''' 横方向のホイール（チルト）：ＡＩ一覧表示・補助一覧表示・関連情報表示の横スクロールバーは、1 ノッチ（120）より小さい
+    ''' 右向きの量（+40）でも右へ、左向き（-40）では左へ動く
+    ''' </summary>
+    <Fact>
+    Public Sub TiltWheel_ASmallTurn_ScrollsTheListsItsWay()
+        For Each f As Form In {Bare(Of frmTenall2)(), Bare(Of frmTenav2)(), Bare(Of frmTenav3)()}
+            For Each turn In {New With {.WParam = &H280000L, .Value = 60}, New With {.WParam = &HFFD80000L, .Value = 40}}
+                Using hb As New HScrollBar With {.Maximum = 200, .LargeChange = 10, .Value = 50}
+                    CObj(f).FireHScroll(New IntPtr(turn.WParam), IntPtr.Zero, hb)
+                    Assert.True(turn.Value = hb.Value, f.GetType().Name & " &H" & Hex(turn.WParam) & ": " & hb.Value)
+                End Using
+            Next
+            f.Dispose()
+        Next
+    End Sub
 End Class
