@@ -164,6 +164,10 @@ Public Class Part6_MastersTests
         Assert.Contains(seen, Function(s) s.StartsWith("form:") AndAlso s.Contains("一日の授業時間"))
         Assert.Equal(4, Teach(1).optMAX)
         Assert.Equal(-5, Teach(2).optMAX)                                  ' unchecked: kept switched off
+        Teach(3).optMAX = 5
+        BulkTeacherOption(Sub(s) s._selOpt_3.Checked = True,                ' only the number of a teacher already checked
+                          Sub(o) o.txtSenPrin(3).Text = "2")
+        Assert.Equal(2, Teach(3).optMAX)
         seen = BulkTeacherOption(Sub(s) s._selOpt_1.Checked = True,           ' 連続可, a second time
                                  Sub(o) o.chkSenPrn1(2).CheckState = CheckState.Checked)
         Assert.Contains(seen, Function(s) s.StartsWith("form:") AndAlso s.Contains("連続可"))

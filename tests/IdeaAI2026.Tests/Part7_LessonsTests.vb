@@ -414,6 +414,12 @@ Public Class Part7_LessonsTests
         Assert.Equal(3, f.grdAtoB.RowCount - 1)
         sJIDLoad()                                                        ' it was saved in the settings too
         Assert.Equal("RS", gstrAtoB(2, 2))
+        Dim dbl = Sub(row As Integer) Invoke(f, "grdAtoB_DblClick", f.grdAtoB, New DataGridViewCellMouseEventArgs(1, row, 5, 5, New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0)))
+        dbl(0)                                                            ' the heading row: no entry goes
+        Assert.Equal(3, gintAtoBMAX) : Assert.Equal("国語", gstrAtoB(1, 1))
+        dbl(1)                                                            ' 国語=KOKU goes
+        sJIDLoad()                                                        ' and stays gone in the settings
+        Assert.Equal(2, gintAtoBMAX) : Assert.Equal("理科", gstrAtoB(1, 1))
         Using New Driver(DialogResult.Yes)
             IO.File.WriteAllLines(file, {"国語=KOKU", "", "理科=社会=物理=RS"})  ' a blank line; three keys with one value
             f.ComGet.PerformClick()
