@@ -80,6 +80,9 @@ Public Class Part9_OptionsAdjustHelpTests
             f.CheckJIKAN.CheckState = CheckState.Checked
             f.CheckSINT_NoRedYellowChofuku.CheckState = CheckState.Checked
             Assert.Equal(5, gintOPTMAX)
+            f.TextDAY.Text = "0.3"                                         ' a fraction that rounds to 0 is refused
+            Assert.Contains("入力エラー", Dialogs(Sub() Invoke(f, "TextDAY_Leave", f.TextDAY, EventArgs.Empty)))
+            Assert.Equal(5, gintOPTMAX)
             ' the constructor joins Handles Me.FormClosing; run it as Close would
             Dialogs(Sub() Invoke(f, "frmOption_FormClosing", f, New FormClosingEventArgs(CloseReason.UserClosing, False)))
             f.Close()
