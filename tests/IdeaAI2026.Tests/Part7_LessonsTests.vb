@@ -430,6 +430,24 @@ Public Class Part7_LessonsTests
         f.Close()
     End Sub
 
+    ''' <summary>The letter count of an elective's ID: a negative count gives the range message (no cast error).</summary>
+    <Fact>
+    Public Sub Part7_LessonIdLetters_ANegativeCountGivesTheRangeMessage()
+        Make()
+        giJIDJS = 1 : MESfrmJID = 1
+        Dim f As frmJID = frmJID.Instance
+        Try
+            Using d As New Driver(DialogResult.OK)
+                f.Show()
+                f.TextLetter(0).Text = "-1"
+                Assert.Equal(1, d.Boxes)
+            End Using
+        Finally
+            giJIDJS = 0
+            f._comSenPrn3_1.PerformClick()                                ' closes without setting the IDs
+        End Try
+    End Sub
+
     ' ---------------- issue 7: checks ----------------
 
     <Fact>
