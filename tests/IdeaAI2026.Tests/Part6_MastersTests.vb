@@ -174,6 +174,24 @@ Public Class Part6_MastersTests
         Assert.Equal(1, CInt(Teach(2).optRENZOK))
     End Sub
 
+    ''' <summary>The subjects' bulk options window (frmLessonOPTSet, option 0): a tick made before a font size change is set too.</summary>
+    <Fact>
+    Public Sub Part6_LessonBulkOptions_ATickMadeBeforeAFontChangeIsSet()
+        TestTimetable.Make()
+        Lesson(1).intNOCount = 0
+        gintLesOptsel = 0 : MESfrmLessonOPTSet = 1                          ' the guide was shown already
+        Dim ratio As String = GetSetting("ideaAI2026T", "SIZE", "FontRatioL", "10")
+        Try
+            Dim o = NewChild(Of frmLessonOPTSet)(instance:=True)
+            o.chkSenPrn1(1).CheckState = CheckState.Checked
+            If o._Option4_13.Checked Then o._Option4_7.Checked = True Else o._Option4_13.Checked = True
+            o._comSenPrn1_0.PerformClick()                                 ' 設定
+            Assert.Equal(1, Lesson(1).intNOCount)
+        Finally
+            SaveSetting("ideaAI2026T", "SIZE", "FontRatioL", ratio)
+        End Try
+    End Sub
+
     ''' <summary>
     ''' The list window as its menu opens it in the shown main window on a timetable just made (a window of
     ''' the type left by an earlier test goes first, as the windows of the last timetable do); the class
