@@ -139,14 +139,14 @@ Public Class Part6_MastersTests
     ''' The teachers' bulk options: frmTeachA's button opens frmTeachOPTSel; its OK opens frmTeachOPTSet
     ''' as a dialog for the chosen option, where the checked teachers get the number typed beside them.
     ''' </summary>
-    Private Shared Function BulkTeacherOption(ByVal choose As Action(Of frmTeachOPTSel), ByVal edit As Action(Of frmTeachOPTSet)) As List(Of String)
+    Private Shared Function BulkTeacherOption(ByVal choose As Action(Of frmTeachOPTSel), ByVal edit As Action(Of frmTeachOPTSet), Optional ByVal answer As DialogResult = DialogResult.Yes) As List(Of String)
         AutoReportWithoutMain()
         Dim sel = NewChild(Of frmTeachOPTSel)(instance:=True)               ' its constructor shows the main window
         choose(sel)
-        Using a As New Answerer(button:=DialogResult.Yes, own:=Sub(fm)
-                                                                   edit(CType(fm, frmTeachOPTSet))
-                                                                   CType(fm, frmTeachOPTSet)._comSenPrn1_0.PerformClick()   ' 設定
-                                                               End Sub)
+        Using a As New Answerer(button:=answer, own:=Sub(fm) fm.BeginInvoke(Sub()       ' from the dialog's loop: the watch answers the boxes the edit opens
+                                                                                  edit(CType(fm, frmTeachOPTSet))
+                                                                                  CType(fm, frmTeachOPTSet)._comSenPrn1_0.PerformClick()   ' 設定
+                                                                              End Sub))
             sel._comKekaNokori_0.PerformClick()                            ' ＯＫ
             Return a.seen
         End Using
@@ -172,6 +172,17 @@ Public Class Part6_MastersTests
                                  Sub(o) o.chkSenPrn1(2).CheckState = CheckState.Checked)
         Assert.Contains(seen, Function(s) s.StartsWith("form:") AndAlso s.Contains("連続可"))
         Assert.Equal(1, CInt(Teach(2).optRENZOK))
+        Dim stayed As Boolean
+        seen = BulkTeacherOption(Sub(s) s._selOpt_1.Checked = True,
+                                 Sub(o)
+                                     o.chkSenPrn1(4).CheckState = CheckState.Checked
+                                     o._comSenPrn1_1.PerformClick()                 ' キャンセル, answered No: editing goes on
+                                     o.Close() : o.Close()                          ' the title bar's close asks each time, answered No
+                                     stayed = o.Visible
+                                 End Sub, DialogResult.No)
+        Assert.True(stayed)
+        Assert.Equal({"設定・変更のキャンセル", "変更のキャンセル", "変更のキャンセル"}, seen.Where(Function(s) Not s.StartsWith("form:")).Select(Function(s) s.Substring(s.LastIndexOf("|"c) + 1)))
+        Assert.Equal(1, CInt(Teach(4).optRENZOK))                           ' then 設定
     End Sub
 
     ''' <summary>The subjects' bulk options window (frmLessonOPTSet, option 0): a tick made before a font size change is set too.</summary>
