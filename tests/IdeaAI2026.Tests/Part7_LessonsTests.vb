@@ -212,6 +212,33 @@ Public Class Part7_LessonsTests
         Undo()
         Assert.Equal(12, gintJyugyo)
         Assert.Equal(1, gintSJyugyo)
+
+        ' Opened as its menu opens it: キャンセル answered No (「授業の削除を終わりますか」) keeps the dialog, and one close then ends it
+        Dim m As mdi2020 = MainShown()
+        Make()
+        Dim shownAfterNo As Boolean = False, closesMore As Integer = 0
+        Using d As New Driver(DialogResult.No)
+            d.Steps.Add(Function(fm)
+                            If Not TypeOf fm Is frmJSNenDSEL Then Return False
+                            fm.BeginInvoke(New MethodInvoker(AddressOf DirectCast(fm, frmJSNenDSEL)._comSenPrn1_1.PerformClick))   ' キャンセル
+                            Return True
+                        End Function)
+            d.Steps.Add(Function(fm)
+                            If Not TypeOf fm Is frmJSNenDSEL OrElse d.Boxes = 0 OrElse Not fm.Enabled Then Return False   ' (the question closed)
+                            shownAfterNo = True : fm.Close()
+                            Return True
+                        End Function)
+            d.Steps.Add(Function(fm)
+                            If Not TypeOf fm Is frmJSNenDSEL OrElse Not shownAfterNo Then Return False
+                            closesMore += 1 : fm.Close()
+                            Return True
+                        End Function)
+            m.menuJugyoDel2.PerformClick()                                 ' 授業を削除する学年の選択
+            Assert.Equal(1, d.Boxes)
+        End Using
+        Assert.True(shownAfterNo)
+        Assert.Equal(0, closesMore)
+        Assert.Equal(12, gintJyugyo)
     End Sub
 
     <Fact>
@@ -222,8 +249,12 @@ Public Class Part7_LessonsTests
         Dim xo As Single = CSng(GetF(f, "XOsize"))
         Dim yo As Single = CSng(GetF(f, "YOsize"))
         Raise(f.Picture1, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, CInt(xo / 2), CInt(yo / 2), 0))   ' Mon 1
+        Dim k1 = Enumerable.Range(1, JUGYO(1).numMAX).First(Function(k) JUGYO(1).intDnum(k) = 1 AndAlso JUGYO(1).intHnum(k) = 1)
+        JUGYO(1).CRLT(0).jFlg = New String("　"c, 33).ToCharArray() : JUGYO(1).CRLT(0).jFlg(k1) = "○"c   ' the next piece's flag (position k1 + 1)
         f.Command4.PerformClick()
         Assert.Equal(2, JUGYO(1).numMAX)
+        Assert.Equal(33, JUGYO(1).CRLT(0).jFlg.Length)                  ' the flags follow their pieces down
+        Assert.Equal("○"c, JUGYO(1).CRLT(0).jFlg(k1 - 1))
         Assert.Equal(0, CInt(JUGYO(1).intDnum(1)))
         Assert.Equal(3, JUGYO(2).numMAX)
         Undo()
