@@ -171,6 +171,7 @@ Partial Public Class frmJSNenDSEL
             MessageBox.Show(mdi2020.Instance, _
             "削除の対象とできる学年の指定が見つかりません。クラスの学年指定を行ってください", "学年指定のエラー", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Me.Close()
+            Exit Sub
         End If
 
 

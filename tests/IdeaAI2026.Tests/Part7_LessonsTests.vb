@@ -239,6 +239,23 @@ Public Class Part7_LessonsTests
         Assert.True(shownAfterNo)
         Assert.Equal(0, closesMore)
         Assert.Equal(12, gintJyugyo)
+
+        ' No class carries a grade name: the message, then the dialog closes and the main window goes on
+        gstrNEN(1) = "" : gstrNEN(2) = ""
+        Dim errors As New List(Of Exception)
+        Dim onError As Threading.ThreadExceptionEventHandler = Sub(s, e) errors.Add(e.Exception)
+        AddHandler Application.ThreadException, onError
+        Try
+            Using d As New Driver(DialogResult.OK)
+                m.menuJugyoDel2.PerformClick()
+                Assert.Equal(1, d.Boxes)
+            End Using
+        Finally
+            RemoveHandler Application.ThreadException, onError
+        End Try
+        Assert.Empty(errors)
+        Assert.True(m.Enabled)
+        Assert.Equal(12, gintJyugyo)
     End Sub
 
     <Fact>
