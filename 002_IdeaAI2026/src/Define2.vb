@@ -2760,6 +2760,18 @@ OrElse Room(CRLT(0).intR).intRNoGakunenTime > 0))
         End Sub
 
         ''' <summary>
+        ''' Keeps the first keep entries: those after them are cleared, with hopt as their pattern
+        ''' code, and IntNumZero becomes keep.
+        ''' </summary>
+        Friend Sub KeepFirst(keep As Integer, hopt As Short)
+            For i As Integer = keep + 1 To IntNumZero
+                IntNKJH_AR(i) = Nothing
+                IntNKJH_AR(i).intHOPT = hopt
+            Next i
+            IntNumZero = keep
+        End Sub
+
+        ''' <summary>
         ''' Removes every entry equal to wktarget, ignoring Knum, and closes the gap while
         ''' keeping order: A, B, A, C without A leaves B, C and IntNumZero 2. IntCountOrNot is
         ''' always reset to 0.

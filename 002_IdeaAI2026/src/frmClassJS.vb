@@ -69,7 +69,7 @@ Partial Public Class frmClassJS
                     ' With SViewFLG = 0, one row is written per entry that belongs to this class.
                     ' Otherwise, every entry of the elective is listed once, and Exit For stops
                     ' the elective from being repeated for its other entries in the same class.
-                    If SViewFLG = 0 Then
+                    For X = If(SViewFLG = 0, i, 1) To If(SViewFLG = 0, i, Sentaku(j).intCRLTMAX)
 
                         tmp0 = tmp0 + 1
 
@@ -81,7 +81,7 @@ Partial Public Class frmClassJS
                         ' a light pink and &HFFFFFF is white. Pink is the colour used for missing
                         ' or out-of-range settings.
                         grdJyu(0, tmp0).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&HC0FFFF)
-                        grdJyu(0, tmp0).Value = Trim(Sentaku(j).JName(i))
+                        grdJyu(0, tmp0).Value = Trim(Sentaku(j).JName(X))
 
 
                         If k = j Then
@@ -92,29 +92,29 @@ Partial Public Class frmClassJS
 
                         grdJyu(1, tmp0).Value = Trim(Sentaku(j).strName)
 
-                        If (Sentaku(j).CRLT(i).intT <= 0) Or (Sentaku(j).CRLT(i).intT > gintTeach) Then
+                        If (Sentaku(j).CRLT(X).intT <= 0) Or (Sentaku(j).CRLT(X).intT > gintTeach) Then
                             grdJyu(2, tmp0).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFC0FF)
                             grdJyu(2, tmp0).Value = "未設定"
                         Else
                             grdJyu(2, tmp0).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFFFFF)
-                            grdJyu(2, tmp0).Value = Trim(Teach(Sentaku(j).CRLT(i).intT).strName)
+                            grdJyu(2, tmp0).Value = Trim(Teach(Sentaku(j).CRLT(X).intT).strName)
                         End If
 
 
-                        If (Sentaku(j).CRLT(i).intL <= 0) Or (Sentaku(j).CRLT(i).intL > gintLesson) Then
+                        If (Sentaku(j).CRLT(X).intL <= 0) Or (Sentaku(j).CRLT(X).intL > gintLesson) Then
                             grdJyu(3, tmp0).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFC0FF)
                             grdJyu(3, tmp0).Value = "未設定"
                         Else
                             grdJyu(3, tmp0).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFFFFF)
-                            grdJyu(3, tmp0).Value = Trim(Lesson(Sentaku(j).CRLT(i).intL).strName)
+                            grdJyu(3, tmp0).Value = Trim(Lesson(Sentaku(j).CRLT(X).intL).strName)
                         End If
 
-                        If (Sentaku(j).CRLT(i).intR <= 0) Or (Sentaku(j).CRLT(i).intR > gintRoom) Then
+                        If (Sentaku(j).CRLT(X).intR <= 0) Or (Sentaku(j).CRLT(X).intR > gintRoom) Then
                             grdJyu(4, tmp0).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFC0FF)
                             grdJyu(4, tmp0).Value = "未設定"
                         Else
                             grdJyu(4, tmp0).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFFFFF)
-                            grdJyu(4, tmp0).Value = Trim(Room(Sentaku(j).CRLT(i).intR).strName)
+                            grdJyu(4, tmp0).Value = Trim(Room(Sentaku(j).CRLT(X).intR).strName)
                         End If
 
                         n1 = 0
@@ -124,7 +124,7 @@ Partial Public Class frmClassJS
                         If Sentaku(j).numMAX > 0 Then
                             Tabn = Sentaku(j).numMAX
                             For n = 1 To Tabn
-                                If Mid(Sentaku(j).CRLT(i).jFlg, n, 1) = "○" Then
+                                If Mid(Sentaku(j).CRLT(X).jFlg, n, 1) = "○" Then
                                     n3 = n3 + 1
                                     If Sentaku(j).intNKJH(n).intJnum <> n2 Then
                                         n1 = n1 + 1
@@ -140,84 +140,11 @@ Partial Public Class frmClassJS
 
                         ' The hidden columns 6 and 7 carry the entry index and elective index that
                         ' grdJyu_DblClick reads back.
-                        grdJyu(6, tmp0).Value = CStr(i)
+                        grdJyu(6, tmp0).Value = CStr(X)
                         grdJyu(7, tmp0).Value = CStr(j)
 
-                    Else
-                        For X = 1 To Sentaku(j).intCRLTMAX
-
-                            tmp0 = tmp0 + 1
-
-                            If grdJyu.RowCount = tmp0 Then
-                                grdJyu.RowCount = tmp0 + 1
-                            End If
-
-                            grdJyu(0, tmp0).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&HC0FFFF)
-                            grdJyu(0, tmp0).Value = Trim(Sentaku(j).JName(X))
-
-
-                            If k = j Then
-                                grdJyu(1, tmp0).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFC0FF)
-                            Else
-                                grdJyu(1, tmp0).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&HC0FFFF)
-                            End If
-
-                            grdJyu(1, tmp0).Value = Trim(Sentaku(j).strName)
-
-                            If (Sentaku(j).CRLT(X).intT <= 0) Or (Sentaku(j).CRLT(X).intT > gintTeach) Then
-                                grdJyu(2, tmp0).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFC0FF)
-                                grdJyu(2, tmp0).Value = "未設定"
-                            Else
-                                grdJyu(2, tmp0).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFFFFF)
-                                grdJyu(2, tmp0).Value = Trim(Teach(Sentaku(j).CRLT(X).intT).strName)
-                            End If
-
-                            If (Sentaku(j).CRLT(X).intL <= 0) Or (Sentaku(j).CRLT(X).intL > gintLesson) Then
-                                grdJyu(3, tmp0).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFC0FF)
-                                grdJyu(3, tmp0).Value = "未設定"
-                            Else
-                                grdJyu(3, tmp0).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFFFFF)
-                                grdJyu(3, tmp0).Value = Trim(Lesson(Sentaku(j).CRLT(X).intL).strName)
-                            End If
-
-                            If (Sentaku(j).CRLT(X).intR <= 0) Or (Sentaku(j).CRLT(X).intR > gintRoom) Then
-                                grdJyu(4, tmp0).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFC0FF)
-                                grdJyu(4, tmp0).Value = "未設定"
-                            Else
-                                grdJyu(4, tmp0).Style.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFFFFF)
-                                grdJyu(4, tmp0).Value = Trim(Room(Sentaku(j).CRLT(X).intR).strName)
-                            End If
-
-                            n1 = 0
-                            n2 = 0
-                            n3 = 0
-
-                            If Sentaku(j).numMAX > 0 Then
-                                Tabn = Sentaku(j).numMAX
-                                For n = 1 To Tabn
-                                    If Mid(Sentaku(j).CRLT(X).jFlg, n, 1) = "○" Then
-                                        n3 = n3 + 1
-                                        If Sentaku(j).intNKJH(n).intJnum <> n2 Then
-                                            n1 = n1 + 1
-                                            n2 = Sentaku(j).intNKJH(n).intJnum
-                                        End If
-
-                                    End If
-                                Next
-                            End If
-
-                            grdJyu(5, tmp0).Value = CStr(n3)
-                            n4 = n4 + n3
-
-
-                            grdJyu(6, tmp0).Value = CStr(X)
-                            grdJyu(7, tmp0).Value = CStr(j)
-
-
-                        Next X
-
-                        Exit For
-                    End If
+                    Next X
+                    If SViewFLG <> 0 Then Exit For
                 End If
             Next i
         Next j

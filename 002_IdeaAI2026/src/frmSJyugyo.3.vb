@@ -285,18 +285,7 @@ Partial Public Class frmSJyugyo
                 Exit Sub
             End If
             If ComboN.SelectedIndex <> Sentaku(SNo).numMAX Or Not ComboN.Text = "" Then
-                For I = 1 To Sentaku(SNo).intCRLTMAX
-                    For J = 1 To Sentaku(SNo).numMAX
-                        ' jFlg is indexed from 0 here, while Mid uses J from 1, so both address
-                        ' the same slot. flgALL stays True only when no row has a mark in its
-                        ' first numMAX slots.
-                        If Sentaku(SNo).CRLT(I).jFlg(J - 1) = "○"c Then
-                            flgALL = False
-                            Exit For
-                        End If
-                    Next J
-                    If flgALL = False Then Exit For
-                Next I
+                flgALL = fNoMark()
 
                 If ComboN.SelectedIndex = -1 And ComboN.Text <> "" Then
                     Dim numx As Integer
@@ -424,6 +413,18 @@ Partial Public Class frmSJyugyo
         EntryTime = False
     End Sub
     ''' <summary>
+    ''' True when no row of the current elective has a mark in its first numMAX slots.
+    ''' </summary>
+    Private Function fNoMark() As Boolean
+        For I As Integer = 1 To Sentaku(SNo).intCRLTMAX
+            For J As Integer = 1 To Sentaku(SNo).numMAX
+                ' jFlg is indexed from 0 here, while Mid uses J from 1, so both address the same slot.
+                If Sentaku(SNo).CRLT(I).jFlg(J - 1) = "○"c Then Return False
+            Next J
+        Next I
+        Return True
+    End Function
+    ''' <summary>
     ''' Repeats the count update of ComboN_SelectedIndexChanged. Changes to the slot rules need
     ''' making in both copies.
     ''' </summary>
@@ -440,15 +441,7 @@ Partial Public Class frmSJyugyo
         End If
 
         If ComboN.SelectedIndex <> Sentaku(SNo).numMAX Then
-            For I = 1 To Sentaku(SNo).intCRLTMAX
-                For J = 1 To Sentaku(SNo).numMAX
-                    If Sentaku(SNo).CRLT(I).jFlg(J - 1) = "○"c Then
-                        flgALL = False
-                        Exit For
-                    End If
-                Next J
-                If flgALL = False Then Exit For
-            Next I
+            flgALL = fNoMark()
 
             If ComboN.SelectedIndex = -1 And ComboN.Text <> "" Then
                 Dim numx As Integer

@@ -349,7 +349,7 @@ Partial Public Class frmTenall2
     Private lastDblSender As Object = Nothing
     Private lastDblTime As Date = Date.MinValue
 
-    Private Sub Option2_DoubleClick(ByVal eventSender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles _Option2_1.MouseDoubleClick, _Option2_2.MouseDoubleClick, _Option2_3.MouseDoubleClick, _Option2_4.MouseDoubleClick
+    Private Sub Option2_DoubleClick(ByVal eventSender As System.Object, ByVal e As System.EventArgs) Handles _Option2_1.MouseDoubleClick, _Option2_2.MouseDoubleClick, _Option2_3.MouseDoubleClick, _Option2_4.MouseDoubleClick, _Option2_1.DoubleClick, _Option2_2.DoubleClick, _Option2_3.DoubleClick, _Option2_4.DoubleClick
         ' One double-click can arrive here from several mouse events; only the first one acts.
         If eventSender Is lastDblSender AndAlso (Date.UtcNow - lastDblTime).TotalMilliseconds <= System.Windows.Forms.SystemInformation.DoubleClickTime Then Exit Sub
         lastDblSender = eventSender
@@ -358,22 +358,6 @@ Partial Public Class frmTenall2
         Dim sInp As String
         ' sAA now names this preset, so later saves from the other handlers and SaveREG write
         ' under it even when another preset is checked.
-        sAA = Index.ToString
-        sInp = InhInputBox("四文字以下で「ｸﾗｽ用」や「教師用」など分かり易い表示設定名を入力してください", "表示設定名変更", gstrItiranSettei(Index), -1, -1)
-        lastDblTime = Date.UtcNow
-        If Not Trim(sInp) = "" Then
-            Option2(Index).Text = Trim(sInp)
-            Option2(Index).Font = NFontSize(Option2(Index).Font, 8 + (CShort(Len(Trim(sInp)) > 4) + CShort(Len(Trim(sInp)) > 6) + CShort(Len(Trim(sInp)) > 7)) * 0)
-            gstrItiranSettei(Index) = Option2(Index).Text
-        End If
-        SaveSetting("ideaAI2026T", "SIZE" & sAA, "SetteiName", gstrItiranSettei(Index))
-    End Sub
-    Private Sub Option2_DoubleClick2(ByVal sender As Object, ByVal e As System.EventArgs) Handles _Option2_1.DoubleClick, _Option2_2.DoubleClick, _Option2_3.DoubleClick, _Option2_4.DoubleClick
-        If sender Is lastDblSender AndAlso (Date.UtcNow - lastDblTime).TotalMilliseconds <= System.Windows.Forms.SystemInformation.DoubleClickTime Then Exit Sub
-        lastDblSender = sender
-        lastDblTime = Date.UtcNow
-        Dim Index As Integer = sender.tag
-        Dim sInp As String
         sAA = Index.ToString
         sInp = InhInputBox("四文字以下で「ｸﾗｽ用」や「教師用」など分かり易い表示設定名を入力してください", "表示設定名変更", gstrItiranSettei(Index), -1, -1)
         lastDblTime = Date.UtcNow

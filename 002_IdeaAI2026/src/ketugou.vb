@@ -73,6 +73,24 @@ Partial Friend Module ketugou
     Public gintObiHour As Short
 
     ''' <summary>
+    ''' Clears day rows 1 to 12 of dst from column first to 16, then copies each day row wJ of src
+    ''' into row Bflg(wJ); a day with Bflg 0 is dropped. The clearing runs first, so a swap such as
+    ''' Bflg(1) = 2, Bflg(2) = 1 keeps both days.
+    ''' </summary>
+    Private Sub sMoveDays(ByVal dst(,) As Integer, ByVal src(,) As Integer, ByVal Bflg() As Short, ByVal first As Integer)
+        For wJ As Integer = 1 To 12
+            For wS As Integer = first To 16
+                dst(wJ, wS) = 0
+            Next
+        Next
+        For wJ As Integer = 1 To 12
+            For wS As Integer = first To 16
+                If Bflg(wJ) > 0 Then dst(Bflg(wJ), wS) = src(wJ, wS)
+            Next
+        Next
+    End Sub
+
+    ''' <summary>
     ''' Builds the working copy from the current timetable under the day mapping in Bflg, then
     ''' recounts it.
     ''' </summary>
@@ -100,16 +118,7 @@ Partial Friend Module ketugou
             MstrHour(wI) = gstrHour(wI)
         Next
         ' Only days 1 to 12 carry availability rows, while names cover days 1 to 14.
-        For wI = 1 To 12
-            For wJ = 0 To 16
-                MintKihon.iNM(wI, wJ) = 0
-            Next
-        Next
-        For wI = 1 To 12
-            For wJ = 0 To 16
-                If Bflg(wI) > 0 Then MintKihon.iNM(Bflg(wI), wJ) = gintKihon.iNM(wI, wJ)
-            Next
-        Next
+        sMoveDays(MintKihon.iNM, gintKihon.iNM, Bflg, 0)
 
         MintClass = gintClass
         MintRoom = gintRoom
@@ -122,75 +131,27 @@ Partial Friend Module ketugou
 
         For wI = 0 To MintClass
             MClass(wI) = Class_Renamed(wI).Clones
-            For wJ = 1 To 12
-                For wS = 1 To 16
-                    MClass(wI).iOPT.iNM(wJ, wS) = 0
-                Next
-            Next
-            For wJ = 1 To 12
-                For wS = 1 To 16
-                    ' Reads from the source record, not the cleared copy, so a shift such as
-                    ' Bflg(2) = 1 still gets old day 2's values even after row 2 of the copy has
-                    ' been zeroed.
-                    If Bflg(wJ) > 0 Then MClass(wI).iOPT.iNM(Bflg(wJ), wS) = Class_Renamed(wI).iOPT.iNM(wJ, wS)
-                Next
-            Next
+            sMoveDays(MClass(wI).iOPT.iNM, Class_Renamed(wI).iOPT.iNM, Bflg, 1)
         Next
 
         For wI = 0 To MintRoom
             MRoom(wI) = Room(wI).Clones
-            For wJ = 1 To 12
-                For wS = 1 To 16
-                    MRoom(wI).iOPT.iNM(wJ, wS) = 0
-                Next
-            Next
-            For wJ = 1 To 12
-                For wS = 1 To 16
-                    If Bflg(wJ) > 0 Then MRoom(wI).iOPT.iNM(Bflg(wJ), wS) = Room(wI).iOPT.iNM(wJ, wS)
-                Next
-            Next
+            sMoveDays(MRoom(wI).iOPT.iNM, Room(wI).iOPT.iNM, Bflg, 1)
         Next
 
         For wI = 0 To MintLesson
             MLesson(wI) = Lesson(wI).Clones
-            For wJ = 1 To 12
-                For wS = 1 To 16
-                    MLesson(wI).iOPT.iNM(wJ, wS) = 0
-                Next
-            Next
-            For wJ = 1 To 12
-                For wS = 1 To 16
-                    If Bflg(wJ) > 0 Then MLesson(wI).iOPT.iNM(Bflg(wJ), wS) = Lesson(wI).iOPT.iNM(wJ, wS)
-                Next
-            Next
+            sMoveDays(MLesson(wI).iOPT.iNM, Lesson(wI).iOPT.iNM, Bflg, 1)
         Next
 
         For wI = 0 To MintTeach
             MTeach(wI) = Teach(wI).Clones
-            For wJ = 1 To 12
-                For wS = 1 To 16
-                    MTeach(wI).iOPT.iNM(wJ, wS) = 0
-                Next
-            Next
-            For wJ = 1 To 12
-                For wS = 1 To 16
-                    If Bflg(wJ) > 0 Then MTeach(wI).iOPT.iNM(Bflg(wJ), wS) = Teach(wI).iOPT.iNM(wJ, wS)
-                Next
-            Next
+            sMoveDays(MTeach(wI).iOPT.iNM, Teach(wI).iOPT.iNM, Bflg, 1)
         Next
 
         For wI = 0 To MintSJyugyo
             MSentaku(wI) = Sentaku(wI).Clones
-            For wJ = 1 To 12
-                For wS = 1 To 16
-                    MSentaku(wI).iOPT(wJ, wS) = 0
-                Next
-            Next
-            For wJ = 1 To 12
-                For wS = 1 To 16
-                    If Bflg(wJ) > 0 Then MSentaku(wI).iOPT(Bflg(wJ), wS) = Sentaku(wI).iOPT(wJ, wS)
-                Next
-            Next
+            sMoveDays(MSentaku(wI).iOPT, Sentaku(wI).iOPT, Bflg, 1)
             ' Kept slots are packed from index 1 in their original order. Unplaced slots are kept
             ' only when NokoFLG > 0, and placed ones only when their day maps to a new day.
             wSC = 0
@@ -257,16 +218,7 @@ Partial Friend Module ketugou
 
         For wI = 0 To MintJyugyo
             MJUGYO(wI) = JUGYO(wI).Clones
-            For wJ = 1 To 12
-                For wS = 1 To 16
-                    MJUGYO(wI).iOPT(wJ, wS) = 0
-                Next
-            Next
-            For wJ = 1 To 12
-                For wS = 1 To 16
-                    If Bflg(wJ) > 0 Then MJUGYO(wI).iOPT(Bflg(wJ), wS) = JUGYO(wI).iOPT(wJ, wS)
-                Next
-            Next
+            sMoveDays(MJUGYO(wI).iOPT, JUGYO(wI).iOPT, Bflg, 1)
             wSC = 0
 
             For wJ = 1 To JUGYO(wI).numMAX

@@ -2720,13 +2720,7 @@ Module komaCHK
                                     InClass2020(w6).DDHH(w3)(w2).IntNKJH_AR(w5).intHOPT = InClass2020(w6).DDHH(w3)(w2).IntNKJH_AR(w11(w5)).intHOPT
                                 Next
                             End If
-                            For w5 = w11(0) + 1 To InClass2020(w6).DDHH(w3)(w2).IntNumZero
-                                InClass2020(w6).DDHH(w3)(w2).IntNKJH_AR(w5).intNum = 0
-                                InClass2020(w6).DDHH(w3)(w2).IntNKJH_AR(w5).intKnum = 0
-                                InClass2020(w6).DDHH(w3)(w2).IntNKJH_AR(w5).intJnum = 0
-                                InClass2020(w6).DDHH(w3)(w2).IntNKJH_AR(w5).intHOPT = Class_Renamed(w6).iOPT.iNM(w3, w2)
-                            Next
-                            InClass2020(w6).DDHH(w3)(w2).IntNumZero = w11(0)
+                            InClass2020(w6).DDHH(w3)(w2).KeepFirst(w11(0), Class_Renamed(w6).iOPT.iNM(w3, w2))
                         End If
                     End If
                     If (0 < w7) Then
@@ -2754,13 +2748,7 @@ Module komaCHK
                                     InRoom2020(w7).DDHH(w3)(w2).IntNKJH_AR(w5).intHOPT = InRoom2020(w7).DDHH(w3)(w2).IntNKJH_AR(w11(w5)).intHOPT
                                 Next
                             End If
-                            For w5 = w11(0) + 1 To InRoom2020(w7).DDHH(w3)(w2).IntNumZero
-                                InRoom2020(w7).DDHH(w3)(w2).IntNKJH_AR(w5).intNum = 0
-                                InRoom2020(w7).DDHH(w3)(w2).IntNKJH_AR(w5).intKnum = 0
-                                InRoom2020(w7).DDHH(w3)(w2).IntNKJH_AR(w5).intJnum = 0
-                                InRoom2020(w7).DDHH(w3)(w2).IntNKJH_AR(w5).intHOPT = 0
-                            Next
-                            InRoom2020(w7).DDHH(w3)(w2).IntNumZero = w11(0)
+                            InRoom2020(w7).DDHH(w3)(w2).KeepFirst(w11(0), 0)
                         End If
                     End If
                     If (0 < w8) Then
@@ -2788,13 +2776,7 @@ Module komaCHK
                                     InLesson2020(w8).DDHH(w3)(w2).IntNKJH_AR(w5).intHOPT = InLesson2020(w8).DDHH(w3)(w2).IntNKJH_AR(w11(w5)).intHOPT
                                 Next
                             End If
-                            For w5 = w11(0) + 1 To InLesson2020(w8).DDHH(w3)(w2).IntNumZero
-                                InLesson2020(w8).DDHH(w3)(w2).IntNKJH_AR(w5).intNum = 0
-                                InLesson2020(w8).DDHH(w3)(w2).IntNKJH_AR(w5).intKnum = 0
-                                InLesson2020(w8).DDHH(w3)(w2).IntNKJH_AR(w5).intJnum = 0
-                                InLesson2020(w8).DDHH(w3)(w2).IntNKJH_AR(w5).intHOPT = 0
-                            Next
-                            InLesson2020(w8).DDHH(w3)(w2).IntNumZero = w11(0)
+                            InLesson2020(w8).DDHH(w3)(w2).KeepFirst(w11(0), 0)
                         End If
                     End If
                     If (0 < w10) Then
@@ -2822,13 +2804,7 @@ Module komaCHK
                                     InTeach2020(w10).DDHH(w3)(w2).IntNKJH_AR(w5).intHOPT = InTeach2020(w10).DDHH(w3)(w2).IntNKJH_AR(w11(w5)).intHOPT
                                 Next
                             End If
-                            For w5 = w11(0) + 1 To InTeach2020(w10).DDHH(w3)(w2).IntNumZero
-                                InTeach2020(w10).DDHH(w3)(w2).IntNKJH_AR(w5).intNum = 0
-                                InTeach2020(w10).DDHH(w3)(w2).IntNKJH_AR(w5).intKnum = 0
-                                InTeach2020(w10).DDHH(w3)(w2).IntNKJH_AR(w5).intJnum = 0
-                                InTeach2020(w10).DDHH(w3)(w2).IntNKJH_AR(w5).intHOPT = 0
-                            Next
-                            InTeach2020(w10).DDHH(w3)(w2).IntNumZero = w11(0)
+                            InTeach2020(w10).DDHH(w3)(w2).KeepFirst(w11(0), 0)
                         End If
                     End If
                 End If
@@ -2920,13 +2896,7 @@ Module komaCHK
                                         InClass2020(w6).DDHH(w3)(w2).IntNKJH_AR(w5).intHOPT = InClass2020(w6).DDHH(w3)(w2).IntNKJH_AR(w11(w5)).intHOPT
                                     Next
                                 End If
-                                For w5 = w11(0) + 1 To InClass2020(w6).DDHH(w3)(w2).IntNumZero
-                                    InClass2020(w6).DDHH(w3)(w2).IntNKJH_AR(w5).intNum = 0
-                                    InClass2020(w6).DDHH(w3)(w2).IntNKJH_AR(w5).intKnum = 0
-                                    InClass2020(w6).DDHH(w3)(w2).IntNKJH_AR(w5).intJnum = 0
-                                    InClass2020(w6).DDHH(w3)(w2).IntNKJH_AR(w5).intHOPT = Class_Renamed(w6).iOPT.iNM(w3, w2)
-                                Next
-                                InClass2020(w6).DDHH(w3)(w2).IntNumZero = w11(0)
+                                InClass2020(w6).DDHH(w3)(w2).KeepFirst(w11(0), Class_Renamed(w6).iOPT.iNM(w3, w2))
                             End If
                         End If
                         If (0 < w7) Then
@@ -2952,13 +2922,7 @@ Module komaCHK
                                         InRoom2020(w7).DDHH(w3)(w2).IntNKJH_AR(w5).intHOPT = InRoom2020(w7).DDHH(w3)(w2).IntNKJH_AR(w11(w5)).intHOPT
                                     Next
                                 End If
-                                For w5 = w11(0) + 1 To InRoom2020(w7).DDHH(w3)(w2).IntNumZero
-                                    InRoom2020(w7).DDHH(w3)(w2).IntNKJH_AR(w5).intNum = 0
-                                    InRoom2020(w7).DDHH(w3)(w2).IntNKJH_AR(w5).intKnum = 0
-                                    InRoom2020(w7).DDHH(w3)(w2).IntNKJH_AR(w5).intJnum = 0
-                                    InRoom2020(w7).DDHH(w3)(w2).IntNKJH_AR(w5).intHOPT = 0
-                                Next
-                                InRoom2020(w7).DDHH(w3)(w2).IntNumZero = w11(0)
+                                InRoom2020(w7).DDHH(w3)(w2).KeepFirst(w11(0), 0)
                             End If
                         End If
                         If (0 < w8) Then
@@ -2984,13 +2948,7 @@ Module komaCHK
                                         InLesson2020(w8).DDHH(w3)(w2).IntNKJH_AR(w5).intHOPT = InLesson2020(w8).DDHH(w3)(w2).IntNKJH_AR(w11(w5)).intHOPT
                                     Next
                                 End If
-                                For w5 = w11(0) + 1 To InLesson2020(w8).DDHH(w3)(w2).IntNumZero
-                                    InLesson2020(w8).DDHH(w3)(w2).IntNKJH_AR(w5).intNum = 0
-                                    InLesson2020(w8).DDHH(w3)(w2).IntNKJH_AR(w5).intKnum = 0
-                                    InLesson2020(w8).DDHH(w3)(w2).IntNKJH_AR(w5).intJnum = 0
-                                    InLesson2020(w8).DDHH(w3)(w2).IntNKJH_AR(w5).intHOPT = 0
-                                Next
-                                InLesson2020(w8).DDHH(w3)(w2).IntNumZero = w11(0)
+                                InLesson2020(w8).DDHH(w3)(w2).KeepFirst(w11(0), 0)
                             End If
                         End If
                         If (0 < w9) Then
@@ -3016,13 +2974,7 @@ Module komaCHK
                                         InTeach2020(w9).DDHH(w3)(w2).IntNKJH_AR(w5).intHOPT = InTeach2020(w9).DDHH(w3)(w2).IntNKJH_AR(w11(w5)).intHOPT
                                     Next
                                 End If
-                                For w5 = w11(0) + 1 To InTeach2020(w9).DDHH(w3)(w2).IntNumZero
-                                    InTeach2020(w9).DDHH(w3)(w2).IntNKJH_AR(w5).intNum = 0
-                                    InTeach2020(w9).DDHH(w3)(w2).IntNKJH_AR(w5).intKnum = 0
-                                    InTeach2020(w9).DDHH(w3)(w2).IntNKJH_AR(w5).intJnum = 0
-                                    InTeach2020(w9).DDHH(w3)(w2).IntNKJH_AR(w5).intHOPT = 0
-                                Next
-                                InTeach2020(w9).DDHH(w3)(w2).IntNumZero = w11(0)
+                                InTeach2020(w9).DDHH(w3)(w2).KeepFirst(w11(0), 0)
                             End If
                         End If
                     End If

@@ -263,29 +263,30 @@ TERMN2:
 ' Reached both after a finished run and after Cancel; it clears the abort flags and restores the
 ' menu and forms.
 TERMN:
-            gintCHUDAN = 0
-            gintDAME = 0
-            Me.Timer1.Enabled = False
-            If frmTenall2.Instance.Visible Then frmTenall2.Instance.TimerP = False
-            Me.Enabled = True
-            Instance.MainMenu1.Enabled = True
-            Call subEnabledAll(True)
-            Call sfrmPaintALL()
+            Call sAkaEnd()
         Catch ex As Exception
             frmMsg.Instance.Timer4.Enabled = False
             frmMsg.Instance.Close()
-            gintCHUDAN = 0
-            gintDAME = 0
-            Me.Timer1.Enabled = False
-            If frmTenall2.Instance.Visible Then frmTenall2.Instance.TimerP = False
-            Me.Enabled = True
-            Instance.MainMenu1.Enabled = True
-            Call subEnabledAll(True)
-            Call sfrmPaintALL()
+            Call sAkaEnd()
             MessageBox.Show(Instance, ex.Message, "赤駒自動振替")
         End Try
 TERMN1:
 
+    End Sub
+
+    ''' <summary>
+    ''' The end of a red-piece run, finished, cancelled or failed: clears the abort flags and
+    ''' restores the menu and forms.
+    ''' </summary>
+    Private Sub sAkaEnd()
+        gintCHUDAN = 0
+        gintDAME = 0
+        Me.Timer1.Enabled = False
+        If frmTenall2.Instance.Visible Then frmTenall2.Instance.TimerP = False
+        Me.Enabled = True
+        Instance.MainMenu1.Enabled = True
+        Call subEnabledAll(True)
+        Call sfrmPaintALL()
     End Sub
 
     Private Sub pop_Closing(sender As Object, e As ToolStripDropDownClosingEventArgs) Handles PopupClass.Closing,
