@@ -5,7 +5,7 @@ Option Explicit On
 Partial Public Class frmJClassSEL
     Inherits System.Windows.Forms.Form
     ''' <summary>
-    ''' closetype is 1 for complete, 2 for cancel (the default) and 3 for a declined cancel.
+    ''' closetype is 1 for complete and 2 for cancel (the default).
     ''' </summary>
     Dim closetype As Integer = 2
 
@@ -482,10 +482,6 @@ Partial Public Class frmJClassSEL
             mdi2020.Instance.Enabled = True
             frmJyugyo.Instance.grdJyu_ALL()
             frmJyugyo.Instance.frmJyugyo_Paint(frmJyugyo.Instance, True)
-            Exit Sub
-        ElseIf closetype = 3 Then
-            closetype = 2
-            eventArgs.Cancel = True
             Exit Sub
         End If
 

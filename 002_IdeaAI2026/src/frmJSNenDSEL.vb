@@ -186,14 +186,6 @@ Partial Public Class frmJSNenDSEL
 
 
         '開始
-        If closetype = -1 Then
-            ' closetype -1 marks a close that must not proceed. This close is cancelled once and
-            ' closetype returns to 2, so a later close counts as a cancel.
-            eventArgs.Cancel = True
-            closetype = 2
-            Exit Sub
-        End If
-
         k = 1
         For j = 1 To 19
             If chkSenPrn1(j).Enabled Then k = 0  '表示できる学年が無いときは終わり

@@ -417,28 +417,22 @@ Partial Public Class frmLessonOPTSet
     End Sub
     Private Sub frmLessonOPTSet_FormClosing(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Dim intRtn As System.Windows.Forms.DialogResult
-        ' A value of -1 blocks exactly one close.
-        If closetype = -1 Then
-            eventArgs.Cancel = True
-            closetype = 2
-        Else
-            ' Only a close in the display phase with unsaved or stored edits asks first. Apply (1) and
-            ' confirmed cancel (2) skip the prompt.
-            If closetype = 9 And (iCHGFLG <> 0 Or iSAVFLG <> 0) Then
-                intRtn = System.Windows.Forms.MessageBox.Show(mdi2020.Instance, "個別オプションの変更をキャンセルしますか", "変更のキャンセル", System.Windows.Forms.MessageBoxButtons.YesNo)
-                Select Case intRtn
-                    Case System.Windows.Forms.DialogResult.OK, System.Windows.Forms.DialogResult.Yes
-                        sItteModosi(True) '引数有知らせコンフィグレーションを戻す
-                        closetype = 2
-                    Case System.Windows.Forms.DialogResult.Cancel, System.Windows.Forms.DialogResult.No
-                        eventArgs.Cancel = True
-                        Exit Sub
-                End Select
-            End If
-            mdi2020.Instance.Enabled = True
-            sfrmPaintALL()
-            System.Windows.Forms.Application.DoEvents()
+        ' Only a close in the display phase with unsaved or stored edits asks first. Apply (1) and
+        ' confirmed cancel (2) skip the prompt.
+        If closetype = 9 And (iCHGFLG <> 0 Or iSAVFLG <> 0) Then
+            intRtn = System.Windows.Forms.MessageBox.Show(mdi2020.Instance, "個別オプションの変更をキャンセルしますか", "変更のキャンセル", System.Windows.Forms.MessageBoxButtons.YesNo)
+            Select Case intRtn
+                Case System.Windows.Forms.DialogResult.OK, System.Windows.Forms.DialogResult.Yes
+                    sItteModosi(True) '引数有知らせコンフィグレーションを戻す
+                    closetype = 2
+                Case System.Windows.Forms.DialogResult.Cancel, System.Windows.Forms.DialogResult.No
+                    eventArgs.Cancel = True
+                    Exit Sub
+            End Select
         End If
+        mdi2020.Instance.Enabled = True
+        sfrmPaintALL()
+        System.Windows.Forms.Application.DoEvents()
 
     End Sub
 

@@ -361,10 +361,6 @@ Public Class frmTClassSEL
                 gintDAME = 0
                 Call frmAutoReport.Instance.Show()
                 frmAutoReport.Instance.frmAutoReport_Paint(frmAutoReport.Instance)
-            ElseIf closetype = 3 Then
-                eventArgs.Cancel = True
-                closetype = 2
-                Exit Sub
             Else
                 IntIgnoreNoCount = CheckB_IgnoreNoCount.CheckState
                 ' Slot k gets a copy of the class whose order is k, and iNum holds its class
@@ -423,7 +419,7 @@ Public Class frmTClassSEL
             sinkiMODE = 0
             Me.Visible = False
             ' Only the confirm path reports that data was saved.
-            If closetype <> 2 AndAlso closetype <> 3 Then
+            If closetype <> 2 Then
                 Call MessageBox.Show(mdi2020.Instance, "試験時間割のデータを登録しました。作成をおこなって時間割を完成させてください", "登録終了")
             End If
         Catch ex As System.Exception

@@ -9,7 +9,7 @@ Partial Public Class frmTeachOPTSet
     Public Option4() As System.Windows.Forms.RadioButton
 	
 	''' <summary>
-	''' Close state: -1 vetoes the next close, 1 means saved, 2 means cancelled, 9 means still open.
+	''' Close state: 1 means saved, 2 means cancelled, 9 means still open.
 	''' </summary>
 	Dim closetype As Short
 	
@@ -403,15 +403,10 @@ Partial Public Class frmTeachOPTSet
 
     End Sub
     ''' <summary>
-    ''' A -1 state vetoes this one close. The prompt appears only for state 9 with edits pending,
+    ''' The prompt appears only for state 9 with edits pending,
     ''' and answering Yes closes without writing the current option.
     ''' </summary>
     Private Sub frmTeachOPTSet_FormClosing(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        If closetype = -1 Then
-            eventArgs.Cancel = True
-            closetype = 9
-            Exit Sub
-        End If
         'メッセージ出力
         Try
             If closetype = 9 And (iCHGFLG <> 0 Or iSAVFLG <> 0) Then
