@@ -58,8 +58,6 @@ Partial Module ketugou
                 Using srFl As StreamReader =
                      New StreamReader(FileName, System.Text.Encoding.GetEncoding("shift_jis"), False, 1)
                     mojiretu = srFl.ReadToEnd()
-                    srFl.Close()
-                    srFl.Dispose()
                 End Using
                 ' Every double quote is removed before splitting, so a quoted field keeps its
                 ' text, but a comma inside quotes still splits it.

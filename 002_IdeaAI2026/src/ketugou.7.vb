@@ -47,10 +47,6 @@ Partial Module ketugou
 				
 					'データを全て読み込む
 					strWork = sr.ReadToEnd
-
-					'閉じる
-					sr.Close()
-					sr.Dispose()
 				End Using
 				'改行ごとに分割
 				'UPGRADE_WARNING: Replace の動作が、Visual Basic 6.0 のアプリケーションへのアップグレード時に変わりました。 詳細についてはクリックしてください

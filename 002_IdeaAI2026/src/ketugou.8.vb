@@ -43,8 +43,6 @@ Retry_LOAD:
             Using sr As StreamReader = New StreamReader(FileName, System.Text.Encoding.GetEncoding("shift_jis"), False, 1)
                 '末尾まで読み込む
                 dLine = sr.ReadToEnd()
-                sr.Close()
-                sr.Dispose()
             End Using
 
             ' Quotes are removed everywhere before splitting, so a quoted field that contains
