@@ -170,7 +170,7 @@ Partial Module prin
                 ' The font shrinks in proportion so the name fits gintLetters: a 6-character name
                 ' at 12pt with gintLetters 4 prints at 8pt.
                 If gintLetters < Len(PStrs) Then
-                    PFont = New Font(PFont.FontFamily, PFont.Size * gintLetters / Len(PStrs), PFont.Style)
+                    SetPFont(New Font(PFont.FontFamily, PFont.Size * gintLetters / Len(PStrs), PFont.Style))
                 End If
                 ' Taking away the size change moves a shrunk name down; at 12pt to 8pt the name
                 ' drops by 4.
@@ -180,7 +180,7 @@ Partial Module prin
                 ' The second line for strZoku3 only has room when a block has more than one item
                 ' row.
                 If intFlgs > 1 Then
-                    PFont = New Font(PFont.FontFamily, SetFontSize, PFont.Style)
+                    SetPFont(New Font(PFont.FontFamily, SetFontSize, PFont.Style))
                     '########################################
                     '部屋略称2行目
                     PrintXY.X = 1
@@ -192,13 +192,13 @@ Partial Module prin
                     gstrZoku_id = Room(II).strZoku3
 
                     If gintLetters < Len(Trim$(gstrZoku_id)) Then
-                        PFont = New Font(PFont.FontFamily, SetFontSize * gintLetters / Len(Trim$(gstrZoku_id)), PFont.Style)
+                        SetPFont(New Font(PFont.FontFamily, SetFontSize * gintLetters / Len(Trim$(gstrZoku_id)), PFont.Style))
                     End If
                     PGrp.DrawString(Trim$(gstrZoku_id), PFont, PBrush, PrintXY.X, PrintXY.Y)
                     '########################################
                 End If
 
-                PFont = New Font(PFont.FontFamily, SetFontSize, PFont.Style)
+                SetPFont(New Font(PFont.FontFamily, SetFontSize, PFont.Style))
                 PBrush = Brushes.Black
 
                 Dim III2 As Integer
@@ -398,7 +398,7 @@ Partial Module prin
 
                         ' This resets any style FontBI set for the period. A True Boolean converts
                         ' to -1, so And keeps exactly the Bold or Italic bit.
-                        PFont = New Font(PFont.FontFamily, PFont.SizeInPoints, CType((gstrRFontBold And FontStyle.Bold) Or (gstrRFontItalic And FontStyle.Italic), FontStyle))
+                        SetPFont(New Font(PFont.FontFamily, PFont.SizeInPoints, CType((gstrRFontBold And FontStyle.Bold) Or (gstrRFontItalic And FontStyle.Italic), FontStyle)))
 
                         ' A diagonal is drawn across the whole room block for a period whose iNM
                         ' value is 0 or above 89.
