@@ -294,7 +294,7 @@ ProgramErr:
         ' The estimate adds 12 characters for the heading prefix and two spaces. It shrinks the
         ' font by 20 percent until that fits in 80 percent of the page width.
         While PFont.Size * (Len(gstrTitles) + 12) * 1 > PPEV.PageBounds.Width * 0.8
-            PFont = New Font(PFont.FontFamily, PFont.Size * 0.8F, PFont.Style)
+            SetPFont(New Font(PFont.FontFamily, PFont.Size * 0.8F, PFont.Style))
         End While
         gHEADFontSize = PFont.Size
 
@@ -325,7 +325,7 @@ ProgramErr:
 
         ' Restores the size saved before the title loop, so the rest of the header uses the
         ' unshrunk font; the page number was drawn with the reduced one.
-        PFont = New Font(PFont.FontFamily, gBakFontSize, PFont.Style)
+        SetPFont(New Font(PFont.FontFamily, gBakFontSize, PFont.Style))
 
 
         cp = 0
@@ -362,7 +362,7 @@ ProgramErr:
             Else
                 e.DrawString("   　", PFont, PBrush, PrintXY.X, PrintXY.Y)
             End If
-            PFont = New Font(PFont.FontFamily, gBakFontSize, PFont.Style)
+            SetPFont(New Font(PFont.FontFamily, gBakFontSize, PFont.Style))
         End If
 
         For aa = 1 To intRows

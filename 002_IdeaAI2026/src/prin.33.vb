@@ -265,6 +265,8 @@ Err_Renamed:
 			Case Else
 				MessageBox.Show(mdi2020.Instance, "保存の作業中にエラーが起きました。エラー原因を取り除いて、やり直してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 		End Select
+		On Error GoTo -1
+		On Error Resume Next
 		FileClose(intI)
 	End Sub
 
@@ -347,8 +349,12 @@ Err_Renamed:
 		gBakFontSize = PFont.Size
 		' *** 2010/01/07
 		'タイトルの文字が長い場合にフォントサイズを縮小
+		Dim fntOrg As Font = PFont
+		Dim fntOld As Font
 		While PFont.Size * (Len(gstrTitles) + 12) * 1 > PPEV.PageBounds.Width * 0.8
+            fntOld = PFont
             PFont = New Font(PFont.FontFamily, PFont.Size * 0.8F, PFont.Style)
+            If fntOld IsNot fntOrg Then fntOld.Dispose()
         End While
             gHEADFontSize = PFont.Size
 
@@ -385,7 +391,9 @@ Err_Renamed:
                     GPicture.DrawString(gintPrintPage & "ページ", PFont, PBrush, PrintXY.X, PrintXY.Y)
                 End If
             End If
+            fntOld = PFont
             PFont = New Font(PFont.FontFamily, gBakFontSize, PFont.Style)
+            If fntOld IsNot fntOrg Then fntOld.Dispose()
             intI = 0
 
             If gintOBIFLG <= 0 Then
@@ -419,7 +427,9 @@ Err_Renamed:
             PrintXY += kaishiSNG + PrintBSSize
 
             If gintLetters > 2 Then
+                fntOld = PFont
                 PFont = New Font(PFont.FontFamily, gBakFontSize, PFont.Style)
+                fntOld.Dispose()
                 If gintNNoPage = 0 Or (gintNNoPage <> 0 And gintNNoPageT <> 0) Then
 
                     GPicture.DrawString("教室名", PFont, PBrush, PrintXY.X, PrintXY.Y)
@@ -429,7 +439,9 @@ Err_Renamed:
                     GPicture.DrawString("　　　", PFont, PBrush, PrintXY.X, PrintXY.Y)
 
                 End If
+                fntOld = PFont
                 PFont = New Font(PFont.FontFamily, gBakFontSize, PFont.Style)
+                fntOld.Dispose()
             End If
 
             For intJ = 1 To intPosPrint
