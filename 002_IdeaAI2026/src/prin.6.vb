@@ -275,7 +275,11 @@ Partial Module prin
                     int第Ｘ限数1 = int第Ｘ限数
                     ' The group number, intKnum and the cntFLG/cntT filter are passed on, so the
                     ' CSV filter matches the one used for printing.
-                    fstrJST = fstrJST & fstrSenCSV(int第Ｘ限数, 1, intKnum, cntFLG, cntT)
+                    strCrlTeach = fstrSenCSV(int第Ｘ限数, 1, intKnum, cntFLG, cntT)
+                    fstrJST = fstrJST & strCrlTeach
+                    If strCrlTeach <> sPH Then
+                        intFLG = 1
+                    End If
                 End If
             Else
                 '授業の場合
