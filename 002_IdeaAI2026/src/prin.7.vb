@@ -250,10 +250,10 @@ Partial Module prin
                         Finded = True
                         Exit For
                     End If
-                    ' A fallback is only collected while no device name is set. Each later
+                    ' A fallback is collected from every non-empty name. Each later
                     ' non-empty name replaces it, so the last installed printer in the list
                     ' becomes the fallback.
-                    If (gstrRDevName = Nothing OrElse gstrRDevName = "") AndAlso s <> "" Then
+                    If s <> "" Then
                         DefaultPrinter2 = s
                     End If
                 Next s
@@ -262,8 +262,8 @@ Partial Module prin
                         mdi2020.Instance.CmnDialogPrint.PrinterSettings.PrinterName = DefaultPrinter2
                         gstrRDevName = DefaultPrinter2
                     Else
-                        ' Reached only when a device name is set but no installed printer has that
-                        ' exact name. The routine then ends here, so paper size, tray and
+                        ' Reached only when no installed printer has a non-empty name. The
+                        ' routine then ends here, so paper size, tray and
                         ' orientation keep whatever they held before this call.
                         Return
                     End If
@@ -282,10 +282,9 @@ Partial Module prin
                 ' The tray is stored as its raw source number, matched below against each tray's
                 ' RawKind. When nothing is stored, the current tray is used.
                 gintRPaperBin = CInt(GetSetting("ideaAI2026T", "Print" & gstrPrtReg, "DevModeDS", CSV.DefaultPageSettings.PaperSource.RawKind))
-                ' When no exact match was found, this rereads the stored name (or the document's
-                ' printer name) over the fallback picked above. The dialog still keeps the
-                ' fallback printer.
-                If Not Finded Then gstrRDevName = GetSetting("ideaAI2026T", "Print" & gstrPrtReg, "DevName", CSV.PrinterName)
+                ' When no exact match was found, the held name is set to the fallback printer
+                ' the dialog uses.
+                If Not Finded Then gstrRDevName = mdi2020.Instance.CmnDialogPrint.PrinterSettings.PrinterName
                 xv = CStr(UCase(gstrRDevName))
 
                 Dim defasKind As PaperSourceKind = Nothing
@@ -321,13 +320,13 @@ Partial Module prin
                 Catch ex As Exception
                 End Try
                 ' Only callers passing a positive isPrintSet have the saved size checked against
-                ' the document printer's sizes. Kind is compared here, while the loop above
-                ' compares RawKind.
+                ' the document printer's sizes. RawKind is compared here, as in the loop
+                ' above.
                 If isPrintSet > 0 Then
                     Dim find2 As PaperSize = Nothing
                     If CSV.PaperSizes IsNot Nothing Then
                         For Each K As PaperSize In CSV.PaperSizes
-                            If K.Kind = gintRPaperSize Then
+                            If K.RawKind = gintRPaperSize Then
                                 find2 = K
                                 Exit For
                             Else
