@@ -105,7 +105,7 @@ Partial Module prin
 
             Try
                 '対象のキーを開く
-                Dim regkeyPrint As RegistryKey = regkey.OpenSubKey(targetstr)
+                Using regkeyPrint As RegistryKey = regkey.OpenSubKey(targetstr)
 
                 If regkeyPrint IsNot Nothing Then
                     Dim NameList As String() = regkeyPrint.GetValueNames()
@@ -125,8 +125,11 @@ Partial Module prin
                         Next
                     End If
                 End If
+                End Using
             Catch ex2 As Exception
                 'エラー処理
+            Finally
+                If regkey IsNot Nothing Then regkey.Close()
             End Try
 
         Catch ex As Exception
@@ -147,10 +150,11 @@ Partial Module prin
             filename = fstrGetPathName(flt, fname)
             If filename <> "" Then
 
-                Dim sr As New System.IO.StreamReader(filename, System.Text.Encoding.GetEncoding("shift_jis"),
+                Dim stream As String
+                Using sr As New System.IO.StreamReader(filename, System.Text.Encoding.GetEncoding("shift_jis"),
                                                      False, 1)
-                Dim stream As String = sr.ReadToEnd()
-                sr.Close()
+                    stream = sr.ReadToEnd()
+                End Using
                 ' Stripping LF and splitting on CR handles both CRLF and bare-CR files. A file
                 ' with only LF line endings becomes a single line.
                 Dim arr As String() = stream.Replace(vbLf, "").Split(vbCr)
@@ -171,10 +175,11 @@ Partial Module prin
                                 ' counted as errors. This includes the empty element left after a
                                 ' trailing line break.
                                 If cp.Length > 2 Then
-                                    Dim regkeyw As RegistryKey = regkey.CreateSubKey(cp(0))
+                                    Using regkeyw As RegistryKey = regkey.CreateSubKey(cp(0))
                                     ' Every value is written as a registry string, whatever type
                                     ' it had before export.
                                     regkeyw.SetValue(cp(1), cp(2))
+                                    End Using
                                 End If
                             Catch ex2 As Exception
                                 ' Each line that throws adds one to the count, and the loop goes
@@ -187,6 +192,7 @@ Partial Module prin
                 Catch ex As Exception
                     intC += 1
                 End Try
+                regkey.Close()
 
                 MessageBox.Show(mdi2020.Instance, "インポートが終了しました。" & ControlChars.CrLf &
                                 "エラー数：" & intC.ToString, "インポート")
