@@ -274,9 +274,6 @@ Partial Module prin2
         If GBolTextFile = True Then MessageBox.Show(mdi2020.Instance, printEnd, "終了")
         Exit Sub
 ErrPrintSAve:
-        ' Errors are ignored here so that closing an unopened handle does not raise again.
-        On Error Resume Next
-        FileClose(intFileD)
         Select Case Err.Number
             Case 53
                 MessageBox.Show(mdi2020.Instance, "指定されたファイルが見つかりません。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -301,6 +298,10 @@ ErrPrintSAve:
             Case Else
                 MessageBox.Show(mdi2020.Instance, "保存の作業中にエラーが起きました。エラー原因を取り除いて、やり直してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Select
+        ' Errors are ignored here so that closing an unopened handle does not raise again.
+        On Error GoTo -1
+        On Error Resume Next
+        FileClose(intFileD)
         Exit Sub
 
     End Sub
