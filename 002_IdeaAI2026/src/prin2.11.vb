@@ -230,11 +230,6 @@ Partial Module prin2
 
         Exit Sub
 prnLsnKekaRanF_err:
-        ' Keeps a second failure, such as closing a handle that never opened, from escaping the
-        ' handler.
-        On Error Resume Next
-
-        FileClose(j)
         Select Case Err.Number
             Case 70
                 '印刷できないのでリトライしてください。--------------------------------
@@ -259,6 +254,11 @@ prnLsnKekaRanF_err:
             Case Else
                 MessageBox.Show(mdi2020.Instance, "保存の作業中にエラーが起きました。エラー原因を取り除いて、やり直してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Select
+        ' Keeps a second failure, such as closing a handle that never opened, from escaping the
+        ' handler.
+        On Error GoTo -1
+        On Error Resume Next
+        FileClose(j)
 
     End Sub
 
@@ -460,11 +460,6 @@ prnLsnKekaRanF_err:
         Exit Sub
 
 prnLsnKekaRanTF_err:
-        ' Keeps a second failure, such as closing a handle that never opened, from escaping the
-        ' handler.
-        On Error Resume Next
-
-        FileClose(j)
         Select Case Err.Number
             Case 70
                 '印刷できないのでリトライしてください。--------------------------------
@@ -489,6 +484,11 @@ prnLsnKekaRanTF_err:
             Case Else
                 MessageBox.Show(mdi2020.Instance, "保存の作業中にエラーが起きました。エラー原因を取り除いて、やり直してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Select
+        ' Keeps a second failure, such as closing a handle that never opened, from escaping the
+        ' handler.
+        On Error GoTo -1
+        On Error Resume Next
+        FileClose(j)
 
     End Sub
 
