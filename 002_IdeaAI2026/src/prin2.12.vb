@@ -70,6 +70,7 @@ Module prin2
                     ' Codes not listed here get the PaperKind member name instead. For example, 70
                     ' gives "A6".
                     r = [Enum].GetName(GetType(PaperKind), psize)
+                    If r Is Nothing Then r = "ユーザー定義のサイズ"
                 Catch ex As Exception
                     r = "ユーザー定義のサイズ"
                     ' Exit Select skips the Return below and goes to the final assignment, so a
