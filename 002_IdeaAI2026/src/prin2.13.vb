@@ -72,7 +72,7 @@ Partial Module prin2
         ' A non-zero result means the cancel button was pressed, so nothing is drawn.
         If prnInit(PPEV) <> 0 Then
             '中止ボタンが押されていた
-            PFont = New Font(PFont.FontFamily, FS, PFont.Style)
+            PFont = New Font(PFont.FontFamily, PFont.Size, PFont.Style)
             Exit Sub
         End If
         ' The font size is scaled by PMRatio. Every page restart below repeats this, because
@@ -144,6 +144,9 @@ Partial Module prin2
                             End If
 
                             intRet = prnInit(PPEV)
+                            If intRet <> 0 Then
+                                Exit Sub
+                            End If
                             PFont = New Font(PFont.FontFamily, gintIFontSize * PMRatio, PFont.Style)
 
                             PrintXY.X = 0
@@ -500,6 +503,7 @@ Partial Module prin2
 
                     End If
                     PFont = New Font(PFont.FontFamily, FS, PFont.Style)
+                    pc = Math.Min(gintPageYobiSu, gintDay)
                     ' With two or more sub-lines, the teacher's totals Tjikan(ti, 1) and
                     ' Tjikan(ti, 2) are printed. The second appears only when it is above zero and
                     ' is prefixed with "+". A single-line row prints Tjikan(ti, 0) instead.
