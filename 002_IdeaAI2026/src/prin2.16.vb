@@ -66,7 +66,7 @@ Partial Module prin2
         gintPageClsSu = gintPageTeaSu
         ' ya is set here and not cleared in this sub, so this check runs at most once while it
         ' stays 1. The message is shown only in whole-page fit mode (gintWidthSizeFlg = 0).
-        If ya = 0 And intShiftMinVal > gintPageTeaSu And (gintPageSizeFlg = 1 Or gintWidthSizeFlg = 1) Then
+        If ya = 0 And intShiftMin + intShiftMinVal > gintPageTeaSu And (gintPageSizeFlg = 1 Or gintWidthSizeFlg = 1) Then
             ya = 1
             If gintWidthSizeFlg = 0 Then
                 MessageBox.Show(mdi2020.Instance, "文字サイズが小さくなりすぎるために、１ページに収めることができません。", "文字サイズが小さすぎます", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -111,9 +111,9 @@ Partial Module prin2
                                     End If
                                 End If
                             End If
-                            ' prnInit's result is only stored here. Unlike the first call, a True
-                            ' result does not stop drawing.
+                            ' As on the first call, a failed page set-up stops drawing.
                             intRet = prnInit(PPEV)
+                            If intRet <> 0 Then Exit Sub
                             ' The font is rebuilt for the new page, which drops any shrink.
                             PFont = New System.Drawing.Font(PFont.FontFamily, gintIFontSize * PMRatio, PFont.Style)
                             'プリンタの実印刷部分サイズがX座標一単位です。（長さ０．２５４ｃｍ）
@@ -407,6 +407,7 @@ Partial Module prin2
                                 End If
                             End If
                             intRet = prnInit(PPEV)
+                            If intRet <> 0 Then Exit Sub
                             PFont = New System.Drawing.Font(PFont.FontFamily, gintIFontSize * PMRatio, PFont.Style)
                             'プリンタの実印刷部分サイズがX座標一単位です。（長さ０．２５４ｃｍ）
                             'キャレット位置初期化
@@ -668,8 +669,10 @@ Partial Module prin2
                     Next j
                 Next t
             End If
-            ' After the first block, every later column goes through the page-break test.
+            ' After the first block, every later column goes through the page-break test, and the
+            ' next block starts on a new page.
             intTY = 1
+            intTX = 1
             End If 'GoTo-WarningDisable
         Next
 EXIT_FUNCTION:

@@ -379,6 +379,25 @@ Public Class Part5_PrintOutputTests
         End Try
     End Sub
 
+    ''' <summary>クラスと先生一覧 printed down the page (13, 縦, saved last time): each block of days starts a page of its own, not drawn over the first (issue 61).</summary>
+    <Fact>
+    Public Sub Preview_PrnSet_ClassTeacherListDownThePage_OnePagePerDayBlock()
+        Dim m = MainShown()
+        MakeTimetable()
+        Define.gintModeFLG = 2 : MainAndSub.subMenuSET()
+        Define.MESfmdcPrinSettei = 1                                 ' the guide was shown already
+        Dim reg = "Print" & MainAndSub.gstrPrtReg, kept As New KeptSettings(reg, "Tateflg")
+        SaveSetting("ideaAI2026T", reg, "PrnBANGO", "13") : SaveSetting("ideaAI2026T", reg, "Tateflg", "1")
+        Try
+            Answered(Sub() m.menuInsatuS.PerformClick())
+            Dim pages = CType(m.pdPrinter.PrintController, Drawing.Printing.PreviewPrintController).GetPreviewPageInfo()
+            Assert.InRange(prin.gintPageYobiSu, 1, Define.gintDay - 1)     ' the days come in more than one block
+            Assert.Equal(CInt(Math.Ceiling(Define.gintDay / prin.gintPageYobiSu)), pages.Length)
+        Finally
+            PrnSet.Instance.Close() : m.Hide() : kept.PutBack()       ' (closing saves the print settings)
+        End Try
+    End Sub
+
     ''' <summary>
     ''' The print path a user takes (issue 20): 印刷設定 ＆ プレビュー ＆ 印刷, クラス時間割, 対象の選択とプレビュー＆印刷,
     ''' all classes and 印刷 in PrnFrm2; the preview counts the 3 class pages and 次頁 turns to the next; its 印刷 and OK
