@@ -348,17 +348,24 @@ Partial Module prin2
         If prin.gintPrintDATE = 1 Then
             strPrint = prin.gstrPrintDATE(yobi)
             Dim PFg As Single
+            Dim oldFont As Font
             PFg = prin.PFont.Size
             ' Text longer than the cell is drawn in a smaller font. For example, an 8-character
             ' date in a 4-letter cell uses the font size times 4/5.
             If Len(strPrint) > 5 And prin.gintLetters < 5 Then
+                oldFont = prin.PFont
                 prin.PFont = New Font(prin.PFont.FontFamily, prin.PFont.Size * prin.gintLetters / 5, prin.PFont.Style)
+                oldFont.Dispose()
             ElseIf Len(strPrint) > 2 And prin.gintLetters < 3 Then
+                oldFont = prin.PFont
                 prin.PFont = New Font(prin.PFont.FontFamily, prin.PFont.Size * prin.gintLetters / 3, prin.PFont.Style)
+                oldFont.Dispose()
             End If
             prnOBJ.DrawString(strPrint, prin.PFont, prin.PBrush, prin.PrintXY.X, prin.PrintXY.Y)
             ' The original size is restored so later cells are not drawn shrunk.
+            oldFont = prin.PFont
             prin.PFont = New Font(prin.PFont.FontFamily, PFg, prin.PFont.Style)
+            oldFont.Dispose()
         Else
             Dim strSpace As String
 
@@ -409,6 +416,8 @@ Partial Module prin2
     Sub sPCLSJCount(ByRef wkPTable() As prin.tprnTBL)
         ReDim basLogging.WKPrnTable(1)
         basLogging.WKPrnTable(0).iNum = 0
+        ReDim basLogging.WKPrnTableC(1)
+        basLogging.WKPrnTableC(0).iNum = 0
         Dim IX0, IX1, IX2, IX3, IX4 As Integer
         Dim ichk As Integer
         Dim itmpICNT As Integer
