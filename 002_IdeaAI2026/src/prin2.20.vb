@@ -280,9 +280,6 @@ Partial Module prin2
 
 ErrorHandler: 'エラートラップ
 
-        ' The handler closes the file itself, and errors raised while closing are ignored.
-        On Error Resume Next
-        FileClose(filenum)
         Select Case Err.Number
             Case 53
                 MessageBox.Show(mdi2020.Instance, "指定されたファイルが見つかりません。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -304,5 +301,9 @@ ErrorHandler: 'エラートラップ
             Case Else
                 MessageBox.Show(mdi2020.Instance, "保存の作業中にエラーが起きました。エラー原因を取り除いて、やり直してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Select
+        ' The handler closes the file itself, and errors raised while closing are ignored.
+        On Error GoTo -1
+        On Error Resume Next
+        FileClose(filenum)
     End Sub
 End Module
