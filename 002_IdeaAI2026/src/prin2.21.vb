@@ -241,10 +241,6 @@ Partial Module prin2
         Exit Sub
 L0:
         '各エラーコードに応じた処理
-        On Error Resume Next
-
-        VB.FileClose(j)
-
         Select Case Err.Number
             Case 53
                 System.Windows.Forms.MessageBox.Show(mdi2020.Instance, "指定されたファイルが見つかりません。", "エラー", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Exclamation)
@@ -265,6 +261,9 @@ L0:
             Case Else
                 System.Windows.Forms.MessageBox.Show(mdi2020.Instance, "保存の作業中にエラーが起きました。エラー原因を取り除いて、やり直してください。", "エラー", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Exclamation)
         End Select
+        On Error GoTo -1
+        On Error Resume Next
+        VB.FileClose(j)
 
     End Sub
 End Module
