@@ -285,9 +285,6 @@ Partial Module prin2
 
 Err_Renamed:
         '     エラーメッセージを表示する。
-        On Error Resume Next
-        FileClose(j)
-
         ' These are Visual Basic runtime error numbers. Any other error gets the generic save
         ' message.
         Select Case Err.Number
@@ -313,6 +310,10 @@ Err_Renamed:
             Case Else
                 MessageBox.Show(mdi2020.Instance, "保存の作業中にエラーが起きました。エラー原因を取り除いて、やり直してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Select
+
+        On Error GoTo -1
+        On Error Resume Next
+        FileClose(j)
 
     End Sub
 End Module
