@@ -314,10 +314,6 @@ Partial Module prin2
         Exit Sub
 
 prnLsnKekaRanFA_Err:
-        ' Errors are ignored from here on, so closing a file number that was never opened does not
-        ' re-enter this handler.
-        On Error Resume Next
-        FileClose(IFILENUM)
 
         ' These are the standard VB runtime file error numbers. 53 is file not found, 55 file
         ' already open, 57 device I/O, 61 disk full, 68/71 device unavailable or not ready, 70
@@ -354,6 +350,11 @@ prnLsnKekaRanFA_Err:
                 MessageBox.Show(MDI2020.Instance, "保存の作業中にエラーが起きました。エラー原因を取り除いて、やり直してください。",
                                 "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Select
+        ' Errors are ignored from here on, so closing a file number that was never opened does not
+        ' re-enter this handler.
+        On Error GoTo -1
+        On Error Resume Next
+        FileClose(IFILENUM)
     End Sub
 
     ''' <summary>
