@@ -126,8 +126,10 @@ Partial Module prin2
         '21r March 06,2008
 
         ReDim WKPrnTable(1)
+        ReDim WKPrnTableT(1)
 
         WKPrnTable(0).iNum = 0
+        WKPrnTableT(0).iNum = 0
         Sw = 0
         If wkPTable(0).iNum > 0 Then
         Else
