@@ -135,6 +135,7 @@ Partial Module prin2
                             End If
                         End If
                         bane = prnInit(PPEV)
+                        If bane <> 0 Then Exit Sub
                         prin.PFont = New Font(prin.PFont.FontFamily, gintIFontSize * prin.PMRatio, prin.PFont.Style)
                         prin.PrintXY.X = 0
                         prin.PrintXY.Y = 0
@@ -197,7 +198,7 @@ Partial Module prin2
 
                 M = 0
 
-                For W_ito = kv To kv + gintPageYobiSu - 1
+                For W_ito = 1 To gintPageYobiSu
 
                     wITTE = W_ito
 

@@ -506,6 +506,35 @@ Public Class Part5_PrintOutputTests
         End Try
     End Sub
 
+    ''' <summary>クラス一覧 over all periods (8 with 全期間, saved last time) through CUPS: every class row starts at the first day, so C2's and C3's pieces on 月1 print (issue 61).</summary>
+    <Fact>
+    Public Sub PrintPath_PrnSet_AllPeriodsClassList_EachRowFromTheFirstDay()
+        Dim m = MainShown()
+        MakeTimetable()
+        Define.Class_Renamed(2).strName = "全期組"                    ' finds this printout among others in the PDF folder
+        For Each k In {5, 9} : Define.JUGYO(k).intDnum(1) = 1 : Define.JUGYO(k).intHnum(1) = 1 : Define.JUGYO(k).intNKJH(1).intHOPT = 20 : Next   ' C2's J5, C3's J9 fixed at 月1
+        MainAndSub.sJSSETALL(True)
+        Define.gintModeFLG = 2 : MainAndSub.subMenuSET()
+        Define.MESfmdcPrinSettei = 1                                 ' the guide was shown already
+        Dim reg = "Print" & MainAndSub.gstrPrtReg, kept As New KeptSettings(reg, "PrnALL", "Tateflg")
+        SaveSetting("ideaAI2026T", reg, "PrnALL", "1") : SaveSetting("ideaAI2026T", reg, "Tateflg", "0")   ' 全期間, across the page
+        Dim before = If(Directory.Exists(PdfDir()), Directory.GetFiles(PdfDir(), "*.pdf"), {})
+        Try
+            Using AllClassesPrinted()
+                m.menuInsatuS.PerformClick()
+                PrnSet.Instance._optSenakuPrn1_8.PerformClick()         ' クラス一覧
+                PrnSet.Instance._comPrnSetOK_1.PerformClick()           ' 対象の選択とプレビュー＆印刷
+                frmPreView.Instance.ButtonPrint.PerformClick()
+            End Using
+            Dim txt = PrintedText(before, "全期組")
+            Assert.Contains("J5", txt) : Assert.Contains("J9", txt)
+        Finally
+            For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) TypeOf x Is PrnSet OrElse TypeOf x Is frmPreView).ToArray() : f.Close() : Next
+            m.Dispose()                                             ' the other tests start from a main window never shown
+            kept.PutBack()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub InfoWindow_frmAutoReport_WritesTheTimetableState()
         MakeTimetable()
