@@ -7,7 +7,7 @@ Partial Module prin2
     Public Sub prnRomKekaRanA(ByRef PPEV As System.Drawing.Printing.PrintPageEventArgs, ByRef ViewPage As Integer)
         Dim yy, add As Integer
 
-        On Error GoTo 0
+        On Error GoTo ErrorHandler
 
         Dim PG As System.Drawing.Graphics
         PG = PPEV.Graphics
@@ -127,6 +127,7 @@ Partial Module prin2
                             End If
                         End If
                         WK_Rec_WIP = prnInit(PPEV)
+                        If WK_Rec_WIP <> 0 Then Exit Sub
 
                         PFont = New Font(PFont.FontFamily, gintIFontSize * PMRatio, PFont.Style)
 
