@@ -103,7 +103,8 @@ Partial Module prin2
                                 Exit Sub
                             End If
                             OPrnP = prnInit(PPEV)
-                            PFont = New Font(PFont.FontFamily, gintIFontSize * PMRatio / 1.333!, PFont.Style)
+                            If OPrnP <> 0 Then Exit Sub
+                            PFont = New Font(PFont.FontFamily, gintIFontSize * PMRatio, PFont.Style)
                             PrintXY.X = 0
                             PrintXY.Y = 0
                             intCRasj_FLG = 0
@@ -223,7 +224,7 @@ Partial Module prin2
                                     PrintXY.Y = (NowY * (gintzahyoY * Y + 2.0!) + gintzahyoY * (i - 1)) + (PPen.Width / 1.333!) + gintzahyoY * 2
                                     PrintXY += kaishiSNG + PrintBSSize
                                     Call subPrnStar(g, s)
-                                    Call prnRColorSet(g, JUGYO(yy).CRLT(0).intR)
+                                    Call prnRColorSet(g, CLT.intR)
                                     Select Case CDbl(gintprnRYAKU)
                                         Case 0
                                             g.DrawString(fstrMoji(Room(CLT.intR).strName, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
