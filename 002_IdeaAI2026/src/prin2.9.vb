@@ -56,7 +56,7 @@ Partial Friend Module prin2
         If gintPageSizeFlg = 1 Or gintWidthSizeFlg = 1 Then Call prnITIRANSizeT(tJugyou, tLines, PPEV) Else gintIFontSize = gintRFontSize
 
         If prnInit(PPEV) <> 0 Then
-            PFont = New Font(PFont.FontFamily, w, PFont.Style)
+            PFont = New Font(PFont.FontFamily, gintIFontSize * PMRatio, PFont.Style)
             Exit Sub
         Else
             PFont = New Font(PFont.FontFamily, gintIFontSize * PMRatio, PFont.Style)
@@ -120,6 +120,7 @@ Partial Friend Module prin2
                             End If
 
                             ko = prnInit(PPEV)
+                            If ko <> 0 Then Exit Sub
                             PFont = New Font(PFont.FontFamily, gintIFontSize * PMRatio, PFont.Style)
 
                             PrintXY.X = 0
