@@ -159,7 +159,7 @@ Partial Module prin
                         ' Long names shrink in proportion to fit gintLetters characters. E.g. 6
                         ' characters at size 12 with gintLetters 4 gives size 8. An empty name
                         ' never reaches the division.
-                        PFont = New Font(PFont.FontFamily, FontSize * gintLetters / Len(bURAUE), PFont.Style)
+                        SetPFont(New Font(PFont.FontFamily, FontSize * gintLetters / Len(bURAUE), PFont.Style))
                     End If
 
                     ' With more than two items per cell, the room name moves down one header row.
@@ -172,7 +172,7 @@ Partial Module prin
 
                     g1.DrawString(bURAUE, PFont, PBrush, PrintXY.X, PrintXY.Y)
 
-                    PFont = New Font(PFont.FontFamily, FontSize, PFont.Style)
+                    SetPFont(New Font(PFont.FontFamily, FontSize, PFont.Style))
                     If kkk > 1 Then
                         '----教室名の追加
                         PrintXY.X = ((gintzahyoX * gintLetters) + 2) * kyushitsuCELL + 1
@@ -182,12 +182,12 @@ Partial Module prin
                         PrintXY.Y = gintzahyoY * (3 - CShort(kkk > 2)) + 2 - ((PFont.Size - FontSize) * 1)
 
                         If gintLetters < Len(Trim(Room(idR).strZoku3)) Then
-                            PFont = New Font(PFont.FontFamily, FontSize * gintLetters / Len(Trim(Room(idR).strZoku3)), PFont.Style)
+                            SetPFont(New Font(PFont.FontFamily, FontSize * gintLetters / Len(Trim(Room(idR).strZoku3)), PFont.Style))
                         End If
                         PrintXY += kaishiSNG + PrintBSSize
                         g1.DrawString(Trim(Room(idR).strZoku3), PFont, PBrush, PrintXY.X, PrintXY.Y)
                     End If
-                    PFont = New Font(PFont.FontFamily, FontSize, PFont.Style)
+                    SetPFont(New Font(PFont.FontFamily, FontSize, PFont.Style))
                     '
                     PBrush = Brushes.Black
                     '----１予備枠展開ループ
@@ -374,7 +374,7 @@ Partial Module prin
                             ' CInt(True) is -1 with every bit set, so the And keeps Bold or Italic
                             ' only when its setting is on. The font is rebuilt after each period
                             ' with those styles.
-                            PFont = New Font(PFont.FontFamily, PFont.SizeInPoints, CType(Math.Abs(FontStyle.Bold And CInt(gstrRFontBold)) Or Math.Abs(FontStyle.Italic And CInt(gstrRFontItalic)), FontStyle))
+                            SetPFont(New Font(PFont.FontFamily, PFont.SizeInPoints, CType(Math.Abs(FontStyle.Bold And CInt(gstrRFontBold)) Or Math.Abs(FontStyle.Italic And CInt(gstrRFontItalic)), FontStyle)))
                             If gintPrintNaname = 0 Then     '印刷する罫線情報の取得
                                 If Room(idR).iOPT.iNM(intZi, intH) = 0 Or Room(idR).iOPT.iNM(intZi, intH) >= 90 Then
                                     ' The diagonal runs from the cell's top-left to its
