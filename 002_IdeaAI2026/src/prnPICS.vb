@@ -776,6 +776,7 @@ Public Class PrnPICS
         If chkDPI.Checked Then
             If DPIXY > 0 Then
                 P1FS = CSng(Ydiff / (0.3 * iLcnt - CBool(iLcnt = 1) * 0.7 + iLcnt) * 12 / 13.33F)
+                g.Dispose()
                 g = Graphics.FromImage(Publishimage)
                 g.PageUnit = GraphicsUnit.Pixel
                 ' Only the resolution recorded in the bitmap changes. The pixel size stays that of
@@ -976,8 +977,8 @@ Public Class PrnPICS
                             Call MyBase.WndProc(m)
                             If FireHScroll(m.WParam, m.LParam) Then
                                 PanelPic.Refresh()
-                                Exit Sub ' ↑内の処理は行った場合
                             End If
+                            Exit Sub ' ↑内の処理は行った場合
                         End If
                     End If
                 End If
@@ -1000,9 +1001,9 @@ Public Class PrnPICS
     Private Function ChangeHScroll(ByVal nVal As Integer) As Boolean
         Dim nValmousewheel As Integer
         Dim wkLArgeC = PanelPic.HorizontalScroll.LargeChange
-        ' A positive multiple of 120 maps to -120, so Hbar_Scroll moves +100 px. A negative delta
-        ' such as 65416 is not a multiple of 120 (remainder 16), so it maps to +120 and moves -100
-        ' px.
+        ' FireHScroll passes 120 for a right tilt and 1 for a left one. 120 is a multiple of 120
+        ' and maps to -120, so Hbar_Scroll moves +100 px. 1 is not, so it maps to +120 and moves
+        ' -100 px.
         If nVal Mod 120 = 0 Then
             nValmousewheel = -120
         Else
@@ -1140,7 +1141,10 @@ Public Class PrnPICS
                 If bolOver = False Then
                     If (wkhei > 0) AndAlso (wkwid > 0) Then
                         Try
-                            wkBitMap = Publishimage.Clone(New Rectangle(New Point(0 - PanelPic.AutoScrollPosition.X, 0 - PanelPic.AutoScrollPosition.Y), New Size(wkwid, wkhei)), Publishimage.PixelFormat)
+                            Dim wkClone As Bitmap = Publishimage.Clone(New Rectangle(New Point(0 - PanelPic.AutoScrollPosition.X, 0 - PanelPic.AutoScrollPosition.Y), New Size(wkwid, wkhei)), Publishimage.PixelFormat)
+                            g.Dispose()
+                            wkBitMap.Dispose()
+                            wkBitMap = wkClone
                         Catch ex As Exception
 
                         End Try
