@@ -334,7 +334,7 @@ Err_sav:
         '//256
         Do While PFont.Size * (Len(gstrTitles) + 12) * 1 > PPEV.PageBounds.Width * 0.8
 
-            PFont = New Font(PFont.FontFamily, PFont.Size * 0.8F, PFont.Style)
+            SetPFont(New Font(PFont.FontFamily, PFont.Size * 0.8F, PFont.Style))
 
         Loop
 
@@ -373,7 +373,7 @@ Err_sav:
         End If
 
         ' Restores the body font so the shrunk header size does not carry into the labels.
-        PFont = New Font(PFont.FontFamily, gBakFontSize, PFont.Style)
+        SetPFont(New Font(PFont.FontFamily, gBakFontSize, PFont.Style))
 
 
         PrintXY.X = 3
@@ -401,7 +401,7 @@ Err_sav:
 
             End If
 
-            PFont = New Font(PFont.FontFamily, gBakFontSize, PFont.Style)
+            SetPFont(New Font(PFont.FontFamily, gBakFontSize, PFont.Style))
 
         End If
 

@@ -280,7 +280,7 @@ ErrOpen:
         ' width. Size 12 with a 40-character title gives 624, which fits a page 850 wide (limit
         ' 680).
         While (PFont.Size * (Len(gstrTitles) + 12) * 1) > (PPEV.PageBounds.Width * 0.8)
-            PFont = New Font(PFont.FontFamily, PFont.Size * 0.8F, PFont.Style)
+            SetPFont(New Font(PFont.FontFamily, PFont.Size * 0.8F, PFont.Style))
         End While
         gHEADFontSize = PFont.Size
         If gintNNoPage = 0 Then
@@ -305,7 +305,7 @@ ErrOpen:
                 prnOBJ.DrawString(gintPrintPage & "ページ", PFont, PBrush, PrintXY.X, PrintXY.Y)
             End If
         End If
-        PFont = New Font(PFont.FontFamily, gBakFontSize, PFont.Style)
+        SetPFont(New Font(PFont.FontFamily, gBakFontSize, PFont.Style))
 
         PrintXY.X = PPen.Width
         ' With more than one row per slot, the day label takes its own line, so the body starts
@@ -318,13 +318,13 @@ ErrOpen:
         PrintXY = PrintXY + (kaishiSNG + PrintBSSize)
         '2013.03.05
         If gintLetters > 2 Then
-            PFont = New Font(PFont.FontFamily, gBakFontSize, PFont.Style)
+            SetPFont(New Font(PFont.FontFamily, gBakFontSize, PFont.Style))
             If gintNNoPage = 0 Or (gintNNoPage <> 0 And gintNNoPageT <> 0) Then
                 prnOBJ.DrawString("教室名", PFont, PBrush, PrintXY.X, PrintXY.Y)
             Else
                 prnOBJ.DrawString("　　　", PFont, PBrush, PrintXY.X, PrintXY.Y)
             End If
-            PFont = New Font(PFont.FontFamily, gBakFontSize, PFont.Style)
+            SetPFont(New Font(PFont.FontFamily, gBakFontSize, PFont.Style))
         End If
 
         For y = 1 To gintPageYobiSu
