@@ -217,6 +217,26 @@ Public Class Part5_PrintOutputTests
         Assert.True(Directory.GetFiles(pdfDir, "*.pdf").Length > before, "no PDF came out of CUPS")
     End Sub
 
+    ''' <summary>クラスと先生の一覧 (13, all rows) for teachers alone after one with the classes (issue 61): no class row is left over from the first.</summary>
+    <Fact>
+    Public Sub Print_ClassTeacherList_TeachersOnlyAfterClasses()
+        MakeTimetable()
+        Define.Class_Renamed(1).strName = "C1のこり組"                ' teacher cells show only its first gintLetters characters
+        mdi2020.Instance.pdPrinter.PrinterSettings.PrinterName = "PDF"
+        prin.GBolPrinter = True : prin.gintFileflg = 0 : prin.gintPrnBANGO = 13 : prin.gintTateFlg = 0 : prin.gintPRNALLFLG = 1
+        prin.gintViewPage = 1 : prin.gintPrintRange = Drawing.Printing.PrintRange.AllPages
+        Using New BoxCloser()   ' 印刷が終了しました
+            prin.sINSATU(0)
+            PrnFrmSel.FillWK(prin.gintPrnOptClass, prin.WKintPrnOptClass, Define.gintClass, New List(Of Integer))
+            prin.gstrTitles = "先生だけ"
+            Dim before = If(Directory.Exists(PdfDir()), Directory.GetFiles(PdfDir(), "*.pdf"), {})
+            prin.sINSATU(0)
+            Dim txt = PrintedText(before, "先生だけ").Replace(" ", "")
+            Assert.Contains("T1", txt)
+            Assert.DoesNotContain("のこり組", txt)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub HtmlOutput_TeacherTimetable_QuotesAnchors()
         MakeTimetable()
