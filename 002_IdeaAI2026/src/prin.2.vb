@@ -341,16 +341,18 @@ Partial Module prin
                     inumBAK = inum
                     ' The whole elective text for the run comes from fstrSenCSV. ps1, cntFLG and
                     ' cntT are passed through unchanged.
-                    strBAK = strBAK & fstrSenCSV(inum, 3, ps1, cntFLG, cntT)
+                    tmpW = fstrSenCSV(inum, 3, ps1, cntFLG, cntT)
+                    strBAK = strBAK & tmpW
+                    If tmpW <> sPH Then intTHBAK = 1
 
                 End If
             Else
                 Select Case gintCSVRYAKU
                     Case 0
-                        ' tmpCls is set only by regular lessons, and intTHBAK is only ever 0 or 2
-                        ' here. A name is therefore printed only when it differs from the last
-                        ' regular lesson's name, even with elective text in between. Example:
-                        ' lesson A, an elective, then lesson A gives A once.
+                        ' tmpCls is set only by regular lessons. A name is printed when it differs
+                        ' from the last regular lesson's name, or when elective classes were
+                        ' written in between (intTHBAK = 1). Example: lesson A, an elective, then
+                        ' lesson A gives A twice.
                         If Trim(Class_Renamed(JUGYO(InNK.IntNKJH_AR(i).intNum).CRLT(0).intC).strName) <> tmpCls Or intTHBAK = 1 Then
                             strBAK = strBAK & " " & fstrMoji(Class_Renamed(JUGYO(InNK.IntNKJH_AR(i).intNum).CRLT(0).intC).strName, intLetters, 1)
                             tmpCls = Trim(Class_Renamed(JUGYO(InNK.IntNKJH_AR(i).intNum).CRLT(0).intC).strName)
