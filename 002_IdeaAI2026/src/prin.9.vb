@@ -364,9 +364,9 @@ ErrorPrint:
                 ' emptied without setting the gap flag.
                 l = FResintCMPInHn(KindsofType, WKintPrnTBL(i).iNum)
                 If l = 0 Then
-                    WKintPrnTBL(i).iNum = 0
                     GintPrnTBL(WKintPrnTBL(i).iNum).iJUN = 0
                     GintPrnTBL(WKintPrnTBL(i).iNum).FLG = 0
+                    WKintPrnTBL(i).iNum = 0
                 Else
                     If WKintPrnTBL(i).iNum = 0 Then
                         WKintPrnTBL(0).iJUN = 1 'Next
@@ -495,6 +495,7 @@ ErrorPrint:
                 End If
 
             Catch
+                gintDAME = 0
                 ' If the dialog throws, the settings form is shown again and nothing is
                 ' printed.
                 Try
@@ -511,11 +512,11 @@ ErrorPrint:
             End Try
 
 
-            Dim prtSettings As New PrinterSettings
+            Dim prtSettings As PrinterSettings = mdi2020.Instance.CmnDialogPrint.PrinterSettings
             AddWidth = 0 + gintPrintKei * 3 * gintPrintKeiMulti
             If GBolPrinter = True Then
-                If GBolPrinterSet = True AndAlso prtSettings.DefaultPageSettings.PrinterResolution.Kind >= 600 Then
-                    If prtSettings.DefaultPageSettings.PrinterResolution.Kind >= 1200 Then
+                If GBolPrinterSet = True AndAlso prtSettings.DefaultPageSettings.PrinterResolution.X >= 600 Then
+                    If prtSettings.DefaultPageSettings.PrinterResolution.X >= 1200 Then
                         AddWidth = 3 + gintPrintKei * 10 * gintPrintKeiMulti
                     Else
                         AddWidth = 1 + gintPrintKei * 4 * gintPrintKeiMulti
@@ -531,6 +532,7 @@ ErrorPrint:
                     '一時的な変更ファイル出力の場合----->>
                     Dim Temp1 As String = gintprnRYAKU, Temp2 As Integer = gintLetters, Temp3 As Integer = intLetters, Temp4 As Object = gintSenflg, Temp5, Temp6, Temp7, Temp8 As Integer
                     Temp5 = gintSenClsflg : Temp6 = gintSenMeiflg : Temp7 = gintTateFlg : Temp8 = gintCSVTateFlg
+                    Try
                     Select Case gintPrnBANGO
                         Case 1
                             prnTeaOptF()
@@ -611,7 +613,9 @@ ErrorPrint:
                             subGakujjiniGet()
                             subJyugyoPutG(gstrGoutFile)
                     End Select
+                    Finally
                     gintprnRYAKU = CShort(Temp1) : gintLetters = Temp2 : intLetters = Temp3 : gintSenflg = Temp4 : gintSenClsflg = Temp5 : gintSenMeiflg = Temp6 : gintTateFlg = Temp7 : gintCSVTateFlg = Temp8
+                    End Try
                     '一時的な変更ファイル出力の場合-----<<
                 Else
                     Dim prnPage As Integer = 0
@@ -628,6 +632,15 @@ ErrorPrint:
                 End If
 
             Catch
+                MsgBox(If(gintFileflg = 0, printErr, printErr2), , "プリンタエラー")
+                Try
+                    If gintFileflg = 0 Then
+                        PrnSet.Instance.Show()
+                    Else
+                        PrnSet1.Instance.Show() 'ファイル出力
+                    End If
+                Catch
+                End Try
             End Try
 
         Else
@@ -654,8 +667,8 @@ ErrorPrint:
         If GBolPrinter = True Then
             prtSettings = mdi2020.Instance.pdPrinter.PrinterSettings
             ' PrinterResolutions(0) throws if the printer lists no resolutions.
-            If prtSettings.PrinterResolutions(0).Kind >= 600 Then
-                If prtSettings.PrinterResolutions(0).Kind >= 1200 Then
+            If prtSettings.PrinterResolutions(0).X >= 600 Then
+                If prtSettings.PrinterResolutions(0).X >= 1200 Then
                     AddWidth = 3 + gintPrintKei * 10 * gintPrintKeiMulti
                 Else
                     AddWidth = 1 + gintPrintKei * 4 * gintPrintKeiMulti
@@ -669,8 +682,8 @@ ErrorPrint:
             AddWidth = AddWidth / 10
         Else
             prtSettings = mdi2020.Instance.pdPrinter.PrinterSettings
-            If prtSettings.PrinterResolutions(0).Kind >= 600 Then
-                If prtSettings.PrinterResolutions(0).Kind >= 1200 Then
+            If prtSettings.PrinterResolutions(0).X >= 600 Then
+                If prtSettings.PrinterResolutions(0).X >= 1200 Then
                     AddWidth = 3 + gintPrintKei * 10 * gintPrintKeiMulti
                 Else
                     AddWidth = 1 + gintPrintKei * 4 * gintPrintKeiMulti
