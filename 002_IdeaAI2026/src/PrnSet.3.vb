@@ -337,10 +337,15 @@ Partial Public Class PrnSet
                 If ps.RawKind = gintRPaperSize Then mdi2020.Instance.CmnDialogPrint.Document.DefaultPageSettings.PaperSize = ps
             Next
         End If
+        Try
         If mdi2020.Instance.CmnDialogPrint.ShowDialog(mdi2020.Instance) = System.Windows.Forms.DialogResult.Cancel Then
             gintDAME = 0
             Exit Sub
         End If
+        Catch
+            gintDAME = 0
+            Throw
+        End Try
         mdi2020.Instance.CmnDialogPrint.AllowSomePages = True
         gintDAME = 0
         If mdi2020.Instance.CmnDialogPrint.PrinterSettings.DefaultPageSettings.PaperSize IsNot Nothing Then
