@@ -171,6 +171,21 @@ Public Class Part5_PrintOutputTests
     End Sub
 
     <Fact>
+    Public Sub TextOutput_CsvCell_LessonAfterAnElectiveKeepsItsName()
+        MakeTimetable()
+        prin.gintCSVRYAKU = 0 : prin.gintCSVSenMeiflg = 0 : prin.intLetters = 6
+        ' a room's period: lesson J9 (C3, T1), the elective S1 (C3 with T1 and T2), then J9 again
+        Dim cell As New Define2.tblINDH2020(True)
+        cell.IntNumZero = 3
+        For Each e In {({1, 9, 10}), ({2, 1, 30}), ({3, 9, 10})}
+            cell.IntNKJH_AR(e(0)).intNum = e(1) : cell.IntNKJH_AR(e(0)).intHOPT = e(2) : cell.IntNKJH_AR(e(0)).intKnum = 1
+        Next
+        ' as on paper, the lesson after the elective names its teacher and its class again
+        Assert.EndsWith("T1", prin.fstrJST(cell, 3, 2))
+        Assert.EndsWith("C3", prin.fstrJSC(cell, 3, 2))
+    End Sub
+
+    <Fact>
     Public Sub SettingsExport_ReadsTheSettingsThePrintCodeUses()
         ' The comment text is saved under the name subGetReg reads; the export must find it.
         SaveSetting("ideaAI2026T", "Print", "CMTTEXT", "part5-export")
