@@ -213,6 +213,27 @@ Public Class Part5_PrintOutputTests
     End Sub
 
     <Fact>
+    Public Sub PrintSettings_SavedPrinterGone_TakesAnInstalledOneWithTheSavedPage()
+        MakeTimetable()
+        Dim reg = "Print" & MainAndSub.gstrPrtReg
+        Dim keep = {GetSetting("ideaAI2026T", reg, "DevName", Nothing), GetSetting("ideaAI2026T", reg, "Orientation", Nothing)}
+        ' saved with a printer that has since been removed, landscape
+        SaveSetting("ideaAI2026T", reg, "DevName", "part5-removed") : SaveSetting("ideaAI2026T", reg, "Orientation", "True")
+        Dim page = mdi2020.Instance.pdPrinter.DefaultPageSettings
+        Try
+            prin.gstrRDevName = "" : page.Landscape = False
+            prin.subGetReg(0)
+            Assert.Equal("PDF", prin.gstrRDevName)
+            Assert.True(page.Landscape)
+        Finally
+            page.Landscape = False
+            For Each kv In {({"DevName", keep(0)}), ({"Orientation", keep(1)})}
+                If kv(1) Is Nothing Then DeleteSetting("ideaAI2026T", reg, kv(0)) Else SaveSetting("ideaAI2026T", reg, kv(0), kv(1))
+            Next
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Print_TeacherTimetable_ToCupsPdf()
         MakeTimetable()
         Dim pdfDir = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
