@@ -324,6 +324,21 @@ Public Class Part5_PrintOutputTests
     End Sub
 
     <Fact>
+    Public Sub ImageOutput_PrnPICS_TiltWheelScrollsThePictureItsWay()
+        Dim f = Bare(Of PrnPICS)()
+        Try
+            f.Show() : f.Pic1.Width = 5000 : f.PanelPic.AutoScrollPosition = New Drawing.Point(500, 0)
+            ' a small turn (+40) to the right, then one to the left (-40)
+            For Each turn In {New With {.WParam = &H280000L, .X = 600}, New With {.WParam = &HFFD80000L, .X = 500}}
+                Invoke(f, "FireHScroll", New IntPtr(turn.WParam), IntPtr.Zero)
+                Assert.Equal(turn.X, -f.PanelPic.AutoScrollPosition.X)
+            Next
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub TeacherOrder_PrnFrm1_SavedOrderIsLoadedAndPrinted()
         MakeTimetable()
         For i = 1 To Define.gintTeach : Define.Teach(i).intPRTJun = 0 : Next
