@@ -123,6 +123,28 @@ Public Class Part5_PrintOutputTests
         Assert.Contains("J1", txt)
     End Sub
 
+    ''' <summary>A write that fails (a full disk) shows its own message and leaves no file number open (issue 61).</summary>
+    <Fact>
+    Public Sub TextOutput_WriteError_ShowsItsMessageAndLetsGoOfTheFile()
+        MakeTimetable()
+        Dim keep As New KeptSettings("OPTION", "TEMPPATH")
+        SaveSetting("ideaAI2026T", "OPTION", "TEMPPATH", "/dev/full")    ' the scratch file: every write fails
+        Dim n = FreeFile()
+        Try
+            For Each export In New Action() {AddressOf prin.prnSenOptF, AddressOf prin2.prnLsnKekaDispF, AddressOf prin2.prnLsnKekaRanF, AddressOf prin2.prnLsnKekaRanTF, AddressOf prin2.prnTeaKekaRanFA,
+                                          AddressOf prin2.prnClsKekaRanFA, AddressOf prin2.prnRomKekaRanFA, AddressOf prin2.prnLsnKekaRanFA, AddressOf prin.prnClsKekaDispF, AddressOf prin.prnClsKekaDispCF}
+                Dim seen As New List(Of String)
+                Using New FormWatch(150, Sub(f) If IsMessageBox(f) Then seen.Add(CStr(GetF(f, "msgbox_text"))) : f.DialogResult = DialogResult.Cancel)
+                    export()
+                End Using
+                Assert.Equal({"デバイス I/O エラーが起きました。"}, seen)
+                Assert.Equal(n, FreeFile())
+            Next
+        Finally
+            keep.PutBack()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub HtmlOutput_ClassTimetable()
         MakeTimetable()
