@@ -109,6 +109,8 @@ FileErr:
             Case Else
                 MessageBox.Show(mdi2020.Instance, "保存の作業中にエラーが起きました。エラー原因を取り除いて、やり直してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Select
+        On Error GoTo -1
+        On Error Resume Next
         If GObjTextWriter IsNot Nothing Then GObjTextWriter.Close()
 
     End Sub
@@ -212,6 +214,8 @@ FileErr:
             Case Else
                 MessageBox.Show(mdi2020.Instance, "保存の作業中にエラーが起きました。エラー原因を取り除いて、やり直してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Select
+        On Error GoTo -1
+        On Error Resume Next
         FileClose(intFILE)
 
     End Sub
