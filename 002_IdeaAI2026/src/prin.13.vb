@@ -290,6 +290,8 @@ ErrorHandler3:
             Case Else
                 MessageBox.Show(mdi2020.Instance, "保存の作業中にエラーが起きました。エラー原因を取り除いて、やり直してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Select
+        On Error GoTo -1
+        On Error Resume Next
         FileClose(fn)
     End Sub
 
@@ -572,6 +574,8 @@ ErrorHandler3:
             Case Else
                 MessageBox.Show(mdi2020.Instance, "保存の作業中にエラーが起きました。エラー原因を取り除いて、やり直してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Select
+        On Error GoTo -1
+        On Error Resume Next
         FileClose(fn)
     End Sub
 #End Region
