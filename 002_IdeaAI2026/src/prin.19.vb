@@ -265,6 +265,8 @@ Err_Renamed:
                 MessageBox.Show(mdi2020.Instance, "保存の作業中にエラーが起きました。エラー原因を取り除いて、やり直してください。", "エラー", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Exclamation)
 
         End Select
+        On Error GoTo -1
+        On Error Resume Next
         FileClose(intFileNo)
 
     End Sub
