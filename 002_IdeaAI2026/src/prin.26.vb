@@ -268,6 +268,8 @@ Err_sav:
                      MessageBoxButtons.OK, MessageBoxIcon.Warning)
 
         End Select
+        On Error GoTo -1
+        On Error Resume Next
         FileClose(FP)
 
     End Sub
