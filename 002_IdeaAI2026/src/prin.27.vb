@@ -249,6 +249,8 @@ ErrorHandler:
             Case Else
                 MessageBox.Show(mdi2020.Instance, "保存の作業中にエラーが起きました。エラー原因を取り除いて、やり直してください。", "エラー", System.Windows.Forms.MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Select
+        On Error GoTo -1
+        On Error Resume Next
         FileClose([short])
     End Sub
 
