@@ -453,6 +453,8 @@ ERR_TAG:
             Case Else           'その他のエラー
                 MessageBox.Show(mdi2020.Instance, "保存の作業中にエラーが起きました。エラー原因を取り除いて、やり直してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Select
+        On Error GoTo -1
+        On Error Resume Next
         FileClose(wF)
     End Sub
 
