@@ -544,6 +544,8 @@ ErrorHandler:
                 "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
         End Select
+        On Error GoTo -1
+        On Error Resume Next
         FileClose(hch)
     End Sub
     '---------------------------
