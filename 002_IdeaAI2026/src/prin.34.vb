@@ -226,6 +226,8 @@ ErrOpen:
             Case Else
                 MessageBox.Show(mdi2020.Instance, "保存の作業中にエラーが起きました。エラー原因を取り除いて、やり直してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Select
+        On Error GoTo -1
+        On Error Resume Next
         FileClose(FNum)
     End Sub
     ''' <summary>
