@@ -264,6 +264,8 @@ OutPutError:
                             "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
         End Select
+        On Error GoTo -1
+        On Error Resume Next
         FileClose(intA)
     End Sub
 
