@@ -170,6 +170,8 @@ Err_Renamed:
 			Case Else
 				MessageBox.Show(mdi2020.Instance, "保存の作業中にエラーが起きました。エラー原因を取り除いて、やり直してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 		End Select
+		On Error GoTo -1
+		On Error Resume Next
 		FileClose(j)
 	End Sub
 
@@ -340,6 +342,8 @@ Err_Renamed:
 			Case Else
 				MessageBox.Show(mdi2020.Instance, "保存の作業中にエラーが起きました。エラー原因を取り除いて、やり直してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 		End Select
+		On Error GoTo -1
+		On Error Resume Next
 		FileClose(j)
 	End Sub
 End Module
