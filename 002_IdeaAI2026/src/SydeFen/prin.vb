@@ -278,6 +278,8 @@ Err_Renamed:
                 MessageBox.Show(mdi2020.Instance, "保存の作業中にエラーが起きました。エラー原因を取り除いて、やり直してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 ' エラーメッセージを表示し中止する
         End Select
+        On Error GoTo -1
+        On Error Resume Next
         FileClose(i)
     End Sub
 End Module
