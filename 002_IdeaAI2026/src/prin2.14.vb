@@ -148,6 +148,7 @@ Partial Module prin2
                                 End If
                             End If
                             CCAA = prnInit(PPEV)              '--Line初期設定--------------------------------------------
+                            If CCAA <> 0 Then Exit Sub
                             PFont = New Font(PFont.FontFamily, gintIFontSize * PMRatio, PFont.Style)
                             PrintXY.X = 0
                             PrintXY.Y = 0
@@ -336,8 +337,8 @@ Partial Module prin2
                                     Exit Sub
                                 End If
                             End If
-                            ' Here a nonzero result from prnInit stops drawing. The class section
-                            ' stores it in CCAA and keeps going.
+                            ' Here a nonzero result from prnInit stops drawing, as in the class
+                            ' section.
                             If prnInit(PPEV) Then '--Line初期設定--------------------------------------------
                                 Exit Sub
                             End If
