@@ -108,6 +108,7 @@ PrintBashoHieiji:
                             End If
                         End If 'NOT NEWP
                         intRet = prnInit(PPEV)
+                        If intRet <> 0 Then Exit Sub
                         PFont = New Font(PFont.FontFamily, gintIFontSize * PMRatio, PFont.Style)
                         ' 位置をリセットしないと２ページ目以降の余白が印刷されない
                         PrintXY.X = 0

@@ -132,8 +132,9 @@ Public Sub prnClsKekaRanT(ByRef PPEV As System.Drawing.Printing.PrintPageEventAr
                             Exit Sub
                         End If
 
-                        ' The result is discarded here, and i3 is only reused as scratch.
+                        ' As on the first call, a failed page set-up stops drawing; i3 is only reused as scratch.
                         i3 = prnInit(PPEV)
+                        If i3 <> 0 Then Exit Sub
                         PFont = New Font(PFont.FontFamily, gintIFontSize * PMRatio, PFont.Style) 'プリントフォント
 
                         PrintXY.X = 0 : PrintXY.Y = 0

@@ -132,6 +132,7 @@ Partial Module prin
 
                         Dim lintRC As Integer
                         lintRC = prnInit(PPEV)
+                        If lintRC <> 0 Then Exit Sub
                         PFont = New Font(PFont.FontFamily, gintIFontSize * PMRatio, PFont.Style)
                         PrintXY.X = 0
                         PrintXY.Y = 0

@@ -134,6 +134,7 @@ Partial Module prin2
                             Exit Sub
                         End If
                         intRet = prnInit(PPEV)
+                        If intRet <> 0 Then Exit Sub
 
                         ' prnInit may replace the font, so the scaled print size is applied again.
                         PFont = New Font(PFont.FontFamily, CSng(gintIFontSize * PMRatio), PFont.Style)

@@ -157,9 +157,8 @@ Partial Module prin
 								Exit Sub
 							End If
 
-							' The return value is ignored here, unlike the first call, where True
-							' stops printing.
-							Call prnInit(PPEV)
+							' As on the first call, a True result stops printing.
+							If prnInit(PPEV) Then Exit Sub
 
 							PFont = New Font(PFont.FontFamily, gintIFontSize * PMRatio, PFont.Style)
 

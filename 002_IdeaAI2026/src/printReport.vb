@@ -117,6 +117,7 @@ Partial Module prin
 
 
                             intInit = prnInit(PPEV)     '１頁の印字なを求めるためにフォントを設定する
+                        If intInit <> 0 Then Exit Sub
                             PFont = New Font(PFont.FontFamily, gintIFontSize * PMRatio, PFont.Style)
                             '----印刷位置の初期化
                             PrintXY.X = 0
