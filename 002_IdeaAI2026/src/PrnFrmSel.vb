@@ -39,6 +39,14 @@ Public Class PrnFrmSel
         Lists.Add(lst)
     End Sub
 
+    ''' <summary>A dialog shown again (ShowDialog keeps it) builds its lists anew in Load and closes as cancelled unless OK is pressed.</summary>
+    Protected Overrides Sub OnLoad(e As EventArgs)
+        Controls.Clear()
+        Lists.Clear()
+        closetype = 2
+        MyBase.OnLoad(e)
+    End Sub
+
     ''' <summary>Builds the buttons below the lists; called from Load after the lists.</summary>
     Protected Sub LayoutButtons()
         Dim y As Integer = If(Lists.Count = 0, 40, 356)

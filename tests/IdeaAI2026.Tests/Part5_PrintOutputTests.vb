@@ -109,6 +109,34 @@ Public Class Part5_PrintOutputTests
         PrnSet1.Instance.Close()
     End Sub
 
+    ''' <summary>
+    ''' PrnSet1's 選択授業の授業設定 (3) a second time: its choice holds one list again, and closing it
+    ''' without OK outputs nothing, though OK was pressed the time before.
+    ''' </summary>
+    <Fact>
+    Public Sub TextOutput_ElectiveChoiceShownAgain_OneListAndCloseOutputsNothing()
+        MakeTimetable()
+        Dim lists As Integer
+        Using New Answerer(own:=Sub(f)
+                                    Dim bs = AllControls(f).OfType(Of Button).ToList()
+                                    bs.First(Function(b) b.Text = "全て選択").PerformClick()
+                                    f.BeginInvoke(New MethodInvoker(AddressOf bs.First(Function(b) b.Text = prin.gstrComCapName).PerformClick))
+                                End Sub)
+            PrnSet1.Instance.OutputFile(3)
+        End Using
+        Dim out = ScratchFile()
+        File.Delete(out)
+        Using New Answerer(own:=Sub(f)
+                                    lists = AllControls(f).OfType(Of CheckedListBox).Count()
+                                    f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
+                                End Sub)
+            PrnSet1.Instance.OutputFile(3)
+        End Using
+        Assert.Equal(1, lists)
+        Assert.False(File.Exists(out))
+        PrnSet1.Instance.Close()
+    End Sub
+
     <Fact>
     Public Sub TextOutput_SubjectList_WritesAfterRankFix()
         MakeTimetable()
