@@ -623,24 +623,18 @@ ErrorPrint:
                     sINSATU(prnPage)
                 End If
 
+            Catch
+                MsgBox(If(gintFileflg = 0, printErr, printErr2), , "プリンタエラー")
+            End Try
+            Try
                 ' The settings form is reopened after output, whether it went to the printer
-                ' or to a file.
+                ' or to a file, and after a failed one.
                 If gintFileflg = 0 Then
                     PrnSet.Instance.Show()
                 Else
                     PrnSet1.Instance.Show() 'ファイル出力
                 End If
-
             Catch
-                MsgBox(If(gintFileflg = 0, printErr, printErr2), , "プリンタエラー")
-                Try
-                    If gintFileflg = 0 Then
-                        PrnSet.Instance.Show()
-                    Else
-                        PrnSet1.Instance.Show() 'ファイル出力
-                    End If
-                Catch
-                End Try
             End Try
 
         Else
