@@ -83,9 +83,7 @@ Partial Module prin
                 ' shrinks by 1% until that fits between the margins. For example, a size 20 font
                 ' with 30 characters gives 660. An empty title skips the loop.
                 Do While PFont.Size * Len(gstrTitles) * 1.1 > (PPEV.PageBounds.Width - (2 * PPEV.PageSettings.Margins.Left))
-                    Dim oldFont As Font = PFont
-                    PFont = New Font(oldFont.FontFamily, CSng(oldFont.Size * 0.99), oldFont.Style)
-                    oldFont.Dispose()
+                    SetPFont(New Font(PFont.FontFamily, CSng(PFont.Size * 0.99), PFont.Style))
                 Loop
                 ' This size is kept so the totals line at the foot of the grid is drawn at heading
                 ' size.
@@ -377,9 +375,7 @@ Partial Module prin
                     Next
                     ' FontBI may set bold or italic for one slot, so the style goes back to
                     ' Regular before the next slot.
-                    Dim oldPFont As Font = PFont
-                    PFont = New Font(PFont.FontFamily, PFont.Size, FontStyle.Regular)
-                    oldPFont.Dispose()
+                    SetPFont(New Font(PFont.FontFamily, PFont.Size, FontStyle.Regular))
                 Next
             Next
             If gintPrintNaname = 0 Then

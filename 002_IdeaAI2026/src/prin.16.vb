@@ -113,9 +113,7 @@ Partial Module prin
                     ' shrinks by 1% until that fits inside the page width minus twice the left
                     ' margin. An empty title never enters the loop.
                     Do While PFont.Size * Len(gstrTitles) * 1.1 > PPEV.PageBounds.Width - 2 * PPEV.PageSettings.Margins.Left
-                        Dim oldFont As Font = PFont
-                        PFont = New Font(oldFont.FontFamily, oldFont.Size * 0.99F, oldFont.Style)
-                        oldFont.Dispose()
+                        SetPFont(New Font(PFont.FontFamily, PFont.Size * 0.99F, PFont.Style))
                     Loop
                     gHEADFontSize = PFont.Size
                     If gintKobetu = 0 Then

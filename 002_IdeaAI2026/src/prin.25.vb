@@ -396,9 +396,7 @@ Public Sub prnClsKekaRanT(ByRef PPEV As System.Drawing.Printing.PrintPageEventAr
                         ' And binds tighter than Or, and True converts to -1, so this yields
                         ' Regular plus Bold and Italic only where their flags are set. It resets
                         ' whatever style FontBI applied for this cell.
-                        Dim oldPFont As Font = PFont
-                        PFont = New Font(PFont.FontFamily, PFont.SizeInPoints, CType(FontStyle.Regular Or FontStyle.Bold And gstrRFontBold Or FontStyle.Italic And gstrRFontItalic, FontStyle))
-                        oldPFont.Dispose()
+                        SetPFont(New Font(PFont.FontFamily, PFont.SizeInPoints, CType(FontStyle.Regular Or FontStyle.Bold And gstrRFontBold Or FontStyle.Italic And gstrRFontItalic, FontStyle)))
 
                         '仮授業（斜め線）の印刷
                         If gintPrintNaname = 0 Then

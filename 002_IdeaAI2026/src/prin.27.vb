@@ -423,7 +423,7 @@ ErrorHandler:
         Next yf
     End Sub
 
-    Private Sub SetPFont(ByVal newFont As Font)
+    Friend Sub SetPFont(ByVal newFont As Font)
         Dim oldFont As Font = PFont
         PFont = newFont
         If oldFont IsNot Nothing AndAlso oldFont IsNot newFont Then oldFont.Dispose()

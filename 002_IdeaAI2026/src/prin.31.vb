@@ -89,9 +89,7 @@ Partial Module prin
                     ' × 1.1) fits between the margins. Thirty characters at size 20 need ten steps
                     ' to fit 600. An empty title never enters the loop.
                     Do While PFont.Size * Len(gstrTitles) * 1.1 > PPEV.PageBounds.Width - 2 * PPEV.PageSettings.Margins.Left
-                        Dim oldFont As Font = PFont
-                        PFont = New Font(oldFont.FontFamily, oldFont.Size * 0.99F, oldFont.Style)
-                        oldFont.Dispose()
+                        SetPFont(New Font(PFont.FontFamily, PFont.Size * 0.99F, PFont.Style))
                     Loop
 
                     ' The fitted size is kept for the total and comment lines under each grid.

@@ -349,12 +349,8 @@ Err_Renamed:
 		gBakFontSize = PFont.Size
 		' *** 2010/01/07
 		'タイトルの文字が長い場合にフォントサイズを縮小
-		Dim fntOrg As Font = PFont
-		Dim fntOld As Font
 		While PFont.Size * (Len(gstrTitles) + 12) * 1 > PPEV.PageBounds.Width * 0.8
-            fntOld = PFont
-            PFont = New Font(PFont.FontFamily, PFont.Size * 0.8F, PFont.Style)
-            If fntOld IsNot fntOrg Then fntOld.Dispose()
+            SetPFont(New Font(PFont.FontFamily, PFont.Size * 0.8F, PFont.Style))
         End While
             gHEADFontSize = PFont.Size
 
@@ -391,9 +387,7 @@ Err_Renamed:
                     GPicture.DrawString(gintPrintPage & "ページ", PFont, PBrush, PrintXY.X, PrintXY.Y)
                 End If
             End If
-            fntOld = PFont
-            PFont = New Font(PFont.FontFamily, gBakFontSize, PFont.Style)
-            If fntOld IsNot fntOrg Then fntOld.Dispose()
+            SetPFont(New Font(PFont.FontFamily, gBakFontSize, PFont.Style))
             intI = 0
 
             If gintOBIFLG <= 0 Then
@@ -427,9 +421,7 @@ Err_Renamed:
             PrintXY += kaishiSNG + PrintBSSize
 
             If gintLetters > 2 Then
-                fntOld = PFont
-                PFont = New Font(PFont.FontFamily, gBakFontSize, PFont.Style)
-                fntOld.Dispose()
+                SetPFont(New Font(PFont.FontFamily, gBakFontSize, PFont.Style))
                 If gintNNoPage = 0 Or (gintNNoPage <> 0 And gintNNoPageT <> 0) Then
 
                     GPicture.DrawString("教室名", PFont, PBrush, PrintXY.X, PrintXY.Y)
@@ -439,9 +431,7 @@ Err_Renamed:
                     GPicture.DrawString("　　　", PFont, PBrush, PrintXY.X, PrintXY.Y)
 
                 End If
-                fntOld = PFont
-                PFont = New Font(PFont.FontFamily, gBakFontSize, PFont.Style)
-                fntOld.Dispose()
+                SetPFont(New Font(PFont.FontFamily, gBakFontSize, PFont.Style))
             End If
 
             For intJ = 1 To intPosPrint

@@ -45,13 +45,10 @@ Partial Module prin2
         PrintXY = PrintXY + (kaishiSNG + PrintBSSize)
         ' The size is saved first so it can be restored after the title is shrunk.
         gBakFontSize = PFont.Size
-        Dim oldFont As Font
         ' Shrinks the font by 20% per pass until the estimated width (size × (title length + 12))
         ' fits in 80% of the page width.
         Do While PFont.Size * (Len(gstrTitles) + 12) * 1 > PPEV.PageBounds.Width * 0.8
-            oldFont = PFont
-            PFont = New Font(PFont.FontFamily, PFont.Size * 0.8F, PFont.Style)
-            oldFont.Dispose()
+            SetPFont(New Font(PFont.FontFamily, PFont.Size * 0.8F, PFont.Style))
         Loop
         gHEADFontSize = PFont.Size
         PrintXY.Y = PrintXY.Y - gintzahyoY
@@ -80,9 +77,7 @@ Partial Module prin2
             End If
         End If ' 20040528 end
         ' Later labels use the size from before the shrink, not the title size.
-        oldFont = PFont
-        PFont = New Font(PFont.FontFamily, gBakFontSize, PFont.Style)
-        oldFont.Dispose()
+        SetPFont(New Font(PFont.FontFamily, gBakFontSize, PFont.Style))
 
         PrintXY.X = 0
         ' With more than one row per slot, the grid starts one row lower.
@@ -93,18 +88,14 @@ Partial Module prin2
         End If
         PrintXY = PrintXY + (kaishiSNG + PrintBSSize)
         If gintLetters > 2 Then
-            oldFont = PFont
-            PFont = New Font(PFont.FontFamily, gBakFontSize, PFont.Style)
-            oldFont.Dispose()
+            SetPFont(New Font(PFont.FontFamily, gBakFontSize, PFont.Style))
             If gintNNoPage = 0 Or gintNNoPage <> 0 And gintNNoPageT <> 0 Then
                 oGr1.DrawString("科目名", PFont, PBrush, PrintXY.X, PrintXY.Y)
             Else
                 ' Full-width blanks are drawn instead when the label is switched off.
                 oGr1.DrawString("　　　", PFont, PBrush, PrintXY.X, PrintXY.Y)
             End If
-            oldFont = PFont
-            PFont = New Font(PFont.FontFamily, gBakFontSize, PFont.Style)
-            oldFont.Dispose()
+            SetPFont(New Font(PFont.FontFamily, gBakFontSize, PFont.Style))
         End If
         For lopY = 1 To gintPageYobiSu
             ' Youbi is the first day on this page. For example, Youbi = 6 with 3 days per page and

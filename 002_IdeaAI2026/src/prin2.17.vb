@@ -60,9 +60,7 @@ Partial Module prin2
         ' Shrinks the font to 80% per pass until the estimated title width fits in 80% of the page
         ' width. The size saved at gBakFontSize is restored after the page number is drawn.
         Do While PFont.Size * (Len(gstrTitles) + 12) * 1 > PPEV.PageBounds.Width * 0.8
-            Dim oldFont As Font = PFont
-            PFont = New Font(PFont.FontFamily, CSng(PFont.Size * 0.8), PFont.Style)        'Add Start 21/10/04
-            oldFont.Dispose()
+            SetPFont(New Font(PFont.FontFamily, CSng(PFont.Size * 0.8), PFont.Style))        'Add Start 21/10/04
         Loop
         gHEADFontSize = PFont.Size
 
@@ -88,9 +86,7 @@ Partial Module prin2
             End If
         End If
 
-        Dim headFont As Font = PFont
-        PFont = New Font(PFont.FontFamily, gBakFontSize, PFont.Style)
-        headFont.Dispose()
+        SetPFont(New Font(PFont.FontFamily, gBakFontSize, PFont.Style))
         If Saidai > 1 Then
             ' (Saidai > 2) is -1 when True, so tall slots move the total up by one row.
             PrintXY.Y = (gintPageYobiSu * gintHour + 1) * (gintzahyoY * Saidai + 2) + gintzahyoY * (Saidai + (Saidai > 2)) + 2 + 1

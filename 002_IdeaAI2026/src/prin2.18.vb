@@ -91,9 +91,7 @@ Partial Module prin2
                 ' side margins. Example: width 827, margins 100 and a 20-character title leave
                 ' 627, so the size must reach 28.5 or less. An empty title skips the loop.
                 Do While PFont.Size * Len(gstrTitles) * 1.1 > (PPEV.PageBounds.Width - (2 * PPEV.PageSettings.Margins.Left))
-                    Dim oldFont As Font = PFont
-                    PFont = New Font(oldFont.FontFamily, oldFont.Size * 0.99F, oldFont.Style)
-                    oldFont.Dispose()
+                    SetPFont(New Font(PFont.FontFamily, PFont.Size * 0.99F, PFont.Style))
                 Loop
 
                 ' Kept so the total line below is drawn at the title size.
@@ -404,9 +402,7 @@ Partial Module prin2
 
                         ' Goes back to regular style so the style set for this cell does not carry
                         ' into the next cell.
-                        Dim oldPFont As Font = PFont
-                        PFont = New Font(PFont.FontFamily, PFont.SizeInPoints, FontStyle.Regular)
-                        oldPFont.Dispose()
+                        SetPFont(New Font(PFont.FontFamily, PFont.SizeInPoints, FontStyle.Regular))
 
                     End If
                 Next x

@@ -97,9 +97,7 @@ Partial Module prin2
                     ' the margins. A 30-character title at 20pt is 660 wide against 627 and
                     ' shrinks. An empty title skips the loop.
                     Do While prin.PFont.Size * Len(prin.gstrTitles) * 1.1 > PPEV.PageBounds.Width - 2 * PPEV.PageSettings.Margins.Left
-                        Dim oldFont As Font = prin.PFont
-                        prin.PFont = New Font(oldFont.FontFamily, oldFont.Size * 0.99F, oldFont.Style)
-                        oldFont.Dispose()
+                        prin.SetPFont(New Font(prin.PFont.FontFamily, prin.PFont.Size * 0.99F, prin.PFont.Style))
                     Loop
                     ' The fitted title size is kept for the total and comment lines at the foot of
                     ' the page.

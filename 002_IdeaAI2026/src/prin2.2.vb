@@ -348,24 +348,17 @@ Partial Module prin2
         If prin.gintPrintDATE = 1 Then
             strPrint = prin.gstrPrintDATE(yobi)
             Dim PFg As Single
-            Dim oldFont As Font
             PFg = prin.PFont.Size
             ' Text longer than the cell is drawn in a smaller font. For example, an 8-character
             ' date in a 4-letter cell uses the font size times 4/5.
             If Len(strPrint) > 5 And prin.gintLetters < 5 Then
-                oldFont = prin.PFont
-                prin.PFont = New Font(prin.PFont.FontFamily, prin.PFont.Size * prin.gintLetters / 5, prin.PFont.Style)
-                oldFont.Dispose()
+                prin.SetPFont(New Font(prin.PFont.FontFamily, prin.PFont.Size * prin.gintLetters / 5, prin.PFont.Style))
             ElseIf Len(strPrint) > 2 And prin.gintLetters < 3 Then
-                oldFont = prin.PFont
-                prin.PFont = New Font(prin.PFont.FontFamily, prin.PFont.Size * prin.gintLetters / 3, prin.PFont.Style)
-                oldFont.Dispose()
+                prin.SetPFont(New Font(prin.PFont.FontFamily, prin.PFont.Size * prin.gintLetters / 3, prin.PFont.Style))
             End If
             prnOBJ.DrawString(strPrint, prin.PFont, prin.PBrush, prin.PrintXY.X, prin.PrintXY.Y)
             ' The original size is restored so later cells are not drawn shrunk.
-            oldFont = prin.PFont
-            prin.PFont = New Font(prin.PFont.FontFamily, PFg, prin.PFont.Style)
-            oldFont.Dispose()
+            prin.SetPFont(New Font(prin.PFont.FontFamily, PFg, prin.PFont.Style))
         Else
             Dim strSpace As String
 

@@ -62,13 +62,10 @@ Partial Module prin2
         prin.PrintXY = prin.PrintXY + prin.kaishiSNG + prin.PrintBSSize
         ' The title may shrink the font, so its size is restored after the page number.
         prin.gBakFontSize = prin.PFont.Size
-        Dim oldFont As System.Drawing.Font
 
         'タイトル等
         Do While prin.PFont.Size * (VB.Len(prin.gstrTitles) + 12) * 1 > PPEV.PageBounds.Width * 0.8
-            oldFont = prin.PFont
-            prin.PFont = New System.Drawing.Font(prin.PFont.FontFamily, prin.PFont.Size * 0.8F, prin.PFont.Style)
-            oldFont.Dispose()
+            prin.SetPFont(New System.Drawing.Font(prin.PFont.FontFamily, prin.PFont.Size * 0.8F, prin.PFont.Style))
         Loop
         prin.gHEADFontSize = prin.PFont.Size
 
@@ -94,9 +91,7 @@ Partial Module prin2
                 g.DrawString(prin.gintPrintPage & "ページ", prin.PFont, prin.PBrush, prin.PrintXY.X, prin.PrintXY.Y)
             End If
         End If
-        oldFont = prin.PFont
-        prin.PFont = New System.Drawing.Font(prin.PFont.FontFamily, prin.gBakFontSize, prin.PFont.Style)
-        oldFont.Dispose()
+        prin.SetPFont(New System.Drawing.Font(prin.PFont.FontFamily, prin.gBakFontSize, prin.PFont.Style))
 
         '曜日
         cnt1 = 0
@@ -131,17 +126,13 @@ Partial Module prin2
 
 
         If prin.gintLetters > 2 Then
-            oldFont = prin.PFont
-            prin.PFont = New System.Drawing.Font(prin.PFont.FontFamily, prin.gBakFontSize, prin.PFont.Style)
-            oldFont.Dispose()
+            prin.SetPFont(New System.Drawing.Font(prin.PFont.FontFamily, prin.gBakFontSize, prin.PFont.Style))
             If prin.gintNNoPage = 0 Or prin.gintNNoPage <> 0 And prin.gintNNoPageT <> 0 Then
                 g.DrawString("科目名", prin.PFont, prin.PBrush, prin.PrintXY.X, prin.PrintXY.Y)
             Else
                 g.DrawString("　　　", prin.PFont, prin.PBrush, prin.PrintXY.X, prin.PrintXY.Y)
             End If
-            oldFont = prin.PFont
-            prin.PFont = New System.Drawing.Font(prin.PFont.FontFamily, prin.gBakFontSize, prin.PFont.Style)
-            oldFont.Dispose()
+            prin.SetPFont(New System.Drawing.Font(prin.PFont.FontFamily, prin.gBakFontSize, prin.PFont.Style))
         End If
 
         For cnt = 1 To i

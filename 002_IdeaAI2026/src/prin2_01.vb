@@ -442,9 +442,7 @@ Partial Module prin
 
 								' In VB, True is -1, so Abs(1 And True) = 1 (Bold) and Abs(2 And
 								' True) = 2 (Italic). Both flags on give style 3.
-								Dim oldPFont As Font = PFont
-								PFont = New Font(PFont.FontFamily, PFont.SizeInPoints, CType((System.Math.Abs(1 And gstrRFontBold) Or System.Math.Abs(2 And gstrRFontItalic)), FontStyle))
-								oldPFont.Dispose()
+								SetPFont(New Font(PFont.FontFamily, PFont.SizeInPoints, CType((System.Math.Abs(1 And gstrRFontBold) Or System.Math.Abs(2 And gstrRFontItalic)), FontStyle)))
 
 								If gintPrintNaname = 0 Then
 									' The diagonal runs from the top-left to the bottom-right of

@@ -322,7 +322,7 @@ OutPutError:
         PrintXY = PrintXY + kaishiSNG + PrintBSSize
         gBakFontSize = PFont.Size
         While PFont.Size * (Len(gstrTitles) + 12) * 1 > PPEV.PageBounds.Width * 0.8
-            ReplacePFont(New System.Drawing.Font(PFont.FontFamily, PFont.Size * 0.8F, PFont.Style))
+            SetPFont(New System.Drawing.Font(PFont.FontFamily, PFont.Size * 0.8F, PFont.Style))
         End While
         gHEADFontSize = PFont.Size
 
@@ -343,7 +343,7 @@ OutPutError:
                 e.DrawString(gintPrintPage & "ページ", PFont, PBrush, PrintXY.X, PrintXY.Y)
             End If
         End If
-        ReplacePFont(New System.Drawing.Font(PFont.FontFamily, gBakFontSize, PFont.Style))
+        SetPFont(New System.Drawing.Font(PFont.FontFamily, gBakFontSize, PFont.Style))
 
         intA = 0
         If gintOBIFLG <= 0 Then
@@ -378,11 +378,11 @@ OutPutError:
         ' same length replaces it when gintNNoPage is on and gintNNoPageT is off.
         If gintLetters > 2 Then
 
-            ReplacePFont(New System.Drawing.Font(PFont.FontFamily, gBakFontSize, PFont.Style))
+            SetPFont(New System.Drawing.Font(PFont.FontFamily, gBakFontSize, PFont.Style))
             If gintNNoPage = 0 Or (gintNNoPage <> 0 And gintNNoPageT <> 0) Then e.DrawString("先生名", PFont, PBrush, PrintXY.X, PrintXY.Y)
             If gintNNoPage <> 0 And gintNNoPageT = 0 Then e.DrawString("　　　", PFont, PBrush, PrintXY.X, PrintXY.Y)
 
-            ReplacePFont(New System.Drawing.Font(PFont.FontFamily, gBakFontSize, PFont.Style))
+            SetPFont(New System.Drawing.Font(PFont.FontFamily, gBakFontSize, PFont.Style))
 
         End If
         'ここに土計、日計、月計
@@ -416,12 +416,6 @@ OutPutError:
             Next intB
         Next intC
 
-    End Sub
-
-    Private Sub ReplacePFont(ByVal newFont As Font)
-        Dim oldFont As Font = PFont
-        PFont = newFont
-        If oldFont IsNot Nothing AndAlso oldFont IsNot newFont Then oldFont.Dispose()
     End Sub
 
 End Module

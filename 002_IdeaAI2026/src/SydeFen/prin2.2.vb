@@ -81,9 +81,7 @@ Partial Module prin2
 					' margins. For 20pt, 30 characters and 627 units free: 20*30*1.1=660 is too
 					' wide, and about six steps bring it under 627. An empty title skips the loop.
 					Do While PFont.Size * Len(gstrTitles) * 1.1 > PPEV.PageBounds.Width - 2 * PPEV.PageSettings.Margins.Left
-						OldFont = PFont
-						PFont = New Font(PFont.FontFamily, PFont.Size * 0.99F, PFont.Style)
-						OldFont.Dispose()
+						SetPFont(New Font(PFont.FontFamily, PFont.Size * 0.99F, PFont.Style))
 					Loop
 					' Kept so the total and the comment use the title size, not the cell size.
 					gHEADFontSize = PFont.Size
