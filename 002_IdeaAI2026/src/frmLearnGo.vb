@@ -178,7 +178,7 @@ Public Class frmLearnGo
         End If
     End Sub
 
-    Private Sub NumericUpDown2_ValueChanged(sender As Object, e As EventArgs) Handles NumOptLearnStand.ValueChanged
+    Private Sub NumOptLearnStand_ValueChanged(sender As Object, e As EventArgs) Handles NumOptLearnStand.ValueChanged
         GintOptLearnStand = NumOptLearnStand.Value
     End Sub
 
