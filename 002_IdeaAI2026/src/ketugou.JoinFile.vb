@@ -458,8 +458,8 @@ Partial Module ketugou
 
 
                     ' A found entry is still added as a new one when the counts summed here pass
-                    ' 32. OrElse skips the Sentaku lookup for a new entry.
-                    If intCK > gintSJyugyo OrElse Sentaku(intCK).numMAX + MSentaku(i).numMAX > 32 Then
+                    ' Limit_of_TANISU (32). OrElse skips the Sentaku lookup for a new entry.
+                    If intCK > gintSJyugyo OrElse Sentaku(intCK).numMAX + MSentaku(i).numMAX > Limit_of_TANISU Then
 
                         'クラスNoが置き換わっているので
                         MSentaku(i).CRLT = Array.ConvertAll(MSentaku(i).CRLT, Function(wkinside)
