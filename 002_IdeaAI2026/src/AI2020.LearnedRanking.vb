@@ -1,10 +1,7 @@
 Imports IdeaAI2026
 Imports IdeaAI2026.TENAOSI
-Imports IdeaAI2026.TEIGI
-Imports IdeaAI2026.JIKANWARI
 Imports IdeaAI2026.Define2
 Imports IdeaAI2026.Define
-Imports IdeaAI2026.gtclsCommonFunc
 Imports IdeaAI2026.AIgogo
 
 

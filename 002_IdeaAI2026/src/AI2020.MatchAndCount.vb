@@ -1,7 +1,6 @@
 Option Strict Off
 Option Explicit On
 Imports System.Reflection
-Imports r_common_IdeaAI2020
 Imports System.IO.Compression
 Partial Module AI2020
 

@@ -1,6 +1,5 @@
 Imports System.Collections.Concurrent
 Imports System.Runtime.CompilerServices
-Imports IdeaAI2026.TENAOSINEXT.subctc
 
 Partial Module AI2020
     Friend OPTABCdictLL As ConcurrentDictionary(Of Integer, HashSet(Of Integer))
