@@ -1,4 +1,3 @@
-Imports IdeaAI2026
 Imports IdeaAI2026.TENAOSI
 Imports IdeaAI2026.Define2
 Imports IdeaAI2026.Define

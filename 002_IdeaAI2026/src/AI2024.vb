@@ -1,4 +1,3 @@
-Imports IdeaAI2026
 Imports System.Runtime.CompilerServices
 
 Module AI2024

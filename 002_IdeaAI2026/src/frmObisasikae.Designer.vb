@@ -1,4 +1,3 @@
-Imports IdeaAI2026
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmObisasikae
 #Region "Windows フォーム デザイナで生成されたコード "

@@ -1,6 +1,5 @@
 Option Strict Off
 Option Explicit On
-Imports IdeaAI2026
 Imports VB = Microsoft.VisualBasic
 ''' <summary>
 ''' Dialog for rearranging band cells by dragging rows, columns or cells. Nothing reaches the
