@@ -25,7 +25,7 @@ Friend Class ClassResultsForm
                 Call subHELPOpen(CType(Me, Control), "html/20075k8g.htm")
         End Select
     End Sub
-    Private Sub frmJyuDilgClassA_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+    Private Sub ClassResultsForm_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         Dim intX As Short
         Dim intY As Short
         Dim hh As Short
@@ -174,11 +174,11 @@ Friend Class ClassResultsForm
 
         ' Repainting after Load's own fill rewrites the cells according to the current mode and
         ' deviation setting.
-        Call frmJyuDilgClassA_Paint()
+        Call ClassResultsForm_Paint()
         SFin = True
 
     End Sub
-    Private Sub frmJyuDilgClassA_Paint()
+    Private Sub ClassResultsForm_Paint()
         Dim intX As Short
         Dim intY As Short
         Dim hh As Single
@@ -305,17 +305,17 @@ Friend Class ClassResultsForm
             ' Load sets a radio button before the grid is built, which raises this event, so
             ' repainting waits until Load has finished and set SFin.
             If SFin = False Then Exit Sub
-            Call frmJyuDilgClassA_Paint()
+            Call ClassResultsForm_Paint()
         End If
     End Sub
 
     Private Sub Hensa_CheckStateChanged(sender As Object, e As EventArgs) Handles Hensa.CheckStateChanged
         ' Changes before Load finishes are ignored for the same reason as in the radio handler.
         If SFin = False Then Exit Sub
-        Call frmJyuDilgClassA_Paint()
+        Call ClassResultsForm_Paint()
     End Sub
 
-    Private Sub frmJyuDilgClassA_FormClosing(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub ClassResultsForm_FormClosing(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         ' The display mode is saved on every close, however the form is closed.
         Call SaveRegPrivate()
     End Sub
