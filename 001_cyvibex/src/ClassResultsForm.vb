@@ -22,7 +22,7 @@ Friend Class ClassResultsForm
             Case 0 '終了ボタン
                 Me.Close()
             Case 2 'ヘルプボタン/目次(flg = 0)
-                Call subHELPOpen(CType(Me, Control), "html/20075k8g.htm")
+                Call subHELPOpen(Me, "html/20075k8g.htm")
         End Select
     End Sub
     Private Sub ClassResultsForm_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load

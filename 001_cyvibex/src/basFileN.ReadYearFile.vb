@@ -58,7 +58,7 @@ Partial Module basFileN
         GC.Collect()
 
 
-        varL = varH(i).Split(CType(",", Char))
+        varL = varH(i).Split(","c)
         gintNENDO = varL(0)
         gstrJikanFile = varL(1)
         gstrNComent = varL(2)
@@ -72,7 +72,7 @@ Partial Module basFileN
         gintSMAX = Val(Left(strP, 3))
         i += 1
         For ss = 0 To 12
-            varL = varH(i).Split(CType(",", Char))
+            varL = varH(i).Split(","c)
             gintNEN(ss) = varL(0)
             gintGETU(ss) = varL(1)
             gstrNENGETU(ss) = varL(2)
@@ -145,7 +145,7 @@ Partial Module basFileN
 
         For ss = 1 To 366
 
-            varL = varH(i).Split(CType(",", Char))
+            varL = varH(i).Split(","c)
             Nenkan(ss).ntype = varL(0)
             Nenkan(ss).intNenGetu = varL(1)
             Nenkan(ss).intNiti = varL(2)
@@ -171,7 +171,7 @@ Partial Module basFileN
         ' after the calendar is still accepted and goes straight on to loading the timetable.
         On Error GoTo L0
 
-        varL = varH(i).Split(CType(",", Char))
+        varL = varH(i).Split(","c)
         strB = varL(0)
         ClassCount = varL(1)
         i += 1
@@ -186,7 +186,7 @@ Partial Module basFileN
         Next tt
 
 
-        varL = varH(i).Split(CType(",", Char))
+        varL = varH(i).Split(","c)
         strB = varL(0)
         LessonColumnMax = varL(1)
         i += 1
@@ -197,7 +197,7 @@ Partial Module basFileN
             i += 1
         Next tt
 
-        varL = varH(i).Split(CType(",", Char))
+        varL = varH(i).Split(","c)
         strB = varL(0)
         TeacherCount = varL(1)
         i += 1
@@ -224,13 +224,13 @@ Partial Module basFileN
             ii = varH(i)
             ActualRecords(ii).JikanFile = ""
             i += 1
-            varL = varH(i).Split(CType(",", Char))
+            varL = varH(i).Split(","c)
             ActualRecords(ii).atDate = varL(0)
             ActualRecords(ii).JikanFile = varL(1)
             ActualRecords(ii)._dayOfWeek = varL(2)
             ActualRecords(ii).CLMAX = varL(3)
             i += 1
-            varL = varH(i).Split(CType(",", Char))
+            varL = varH(i).Split(","c)
             ActualRecords(ii)._periodNumbers(0) = varL(0)
             ActualRecords(ii)._periodNumbers(1) = varL(1)
             ActualRecords(ii)._periodNumbers(2) = varL(2)
@@ -246,7 +246,7 @@ Partial Module basFileN
             For ss = 1 To ActualRecords(ii).CLMAX
                 ActualRecords(ii)._classes(ss)._classNumber = CShort(varH(i))
                 i += 1
-                varL = varH(i).Split(CType(",", Char))
+                varL = varH(i).Split(","c)
                 ActualRecords(ii)._classes(ss)._teacherNumbers(1) = CShort(varL(0))
                 ActualRecords(ii)._classes(ss)._teacherNumbers(2) = CShort(varL(1))
                 ActualRecords(ii)._classes(ss)._teacherNumbers(3) = CShort(varL(2))
@@ -256,7 +256,7 @@ Partial Module basFileN
                 ActualRecords(ii)._classes(ss)._teacherNumbers(7) = CShort(varL(6))
                 ActualRecords(ii)._classes(ss)._teacherNumbers(8) = CShort(varL(7))
                 i += 1
-                varL = varH(i).Split(CType(",", Char))
+                varL = varH(i).Split(","c)
                 ActualRecords(ii)._classes(ss)._lessonNumbers(1) = CShort(varL(0))
                 ActualRecords(ii)._classes(ss)._lessonNumbers(2) = CShort(varL(1))
                 ActualRecords(ii)._classes(ss)._lessonNumbers(3) = CShort(varL(2))

@@ -212,7 +212,7 @@ Partial Module basFileN
         Dim iSTR As Short = JikanSu(1)
         Dim iEND As Short = JikanSu(2)
         For KNO = iSTR To iEND
-            NENTYPE = CType(Nenkan(KNO).ntype, Short)
+            NENTYPE = Nenkan(KNO).ntype
             ' The day weight is ntype when it lies in 1 to 10, otherwise 10; e.g. ntype 3 adds 3
             ' per period and ntype 0 adds 10.
             If NENTYPE <= 0 Or NENTYPE > 10 Then
