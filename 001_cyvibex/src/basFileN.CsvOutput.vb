@@ -28,7 +28,7 @@ Partial Module basFileN
         fmdiSt.cdlgMdiOpen.FileName = "時数集計一覧表(偏差).txt"
         fmdiSt.cdlgMdiSave.FileName = "時数集計一覧表(偏差).txt"
 
-        strFNAME = fstrGetPathName(19)
+        strFNAME = fstrGetPathName(gconstFilePrint)
         If strFNAME = "" Then Exit Sub
         Call SetMousePtr(gintMOUSE_HOURGLASS)
         Call subJikanSu()
@@ -184,7 +184,7 @@ PrnCALALLCLSHD: 'エラー時のこの処理へ飛ぶ
         fmdiSt.cdlgMdiOpen.FileName = "クラスの時数.txt"
         fmdiSt.cdlgMdiSave.FileName = "クラスの時数.txt"
 
-        strFNAME = fstrGetPathName(19)
+        strFNAME = fstrGetPathName(gconstFilePrint)
         If strFNAME = "" Then
             prnCALCLSF = False
             Exit Function
@@ -303,7 +303,7 @@ PrnCALCLSHD: 'エラー時のこの処理へ飛ぶ
         fmdiSt.cdlgMdiOpen.FileName = "先生の時数.txt"
         fmdiSt.cdlgMdiSave.FileName = "先生の時数.txt"
 
-        strFNAME = fstrGetPathName(19)
+        strFNAME = fstrGetPathName(gconstFilePrint)
         If strFNAME = "" Then
             prnCALTEAF = False
             Exit Function

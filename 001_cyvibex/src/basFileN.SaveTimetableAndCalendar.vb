@@ -102,10 +102,10 @@ Partial Module basFileN
         _loadGuard = True
         Dim wFileName As String
         wFileName = gstrNDestName
-        ' NstrGetPathName(11) supplies the name when either the argument or the current name is
-        ' empty.
+        ' NstrGetPathName(gconstFileoutSaveAs) supplies the name when either the argument or the
+        ' current name is empty.
         If strDest = "" Or gstrNDestName = "" Then
-            gstrNDestName = NstrGetPathName(11)
+            gstrNDestName = NstrGetPathName(gconstFileoutSaveAs)
         Else
             gstrNDestName = strDest
         End If
@@ -153,7 +153,7 @@ Partial Module basFileN
         Dim wPath As String
         wPath = gstrDataFileName
 
-        gstrDESTPATH = NstrGetPathName(1)
+        gstrDESTPATH = NstrGetPathName(gconstFileoutOpen)
         gstrDataFileName = gstrDESTPATH
 
         ' With an empty path the previous data file name is kept and gintUpdateFlg is set to 99.

@@ -206,7 +206,7 @@ Partial Module basFileN
 		End With
 		
 		'ファイル名を取得する
-		FILENAME = fstrGetPathName(19)
+		FILENAME = fstrGetPathName(gconstFilePrint)
 		
 		'印刷を中止した場合
 		If FILENAME = "" Then

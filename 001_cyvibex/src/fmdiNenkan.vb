@@ -477,7 +477,7 @@ Friend Class fmdiNenkan
                 frmKikan5.ShowDialog(Me)
             Case 21 ''' 時間割にもどる
                 MOTO = gstrJikanFile
-                gstrJikanFile = NstrGetPathName(1)
+                gstrJikanFile = NstrGetPathName(gconstFileoutOpen)
                 ' An empty return means the pick was cancelled, and the previous timetable file is
                 ' restored.
                 If gstrJikanFile = "" Then

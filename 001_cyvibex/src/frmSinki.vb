@@ -37,7 +37,7 @@ Friend Class frmSinki
             Case 2 '参照
                 Dim wkTextPFile As String
                 wkTextPFile = txtJikanFile.Text
-                txtJikanFile.Text = NstrGetPathName(1)
+                txtJikanFile.Text = NstrGetPathName(gconstFileoutOpen)
                 ' An empty result from the file dialog means nothing was picked, so the previous
                 ' path is put back.
                 If txtJikanFile.Text = "" Then
