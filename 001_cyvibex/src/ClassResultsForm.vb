@@ -16,7 +16,7 @@ Friend Class ClassResultsForm
     Private Sub SaveRegPrivate()
         SaveSetting(gconstCyviBexRegName, "DiClsNA", "MinOrNot", CStr(wkIntRadioB_Hun_or_Jisuu))
     End Sub
-    Private Sub comJyu1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ExitButton.Click, HelpButton.Click
+    Private Sub ExitOrHelpButton_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ExitButton.Click, HelpButton.Click
         ' Only Tag 0 (exit) and Tag 2 (help) act; any other Tag does nothing.
         Select Case CShort(eventSender.Tag)
             Case 0 '終了ボタン

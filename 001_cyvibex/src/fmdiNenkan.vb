@@ -85,12 +85,12 @@ Friend Class fmdiNenkan
             If Foan IsNot ExceptFrm Then Foan.Close()
         Next Foan
     End Sub
-    Public Sub fmdiHelpA_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles HelpMenu.Click
+    Public Sub HelpMenu_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles HelpMenu.Click
         ' The version text is also refreshed on DropDownOpening, so it is current however the menu
         ' opens.
         menuVER.Text = "バージョン　V " & My.Application.Info.Version.ToString
     End Sub
-    Private Sub fmdihelpA_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs) Handles HelpMenu.DropDownOpening
+    Private Sub HelpMenu_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs) Handles HelpMenu.DropDownOpening
         menuVER.Text = "バージョン　V " & My.Application.Info.Version.ToString
     End Sub
     ''' <summary>
@@ -776,7 +776,7 @@ Friend Class fmdiNenkan
             CurrentSettingsMenuItem.Enabled = True
         End If
     End Sub
-    Private Sub disRep_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CurrentSettingsMenuItem.Click
+    Private Sub CurrentSettingsMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CurrentSettingsMenuItem.Click
         If frmReport.Visible = False Then frmReport.Show()
     End Sub
     Private Sub ToolStripMenuItem8_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem8.Click
@@ -791,7 +791,7 @@ Friend Class fmdiNenkan
         ' Returns to the print form after a job ends.
         If frmSenPrn1.Visible = False Then frmSenPrn1.Show()
     End Sub
-    Private Sub jjisseki_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs) Handles RecordsMenu.DropDownOpening
+    Private Sub RecordsMenu_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs) Handles RecordsMenu.DropDownOpening
         ' Record entry needs GintFileSuccess = 1.
         If GintFileSuccess = 1 Then
             ToolStripMenuItem15.Enabled = True
@@ -803,7 +803,7 @@ Friend Class fmdiNenkan
             ToolStripMenuItem17.Enabled = False
         End If
     End Sub
-    Private Sub fmdiNen_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs) Handles SummaryMenu.DropDownOpening
+    Private Sub SummaryMenu_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs) Handles SummaryMenu.DropDownOpening
         ' All summaries need GintFileSuccess = 1.
         If GintFileSuccess = 1 Then
             ToolStripMenuItem20.Enabled = True

@@ -37,7 +37,7 @@ Friend Class frmCalSet
 
 	End Sub
 
-	Private Sub ComCal_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles NextMonthButton.Click, PreviousMonthButton.Click
+	Private Sub MonthButton_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles NextMonthButton.Click, PreviousMonthButton.Click
 
 		Dim Index As Short = eventSender.Tag
 		'UPGRADE_WARNING: イベント cmdCal.Click の動作が Visual Basic 6.0 と Visual Basic .NET で異なる可能性があります。 詳細については、ヘルプを参照してください。
@@ -80,7 +80,7 @@ Friend Class frmCalSet
 	''' <summary>
 	''' Runs on Shown, so each showing recopies Nenkan and reselects the month.
 	''' </summary>
-	Private Sub frmCalSet_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Shown
+	Private Sub frmCalSet_Shown(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Shown
 		Dim i As Short
 
 		'終了フラグ初期化
@@ -366,11 +366,11 @@ Friend Class frmCalSet
 		' The forward side button goes to the next month and the back side button to the previous
 		' one.
 		If Button = 16 Then
-			ComCal_Click(NextMonthButton, New System.EventArgs())
+			MonthButton_Click(NextMonthButton, New System.EventArgs())
 			Exit Sub
 		End If
 		If Button = 8 Then
-			ComCal_Click(PreviousMonthButton, New System.EventArgs())
+			MonthButton_Click(PreviousMonthButton, New System.EventArgs())
 			Exit Sub
 		End If
 		' DoEvents during redraw and while the dialogs are open lets another MouseDown arrive. bk

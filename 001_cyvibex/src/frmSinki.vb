@@ -264,7 +264,7 @@ Friend Class frmSinki
         nendoCHK = rc
     End Function
 
-    Private Sub CheckB_JPNHOLIDAY_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckB_NoJPNHOLIDAY.CheckedChanged
+    Private Sub CheckB_NoJPNHOLIDAY_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckB_NoJPNHOLIDAY.CheckedChanged
         basFileN.GintNoJPNHoliday = CheckB_NoJPNHOLIDAY.CheckState
         SaveSetting(gconstCyviBexRegName, "CALENDAR", "NOJPNHOLIDAY", CStr(basFileN.GintNoJPNHoliday))
     End Sub
