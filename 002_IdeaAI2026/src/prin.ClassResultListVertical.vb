@@ -14,7 +14,7 @@ Public Sub prnClsKekaRanT(ByRef PPEV As System.Drawing.Printing.PrintPageEventAr
     Dim kh As Integer
     Dim kyouymin As Integer
     Dim yymin As Integer
-    Dim yaymin As Integer
+    Dim firstDay As Integer
     Dim ichi As Integer
     Dim id As Integer
     Dim e1 As Integer
@@ -99,7 +99,7 @@ Public Sub prnClsKekaRanT(ByRef PPEV As System.Drawing.Printing.PrintPageEventAr
     yymin = 0
 
     'Ｙ軸方向プリント単位ページ
-    For yaymin = 1 To gintDay Step gintPageYobiSu
+    For firstDay = 1 To gintDay Step gintPageYobiSu
         'Ｘ軸方向クラス数
         pteki = 0
 
@@ -143,7 +143,7 @@ Public Sub prnClsKekaRanT(ByRef PPEV As System.Drawing.Printing.PrintPageEventAr
                         ' The current class becomes the first column of the new page.
                         pteki = 1
                         subHutoCls(s) ' 頁またぎの表題印刷
-                        Call prnClsKekaRanTM(PPEV, yaymin)
+                        Call prnClsKekaRanTM(PPEV, firstDay)
                     End If
                 Else
                     yymin = 1
@@ -211,7 +211,7 @@ Public Sub prnClsKekaRanT(ByRef PPEV As System.Drawing.Printing.PrintPageEventAr
 
                 ipage = 0
                 'Ｙ軸方向日数
-                For iy = yaymin To yaymin + gintPageYobiSu - 1
+                For iy = firstDay To firstDay + gintPageYobiSu - 1
 
                     id = iy
 
@@ -414,7 +414,7 @@ Public Sub prnClsKekaRanT(ByRef PPEV As System.Drawing.Printing.PrintPageEventAr
 
         '頁またぎ印刷のためのチェックフラグを書き換え
         ichi = 1
-    Next yaymin
+    Next firstDay
 
 ' Reached both when the loops finish and when the page limit is hit during a page break.
 ERR_:

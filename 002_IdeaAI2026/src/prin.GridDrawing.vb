@@ -199,7 +199,7 @@ Partial Module prin
 	End Sub
 	Public Sub subSenPRN(ByRef PPEV As Printing.PrintPageEventArgs, ByVal Ysize As Integer, ByVal SS As Integer, ByVal SFlg As Integer, ByVal JNKoma As Integer, ByVal iCRLTFlg As Integer, ByVal iCRLT As Integer) '選択教室印刷
 		
-		Dim cccc As Integer
+		Dim crltNo As Integer
 		Dim tea As Integer
 		Dim Cls1 As Integer
 		Dim Fname, FnameW As String
@@ -215,66 +215,66 @@ Partial Module prin
 			FnameS = ""
 			' Builds the cell text from the entries of elective SS that are marked "○" at position
 			' JNKoma of jFlg.
-			For cccc = 1 To Sentaku(SS).intCRLTMAX
+			For crltNo = 1 To Sentaku(SS).intCRLTMAX
 				
 				' When gintSenMeiflg is set, only entries whose teacher, lesson, class or room
 				' (iCRLTFlg 1 to 4) equals iCRLT are used.
 				If gintSenMeiflg <> 0 Then
 					Select Case iCRLTFlg
 						Case 1
-							If iCRLT <> Sentaku(SS).CRLT(cccc).intT Then GoTo CONTINUE1
+							If iCRLT <> Sentaku(SS).CRLT(crltNo).intT Then GoTo CONTINUE1
 						Case 2
-							If iCRLT <> Sentaku(SS).CRLT(cccc).intL Then GoTo CONTINUE1
+							If iCRLT <> Sentaku(SS).CRLT(crltNo).intL Then GoTo CONTINUE1
 						Case 3
-							If iCRLT <> Sentaku(SS).CRLT(cccc).intC Then GoTo CONTINUE1
+							If iCRLT <> Sentaku(SS).CRLT(crltNo).intC Then GoTo CONTINUE1
 						Case 4
-							If iCRLT <> Sentaku(SS).CRLT(cccc).intR Then GoTo CONTINUE1
+							If iCRLT <> Sentaku(SS).CRLT(crltNo).intR Then GoTo CONTINUE1
 					End Select
 				End If
 				
-				If Mid(Sentaku(SS).CRLT(cccc).jFlg, JNKoma, 1) = "○" Then
+				If Mid(Sentaku(SS).CRLT(crltNo).jFlg, JNKoma, 1) = "○" Then
 					Select Case SFlg
 						Case 1
 							' Cls1 remembers the last name added. Only a name equal to the one
 							' just before it is dropped, and repeats further apart are printed
 							' again.
-							If Cls1 <> Sentaku(SS).CRLT(cccc).intT Then
-								Cls1 = Sentaku(SS).CRLT(cccc).intT
+							If Cls1 <> Sentaku(SS).CRLT(crltNo).intT Then
+								Cls1 = Sentaku(SS).CRLT(crltNo).intT
 								If Fname <> "" Then Fname = Fname & "、"
 								Select Case gintprnRYAKU
 									Case 0
-										Fname = Fname & fstrMoji(Teach(Sentaku(SS).CRLT(cccc).intT).strName, gintLetters, 1)
+										Fname = Fname & fstrMoji(Teach(Sentaku(SS).CRLT(crltNo).intT).strName, gintLetters, 1)
 									Case 1
-										Fname = Fname & fstrMoji(Teach(Sentaku(SS).CRLT(cccc).intT).strName1, gintLetters, 1)
+										Fname = Fname & fstrMoji(Teach(Sentaku(SS).CRLT(crltNo).intT).strName1, gintLetters, 1)
 									Case 2
-										Fname = Fname & fstrMoji(Teach(Sentaku(SS).CRLT(cccc).intT).strName2, gintLetters, 1)
+										Fname = Fname & fstrMoji(Teach(Sentaku(SS).CRLT(crltNo).intT).strName2, gintLetters, 1)
 								End Select
 							End If
 						Case 2
-							If Cls1 <> Sentaku(SS).CRLT(cccc).intL Then
-								Cls1 = Sentaku(SS).CRLT(cccc).intL
+							If Cls1 <> Sentaku(SS).CRLT(crltNo).intL Then
+								Cls1 = Sentaku(SS).CRLT(crltNo).intL
 								If Fname <> "" Then Fname = Fname & "、"
 								Select Case gintprnRYAKU
 									Case 0
-										Fname = Fname & fstrMoji(Lesson(Sentaku(SS).CRLT(cccc).intL).strName, gintLetters, 1)
+										Fname = Fname & fstrMoji(Lesson(Sentaku(SS).CRLT(crltNo).intL).strName, gintLetters, 1)
 									Case 1
-										Fname = Fname & fstrMoji(Lesson(Sentaku(SS).CRLT(cccc).intL).strName1, gintLetters, 1)
+										Fname = Fname & fstrMoji(Lesson(Sentaku(SS).CRLT(crltNo).intL).strName1, gintLetters, 1)
 									Case 2
-										Fname = Fname & fstrMoji(Lesson(Sentaku(SS).CRLT(cccc).intL).strName2, gintLetters, 1)
+										Fname = Fname & fstrMoji(Lesson(Sentaku(SS).CRLT(crltNo).intL).strName2, gintLetters, 1)
 								End Select
 							End If
 						Case 3
-							If Cls1 <> Sentaku(SS).CRLT(cccc).intC Then
+							If Cls1 <> Sentaku(SS).CRLT(crltNo).intC Then
 								If gintSenClsflg = 0 Then
-									Cls1 = Sentaku(SS).CRLT(cccc).intC
+									Cls1 = Sentaku(SS).CRLT(crltNo).intC
 									If Fname <> "" Then Fname = Fname & "、"
 									Select Case gintprnRYAKU
 										Case 0
-											Fname = Fname & fstrMoji(Class_Renamed(Sentaku(SS).CRLT(cccc).intC).strName, gintLetters, 1)
+											Fname = Fname & fstrMoji(Class_Renamed(Sentaku(SS).CRLT(crltNo).intC).strName, gintLetters, 1)
 										Case 1
-											Fname = Fname & fstrMoji(Class_Renamed(Sentaku(SS).CRLT(cccc).intC).strName1, gintLetters, 1)
+											Fname = Fname & fstrMoji(Class_Renamed(Sentaku(SS).CRLT(crltNo).intC).strName1, gintLetters, 1)
 										Case 2
-											Fname = Fname & fstrMoji(Class_Renamed(Sentaku(SS).CRLT(cccc).intC).strName2, gintLetters, 1)
+											Fname = Fname & fstrMoji(Class_Renamed(Sentaku(SS).CRLT(crltNo).intC).strName2, gintLetters, 1)
 									End Select
 								Else
 									' FnameW is set only once, from the first two different
@@ -283,35 +283,35 @@ Partial Module prin
 									If FnameW = "" And Cls1 <> 0 Then
 										Select Case gintprnRYAKU
 											Case 0
-												FnameW = fstrSepa(Class_Renamed(Cls1).strName, Class_Renamed(Sentaku(SS).CRLT(cccc).intC).strName)
+												FnameW = fstrSepa(Class_Renamed(Cls1).strName, Class_Renamed(Sentaku(SS).CRLT(crltNo).intC).strName)
 											Case 1
-												FnameW = fstrSepa(Class_Renamed(Cls1).strName1, Class_Renamed(Sentaku(SS).CRLT(cccc).intC).strName1)
+												FnameW = fstrSepa(Class_Renamed(Cls1).strName1, Class_Renamed(Sentaku(SS).CRLT(crltNo).intC).strName1)
 											Case 2
-												FnameW = fstrSepa(Class_Renamed(Cls1).strName2, Class_Renamed(Sentaku(SS).CRLT(cccc).intC).strName2)
+												FnameW = fstrSepa(Class_Renamed(Cls1).strName2, Class_Renamed(Sentaku(SS).CRLT(crltNo).intC).strName2)
 										End Select
 									End If
 									If Fname = "" Then
 										Select Case gintprnRYAKU
 											Case 0
-												FnameS = fstrMoji(Class_Renamed(Sentaku(SS).CRLT(cccc).intC).strName, gintLetters, 1)
+												FnameS = fstrMoji(Class_Renamed(Sentaku(SS).CRLT(crltNo).intC).strName, gintLetters, 1)
 											Case 1
-												FnameS = fstrMoji(Class_Renamed(Sentaku(SS).CRLT(cccc).intC).strName1, gintLetters, 1)
+												FnameS = fstrMoji(Class_Renamed(Sentaku(SS).CRLT(crltNo).intC).strName1, gintLetters, 1)
 											Case 2
-												FnameS = fstrMoji(Class_Renamed(Sentaku(SS).CRLT(cccc).intC).strName2, gintLetters, 1)
+												FnameS = fstrMoji(Class_Renamed(Sentaku(SS).CRLT(crltNo).intC).strName2, gintLetters, 1)
 										End Select
 									Else
 										Select Case gintprnRYAKU
 											Case 0
-												FnameS = fstrHead(Class_Renamed(Sentaku(SS).CRLT(cccc).intC).strName, FnameW)
+												FnameS = fstrHead(Class_Renamed(Sentaku(SS).CRLT(crltNo).intC).strName, FnameW)
 											Case 1
-												FnameS = fstrHead(Class_Renamed(Sentaku(SS).CRLT(cccc).intC).strName1, FnameW)
+												FnameS = fstrHead(Class_Renamed(Sentaku(SS).CRLT(crltNo).intC).strName1, FnameW)
 											Case 2
-												FnameS = fstrHead(Class_Renamed(Sentaku(SS).CRLT(cccc).intC).strName2, FnameW)
+												FnameS = fstrHead(Class_Renamed(Sentaku(SS).CRLT(crltNo).intC).strName2, FnameW)
 										End Select
 										' An earlier marked entry for the same class whose field
 										' matches iCRLT blanks this name.
-										For tea = 1 To cccc - 1
-											If Sentaku(SS).CRLT(cccc).intC = Sentaku(SS).CRLT(tea).intC Then
+										For tea = 1 To crltNo - 1
+											If Sentaku(SS).CRLT(crltNo).intC = Sentaku(SS).CRLT(tea).intC Then
 												If Mid(Sentaku(SS).CRLT(tea).jFlg, JNKoma, 1) = "○" Then
 													Select Case iCRLTFlg
 														Case 4
@@ -327,55 +327,55 @@ Partial Module prin
 											End If
 										Next 
 									End If
-									Cls1 = Sentaku(SS).CRLT(cccc).intC
+									Cls1 = Sentaku(SS).CRLT(crltNo).intC
 									Fname = Fname & Trim(FnameS)
 								End If
 							End If
 						Case 4
-							If Cls1 <> Sentaku(SS).CRLT(cccc).intR Then
+							If Cls1 <> Sentaku(SS).CRLT(crltNo).intR Then
 								If gintSenClsflg = 0 Then
-									Cls1 = Sentaku(SS).CRLT(cccc).intR
+									Cls1 = Sentaku(SS).CRLT(crltNo).intR
 									If Fname <> "" Then Fname = Fname & "、"
 									Select Case gintprnRYAKU
 										Case 0
-											Fname = Fname & fstrMoji(Room(Sentaku(SS).CRLT(cccc).intR).strName, gintLetters, 1)
+											Fname = Fname & fstrMoji(Room(Sentaku(SS).CRLT(crltNo).intR).strName, gintLetters, 1)
 										Case 1
-											Fname = Fname & fstrMoji(Room(Sentaku(SS).CRLT(cccc).intR).strName1, gintLetters, 1)
+											Fname = Fname & fstrMoji(Room(Sentaku(SS).CRLT(crltNo).intR).strName1, gintLetters, 1)
 										Case 2
-											Fname = Fname & fstrMoji(Room(Sentaku(SS).CRLT(cccc).intR).strName2, gintLetters, 1)
+											Fname = Fname & fstrMoji(Room(Sentaku(SS).CRLT(crltNo).intR).strName2, gintLetters, 1)
 									End Select
 								Else
 									' Rooms use the same combined naming as classes.
 									If FnameW = "" And Cls1 <> 0 Then
 										Select Case gintprnRYAKU
 											Case 0
-												FnameW = fstrSepa(Room(Cls1).strName, Room(Sentaku(SS).CRLT(cccc).intR).strName)
+												FnameW = fstrSepa(Room(Cls1).strName, Room(Sentaku(SS).CRLT(crltNo).intR).strName)
 											Case 1
-												FnameW = fstrSepa(Room(Cls1).strName1, Room(Sentaku(SS).CRLT(cccc).intR).strName1)
+												FnameW = fstrSepa(Room(Cls1).strName1, Room(Sentaku(SS).CRLT(crltNo).intR).strName1)
 											Case 2
-												FnameW = fstrSepa(Room(Cls1).strName2, Room(Sentaku(SS).CRLT(cccc).intR).strName2)
+												FnameW = fstrSepa(Room(Cls1).strName2, Room(Sentaku(SS).CRLT(crltNo).intR).strName2)
 										End Select
 									End If
 									If Fname = "" Then
 										Select Case gintprnRYAKU
 											Case 0
-												FnameS = fstrMoji(Room(Sentaku(SS).CRLT(cccc).intR).strName, gintLetters, 1)
+												FnameS = fstrMoji(Room(Sentaku(SS).CRLT(crltNo).intR).strName, gintLetters, 1)
 											Case 1
-												FnameS = fstrMoji(Room(Sentaku(SS).CRLT(cccc).intR).strName1, gintLetters, 1)
+												FnameS = fstrMoji(Room(Sentaku(SS).CRLT(crltNo).intR).strName1, gintLetters, 1)
 											Case 2
-												FnameS = fstrMoji(Room(Sentaku(SS).CRLT(cccc).intR).strName2, gintLetters, 1)
+												FnameS = fstrMoji(Room(Sentaku(SS).CRLT(crltNo).intR).strName2, gintLetters, 1)
 										End Select
 									Else
 										Select Case gintprnRYAKU
 											Case 0
-												FnameS = fstrHead(Room(Sentaku(SS).CRLT(cccc).intR).strName, FnameW)
+												FnameS = fstrHead(Room(Sentaku(SS).CRLT(crltNo).intR).strName, FnameW)
 											Case 1
-												FnameS = fstrHead(Room(Sentaku(SS).CRLT(cccc).intR).strName1, FnameW)
+												FnameS = fstrHead(Room(Sentaku(SS).CRLT(crltNo).intR).strName1, FnameW)
 											Case 2
-												FnameS = fstrHead(Room(Sentaku(SS).CRLT(cccc).intR).strName2, FnameW)
+												FnameS = fstrHead(Room(Sentaku(SS).CRLT(crltNo).intR).strName2, FnameW)
 										End Select
-										For tea = 1 To cccc - 1
-											If Sentaku(SS).CRLT(cccc).intR = Sentaku(SS).CRLT(tea).intR Then
+										For tea = 1 To crltNo - 1
+											If Sentaku(SS).CRLT(crltNo).intR = Sentaku(SS).CRLT(tea).intR Then
 												If Mid(Sentaku(SS).CRLT(tea).jFlg, JNKoma, 1) = "○" Then
 													Select Case iCRLTFlg
 														Case 4
@@ -391,7 +391,7 @@ Partial Module prin
 											End If
 										Next 
 									End If
-									Cls1 = Sentaku(SS).CRLT(cccc).intR
+									Cls1 = Sentaku(SS).CRLT(crltNo).intR
 									Fname = Fname & Trim(FnameS)
 								End If
 							End If

@@ -20,8 +20,8 @@ Partial Module prin2
         Dim Wyobi As Integer, wKeka As Integer
         Dim Ci As Integer
         Dim Weki As tblCRLTStar
-        Dim iTblibaho As Integer
-        Dim wsては As Integer
+        Dim clsNo As Integer
+        Dim rowLines As Integer
         Dim M As Integer
         Dim kv As Integer
         Dim Wko As Integer
@@ -39,19 +39,19 @@ Partial Module prin2
 
         'ページ内の授業数計算
         '初期値一授業当たり3区分表示で計算
-        wsては = 0
+        rowLines = 0
         For Ci = 1 To 4
             ' CShort(True) is -1 in VB, so subtracting it adds one for each enabled slot. With
-            ' gintCPflg(1..4) = 2, 1, 0, 3, wsては ends as 3 lines per class row.
-            wsては = wsては - CShort(gintCPflg(Ci) > 0)
+            ' gintCPflg(1..4) = 2, 1, 0, 3, rowLines ends as 3 lines per class row.
+            rowLines = rowLines - CShort(gintCPflg(Ci) > 0)
         Next Ci
 
         ' WKPrnTable(0).iNum holds the class count, and rows run from 1 to that count.
-        ' iTblibaho is reused later as the class index.
-        iTblibaho = WKPrnTable(0).iNum
+        ' clsNo is reused later as the class index.
+        clsNo = WKPrnTable(0).iNum
         If gintPageSizeFlg = 1 Or gintWidthSizeFlg = 1 Then
             gintIFontSize = gintRFontSize
-            Call prnTITIRANSize(iTblibaho, wsては, PPEV)
+            Call prnTITIRANSize(clsNo, rowLines, PPEV)
         Else
             gintIFontSize = gintRFontSize
         End If
@@ -81,12 +81,12 @@ Partial Module prin2
         '1ページ内出力授業数計算
 
         If gintPageSizeFlg = 1 Or gintWidthSizeFlg = 1 Then
-            ' For example, a height of 1100, 10 mm margins, gintzahyoY = 20 and wsては = 3 give
+            ' For example, a height of 1100, 10 mm margins, gintzahyoY = 20 and rowLines = 3 give
             ' (1100 - 78.74 - 60 - 1) / 62 = 15.49. CInt makes that 15, and less 1 gives 14
             ' rows.
-            gintPageClsSu = CInt(((PPEV.PageBounds.Height - gintRPriterTateyo / 0.254 * 2.0#) - (gintzahyoY * 3.0#) - 1.0#) / (gintzahyoY * wsては + 2.0#)) - 1
+            gintPageClsSu = CInt(((PPEV.PageBounds.Height - gintRPriterTateyo / 0.254 * 2.0#) - (gintzahyoY * 3.0#) - 1.0#) / (gintzahyoY * rowLines + 2.0#)) - 1
         Else
-            gintPageClsSu = CInt(((PPEV.PageBounds.Height - gintRPriterTateyo / 0.254 * 2.0#) - (gintzahyoY * 3.0#) - 1.0#) / (gintzahyoY * wsては + 2.0#)) - 1
+            gintPageClsSu = CInt(((PPEV.PageBounds.Height - gintRPriterTateyo / 0.254 * 2.0#) - (gintzahyoY * 3.0#) - 1.0#) / (gintzahyoY * rowLines + 2.0#)) - 1
         End If
 
         ' Only zero is lifted to one, so a too-short page still prints one class row.
@@ -101,7 +101,7 @@ Partial Module prin2
             kv = 0
             For Ci = 1 To WKPrnTable(0).iNum
 
-                iTblibaho = WKPrnTable(Ci).iNum
+                clsNo = WKPrnTable(Ci).iNum
 
                 If gintDelPageFlg = 1 Then
                     ' With gintDelPageFlg = 1 the first row already counts as paged. With kv =
@@ -161,11 +161,11 @@ Partial Module prin2
 
                     Select Case gintprnRYAKUM
                         Case 0
-                            Print_Date = Trim(Class_Renamed(iTblibaho).strName)
+                            Print_Date = Trim(Class_Renamed(clsNo).strName)
                         Case 1
-                            Print_Date = Trim(Class_Renamed(iTblibaho).strName1)
+                            Print_Date = Trim(Class_Renamed(clsNo).strName1)
                         Case 2
-                            Print_Date = Trim(Class_Renamed(iTblibaho).strName2)
+                            Print_Date = Trim(Class_Renamed(clsNo).strName2)
                     End Select
 
                     If gintLetters < Len(Print_Date) Then
@@ -175,7 +175,7 @@ Partial Module prin2
                     End If
                     ' Subtracting the size change moves a shrunk name down by the amount it
                     ' shrank. A drop from 12 to 8 moves it down 4 units.
-                    prin.PrintXY.Y = (kv * (gintzahyoY * wsては + 2) + gintzahyoY * 2 + 1) - ((prin.PFont.Size - bane) * 1)
+                    prin.PrintXY.Y = (kv * (gintzahyoY * rowLines + 2) + gintzahyoY * 2 + 1) - ((prin.PFont.Size - bane) * 1)
                     prin.PrintXY = prin.PrintXY + kaishiSNG + PrintBSSize
 
                     PG.DrawString(Print_Date, prin.PFont, prin.PBrush, prin.PrintXY.X, prin.PrintXY.Y)
@@ -184,14 +184,14 @@ Partial Module prin2
                     ' size.
                     prin.PFont = New Font(prin.PFont.FontFamily, bane, prin.PFont.Style)
                     ' The second label line exists only when the row has more than one slot.
-                    If wsては > 1 Then
+                    If rowLines > 1 Then
                         prin.PrintXY.X = 1
-                        prin.PrintXY.Y = (kv * (gintzahyoY * wsては + 2) + gintzahyoY * 3 + 1) - ((prin.PFont.Size - bane) * 1)
+                        prin.PrintXY.Y = (kv * (gintzahyoY * rowLines + 2) + gintzahyoY * 3 + 1) - ((prin.PFont.Size - bane) * 1)
                         prin.PrintXY = prin.PrintXY + kaishiSNG + PrintBSSize
-                        If gintLetters < Len(Trim(Class_Renamed(iTblibaho).strZoku3)) Then
-                            prin.PFont = New Font(prin.PFont.FontFamily, bane * gintLetters / Len(Trim(Class_Renamed(iTblibaho).strZoku3)), prin.PFont.Style)
+                        If gintLetters < Len(Trim(Class_Renamed(clsNo).strZoku3)) Then
+                            prin.PFont = New Font(prin.PFont.FontFamily, bane * gintLetters / Len(Trim(Class_Renamed(clsNo).strZoku3)), prin.PFont.Style)
                         End If
-                        PG.DrawString(Trim(Class_Renamed(iTblibaho).strZoku3), prin.PFont, prin.PBrush, prin.PrintXY.X, prin.PrintXY.Y)
+                        PG.DrawString(Trim(Class_Renamed(clsNo).strZoku3), prin.PFont, prin.PBrush, prin.PrintXY.X, prin.PrintXY.Y)
                     End If
                     prin.PFont = New Font(prin.PFont.FontFamily, bane, prin.PFont.Style)
                 End If
@@ -222,7 +222,7 @@ Partial Module prin2
                         Call FontBI(CShort(Wyobi))
                         gstrPrnStr = Weki.KakuFLG
                         '線表示
-                        For Wko = 1 To wsては
+                        For Wko = 1 To rowLines
                             If gintCPflg(1) = Wko Then
                                 ' The cell left edge is the day block plus the period column.
                                 ' With a cell width (gintzahyoX * gintLetters + 2) of 42,
@@ -230,7 +230,7 @@ Partial Module prin2
                                 prin.PrintXY.X = (M - 1) * (gintzahyoX * gintLetters + 2) * gintPrnHmax + (gintzahyoX * gintLetters + 2) * J
                                 ' Each enabled slot Wko gets its own line inside the row. If
                                 ' two gintCPflg entries share a slot, their text overlaps.
-                                prin.PrintXY.Y = (kv * (gintzahyoY * wsては + 2)) + (gintzahyoY) + (gintzahyoY * Wko) + 1
+                                prin.PrintXY.Y = (kv * (gintzahyoY * rowLines + 2)) + (gintzahyoY) + (gintzahyoY * Wko) + 1
                                 prin.PrintXY = prin.PrintXY + kaishiSNG + PrintBSSize
                                 Call subPrnStar(PG, gstrPrnStr)
                                 prnLColorSet(PG, Weki.intL)
@@ -246,7 +246,7 @@ Partial Module prin2
                             End If
                             If gintCPflg(2) = Wko Then
                                 prin.PrintXY.X = (M - 1) * (gintzahyoX * gintLetters + 2) * gintPrnHmax + (gintzahyoX * gintLetters + 2) * J
-                                prin.PrintXY.Y = (kv * (gintzahyoY * wsては + 2)) + (gintzahyoY) + (gintzahyoY * Wko) + 1
+                                prin.PrintXY.Y = (kv * (gintzahyoY * rowLines + 2)) + (gintzahyoY) + (gintzahyoY * Wko) + 1
                                 prin.PrintXY = prin.PrintXY + kaishiSNG + PrintBSSize
                                 Call subPrnStar(PG, gstrPrnStr)
                                 prnTColorSet(PG, Weki.intT)
@@ -261,7 +261,7 @@ Partial Module prin2
                             End If
                             If gintCPflg(4) = Wko Then
                                 prin.PrintXY.X = (M - 1) * (gintzahyoX * gintLetters + 2) * gintPrnHmax + (gintzahyoX * gintLetters + 2) * J
-                                prin.PrintXY.Y = (kv * (gintzahyoY * wsては + 2)) + (gintzahyoY) + (gintzahyoY * Wko) + 1
+                                prin.PrintXY.Y = (kv * (gintzahyoY * rowLines + 2)) + (gintzahyoY) + (gintzahyoY * Wko) + 1
                                 prin.PrintXY = prin.PrintXY + kaishiSNG + PrintBSSize
                                 Call subPrnStar(PG, gstrPrnStr)
                                 prnRColorSet(PG, Weki.intR)
@@ -277,7 +277,7 @@ Partial Module prin2
 
                             If gintCPflg(3) = Wko Then
                                 prin.PrintXY.X = (M - 1) * (gintzahyoX * gintLetters + 2) * gintPrnHmax + (gintzahyoX * gintLetters + 2) * J
-                                prin.PrintXY.Y = (kv * (gintzahyoY * wsては + 2)) + (gintzahyoY) + (gintzahyoY * Wko) + 1
+                                prin.PrintXY.Y = (kv * (gintzahyoY * rowLines + 2)) + (gintzahyoY) + (gintzahyoY * Wko) + 1
                                 prin.PrintXY = prin.PrintXY + kaishiSNG + PrintBSSize
                                 Call subPrnStar(PG, gstrPrnStr)
 
@@ -293,11 +293,11 @@ Partial Module prin2
 
                         If gintPrintNaname = 0 Then
                             '終了行のみ
-                            If Class_Renamed(iTblibaho).iOPT.iNM(wITTE, J) = 0 Or Class_Renamed(iTblibaho).iOPT.iNM(wITTE, J) > 89 Then
+                            If Class_Renamed(clsNo).iOPT.iNM(wITTE, J) = 0 Or Class_Renamed(clsNo).iOPT.iNM(wITTE, J) > 89 Then
                                 ' A diagonal runs from the cell's top-left to the next row's
                                 ' top at the next period. It is drawn only when iNM for that
                                 ' day and period is 0 or above 89.
-                                PG.DrawLine(PPen, (M - 1) * (gintzahyoX * gintLetters + 2) * gintPrnHmax + (gintzahyoX * gintLetters + 2) * J + kaishiSNG.Width, (kv * (gintzahyoY * wsては + 2)) + gintzahyoY * 2 + kaishiSNG.Height, (M - 1) * (gintzahyoX * gintLetters + 2) * gintPrnHmax + (gintzahyoX * gintLetters + 2) * (J + 1) + kaishiSNG.Width, (kv + 1) * (gintzahyoY * wsては + 2) + gintzahyoY * 2 + kaishiSNG.Height)
+                                PG.DrawLine(PPen, (M - 1) * (gintzahyoX * gintLetters + 2) * gintPrnHmax + (gintzahyoX * gintLetters + 2) * J + kaishiSNG.Width, (kv * (gintzahyoY * rowLines + 2)) + gintzahyoY * 2 + kaishiSNG.Height, (M - 1) * (gintzahyoX * gintLetters + 2) * gintPrnHmax + (gintzahyoX * gintLetters + 2) * (J + 1) + kaishiSNG.Width, (kv + 1) * (gintzahyoY * rowLines + 2) + gintzahyoY * 2 + kaishiSNG.Height)
                             End If
                         End If
 

@@ -24,8 +24,8 @@ Partial Module prin2
 		Dim PPN As Integer
 		Dim Hcount As Integer
 		Dim Szahyou As Integer
-		Dim QQQQQQ As Integer
-		Dim SSSSSS As Integer
+		Dim iJNum As Integer
+		Dim iKNum As Integer
 		Dim CMPflg As Integer
 
 		'時間割印字
@@ -207,8 +207,8 @@ Partial Module prin2
 						Else
 							PPN = 0
 						End If
-						QQQQQQ = InClass2020(CC).DDHH(DD)(HH).IntNKJH_AR(1).intNum
-						SSSSSS = InClass2020(CC).DDHH(DD)(HH).IntNKJH_AR(1).intKnum
+						iJNum = InClass2020(CC).DDHH(DD)(HH).IntNKJH_AR(1).intNum
+						iKNum = InClass2020(CC).DDHH(DD)(HH).IntNKJH_AR(1).intKnum
 
 						CMPflg = fintCMPInHnDDHH(InClass2020(CC), HnClass2020(CC), DD, HH)
 						' A zero result from the comparison leaves the whole cell blank, with no
@@ -217,7 +217,7 @@ Partial Module prin2
 							FString = fstrKakuStar(InClass2020(CC).DDHH(DD)(HH).IntNKJH_AR(1).intHOPT)
 							Dim BufFontStyle As Integer
 							'インスぺクタから個人IN/OUT人数
-							BufFontStyle = ItteModosi.sItteModosiTZN(PPN + 1, QQQQQQ, 0, DD, HH, False, 0)
+							BufFontStyle = ItteModosi.sItteModosiTZN(PPN + 1, iJNum, 0, DD, HH, False, 0)
 
 							FontBI(BufFontStyle)
 
@@ -240,20 +240,20 @@ Partial Module prin2
 									PrintXY = PrintXY + PrintBSSize
 									subPrnStar(MyGraph, FString)
 									If PPN = 1 And gintSenflg = 1 Then '（制約選択で出すか、講座表にしたがうか）
-										subSenPRN(PPEV, gintzahyoY + 2, QQQQQQ, 2, SSSSSS, 3, CC)
+										subSenPRN(PPEV, gintzahyoY + 2, iJNum, 2, iKNum, 3, CC)
 									ElseIf PPN = 1 Then
-										prnSColorSet(MyGraph, QQQQQQ)
+										prnSColorSet(MyGraph, iJNum)
 										Select Case gintprnRYAKU
-											Case 0 : MyGraph.DrawString(fstrMoji(Sentaku(QQQQQQ).strName, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
-											Case 1 : MyGraph.DrawString(fstrMoji(Sentaku(QQQQQQ).strName1, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
-											Case 2 : MyGraph.DrawString(fstrMoji(Sentaku(QQQQQQ).strName2, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
+											Case 0 : MyGraph.DrawString(fstrMoji(Sentaku(iJNum).strName, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
+											Case 1 : MyGraph.DrawString(fstrMoji(Sentaku(iJNum).strName1, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
+											Case 2 : MyGraph.DrawString(fstrMoji(Sentaku(iJNum).strName2, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
 										End Select
 									Else
-										prnLColorSet(MyGraph, JUGYO(QQQQQQ).CRLT(0).intL)
+										prnLColorSet(MyGraph, JUGYO(iJNum).CRLT(0).intL)
 										Select Case gintprnRYAKU
-											Case 0 : MyGraph.DrawString(fstrMoji(Lesson(JUGYO(QQQQQQ).CRLT(0).intL).strName, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
-											Case 1 : MyGraph.DrawString(fstrMoji(Lesson(JUGYO(QQQQQQ).CRLT(0).intL).strName1, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
-											Case 2 : MyGraph.DrawString(fstrMoji(Lesson(JUGYO(QQQQQQ).CRLT(0).intL).strName2, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
+											Case 0 : MyGraph.DrawString(fstrMoji(Lesson(JUGYO(iJNum).CRLT(0).intL).strName, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
+											Case 1 : MyGraph.DrawString(fstrMoji(Lesson(JUGYO(iJNum).CRLT(0).intL).strName1, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
+											Case 2 : MyGraph.DrawString(fstrMoji(Lesson(JUGYO(iJNum).CRLT(0).intL).strName2, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
 										End Select
 									End If
 								End If
@@ -263,28 +263,28 @@ Partial Module prin2
 									PrintXY = PrintXY + PrintBSSize
 									subPrnStar(MyGraph, FString)
 									If PPN = 1 And gintSenflg = 1 Then
-										subSenPRN(PPEV, gintzahyoY + 2, QQQQQQ, 1, SSSSSS, 3, CC)
+										subSenPRN(PPEV, gintzahyoY + 2, iJNum, 1, iKNum, 3, CC)
 									ElseIf PPN = 1 Then
-										For jq = 1 To Sentaku(QQQQQQ).intCRLTMAX
+										For jq = 1 To Sentaku(iJNum).intCRLTMAX
 											' For a selection lesson, only the first entry for
-											' this class whose jFlg has "○" at position SSSSSS is
+											' this class whose jFlg has "○" at position iKNum is
 											' drawn. If none matches, the row stays empty.
-											If Sentaku(QQQQQQ).CRLT(jq).intC = CC And Mid(CStr(Sentaku(QQQQQQ).CRLT(jq).jFlg), SSSSSS, 1) = "○" Then
-												prnTColorSet(MyGraph, Sentaku(QQQQQQ).CRLT(jq).intT)
+											If Sentaku(iJNum).CRLT(jq).intC = CC And Mid(CStr(Sentaku(iJNum).CRLT(jq).jFlg), iKNum, 1) = "○" Then
+												prnTColorSet(MyGraph, Sentaku(iJNum).CRLT(jq).intT)
 												Select Case gintprnRYAKU
-													Case 0 : MyGraph.DrawString(fstrMoji(Teach(Sentaku(QQQQQQ).CRLT(jq).intT).strName, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
-													Case 1 : MyGraph.DrawString(fstrMoji(Teach(Sentaku(QQQQQQ).CRLT(jq).intT).strName1, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
-													Case 2 : MyGraph.DrawString(fstrMoji(Teach(Sentaku(QQQQQQ).CRLT(jq).intT).strName2, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
+													Case 0 : MyGraph.DrawString(fstrMoji(Teach(Sentaku(iJNum).CRLT(jq).intT).strName, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
+													Case 1 : MyGraph.DrawString(fstrMoji(Teach(Sentaku(iJNum).CRLT(jq).intT).strName1, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
+													Case 2 : MyGraph.DrawString(fstrMoji(Teach(Sentaku(iJNum).CRLT(jq).intT).strName2, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
 												End Select
 												Exit For
 											End If
 										Next
 									Else
-										prnTColorSet(MyGraph, JUGYO(QQQQQQ).CRLT(0).intT)
+										prnTColorSet(MyGraph, JUGYO(iJNum).CRLT(0).intT)
 										Select Case gintprnRYAKU
-											Case 0 : MyGraph.DrawString(fstrMoji(Teach(JUGYO(QQQQQQ).CRLT(0).intT).strName, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
-											Case 1 : MyGraph.DrawString(fstrMoji(Teach(JUGYO(QQQQQQ).CRLT(0).intT).strName1, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
-											Case 2 : MyGraph.DrawString(fstrMoji(Teach(JUGYO(QQQQQQ).CRLT(0).intT).strName2, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
+											Case 0 : MyGraph.DrawString(fstrMoji(Teach(JUGYO(iJNum).CRLT(0).intT).strName, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
+											Case 1 : MyGraph.DrawString(fstrMoji(Teach(JUGYO(iJNum).CRLT(0).intT).strName1, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
+											Case 2 : MyGraph.DrawString(fstrMoji(Teach(JUGYO(iJNum).CRLT(0).intT).strName2, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
 										End Select
 									End If
 								End If
@@ -294,25 +294,25 @@ Partial Module prin2
 									PrintXY = PrintXY + PrintBSSize
 									subPrnStar(MyGraph, FString)
 									If PPN = 1 And gintSenflg = 1 Then
-										subSenPRN(PPEV, gintzahyoY + 2, QQQQQQ, 4, SSSSSS, 3, CC)
+										subSenPRN(PPEV, gintzahyoY + 2, iJNum, 4, iKNum, 3, CC)
 									ElseIf PPN = 1 Then
-										For jq = 1 To Sentaku(QQQQQQ).intCRLTMAX
-											If Sentaku(QQQQQQ).CRLT(jq).intC = CC And Mid(CStr(Sentaku(QQQQQQ).CRLT(jq).jFlg), SSSSSS, 1) = "○" Then
-												prnRColorSet(MyGraph, Sentaku(QQQQQQ).CRLT(jq).intR)
+										For jq = 1 To Sentaku(iJNum).intCRLTMAX
+											If Sentaku(iJNum).CRLT(jq).intC = CC And Mid(CStr(Sentaku(iJNum).CRLT(jq).jFlg), iKNum, 1) = "○" Then
+												prnRColorSet(MyGraph, Sentaku(iJNum).CRLT(jq).intR)
 												Select Case gintprnRYAKU
-													Case 0 : MyGraph.DrawString(fstrMoji(Room(Sentaku(QQQQQQ).CRLT(jq).intR).strName, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
-													Case 1 : MyGraph.DrawString(fstrMoji(Room(Sentaku(QQQQQQ).CRLT(jq).intR).strName1, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
-													Case 2 : MyGraph.DrawString(fstrMoji(Room(Sentaku(QQQQQQ).CRLT(jq).intR).strName2, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
+													Case 0 : MyGraph.DrawString(fstrMoji(Room(Sentaku(iJNum).CRLT(jq).intR).strName, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
+													Case 1 : MyGraph.DrawString(fstrMoji(Room(Sentaku(iJNum).CRLT(jq).intR).strName1, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
+													Case 2 : MyGraph.DrawString(fstrMoji(Room(Sentaku(iJNum).CRLT(jq).intR).strName2, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
 												End Select
 												Exit For
 											End If
 										Next
 									Else
-										prnRColorSet(MyGraph, JUGYO(QQQQQQ).CRLT(0).intR)
+										prnRColorSet(MyGraph, JUGYO(iJNum).CRLT(0).intR)
 										Select Case gintprnRYAKU
-											Case 0 : MyGraph.DrawString(fstrMoji(Room(JUGYO(QQQQQQ).CRLT(0).intR).strName, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
-											Case 1 : MyGraph.DrawString(fstrMoji(Room(JUGYO(QQQQQQ).CRLT(0).intR).strName1, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
-											Case 2 : MyGraph.DrawString(fstrMoji(Room(JUGYO(QQQQQQ).CRLT(0).intR).strName2, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
+											Case 0 : MyGraph.DrawString(fstrMoji(Room(JUGYO(iJNum).CRLT(0).intR).strName, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
+											Case 1 : MyGraph.DrawString(fstrMoji(Room(JUGYO(iJNum).CRLT(0).intR).strName1, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
+											Case 2 : MyGraph.DrawString(fstrMoji(Room(JUGYO(iJNum).CRLT(0).intR).strName2, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
 										End Select
 									End If
 								End If
@@ -323,16 +323,16 @@ Partial Module prin2
 									subPrnStar(MyGraph, FString)
 									' This item has no gintSenflg branch, unlike items 1, 2 and 4.
 									If PPN = 1 Then
-										For jq = 1 To Sentaku(QQQQQQ).intCRLTMAX
-											If Sentaku(QQQQQQ).CRLT(jq).intC = CC And Mid(CStr(Sentaku(QQQQQQ).CRLT(jq).jFlg), SSSSSS, 1) = "○" Then
-												prnJColorSet(MyGraph, Sentaku(QQQQQQ).CRLT(jq).intC, Sentaku(QQQQQQ).CRLT(jq).intR, Sentaku(QQQQQQ).CRLT(jq).intL, Sentaku(QQQQQQ).CRLT(jq).intT)
-												MyGraph.DrawString(fstrMoji(Sentaku(QQQQQQ).JName(jq), gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
+										For jq = 1 To Sentaku(iJNum).intCRLTMAX
+											If Sentaku(iJNum).CRLT(jq).intC = CC And Mid(CStr(Sentaku(iJNum).CRLT(jq).jFlg), iKNum, 1) = "○" Then
+												prnJColorSet(MyGraph, Sentaku(iJNum).CRLT(jq).intC, Sentaku(iJNum).CRLT(jq).intR, Sentaku(iJNum).CRLT(jq).intL, Sentaku(iJNum).CRLT(jq).intT)
+												MyGraph.DrawString(fstrMoji(Sentaku(iJNum).JName(jq), gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
 												Exit For
 											End If
 										Next
 									Else
-										prnJColorSet(MyGraph, JUGYO(QQQQQQ).CRLT(0).intC, JUGYO(QQQQQQ).CRLT(0).intR, JUGYO(QQQQQQ).CRLT(0).intL, JUGYO(QQQQQQ).CRLT(0).intT)
-										MyGraph.DrawString(fstrMoji(JUGYO(QQQQQQ).strName, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
+										prnJColorSet(MyGraph, JUGYO(iJNum).CRLT(0).intC, JUGYO(iJNum).CRLT(0).intR, JUGYO(iJNum).CRLT(0).intL, JUGYO(iJNum).CRLT(0).intT)
+										MyGraph.DrawString(fstrMoji(JUGYO(iJNum).strName, gintLetters, 1), PFont, PBrush, PrintXY.X, PrintXY.Y)
 									End If
 								End If
 							Next
