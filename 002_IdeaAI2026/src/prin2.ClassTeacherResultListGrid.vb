@@ -50,7 +50,7 @@ Partial Module prin2
         gBakFontSize = PFont.Size
         ' Shrinks by 0.8 until the estimated title width fits within 80% of the page width.
         Do While PFont.Size * (Len(gstrTitles) + 12) * 1 > PPEV.PageBounds.Width * 0.8
-            SetPFont(New Font(PFont.FontFamily, CSng(PFont.Size * 0.8F), PFont.Style))
+            SetPFont(New Font(PFont.FontFamily, PFont.Size * 0.8F, PFont.Style))
         Loop
         gHEADFontSize = PFont.Size
         If gintNNoPage = 0 Then
@@ -72,7 +72,7 @@ Partial Module prin2
             End If
         End If
         ' Restores the body font size; gHEADFontSize keeps the shrunk header size.
-        SetPFont(New Font(PFont.FontFamily, CSng(gBakFontSize), PFont.Style))
+        SetPFont(New Font(PFont.FontFamily, gBakFontSize, PFont.Style))
 
         Dim xx As Integer
         Dim yy As Integer
