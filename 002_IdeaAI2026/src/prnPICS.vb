@@ -321,7 +321,7 @@ Public Class PrnPICS
     ''' <summary>
     ''' 記憶している変更を青枠で表示する変更時発生
     ''' </summary> 
-    Private Sub CheckBlue_CheckStateChanged(sender As Object, e As EventArgs) Handles ChkBlue.CheckStateChanged
+    Private Sub ChkBlue_CheckStateChanged(sender As Object, e As EventArgs) Handles ChkBlue.CheckStateChanged
         ' CheckState times 2 gives 0, 2 or 4. Load treats any value above 0 as checked.
         wkBlue = ChkBlue.CheckState * 2
     End Sub
