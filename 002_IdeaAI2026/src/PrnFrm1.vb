@@ -43,7 +43,7 @@ Partial Public Class PrnFrm1
     ''' to 4 turns 3 and 4 into 2 and 3. The caller clamps the typed value to gintPrnTjunMax, and
     ''' the box of iTD itself is not rewritten here.
     ''' </summary>
-    Private Sub gintPrnOptTeachR(ByVal iTD As Integer)
+    Private Sub MoveTeacherRank(ByVal iTD As Integer)
 
         'ReNumber
         Dim iCnt As Integer
@@ -89,7 +89,7 @@ Partial Public Class PrnFrm1
     ''' one, and gintPrnTjunMax becomes the highest rank left. Example: removing rank 2 from ranks
     ''' 1..4 gives 1..3 and a maximum of 3.
     ''' </summary>
-    Private Sub gintPrnOptTeachD(ByVal iTD As Integer)
+    Private Sub DropTeacherRank(ByVal iTD As Integer)
         'ReNumber
         Dim iCnt As Integer
         Dim Sno As Integer, JUNMAX As Integer
@@ -117,7 +117,7 @@ Partial Public Class PrnFrm1
 
     ''' <summary>
     ''' Checking gives a teacher without a rank the next rank, gintPrnTjunMax + 1, so the print
-    ''' order follows the order of checking. Unchecking removes its rank through gintPrnOptTeachD.
+    ''' order follows the order of checking. Unchecking removes its rank through DropTeacherRank.
     ''' </summary>
     Private Sub chkSenPrn1_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
         Dim Index As Integer
@@ -153,7 +153,7 @@ Partial Public Class PrnFrm1
                 End If
             End If
         Else
-            Call gintPrnOptTeachD(Index)
+            Call DropTeacherRank(Index)
         End If
     End Sub
 
@@ -635,7 +635,7 @@ Partial Public Class PrnFrm1
                 chkSenPrn1(1).CheckState = System.Windows.Forms.CheckState.Checked
             End If
         Else
-            ' With no reusable saved order every rank is cleared. gintPrnOptTeachD(1) on an
+            ' With no reusable saved order every rank is cleared. DropTeacherRank(1) on an
             ' all-zero table only resets gintPrnTjunMax to 0.
             If SenFLG = True Then
                 For iCnt = 1 To gintTeach
@@ -645,7 +645,7 @@ Partial Public Class PrnFrm1
                     Me.txtSenPrin(iCnt).Text = ""
                 Next iCnt
                 If chkSenPrn1.Length > 2 Then
-                    Call gintPrnOptTeachD(1)
+                    Call DropTeacherRank(1)
                 End If
             End If
         End If
@@ -864,7 +864,7 @@ Partial Public Class PrnFrm1
             ElseIf Val(txtSenPrin(Index).Text) < 1 Then
                 txtSenPrin(Index).Text = "1"
             End If
-            Call gintPrnOptTeachR(Index)
+            Call MoveTeacherRank(Index)
         End If
         Me.AcceptButton = Me.comSenPrn1(0)
         Me.CancelButton = Me.comSenPrn1(1)

@@ -55,7 +55,7 @@ Partial Public Class PrnFrm2
     ''' 3 into 3 and 4. Moving order 2 to 4 turns 3 and 4 into 2 and 3. iTD itself is left out of
     ''' both loops by the strict bounds.
     ''' </summary>
-    Private Sub gintPrnOptClassR(ByVal iTD As Integer)
+    Private Sub MoveClassRank(ByVal iTD As Integer)
 
         Dim i As Integer
         Dim z As Integer
@@ -93,7 +93,7 @@ Partial Public Class PrnFrm2
     ''' order. For example, with orders 1, 2, 3, 4, removing 2 turns 3 and 4 into 2 and 3, and
     ''' gintPrnTjunMax becomes 3.
     ''' </summary>
-    Private Sub gintPrnOptClassD(ByVal iTD As Integer)
+    Private Sub DropClassRank(ByVal iTD As Integer)
 
         Dim i As Integer
         Dim y As Integer
@@ -159,7 +159,7 @@ Partial Public Class PrnFrm2
                 End If
             End If
         Else
-            gintPrnOptClassD(Index)
+            DropClassRank(Index)
         End If
 
     End Sub
@@ -682,7 +682,7 @@ Partial Public Class PrnFrm2
                 txtSenPrin(Index).Text = "1"
             End If
 
-            Call gintPrnOptClassR(Index)
+            Call MoveClassRank(Index)
         End If
 
         Me.AcceptButton = comSenPrn2(0)

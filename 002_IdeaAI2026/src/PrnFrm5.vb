@@ -37,7 +37,7 @@ Public Class PrnFrm5
     ''' The bounds always exclude iTD itself. The caller has already limited the typed number to
     ''' gintPrnTjunMax.
     ''' </summary>
-    Private Sub gintPrnOptRoomR(ByVal iTD As Integer)
+    Private Sub MoveRoomRank(ByVal iTD As Integer)
 
         Dim i, h, l As Integer
 
@@ -73,7 +73,7 @@ Public Class PrnFrm5
     ''' Takes room iTD out of the order, closes the gap and recomputes gintPrnTjunMax. Removing 3
     ''' from 1..5 turns 4,5 into 3,4, and the maximum becomes 4.
     ''' </summary>
-    Private Sub gintPrnOptRoomD(ByVal iTD As Integer)
+    Private Sub DropRoomRank(ByVal iTD As Integer)
 
         Dim i, d, MaxNum As Integer
 
@@ -104,7 +104,7 @@ Public Class PrnFrm5
 
     ''' <summary>
     ''' Checking a box gives the room the next free order number unless it already has one.
-    ''' Unchecking removes the number through gintPrnOptRoomD.
+    ''' Unchecking removes the number through DropRoomRank.
     ''' </summary>
     Private Sub chkSenPrn2_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
         If sFin = 0 Then Exit Sub
@@ -137,7 +137,7 @@ Public Class PrnFrm5
                 End If
             End If
         Else
-            gintPrnOptRoomD(Index)
+            DropRoomRank(Index)
         End If
 
     End Sub
@@ -218,7 +218,7 @@ Public Class PrnFrm5
                                               End If
                                           End Sub)
                 ' When a gap was hit, unchecking everything clears the numbers through
-                ' gintPrnOptRoomD, and the second pass numbers the rooms again.
+                ' DropRoomRank, and the second pass numbers the rooms again.
                 If prnError = 1 Then
                     Array.ForEach(chkSenPrn2, Sub(chk) chk.CheckState = CheckState.Unchecked)
                     Array.ForEach(chkSenPrn2, Sub(chk)
@@ -590,7 +590,7 @@ Public Class PrnFrm5
             ElseIf Val(txtSenPrin(Index).Text) < 1 Then
                 txtSenPrin(Index).Text = 1
             End If
-            gintPrnOptRoomR((Index))
+            MoveRoomRank((Index))
         End If
 
         ' Restored on leaving. Esc now goes to the cancel button, comSenPrn2(1).
