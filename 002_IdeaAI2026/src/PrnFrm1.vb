@@ -341,7 +341,7 @@ Partial Public Class PrnFrm1
             Case 0 '現在の順を保存
                 ' An empty path skips the action. The path is remembered for next time only when
                 ' the file step returns 0.
-                Me.wkJfile = fstrGetPathName(-10, "先生順データ.txt")
+                Me.wkJfile = fstrGetPathName(fstrPathFlg.FTEA, "先生順データ.txt")
                 If Me.wkJfile <> "" Then
                     If 0 = subSenseiJyunPut(wkJfile) Then
                         SaveSetting("ideaAI2026T", "Recent", "TJFile", wkJfile)
