@@ -228,7 +228,7 @@ Private Sub MenuJSJclassInherit_Click(sender As Object, e As EventArgs) Handles 
             End If
         End If
     End Sub
-    Private Sub menuEasySet_Click(sender As System.Object, e As System.EventArgs) Handles menuSJyuAdd.Click
+    Private Sub menuSJyuAdd_Click(sender As System.Object, e As System.EventArgs) Handles menuSJyuAdd.Click
         FrmSJyuAdd.Instance.Show()
         FrmSJyuAdd.Instance.BringToFront()
     End Sub

@@ -8,7 +8,7 @@ Partial Public Class mdi2020
     ''' Runs rounds of automatic moves for the red pieces until a round no longer lowers their
     ''' count, and adds each round's result to the fmLOG text.
     ''' </summary>
-    Private Sub manuSMakeAKA_Click(sender As System.Object, e As System.EventArgs) Handles menuSMakeAKA.Click
+    Private Sub menuSMakeAKA_Click(sender As System.Object, e As System.EventArgs) Handles menuSMakeAKA.Click
         Dim akaP1, akaP2 As Integer
         Dim i, j, k, m As Integer
         Dim tTeiLen As tblTEIAN

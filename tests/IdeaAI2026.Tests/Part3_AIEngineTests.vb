@@ -456,7 +456,7 @@ Public Class Part3_AIEngineTests
                                                           End Function)
             Dim w = mdi2020.Instance
             w.MainMenu1.Enabled = True : gintDAME = 1                        ' clicked while another job runs
-            Invoke(w, "manuSMakeAKA_Click", w.menuSMakeAKA, EventArgs.Empty)
+            Invoke(w, "menuSMakeAKA_Click", w.menuSMakeAKA, EventArgs.Empty)
             Assert.True(w.MainMenu1.Enabled)                                 ' skipped: the menu and the job's flag stay as they were
             Assert.Equal(1, gintDAME)
             gintDAME = 0
