@@ -1,7 +1,7 @@
 Partial Public Class frmTenall2
     Inherits System.Windows.Forms.Form
 
-    Private Sub LocationPointerDeltete()
+    Private Sub LocationPointerDelete()
         If Pic1.Image Is Nothing Then Exit Sub
 
         Using gr = System.Drawing.Graphics.FromImage(CType(Pic1.Image, System.Drawing.Image))
@@ -27,7 +27,7 @@ Partial Public Class frmTenall2
 
     Private Sub Pic1_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Pic1.MouseLeave
 
-        LocationPointerDeltete()
+        LocationPointerDelete()
         mouseDowned = True
 
     End Sub

@@ -8,8 +8,8 @@ Partial Public Class frmTenav2
 
 #Region " Control-Event "
 
-#Region "Sub _Pic1_0_KeyPress"
-    Private Sub _Pic1_0_KeyPress(ByRef Index As Integer, ByRef KeyAscii As Integer)
+#Region "Sub Pic1_KeyPress"
+    Private Sub Pic1_KeyPress(ByRef Index As Integer, ByRef KeyAscii As Integer)
         ' Keys.Escape equals 27, the ASCII escape code, so it matches KeyAscii directly.
         If KeyAscii = Keys.Escape And gintDAME = 1 Then
             ' This handler only sets gintCHUDAN; it never resets it.

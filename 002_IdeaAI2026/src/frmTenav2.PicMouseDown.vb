@@ -3,7 +3,7 @@ Imports IdeaAI2026.Define
 Partial Public Class frmTenav2
     Inherits System.Windows.Forms.Form
 
-    Private Sub _Pic1_0_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Pic1.MouseDown
+    Private Sub Pic1_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Pic1.MouseDown
         ' MouseButtons values are multiples of &H100000, so integer division gives Left = 1, Right
         ' = 2 and Middle = 4.
         Dim button As Integer = eventArgs.Button \ &H100000

@@ -11,7 +11,7 @@ Partial Public Class frmTenav2
 
 
 
-    Private Sub LocationPointerDeltete()
+    Private Sub LocationPointerDelete()
         Using gs As Graphics = Graphics.FromImage(Pic1.Image)
             If HeaderOfGx > 0 OrElse HeaderOFGy > 0 Then
                 ' The old positions are kept in locals and the fields are zeroed before redrawing,
@@ -28,7 +28,7 @@ Partial Public Class frmTenav2
     End Sub
 
     Private Sub Pic1_MouseLeave(eventSender As Object, e As EventArgs) Handles Pic1.MouseLeave
-        LocationPointerDeltete()
+        LocationPointerDelete()
     End Sub
 
     Private ve As Boolean

@@ -6,7 +6,7 @@ Imports VB = Microsoft.VisualBasic
 Partial Public Class frmTenav2
 	Inherits System.Windows.Forms.Form
 	
-	Private Sub _Pic1_0_MouseUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Pic1.MouseUp
+	Private Sub Pic1_MouseUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Pic1.MouseUp
 		Dim Shift As Integer
 		Dim Button As Integer
 		' MouseButtons.Left is &H100000, Right is &H200000 and Middle is &H400000, so integer

@@ -283,7 +283,7 @@ Partial Public Class frmTenav2
     ''' This runs alongside frmTenav2_MouseMove for the same events. Capture is released when
     ''' another child is active, and exceptions are discarded.
     ''' </summary>
-    Private Sub frmTenall2_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove, Pic1.MouseMove
+    Private Sub frmTenav2_DragMouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove, Pic1.MouseMove
         Try
             If e.Button = Windows.Forms.MouseButtons.Left Then
                 If GSTR_CurrentActiveChild <> Me.Name Then

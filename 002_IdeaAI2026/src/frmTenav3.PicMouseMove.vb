@@ -9,7 +9,7 @@ Partial Public Class frmTenav3
     ''' Removes both header highlights and shows the change at once. Called when the pointer leaves
     ''' the picture.
     ''' </summary>
-    Private Sub LocationPointerDeltete() 'sub新規
+    Private Sub LocationPointerDelete() 'sub新規
         Using pibG As Graphics = Graphics.FromImage(Pic1.Image)
             pibG.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
             ' Zero in either field means that header has no highlight. The old indices are saved
@@ -29,7 +29,7 @@ Partial Public Class frmTenav3
     Private Sub Pic1_MouseLeave(ByVal eventSender As Object,
                                 ByVal eventArgs As System.EventArgs) Handles Pic1.MouseLeave
         '"原縦軸影・原横軸影消し
-        LocationPointerDeltete()
+        LocationPointerDelete()
     End Sub
 
     ''' <summary>

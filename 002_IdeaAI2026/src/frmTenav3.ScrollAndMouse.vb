@@ -267,7 +267,7 @@ Partial Public Class frmTenav3
         IntDRAGMOVE = 0
     End Sub
 
-    Private Sub frmTenall_MouseMove(sender As Object, e As MouseEventArgs) Handles Me.MouseMove, Pic1.MouseMove
+    Private Sub frmTenav3_DragMouseMove(sender As Object, e As MouseEventArgs) Handles Me.MouseMove, Pic1.MouseMove
         Try
             If e.Button = System.Windows.Forms.MouseButtons.Left Then
                 ' Capture is released when another child is recorded as active. Errors here are
