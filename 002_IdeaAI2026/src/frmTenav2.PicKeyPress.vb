@@ -1,7 +1,6 @@
 Imports System.Data.SqlClient
 Imports System.Windows.Forms.VisualStyles.VisualStyleElement.TextBox
 Imports Microsoft.Win32
-Imports Microsoft.Office.Interop
 
 Partial Public Class frmTenav2
     Inherits System.Windows.Forms.Form

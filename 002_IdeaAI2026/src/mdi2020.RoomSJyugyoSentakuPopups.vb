@@ -1,11 +1,8 @@
 Imports IdeaAI2026.Define
 Imports IdeaAI2026.Define2
-Imports IdeaAI2026.Define3
-Imports IdeaAI2026.Define4
 Imports Microsoft.Win32
 Imports System.Runtime
 Imports System.Management
-Imports PROJ2012.Define
 Partial Public Class mdi2020
     Inherits System.Windows.Forms.Form
 
