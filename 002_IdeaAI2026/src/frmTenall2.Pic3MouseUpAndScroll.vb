@@ -383,19 +383,19 @@ Partial Public Class frmTenall2
                     If e.Delta > 0 Then
                         Call ChangeHScroll(1, Hbar2)
                     Else
-                        Call ChangeHScroll(CInt(e.Delta), Hbar2)
+                        Call ChangeHScroll(e.Delta, Hbar2)
                     End If
                 Else
                     If e.Delta > 0 Then
                         Call ChangeHScroll(1, Hbar)
                     Else
-                        Call ChangeHScroll(CInt(e.Delta), Hbar)
+                        Call ChangeHScroll(e.Delta, Hbar)
                     End If
                 End If
 
             Else
                 ' The grid is redrawn only when ChangeVScrollBar returns True.
-                act = ChangeVScrollBar(CInt(e.Delta), Vbar)
+                act = ChangeVScrollBar(e.Delta, Vbar)
                 If act = True Then
                     Call Vbar_Change(Vbar.Value)
                     Pic1.Refresh()

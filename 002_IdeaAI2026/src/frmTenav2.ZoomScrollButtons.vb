@@ -164,7 +164,7 @@ Partial Public Class frmTenav2
             For i = 0 To YMAX
                 Call Disp1(j, i, _
                             fRGuide(j, i, TENAOSI.TeDDS.sSJ, TENAOSI.TeDDS.sJJ, _
-                                    _Option1_2.Checked, Ystart, Xstart, vRoomNo), CType(g2, Graphics))
+                                    _Option1_2.Checked, Ystart, Xstart, vRoomNo), g2)
 
             Next i
         Next j
@@ -189,7 +189,7 @@ Partial Public Class frmTenav2
             For i = 0 To YMAX
                 Call Disp1(j, i, _
                             fRGuide(j, i, TENAOSI.TeDDS.sSJ, TENAOSI.TeDDS.sJJ, _
-                                    _Option1_2.Checked, Ystart, Xstart, vRoomNo), CType(g2, Graphics))
+                                    _Option1_2.Checked, Ystart, Xstart, vRoomNo), g2)
             Next i
         Next j
         g2.Dispose()
