@@ -1,4 +1,3 @@
-Imports IdeaAI2026
 Public Class NonDBPicturebox
     Inherits System.Windows.Forms.PictureBox
 

@@ -1,6 +1,5 @@
 Option Strict Off
 Option Explicit On
-Imports IdeaAI2026
 Imports System.Runtime.CompilerServices
 Module TENAOSINEXT
     Friend iSTKCNT As Integer

@@ -1,4 +1,3 @@
-Imports IdeaAI2026
 Partial Public Class frmTenav2
     Inherits Form
 

@@ -1,4 +1,3 @@
-Imports IdeaAI2026
 Partial Class mdi2020
     Inherits System.Windows.Forms.Form
 

@@ -1,4 +1,3 @@
-Imports IdeaAI2026
 Imports System.ComponentModel
 Imports System.IO
 Imports IdeaAI2026.ItteModosi

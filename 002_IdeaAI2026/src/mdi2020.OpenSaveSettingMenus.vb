@@ -1,6 +1,5 @@
 Option Strict Off
 Option Explicit On
-Imports IdeaAI2026
 Partial Public Class mdi2020
     Inherits System.Windows.Forms.Form
 

@@ -1,6 +1,5 @@
 Option Explicit On
 
-Imports IdeaAI2026
 Imports System.Drawing.Printing
 Imports System.Drawing.Drawing2D
 

@@ -1,7 +1,6 @@
 Option Strict Off
 Option Explicit On
 
-Imports IdeaAI2026
 Imports VB = Microsoft.VisualBasic
 
 Imports System.Linq
