@@ -119,21 +119,21 @@ Partial Public Class frmTenall2
     End Function
 
     ''' <summary>
-    ''' Pic1_MouseMove が別スレッドから呼ぶ。コントロールに触るので ew.bfp は UI スレッドで動かす。
-    ''' bfp は最後に uh を戻す。
+    ''' Pic1_MouseMove が別スレッドから呼ぶ。コントロールに触るので MouseMoveWorker.Run は UI スレッドで動かす。
+    ''' Run は最後に mouseMoveBusy を戻す。
     ''' </summary>
     Private Sub ThreadPicMouseMove(ByVal e As System.Windows.Forms.MouseEventArgs)
-        Dim w As New ew
-        w.bfl = e
-        w.bfm = Me
+        Dim w As New MouseMoveWorker
+        w.MouseArgs = e
+        w.OwnerForm = Me
         Try
             If Me.IsDisposed OrElse Not Me.IsHandleCreated Then
-                uh = False
+                mouseMoveBusy = False
                 Exit Sub
             End If
-            Me.Invoke(New MethodInvoker(AddressOf w.bfp))
+            Me.Invoke(New MethodInvoker(AddressOf w.Run))
         Catch ex As Exception
-            uh = False
+            mouseMoveBusy = False
         End Try
     End Sub
 

@@ -7,20 +7,20 @@ Imports VB = Microsoft.VisualBasic
 Partial Public Class frmTenall2
     Inherits System.Windows.Forms.Form
 
-    Partial Friend NotInheritable Class ew
+    Partial Friend NotInheritable Class MouseMoveWorker
         ''' <summary>
-        ''' Both fields must be set before bfp is called; bfp reads bfl and bfm with no Nothing
-        ''' check.
+        ''' Both fields must be set before Run is called; Run reads MouseArgs and OwnerForm with no
+        ''' Nothing check.
         ''' </summary>
-        Public bfl As System.Windows.Forms.MouseEventArgs
-        Public bfm As frmTenall2
+        Public MouseArgs As System.Windows.Forms.MouseEventArgs
+        Public OwnerForm As frmTenall2
 
         ''' <summary>
         ''' Handles one mouse move over Pic1. It sets capture, auto-scrolls during a drag, moves
         ''' the header highlight, redraws rows while a lesson is dragged, and otherwise sets the
         ''' tooltip for the cell under the pointer.
         ''' </summary>
-        Friend Sub bfp()
+        Friend Sub Run()
             '################################################################################
 
             Dim intBUTTON As Integer = 0 '                                                マウスボタン
@@ -64,14 +64,14 @@ Partial Public Class frmTenall2
             ' CInt(True) is -1 in VB, so Math.Abs turns the Shift test into 1 when Shift is
             ' held and 0 when it is not.
             intShifu = Math.Abs(CInt((Control.ModifierKeys And Keys.Shift) = Keys.Shift))
-            x = bfl.X : y = bfl.Y '                                                       座標を取得
+            x = MouseArgs.X : y = MouseArgs.Y '                                                       座標を取得
 
             ' Capture is held only while the left button is down on the active MDI child and
             ' the pointer is strictly inside Pic1. Touching any edge releases it.
-            If System.Windows.Forms.MouseButtons.Left = bfl.Button And bfm Is mdi2020.Instance.ActiveMdiChild AndAlso bfm.Enabled AndAlso x > 0 AndAlso x < bfm.Pic1.Width AndAlso y > 0 AndAlso y < bfm.Pic1.Height Then
-                bfm.Pic1.Capture = True
+            If System.Windows.Forms.MouseButtons.Left = MouseArgs.Button And OwnerForm Is mdi2020.Instance.ActiveMdiChild AndAlso OwnerForm.Enabled AndAlso x > 0 AndAlso x < OwnerForm.Pic1.Width AndAlso y > 0 AndAlso y < OwnerForm.Pic1.Height Then
+                OwnerForm.Pic1.Capture = True
             Else
-                bfm.Pic1.Capture = False
+                OwnerForm.Pic1.Capture = False
             End If
             ' This runs after the Pic1 capture is set, so a visible PopITIRAN takes the
             ' capture back.
@@ -88,46 +88,46 @@ Partial Public Class frmTenall2
                 ' down to y > Pic1.Height - 0.6 * Ydiff (with Ydiff 20 and Height 400, that is
                 ' y > 388). Value + LargeChange <= Maximum keeps Value within the ScrollBar's
                 ' reachable range.
-                If bfm.IntDRAGMOVE > 2 AndAlso bfl.Button = System.Windows.Forms.MouseButtons.Left AndAlso y + bfm.Ydiff * 0.6F + bfm.Pic1.Top > bfm.Pic1.Bottom AndAlso bfm.Vbar.Value + bfm.Vbar.LargeChange <= bfm.Vbar.Maximum Then    '最下行で
-                    bfm.Vbar.Value += 1
-                    Call bfm.subYDisp()
-                    bfm.Pic1.Refresh()
+                If OwnerForm.IntDRAGMOVE > 2 AndAlso MouseArgs.Button = System.Windows.Forms.MouseButtons.Left AndAlso y + OwnerForm.Ydiff * 0.6F + OwnerForm.Pic1.Top > OwnerForm.Pic1.Bottom AndAlso OwnerForm.Vbar.Value + OwnerForm.Vbar.LargeChange <= OwnerForm.Vbar.Maximum Then    '最下行で
+                    OwnerForm.Vbar.Value += 1
+                    Call OwnerForm.subYDisp()
+                    OwnerForm.Pic1.Refresh()
                     ' DoEvents handles pending messages here, so the scrolled view is painted
                     ' before the next move is handled.
                     Application.DoEvents()
-                    bfm.IntDRAGMOVE = 0
-                ElseIf bfm.IntDRAGMOVE > 2 AndAlso bfl.Button = System.Windows.Forms.MouseButtons.Left AndAlso y < bfm.Ydiff * 1.6F AndAlso bfm.Vbar.Value - 1 >= bfm.Vbar.Minimum Then
-                    bfm.Vbar.Value -= 1
-                    Call bfm.subYDisp()
-                    bfm.Pic1.Refresh()
+                    OwnerForm.IntDRAGMOVE = 0
+                ElseIf OwnerForm.IntDRAGMOVE > 2 AndAlso MouseArgs.Button = System.Windows.Forms.MouseButtons.Left AndAlso y < OwnerForm.Ydiff * 1.6F AndAlso OwnerForm.Vbar.Value - 1 >= OwnerForm.Vbar.Minimum Then
+                    OwnerForm.Vbar.Value -= 1
+                    Call OwnerForm.subYDisp()
+                    OwnerForm.Pic1.Refresh()
                     Application.DoEvents()
-                    bfm.IntDRAGMOVE = 0
-                ElseIf bfl.Button = System.Windows.Forms.MouseButtons.Left AndAlso y + bfm.Ydiff * 0.6F + bfm.Pic1.Top > bfm.Pic1.Bottom AndAlso bfm.Vbar.Value + bfm.Vbar.LargeChange <= bfm.Vbar.Maximum _
-                        OrElse bfl.Button = System.Windows.Forms.MouseButtons.Left AndAlso y < bfm.Ydiff * 1.6F AndAlso bfm.Vbar.Value - 1 >= bfm.Vbar.Minimum Then    '最下行で
+                    OwnerForm.IntDRAGMOVE = 0
+                ElseIf MouseArgs.Button = System.Windows.Forms.MouseButtons.Left AndAlso y + OwnerForm.Ydiff * 0.6F + OwnerForm.Pic1.Top > OwnerForm.Pic1.Bottom AndAlso OwnerForm.Vbar.Value + OwnerForm.Vbar.LargeChange <= OwnerForm.Vbar.Maximum _
+                        OrElse MouseArgs.Button = System.Windows.Forms.MouseButtons.Left AndAlso y < OwnerForm.Ydiff * 1.6F AndAlso OwnerForm.Vbar.Value - 1 >= OwnerForm.Vbar.Minimum Then    '最下行で
                     ' The vertical and horizontal blocks share this counter. In a corner zone
                     ' one move adds 2, and a vertical scroll resets the count before the
                     ' horizontal test runs.
-                    bfm.IntDRAGMOVE += 1S
+                    OwnerForm.IntDRAGMOVE += 1S
                 End If
             End If
             '############################################################
             If Not (Define.gintJyugyo = 0 And Define.gintSJyugyo = 0) Then
                 ' Same delay and limits as the vertical block, using Xdiff and Hbar.
-                If bfm.IntDRAGMOVE > 2 AndAlso bfl.Button = System.Windows.Forms.MouseButtons.Left AndAlso x + bfm.Xdiff * 0.6F + bfm.Pic1.Left > bfm.Pic1.Right AndAlso bfm.Hbar.Value + bfm.Hbar.LargeChange <= bfm.Hbar.Maximum Then    '最右列で
-                    bfm.Hbar.Value += 1
-                    Call bfm.subXDisp()
-                    bfm.Pic1.Refresh()
+                If OwnerForm.IntDRAGMOVE > 2 AndAlso MouseArgs.Button = System.Windows.Forms.MouseButtons.Left AndAlso x + OwnerForm.Xdiff * 0.6F + OwnerForm.Pic1.Left > OwnerForm.Pic1.Right AndAlso OwnerForm.Hbar.Value + OwnerForm.Hbar.LargeChange <= OwnerForm.Hbar.Maximum Then    '最右列で
+                    OwnerForm.Hbar.Value += 1
+                    Call OwnerForm.subXDisp()
+                    OwnerForm.Pic1.Refresh()
                     Application.DoEvents()
-                    bfm.IntDRAGMOVE = 0
-                ElseIf bfm.IntDRAGMOVE > 2 AndAlso bfl.Button = System.Windows.Forms.MouseButtons.Left AndAlso x < bfm.Xdiff * 1.6F AndAlso bfm.Hbar.Value - 1 >= bfm.Hbar.Minimum Then
-                    bfm.Hbar.Value -= 1
-                    Call bfm.subXDisp()
-                    bfm.Pic1.Refresh()
+                    OwnerForm.IntDRAGMOVE = 0
+                ElseIf OwnerForm.IntDRAGMOVE > 2 AndAlso MouseArgs.Button = System.Windows.Forms.MouseButtons.Left AndAlso x < OwnerForm.Xdiff * 1.6F AndAlso OwnerForm.Hbar.Value - 1 >= OwnerForm.Hbar.Minimum Then
+                    OwnerForm.Hbar.Value -= 1
+                    Call OwnerForm.subXDisp()
+                    OwnerForm.Pic1.Refresh()
                     Application.DoEvents()
-                    bfm.IntDRAGMOVE = 0
-                ElseIf bfl.Button = System.Windows.Forms.MouseButtons.Left AndAlso x + bfm.Xdiff * 0.6F + bfm.Pic1.Left > bfm.Pic1.Right AndAlso bfm.Hbar.Value + bfm.Hbar.LargeChange <= bfm.Hbar.Maximum _
-                        OrElse bfl.Button = System.Windows.Forms.MouseButtons.Left AndAlso x < bfm.Xdiff * 1.6F AndAlso bfm.Hbar.Value - 1 >= bfm.Hbar.Minimum Then    '最右列で
-                    bfm.IntDRAGMOVE += 1S
+                    OwnerForm.IntDRAGMOVE = 0
+                ElseIf MouseArgs.Button = System.Windows.Forms.MouseButtons.Left AndAlso x + OwnerForm.Xdiff * 0.6F + OwnerForm.Pic1.Left > OwnerForm.Pic1.Right AndAlso OwnerForm.Hbar.Value + OwnerForm.Hbar.LargeChange <= OwnerForm.Hbar.Maximum _
+                        OrElse MouseArgs.Button = System.Windows.Forms.MouseButtons.Left AndAlso x < OwnerForm.Xdiff * 1.6F AndAlso OwnerForm.Hbar.Value - 1 >= OwnerForm.Hbar.Minimum Then    '最右列で
+                    OwnerForm.IntDRAGMOVE += 1S
                 End If
             End If
             '############################################################
@@ -137,52 +137,52 @@ Partial Public Class frmTenall2
             ' Int floors the value, so with Xdiff 40 and x 95 the column is 2. Column 0 is the
             ' header column. Only the column is clamped at 0: a negative y gives a negative
             ' row, which skips the header block.
-            bfm.curOptLesxM = Int(x / bfm.Xdiff)   'x座標番号
-            If bfm.curOptLesxM < 0 Then bfm.curOptLesxM = 0
-            bfm.curOptLesyM = Int(y / bfm.Ydiff)
+            OwnerForm.curOptLesxM = Int(x / OwnerForm.Xdiff)   'x座標番号
+            If OwnerForm.curOptLesxM < 0 Then OwnerForm.curOptLesxM = 0
+            OwnerForm.curOptLesyM = Int(y / OwnerForm.Ydiff)
             ' CShort(True) is -1, so for column c <> 0 the index is c + Xstart - 1 (c = 2,
             ' Xstart = 3 gives 4), and column 0 gives index 0. Later code treats XWang = 0 as
             ' the header column.
-            XWang = AIgogo.intNarabiD((1 - bfm.curOptLesxM - bfm.Xstart) * CShort(bfm.curOptLesxM <> 0))
-            YWang = AIgogo.intNarabiH((1 - bfm.curOptLesxM - bfm.Xstart) * CShort(bfm.curOptLesxM <> 0))
+            XWang = AIgogo.intNarabiD((1 - OwnerForm.curOptLesxM - OwnerForm.Xstart) * CShort(OwnerForm.curOptLesxM <> 0))
+            YWang = AIgogo.intNarabiH((1 - OwnerForm.curOptLesxM - OwnerForm.Xstart) * CShort(OwnerForm.curOptLesxM <> 0))
 
             Dim bolE As Boolean
             Dim g As Graphics
-            If bfm.curOptLesxM >= 0 AndAlso bfm.curOptLesyM >= 0 Then
+            If OwnerForm.curOptLesxM >= 0 AndAlso OwnerForm.curOptLesyM >= 0 Then
                 bolE = False
 
                 'GDI+ リソースは using 内に閉じ込める
-                g = Graphics.FromImage(bfm.Pic1.Image)
+                g = Graphics.FromImage(OwnerForm.Pic1.Image)
                 ' g is disposed in Finally even if Disp1 throws.
                 Try
                     '前のヘッダーを削除
-                    If bfm.HeaderOfGx > 0 AndAlso bfm.HeaderOfGx <> bfm.curOptLesxM Then
+                    If OwnerForm.HeaderOfGx > 0 AndAlso OwnerForm.HeaderOfGx <> OwnerForm.curOptLesxM Then
                         ' HeaderOfGx is set to 0 before the old column is redrawn, so the next
                         ' block draws the highlight on the current column. Because 0 also
                         ' means "none", pointing at column 0 redraws cell (0,0) on every move.
-                        intWORK = bfm.HeaderOfGx
-                        bfm.HeaderOfGx = 0
-                        Call bfm.Disp1(intWORK, 0, 0, g)
+                        intWORK = OwnerForm.HeaderOfGx
+                        OwnerForm.HeaderOfGx = 0
+                        Call OwnerForm.Disp1(intWORK, 0, 0, g)
                         bolE = True
                     End If
 
-                    If bfm.HeaderOFGy > 0 AndAlso bfm.HeaderOFGy <> bfm.curOptLesyM Then
-                        intWORK = bfm.HeaderOFGy
-                        bfm.HeaderOFGy = 0
-                        Call bfm.Disp1(0, intWORK, 0, g)
+                    If OwnerForm.HeaderOFGy > 0 AndAlso OwnerForm.HeaderOFGy <> OwnerForm.curOptLesyM Then
+                        intWORK = OwnerForm.HeaderOFGy
+                        OwnerForm.HeaderOFGy = 0
+                        Call OwnerForm.Disp1(0, intWORK, 0, g)
                         bolE = True
                     End If
 
                     '新しいヘッダー描画
-                    If bfm.HeaderOfGx = 0 Then
-                        bfm.HeaderOfGx = bfm.curOptLesxM
-                        bfm.Disp1(bfm.HeaderOfGx, 0, 0, g)
+                    If OwnerForm.HeaderOfGx = 0 Then
+                        OwnerForm.HeaderOfGx = OwnerForm.curOptLesxM
+                        OwnerForm.Disp1(OwnerForm.HeaderOfGx, 0, 0, g)
                         bolE = True
                     End If
 
-                    If bfm.HeaderOFGy = 0 Then
-                        bfm.HeaderOFGy = bfm.curOptLesyM
-                        bfm.Disp1(0, bfm.HeaderOFGy, 0, g)
+                    If OwnerForm.HeaderOFGy = 0 Then
+                        OwnerForm.HeaderOFGy = OwnerForm.curOptLesyM
+                        OwnerForm.Disp1(0, OwnerForm.HeaderOFGy, 0, g)
                         bolE = True
                     End If
 
@@ -191,8 +191,8 @@ Partial Public Class frmTenall2
                 End Try
 
                 'マウスボタン -> なしの場合
-                If bfl.Button = System.Windows.Forms.MouseButtons.None AndAlso bolE = True Then
-                    bfm.Pic1.Refresh()
+                If MouseArgs.Button = System.Windows.Forms.MouseButtons.None AndAlso bolE = True Then
+                    OwnerForm.Pic1.Refresh()
                 End If
             End If
 
@@ -204,8 +204,8 @@ Partial Public Class frmTenall2
                 ' pointer stays in the start cell away from the right and bottom edges, unless
                 ' it has moved more than 10 px in |dx| + |dy| from Xon/Yon (for example 6 + 5
                 ' = 11).
-                If Not (bfm.curOptLesxM = bfm.curOptLesxMS AndAlso bfm.curOptLesyM = bfm.curOptLesyMS _
-                    AndAlso Not x > bfm.Pic1.Width - bfm.Xdiff / 1.2 AndAlso Not y > bfm.Pic1.Height - bfm.Ydiff / 1.2) OrElse Math.Abs(bfm.Xon - x) + Math.Abs(bfm.Yon - y) > 10 Then '動かないときの考慮
+                If Not (OwnerForm.curOptLesxM = OwnerForm.curOptLesxMS AndAlso OwnerForm.curOptLesyM = OwnerForm.curOptLesyMS _
+                    AndAlso Not x > OwnerForm.Pic1.Width - OwnerForm.Xdiff / 1.2 AndAlso Not y > OwnerForm.Pic1.Height - OwnerForm.Ydiff / 1.2) OrElse Math.Abs(OwnerForm.Xon - x) + Math.Abs(OwnerForm.Yon - y) > 10 Then '動かないときの考慮
                     ' The drag source is copied into TEACHTeNA, and the destination day and
                     ' hour are zeroed.
                     TENAOSI.TeachTeNaMode = 2
@@ -225,51 +225,51 @@ Partial Public Class frmTenall2
                     Define.gintSIKO = 1
                     ' Clearing mouseDowned limits sTeianGO to once per button press; later
                     ' moves in the same drag only redraw.
-                    If bfm.mouseDowned = True Then
-                        TENAOSI.sTeianGO(TENAOSI.TEACHTeNA, TENAOSI.TenaARI, bfm.AnnNo, bfm.AnnNo2)
-                        bfm.mouseDowned = False
+                    If OwnerForm.mouseDowned = True Then
+                        TENAOSI.sTeianGO(TENAOSI.TEACHTeNA, TENAOSI.TenaARI, OwnerForm.AnnNo, OwnerForm.AnnNo2)
+                        OwnerForm.mouseDowned = False
                     End If
                     Define.gintSIKO = intOK '                                               フラグを復帰　append2016/10/29
 
                     'GDI+ リソースは using 内に閉じ込める
 
-                    Dim g3 As Graphics = Graphics.FromImage(bfm.Pic1.Image)
+                    Dim g3 As Graphics = Graphics.FromImage(OwnerForm.Pic1.Image)
 
                     Try
                         ' Every column of the source row is redrawn for the current view. A
                         ' data index n maps to screen row n - Ystart + 1 (sTT 10 with Ystart 8
                         ' gives row 3). When sSJ is 2, the rows of every CRLT member of
                         ' Sentaku(sjj) are redrawn as well.
-                        For jj = 0 To bfm.XMAX
-                            If bfm._Option1_0.Checked = True Then
-                                Call bfm.Disp1(jj, TENAOSI.TeDDS.sTT - bfm.Ystart + 1, 0, g3)
+                        For jj = 0 To OwnerForm.XMAX
+                            If OwnerForm._Option1_0.Checked = True Then
+                                Call OwnerForm.Disp1(jj, TENAOSI.TeDDS.sTT - OwnerForm.Ystart + 1, 0, g3)
                                 If TENAOSI.TeDDS.sSJ = 2 Then
                                     For j = 1 To Define.Sentaku(TENAOSI.TeDDS.sjj).intCRLTMAX
-                                        Call bfm.Disp1(jj, Define.Sentaku(TENAOSI.TeDDS.sjj).CRLT(j).intT - bfm.Ystart + 1, 0, g3)
+                                        Call OwnerForm.Disp1(jj, Define.Sentaku(TENAOSI.TeDDS.sjj).CRLT(j).intT - OwnerForm.Ystart + 1, 0, g3)
                                     Next
                                 End If
-                            ElseIf bfm._Option1_1.Checked = True Then
-                                Call bfm.Disp1(jj, TENAOSI.TeDDS.sCC - bfm.Ystart + 1, 0, g3)
+                            ElseIf OwnerForm._Option1_1.Checked = True Then
+                                Call OwnerForm.Disp1(jj, TENAOSI.TeDDS.sCC - OwnerForm.Ystart + 1, 0, g3)
                                 If TENAOSI.TeDDS.sSJ = 2 Then
                                     For j = 1 To Define.Sentaku(TENAOSI.TeDDS.sjj).intCRLTMAX
-                                        Call bfm.Disp1(jj, Define.Sentaku(TENAOSI.TeDDS.sjj).CRLT(j).intC - bfm.Ystart + 1, 0, g3)
+                                        Call OwnerForm.Disp1(jj, Define.Sentaku(TENAOSI.TeDDS.sjj).CRLT(j).intC - OwnerForm.Ystart + 1, 0, g3)
                                     Next
                                 End If
-                            ElseIf bfm._Option1_2.Checked = True Then
+                            ElseIf OwnerForm._Option1_2.Checked = True Then
                                 ' vRoomNo(0, 0) holds the number of room rows, and vRoomNo(1,
                                 ' k) holds the room number of row k. Every row matching sRR is
                                 ' redrawn here, while the loop for CRLT members stops at the
                                 ' first match.
-                                For k = 1 To bfm.vRoomNo(0, 0)
-                                    If TENAOSI.TeDDS.sRR = bfm.vRoomNo(1, k) Then
-                                        Call bfm.Disp1(jj, k - bfm.Ystart + 1, 0, g3)
+                                For k = 1 To OwnerForm.vRoomNo(0, 0)
+                                    If TENAOSI.TeDDS.sRR = OwnerForm.vRoomNo(1, k) Then
+                                        Call OwnerForm.Disp1(jj, k - OwnerForm.Ystart + 1, 0, g3)
                                     End If
                                 Next
                                 If TENAOSI.TeDDS.sSJ = 2 Then
                                     For j = 1 To Define.Sentaku(TENAOSI.TeDDS.sjj).intCRLTMAX
-                                        For k = 1 To bfm.vRoomNo(0, 0)
-                                            If Define.Sentaku(TENAOSI.TeDDS.sjj).CRLT(j).intR = bfm.vRoomNo(1, k) Then
-                                                Call bfm.Disp1(jj, k - bfm.Ystart + 1, 0, g3)
+                                        For k = 1 To OwnerForm.vRoomNo(0, 0)
+                                            If Define.Sentaku(TENAOSI.TeDDS.sjj).CRLT(j).intR = OwnerForm.vRoomNo(1, k) Then
+                                                Call OwnerForm.Disp1(jj, k - OwnerForm.Ystart + 1, 0, g3)
                                                 Exit For
                                             End If
                                         Next
@@ -279,38 +279,38 @@ Partial Public Class frmTenall2
                                 ' the value from fRGuide passed as the third argument of
                                 ' Disp1.
                                 If Define.gSPFlgDG = 5 Then
-                                    For ii = 1 To bfm.YMAX
-                                        Call bfm.Disp1(jj, ii, AIgogo.fRGuide(jj, ii, TENAOSI.TeDDS.sSJ, TENAOSI.TeDDS.sjj, bfm._Option1_2.Checked, bfm.Ystart, bfm.Xstart, bfm.vRoomNo), g3)
+                                    For ii = 1 To OwnerForm.YMAX
+                                        Call OwnerForm.Disp1(jj, ii, AIgogo.fRGuide(jj, ii, TENAOSI.TeDDS.sSJ, TENAOSI.TeDDS.sjj, OwnerForm._Option1_2.Checked, OwnerForm.Ystart, OwnerForm.Xstart, OwnerForm.vRoomNo), g3)
                                     Next
                                 End If
                             End If
                         Next
                         ' This is the inverse of the row mapping above: row r <> 0 gives r +
                         ' Ystart - 1 (row 3, Ystart 8 gives 10), and row 0 gives 0.
-                        tt = (1 - bfm.curOptLesyM - bfm.Ystart) * CInt(bfm.curOptLesyM <> 0)
+                        tt = (1 - OwnerForm.curOptLesyM - OwnerForm.Ystart) * CInt(OwnerForm.curOptLesyM <> 0)
                         ll = tt
-                        If tt >= 1 AndAlso tt <= bfm.vRoomNo(0, 0) Then rr = bfm.vRoomNo(1, tt)
+                        If tt >= 1 AndAlso tt <= OwnerForm.vRoomNo(0, 0) Then rr = OwnerForm.vRoomNo(1, tt)
                         ' sTC selects which of sTT, sCC or sRR is compared with the pointed
                         ' row. PictIcnDrg2 is shown when they differ and PictIcnDrg when they
                         ' match.
                         If TENAOSI.TeDDS.sTC = 0 And TENAOSI.TeDDS.sTT <> tt Or TENAOSI.TeDDS.sTC = 1 And TENAOSI.TeDDS.sCC <> ll Or TENAOSI.TeDDS.sTC = 2 And TENAOSI.TeDDS.sRR <> rr Then
                             System.Windows.Forms.Cursor.Current = Define.PictIcnDrg2
                         ElseIf TENAOSI.TeDDS.sTC = 1 Or TENAOSI.TeDDS.sTC = 0 Then
-                            If bfm._Option1_0.Checked = True And TENAOSI.TeDDS.sTT <> tt Or bfm._Option1_1.Checked = True And TENAOSI.TeDDS.sCC <> ll Then
+                            If OwnerForm._Option1_0.Checked = True And TENAOSI.TeDDS.sTT <> tt Or OwnerForm._Option1_1.Checked = True And TENAOSI.TeDDS.sCC <> ll Then
                                 System.Windows.Forms.Cursor.Current = Define.PictIcnDrg2
                             Else
                                 System.Windows.Forms.Cursor.Current = Define.PictIcnDrg
                             End If
                         ElseIf TENAOSI.TeDDS.sTC = 2 Then
-                            If bfm._Option1_2.Checked = True And TENAOSI.TeDDS.sRR <> rr Or bfm._Option1_1.Checked = True And TENAOSI.TeDDS.sCC <> ll Or bfm._Option1_0.Checked = True And TENAOSI.TeDDS.sTT <> tt Then
+                            If OwnerForm._Option1_2.Checked = True And TENAOSI.TeDDS.sRR <> rr Or OwnerForm._Option1_1.Checked = True And TENAOSI.TeDDS.sCC <> ll Or OwnerForm._Option1_0.Checked = True And TENAOSI.TeDDS.sTT <> tt Then
                                 System.Windows.Forms.Cursor.Current = Define.PictIcnDrg2
                             Else
                                 System.Windows.Forms.Cursor.Current = Define.PictIcnDrg
                             End If
                         ElseIf TENAOSI.TeDDS.sTC = 9 Then
-                            If bfm._Option1_0.Checked = True And TENAOSI.TeDDS.sTT <> tt _
-                                Or bfm._Option1_1.Checked = True And TENAOSI.TeDDS.sCC <> ll _
-                                Or bfm._Option1_2.Checked = True And TENAOSI.TeDDS.sRR <> rr Then
+                            If OwnerForm._Option1_0.Checked = True And TENAOSI.TeDDS.sTT <> tt _
+                                Or OwnerForm._Option1_1.Checked = True And TENAOSI.TeDDS.sCC <> ll _
+                                Or OwnerForm._Option1_2.Checked = True And TENAOSI.TeDDS.sRR <> rr Then
                                 System.Windows.Forms.Cursor.Current = Define.PictIcnDrg2
                             Else
                                 System.Windows.Forms.Cursor.Current = Define.PictIcnDrg
@@ -319,13 +319,13 @@ Partial Public Class frmTenall2
                             System.Windows.Forms.Cursor.Current = Define.PictIcnDrg
                         End If
 
-                        ' Refresh, DoEvents and clearing uh all happen before Exit Sub,
+                        ' Refresh, DoEvents and clearing mouseMoveBusy all happen before Exit Sub,
                         ' because the tooltip code below is skipped during a drag.
-                        bfm.Pic1.Refresh()
+                        OwnerForm.Pic1.Refresh()
 
                         System.Windows.Forms.Application.DoEvents()
 
-                        bfm.uh = False
+                        OwnerForm.mouseMoveBusy = False
                     Finally
                         If g3 IsNot Nothing Then g3.Dispose()
                     End Try
@@ -341,13 +341,13 @@ Partial Public Class frmTenall2
 
             ' tt is clamped to at least 1, so the header row and negative rows show the data
             ' of row 1. cc and intDW start from the same row number.
-            tt = (1 - bfm.curOptLesyM - bfm.Ystart) * CShort(bfm.curOptLesyM <> 0)
+            tt = (1 - OwnerForm.curOptLesyM - OwnerForm.Ystart) * CShort(OwnerForm.curOptLesyM <> 0)
             If tt < 1 Then tt = 1
             cc = tt
             intDW = tt
             ' Tooltips are set only when no mouse button is held.
-            If System.Windows.Forms.MouseButtons.None = bfl.Button Then
-                If bfm._Option1_0.Checked = True Then
+            If System.Windows.Forms.MouseButtons.None = MouseArgs.Button Then
+                If OwnerForm._Option1_0.Checked = True Then
                     If tt <= Define.gintTeach Then
                         With Define2.InTeach2020(tt)
                             ' Arithmetic binds tighter than & in VB, so this appends "、ほか" &
@@ -362,12 +362,12 @@ Partial Public Class frmTenall2
                             ' shows the prohibited-slot text.
                             If .DDHH(XWang)(YWang).IntNKJH_AR(1).intHOPT = 0 Then
                                 If XWang <> 0 AndAlso YWang <> 0 Then
-                                    bfm.ToolTip1.SetToolTip(bfm.Pic1, "")
+                                    OwnerForm.ToolTip1.SetToolTip(OwnerForm.Pic1, "")
                                 End If
                                 If XWang = 0 Then
-                                    bfm.ToolTip1.SetToolTip(bfm.Pic1, MainAndSub.fstrTTOpt(tt))
+                                    OwnerForm.ToolTip1.SetToolTip(OwnerForm.Pic1, MainAndSub.fstrTTOpt(tt))
                                 ElseIf Define.Teach(tt).iOPT.iNM(XWang, YWang) = 90 Then
-                                    bfm.ToolTip1.SetToolTip(bfm.Pic1, "先生禁制")
+                                    OwnerForm.ToolTip1.SetToolTip(OwnerForm.Pic1, "先生禁制")
                                 End If
                             ' intHOPT values from 1 to 28 are shown through the lesson number
                             ' intJW. Values of 29 and above are shown through Sentaku(intCW).
@@ -376,25 +376,25 @@ Partial Public Class frmTenall2
                             ElseIf .DDHH(XWang)(YWang).IntNKJH_AR(1).intHOPT < 29 Then
                                 ' The third argument is 1 in teacher view, 3 in class view and
                                 ' 4 in room view.
-                                bfm.subiCTNSetandsubDisp(.DDHH(XWang)(YWang), .DDHH(XWang)(YWang), 1, cc, rr, intLL, tt, intJW, intCW, intDW)
+                                OwnerForm.subiCTNSetandsubDisp(.DDHH(XWang)(YWang), .DDHH(XWang)(YWang), 1, cc, rr, intLL, tt, intJW, intCW, intDW)
                                 If intJW > 0 Then
-                                    bfm.ToolTip1.SetToolTip(bfm.Pic1, "先生:" & VB.Trim(Define.Teach(tt).strName) & "、ｸﾗｽ:" & VB.Trim(Define.Class_Renamed(cc).strName) & "、科目:" & VB.Trim(Define.Lesson(intLL).strName) & "、教室:" & VB.Trim(Define.Room(rr).strName) & strOjouken)
+                                    OwnerForm.ToolTip1.SetToolTip(OwnerForm.Pic1, "先生:" & VB.Trim(Define.Teach(tt).strName) & "、ｸﾗｽ:" & VB.Trim(Define.Class_Renamed(cc).strName) & "、科目:" & VB.Trim(Define.Lesson(intLL).strName) & "、教室:" & VB.Trim(Define.Room(rr).strName) & strOjouken)
                                 Else
-                                    bfm.ToolTip1.SetToolTip(bfm.Pic1, "")
+                                    OwnerForm.ToolTip1.SetToolTip(OwnerForm.Pic1, "")
                                 End If
                             Else
-                                bfm.subiCTNSetandsubDisp(.DDHH(XWang)(YWang), .DDHH(XWang)(YWang), 1, cc, rr, intLL, tt, intJW, intCW, intDW)
+                                OwnerForm.subiCTNSetandsubDisp(.DDHH(XWang)(YWang), .DDHH(XWang)(YWang), 1, cc, rr, intLL, tt, intJW, intCW, intDW)
                                 If intCW > 0 Then
-                                    bfm.ToolTip1.SetToolTip(bfm.Pic1, "先生:" & VB.Trim(Define.Teach(tt).strName) & "、ｸﾗｽ:" & VB.Trim(Define.Class_Renamed(cc).strName) & "、科目:" & VB.Trim(Define.Sentaku(intCW).strName) & "(" & VB.Trim(Define.Lesson(intLL).strName) & ")、教室:" & VB.Trim(Define.Room(rr).strName) & strOjouken)
+                                    OwnerForm.ToolTip1.SetToolTip(OwnerForm.Pic1, "先生:" & VB.Trim(Define.Teach(tt).strName) & "、ｸﾗｽ:" & VB.Trim(Define.Class_Renamed(cc).strName) & "、科目:" & VB.Trim(Define.Sentaku(intCW).strName) & "(" & VB.Trim(Define.Lesson(intLL).strName) & ")、教室:" & VB.Trim(Define.Room(rr).strName) & strOjouken)
                                 Else
-                                    bfm.ToolTip1.SetToolTip(bfm.Pic1, "")
+                                    OwnerForm.ToolTip1.SetToolTip(OwnerForm.Pic1, "")
                                 End If
                             End If
                         End With
                     Else
-                        bfm.ToolTip1.SetToolTip(bfm.Pic1, "")
+                        OwnerForm.ToolTip1.SetToolTip(OwnerForm.Pic1, "")
                     End If
-                ElseIf bfm._Option1_1.Checked = True Then
+                ElseIf OwnerForm._Option1_1.Checked = True Then
                     If tt <= Define.gintClass Then
                         With Define2.InClass2020(cc)
                             If .DDHH(XWang)(YWang).IntNumZero > 1 Then
@@ -404,41 +404,41 @@ Partial Public Class frmTenall2
                             End If
                             If .DDHH(XWang)(YWang).IntNKJH_AR(1).intHOPT = 0 Then
                                 If XWang <> 0 AndAlso YWang <> 0 Then
-                                    bfm.ToolTip1.SetToolTip(bfm.Pic1, "")
+                                    OwnerForm.ToolTip1.SetToolTip(OwnerForm.Pic1, "")
                                 End If
                                 If XWang = 0 Then
-                                    bfm.ToolTip1.SetToolTip(bfm.Pic1, MainAndSub.fstrCCOpt(cc))
+                                    OwnerForm.ToolTip1.SetToolTip(OwnerForm.Pic1, MainAndSub.fstrCCOpt(cc))
                                 ElseIf Define.Class_Renamed(cc).iOPT.iNM(XWang, YWang) = 0 Then
-                                    bfm.ToolTip1.SetToolTip(bfm.Pic1, "授業なし")
+                                    OwnerForm.ToolTip1.SetToolTip(OwnerForm.Pic1, "授業なし")
                                 End If
                             ElseIf .DDHH(XWang)(YWang).IntNKJH_AR(1).intHOPT < 29 Then
-                                bfm.subiCTNSetandsubDisp(.DDHH(XWang)(YWang), .DDHH(XWang)(YWang), 3, cc, rr, intLL, tt, intJW, intCW, intDW)
+                                OwnerForm.subiCTNSetandsubDisp(.DDHH(XWang)(YWang), .DDHH(XWang)(YWang), 3, cc, rr, intLL, tt, intJW, intCW, intDW)
                                 If intJW > 0 Then
-                                    bfm.ToolTip1.SetToolTip(bfm.Pic1, "先生:" & VB.Trim(Define.Teach(tt).strName) & "、ｸﾗｽ:" & VB.Trim(Define.Class_Renamed(cc).strName) & "、科目:" & VB.Trim(Define.Lesson(intLL).strName) & "、教室:" & VB.Trim(Define.Room(rr).strName) & strOjouken)
+                                    OwnerForm.ToolTip1.SetToolTip(OwnerForm.Pic1, "先生:" & VB.Trim(Define.Teach(tt).strName) & "、ｸﾗｽ:" & VB.Trim(Define.Class_Renamed(cc).strName) & "、科目:" & VB.Trim(Define.Lesson(intLL).strName) & "、教室:" & VB.Trim(Define.Room(rr).strName) & strOjouken)
                                 Else
-                                    bfm.ToolTip1.SetToolTip(bfm.Pic1, "")
+                                    OwnerForm.ToolTip1.SetToolTip(OwnerForm.Pic1, "")
                                 End If
                             Else
-                                bfm.subiCTNSetandsubDisp(.DDHH(XWang)(YWang), .DDHH(XWang)(YWang), 3, cc, rr, intLL, tt, intJW, intCW, intDW)
+                                OwnerForm.subiCTNSetandsubDisp(.DDHH(XWang)(YWang), .DDHH(XWang)(YWang), 3, cc, rr, intLL, tt, intJW, intCW, intDW)
                                 If intCW > 0 Then
-                                    bfm.ToolTip1.SetToolTip(bfm.Pic1, "先生:" & VB.Trim(Define.Teach(tt).strName) & "、ｸﾗｽ:" & VB.Trim(Define.Class_Renamed(cc).strName) & "、科目:" & VB.Trim(Define.Sentaku(intCW).strName) & "(" & VB.Trim(Define.Lesson(intLL).strName) & ")、教室:" & VB.Trim(Define.Room(rr).strName) & strOjouken)
+                                    OwnerForm.ToolTip1.SetToolTip(OwnerForm.Pic1, "先生:" & VB.Trim(Define.Teach(tt).strName) & "、ｸﾗｽ:" & VB.Trim(Define.Class_Renamed(cc).strName) & "、科目:" & VB.Trim(Define.Sentaku(intCW).strName) & "(" & VB.Trim(Define.Lesson(intLL).strName) & ")、教室:" & VB.Trim(Define.Room(rr).strName) & strOjouken)
                                 Else
-                                    bfm.ToolTip1.SetToolTip(bfm.Pic1, "")
+                                    OwnerForm.ToolTip1.SetToolTip(OwnerForm.Pic1, "")
                                 End If
                             End If
                         End With
                     Else
-                        bfm.ToolTip1.SetToolTip(bfm.Pic1, "")
+                        OwnerForm.ToolTip1.SetToolTip(OwnerForm.Pic1, "")
                     End If
                 Else
-                    ' A row beyond the room count ends the handler, and uh is cleared first as
+                    ' A row beyond the room count ends the handler, and mouseMoveBusy is cleared first as
                     ' on the other exit paths.
-                    If tt > bfm.vRoomNo(0, 0) Then
-                        bfm.uh = False : Exit Sub
+                    If tt > OwnerForm.vRoomNo(0, 0) Then
+                        OwnerForm.mouseMoveBusy = False : Exit Sub
                     End If
                     ' vRoomNo(2, tt) is the position in IntNKJH_AR for this row, so several
                     ' rows of one room read different entries.
-                    rr = bfm.vRoomNo(1, tt) : intShiki = bfm.vRoomNo(2, tt)
+                    rr = OwnerForm.vRoomNo(1, tt) : intShiki = OwnerForm.vRoomNo(2, tt)
                     If rr <= Define.gintRoom Then '教室ｵﾌﾟｼｮﾝ変更に伴い　2012/03/01
                         If Define2.InRoom2020(rr).DDHH(XWang)(YWang).IntNumZero > 1 Then
                             strOjouken = "、ほか" & Define2.InRoom2020(rr).DDHH(XWang)(YWang).IntNumZero - 1
@@ -447,15 +447,15 @@ Partial Public Class frmTenall2
                         End If
                         ' In room view this call comes before the intHOPT test. The values it
                         ' sets are then replaced from JUGYO or Sentaku below.
-                        bfm.subiCTNSetandsubDisp(Define2.InRoom2020(rr).DDHH(XWang)(YWang), Define2.InRoom2020(rr).DDHH(XWang)(YWang), 4, cc, rr, intLL, tt, intJW, intCW, intDW)
+                        OwnerForm.subiCTNSetandsubDisp(Define2.InRoom2020(rr).DDHH(XWang)(YWang), Define2.InRoom2020(rr).DDHH(XWang)(YWang), 4, cc, rr, intLL, tt, intJW, intCW, intDW)
                         If Define2.InRoom2020(rr).DDHH(XWang)(YWang).IntNKJH_AR(1).intHOPT = 0 Then
                             If XWang <> 0 AndAlso YWang <> 0 Then
-                                bfm.ToolTip1.SetToolTip(bfm.Pic1, "")
+                                OwnerForm.ToolTip1.SetToolTip(OwnerForm.Pic1, "")
                             End If
                             If XWang = 0 Then
-                                bfm.ToolTip1.SetToolTip(bfm.Pic1, MainAndSub.fstrRROpt(rr))
+                                OwnerForm.ToolTip1.SetToolTip(OwnerForm.Pic1, MainAndSub.fstrRROpt(rr))
                             ElseIf Define.Room(rr).iOPT.iNM(XWang, YWang) = 0 Then
-                                bfm.ToolTip1.SetToolTip(bfm.Pic1, "授業なし")
+                                OwnerForm.ToolTip1.SetToolTip(OwnerForm.Pic1, "授業なし")
                             End If
                         ElseIf Define2.InRoom2020(rr).DDHH(XWang)(YWang).IntNKJH_AR(intShiki).intHOPT < 29 Then
                             ' The teacher, class, subject and room come from member 0 of the
@@ -467,9 +467,9 @@ Partial Public Class frmTenall2
                             tt = Define.JUGYO(intJW).CRLT(0).intT
                             intCW = 0
                             If intJW > 0 Then
-                                bfm.ToolTip1.SetToolTip(bfm.Pic1, "先生:" & VB.Trim(Define.Teach(tt).strName) & "、ｸﾗｽ:" & VB.Trim(Define.Class_Renamed(cc).strName) & "、科目:" & VB.Trim(Define.Lesson(intLL).strName) & "、教室:" & VB.Trim(Define.Room(rr).strName) & strOjouken)
+                                OwnerForm.ToolTip1.SetToolTip(OwnerForm.Pic1, "先生:" & VB.Trim(Define.Teach(tt).strName) & "、ｸﾗｽ:" & VB.Trim(Define.Class_Renamed(cc).strName) & "、科目:" & VB.Trim(Define.Lesson(intLL).strName) & "、教室:" & VB.Trim(Define.Room(rr).strName) & strOjouken)
                             Else
-                                bfm.ToolTip1.SetToolTip(bfm.Pic1, "")
+                                OwnerForm.ToolTip1.SetToolTip(OwnerForm.Pic1, "")
                             End If
                         Else
                             ' This search picks the first CRLT member whose room is rr and
@@ -503,17 +503,17 @@ Partial Public Class frmTenall2
                             tt = Define.Sentaku(intCW).CRLT(aa).intT
                             intJW = 0
                             If intCW > 0 Then
-                                bfm.ToolTip1.SetToolTip(bfm.Pic1, "先生:" & VB.Trim(Define.Teach(tt).strName) & "、ｸﾗｽ:" & VB.Trim(Define.Class_Renamed(cc).strName) & "、科目:" & VB.Trim(Define.Sentaku(intCW).strName) & "(" & VB.Trim(Define.Lesson(intLL).strName) & ")、教室:" & VB.Trim(Define.Room(rr).strName) & strOjouken)
+                                OwnerForm.ToolTip1.SetToolTip(OwnerForm.Pic1, "先生:" & VB.Trim(Define.Teach(tt).strName) & "、ｸﾗｽ:" & VB.Trim(Define.Class_Renamed(cc).strName) & "、科目:" & VB.Trim(Define.Sentaku(intCW).strName) & "(" & VB.Trim(Define.Lesson(intLL).strName) & ")、教室:" & VB.Trim(Define.Room(rr).strName) & strOjouken)
                             Else
-                                bfm.ToolTip1.SetToolTip(bfm.Pic1, "")
+                                OwnerForm.ToolTip1.SetToolTip(OwnerForm.Pic1, "")
                             End If
                         End If
                     Else
-                        bfm.ToolTip1.SetToolTip(bfm.Pic1, "")
+                        OwnerForm.ToolTip1.SetToolTip(OwnerForm.Pic1, "")
                     End If
                 End If
             End If
-            bfm.uh = False
+            OwnerForm.mouseMoveBusy = False
         End Sub
     End Class
 End Class

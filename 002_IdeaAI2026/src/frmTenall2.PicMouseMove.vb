@@ -33,30 +33,30 @@ Partial Public Class frmTenall2
     End Sub
     ' Picbox Mouse Event Handles
 
-    Private uh As Boolean
+    Private mouseMoveBusy As Boolean
     Private Sub Pic1_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Pic1.MouseMove
-        If uh = True Then Exit Sub
+        If mouseMoveBusy = True Then Exit Sub
         If TimerP = True OrElse Pic1.Image Is Nothing Then
-            uh = False
+            mouseMoveBusy = False
             Exit Sub
         End If
         If MThread IsNot Nothing Then
             ' Only the Running state blocks here; a thread that is sleeping or waiting counts as
             ' not running, so a new one may start beside it.
             If MThread.ThreadState = System.Threading.ThreadState.Running Then
-                uh = False
+                mouseMoveBusy = False
                 Exit Sub
             End If
         End If
         Try
-            uh = True
+            mouseMoveBusy = True
             If Me.IsHandleCreated Then MThread = New System.Threading.Thread(Sub() ThreadPicMouseMove(eventArgs))
             If MThread IsNot Nothing Then
                 MThread.Priority = System.Threading.ThreadPriority.AboveNormal
                 MThread.Start()
             End If
         Catch ex As ObjectDisposedException
-            uh = False
+            mouseMoveBusy = False
             Exit Sub
         Catch
         End Try
