@@ -177,7 +177,7 @@ Partial Public Class frmTeianV
         frmTeianV_Paint(Me)
 
 	End Sub
-    Private tp As Boolean
+    Private inPaint As Boolean
 	''' <summary>
 	''' Lays out one page of proposal tiles. It works out the columns and rows, resizes the window
 	''' to fit, derives the font and cell sizes, rebuilds and paints the tiles, then stores the
@@ -191,16 +191,16 @@ Partial Public Class frmTeianV
         ' instead of rebuilding tiles.
         If XX = 0 Or Me.WindowState = System.Windows.Forms.FormWindowState.Minimized Then Exit Sub
         ' Setting Me.Width or Me.Height further down raises Resize, which calls this routine
-        ' again. tp makes that nested call return at once, so one pass finishes the layout. tp
+        ' again. inPaint makes that nested call return at once, so one pass finishes the layout. inPaint
         ' must be cleared at the end or no later paint will run.
-        If tp Then Exit Sub
+        If inPaint Then Exit Sub
 
-        tp = True
+        inPaint = True
         Me.SuspendLayout()
 
         XX = Int((15 * Me.Width - 60 / GSngSysFntHRatio) / (ViewXpT3V * 1.05))
         yy = Int((15 * Me.Height - 820 / GSngSysFntHRatio) / (ViewYpT3V * 1.05))
-        If Err.Number > 0 Then tp = False : Me.Close()
+        If Err.Number > 0 Then inPaint = False : Me.Close()
 
         XX = Int((15 * Me.Width - 60 / GSngSysFntHRatio) / (ViewXpT3V * 1.05))
         yy = Int((15 * Me.Height - 920 / GSngSysFntHRatio) / (ViewYpT3V * 1.05))
@@ -422,7 +422,7 @@ Partial Public Class frmTeianV
         SaveSetting(appname:="ideaAI2026T", section:="SIZE", key:="ViewYpT3V", setting:=ViewYpT3V)
         SaveSetting(appname:="ideaAI2026T", section:="SIZE", key:="ViewXFT3V", setting:=ViewXFT3V)
         SaveSetting(appname:="ideaAI2026T", section:="SIZE", key:="ViewYFT3V", setting:=ViewYFT3V)
-        tp = False
+        inPaint = False
         Me.ResumeLayout(True)
         Me.Enabled = True
     End Sub
@@ -482,10 +482,10 @@ Partial Public Class frmTeianV
         On Error Resume Next
         If eventSender.Visible = False Or fonSZ = 0 Then Exit Sub
 
-        ' tq stops a nested call from drawing while this routine is still drawing.
-        If tq Then Exit Sub
+        ' inPicture1Paint stops a nested call from drawing while this routine is still drawing.
+        If inPicture1Paint Then Exit Sub
 		
-		tq = True
+		inPicture1Paint = True
 		
 		Call ClsP(eventSender)
 		Dim GX As System.Drawing.Graphics = Graphics.FromImage(eventSender.Image)
@@ -617,9 +617,9 @@ Partial Public Class frmTeianV
             End If
         Next cb
         GX.Dispose()
-        tq = False
+        inPicture1Paint = False
     End Sub
-    Private tq As Boolean
+    Private inPicture1Paint As Boolean
 	''' <summary>
 	''' Draws a room tile with the same layout and markers as Picture1_Paint, matched on intR.
 	''' </summary>
@@ -750,9 +750,9 @@ Partial Public Class frmTeianV
             End If
         Next cb
         GX.Dispose()
-        tr = False
+        inPicture2Paint = False
     End Sub
-    Private tr As Boolean
+    Private inPicture2Paint As Boolean
     ''' <summary>
     ''' Draws a teacher tile with the same layout and markers as Picture1_Paint, matched on intT.
     ''' </summary>
@@ -777,8 +777,8 @@ Partial Public Class frmTeianV
         If ii > gintTeach Or ii = 0 Then Exit Sub
         On Error Resume Next
         If eventSender.Visible = False Or fonSZ = 0 Then Exit Sub
-        If ts Then Exit Sub
-        ts = True
+        If inPicture3Paint Then Exit Sub
+        inPicture3Paint = True
 		Call ClsP(eventSender)
 		Dim GX As System.Drawing.Graphics = Graphics.FromImage(eventSender.Image)
 		If gintTColorFlg > 0 Then
@@ -894,9 +894,9 @@ Partial Public Class frmTeianV
             End If
         Next cb
         GX.Dispose()
-        ts = False
+        inPicture3Paint = False
     End Sub
-    Private ts As Boolean
+    Private inPicture3Paint As Boolean
 
     ''' <summary>
     ''' Draws a lesson tile with the same layout and markers as Picture1_Paint, matched on intL.
@@ -922,8 +922,8 @@ Partial Public Class frmTeianV
         If ii > gintLesson Or ii = 0 Then Exit Sub
         On Error Resume Next
         If eventSender.Visible = False Or fonSZ = 0 Then Exit Sub
-        If tt Then Exit Sub
-        tt = True
+        If inPicture4Paint Then Exit Sub
+        inPicture4Paint = True
 
 		Call ClsP(eventSender)
 		Dim GX As System.Drawing.Graphics = Graphics.FromImage(eventSender.Image)
@@ -1037,8 +1037,8 @@ Partial Public Class frmTeianV
             End If
         Next cb
         GX.Dispose()
-        tt = False
+        inPicture4Paint = False
     End Sub
-    Private tt As Boolean
+    Private inPicture4Paint As Boolean
 
 End Class

@@ -393,7 +393,7 @@ Partial Public Class frmTenall2
 
     End Sub
 
-    Private uf As Boolean
+    Private inPaint As Boolean
     Public Sub frmTenall2_Paint(ByVal eventSender As Object)
         ' Drawing is skipped while Timer1Thr exists and has not stopped.
         If Timer1Thr Is Nothing Then
@@ -404,10 +404,10 @@ Partial Public Class frmTenall2
             End If
         End If
         On Error Resume Next
-        ' Re-entry guard. Because errors are skipped rather than leaving the sub, uf is always
+        ' Re-entry guard. Because errors are skipped rather than leaving the sub, inPaint is always
         ' cleared below.
-        If uf Then Exit Sub
-        uf = True
+        If inPaint Then Exit Sub
+        inPaint = True
 
 
         ReDim vRoomNo(2, 1)
@@ -464,7 +464,7 @@ Partial Public Class frmTenall2
         Else
             Command8.Enabled = True
         End If
-        uf = False
+        inPaint = False
 
         GC.Collect()
 

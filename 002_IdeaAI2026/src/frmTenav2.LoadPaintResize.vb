@@ -285,16 +285,16 @@ Partial Public Class frmTenav2
     Private Sub frmTenav2_LostFocus(eventSender As System.Object, eventArgs As System.EventArgs) Handles MyBase.LostFocus
     End Sub
 
-    Private vb_Renamed As Boolean
-    Private vc As Boolean
+    Private inPaint As Boolean
+    Private inResize As Boolean
     Public Sub frmTenav2_Paint(eventSender As System.Object)
         Dim i, j As Integer
 
         On Error Resume Next
-        ' The vb_Renamed flag blocks re-entry. With Resume Next, an error in the loop still reaches the
-        ' reset of vb_Renamed.
-        If vb_Renamed Then Exit Sub
-        vb_Renamed = True
+        ' The inPaint flag blocks re-entry. With Resume Next, an error in the loop still reaches the
+        ' reset of inPaint.
+        If inPaint Then Exit Sub
+        inPaint = True
 
         ClsP(Pic1)
         Dim GRAPH As Drawing.Graphics = Drawing.Graphics.FromImage(Pic1.Image)
@@ -306,7 +306,7 @@ Partial Public Class frmTenav2
         Next i
         GRAPH.Dispose()
 
-        vb_Renamed = False
+        inPaint = False
 
         SaveSetting("ideaAI2026T", "v2SIZE" & sAA, "YMAX", YMAX)
         SaveSetting("ideaAI2026T", "v2SIZE" & sAA, "XMAX", XMAX)
@@ -323,8 +323,8 @@ Partial Public Class frmTenav2
         If SFin = False Then Exit Sub
         Dim i, j As Integer
 
-        If vc Or (Not Me.Enabled) Or (Not Me.Visible) Then Exit Sub
-        vc = True
+        If inResize Or (Not Me.Enabled) Or (Not Me.Visible) Then Exit Sub
+        inResize = True
         Vbar.Enabled = False
         Hbar.Enabled = False
         Slider1.Enabled = False
@@ -443,7 +443,7 @@ Partial Public Class frmTenav2
             If (Vbar.Maximum - Vbar.LargeChange + 1) > Vbar.Minimum Then Call Vbar_Scroll(Vbar, New System.Windows.Forms.ScrollEventArgs(System.Windows.Forms.ScrollEventType.SmallIncrement, Vbar.Maximum - Vbar.LargeChange + 1))
         End If
         Slider1.Enabled = True
-        vc = False
+        inResize = False
     End Sub
 
     Private Sub frmTenav2_FormClosing(eventSender As System.Object, eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing

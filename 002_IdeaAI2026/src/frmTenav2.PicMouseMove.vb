@@ -30,7 +30,7 @@ Partial Public Class frmTenav2
         LocationPointerDelete()
     End Sub
 
-    Private ve As Boolean
+    Private inPicMouseMove As Boolean
 
     Private Sub Pic1_MouseMove(eventSender As Object, eventArgs As MouseEventArgs) Handles Pic1.MouseMove
 
@@ -55,11 +55,11 @@ Partial Public Class frmTenav2
         End If
 
         If Enabled = False Then Exit Sub
-        ' ve guards against re-entry, because the DoEvents calls below can deliver another
-        ' MouseMove before this one finishes. Every exit after this point must set ve back to
+        ' inPicMouseMove guards against re-entry, because the DoEvents calls below can deliver another
+        ' MouseMove before this one finishes. Every exit after this point must set inPicMouseMove back to
         ' False, or the handler stops responding.
-        If ve = True Then Exit Sub
-        ve = True
+        If inPicMouseMove = True Then Exit Sub
+        inPicMouseMove = True
         Dim XOP2, YOP2 As Single ' 一つ前の座法保存為
         '前のcurOptLesxY座法記憶（作業用）
         Dim CC As Integer
@@ -71,7 +71,7 @@ Partial Public Class frmTenav2
             End If
         End If
         ' From here a runtime error skips to the next statement instead of leaving the handler. So
-        ' the ve reset at the end is still reached, and gintSIKO is still restored if sTeianGO
+        ' the inPicMouseMove reset at the end is still reached, and gintSIKO is still restored if sTeianGO
         ' raises.
         On Error Resume Next
         TeDDS.Shift = shift
@@ -284,9 +284,9 @@ Partial Public Class frmTenav2
 
                 Pic1.Refresh()
                 My.Application.DoEvents()
-                ' ve must be cleared here, since this exit skips the reset at the end.
+                ' inPicMouseMove must be cleared here, since this exit skips the reset at the end.
                 gs.Dispose()
-                ve = False
+                inPicMouseMove = False
                 Exit Sub
             End If
         ElseIf TeDDS.sCC = 0 And TeDDS.sTT = 0 Or TeDDS.sTC = 2 Then
@@ -375,8 +375,8 @@ Partial Public Class frmTenav2
             End If
 
         Else
-            ' ve is cleared before leaving, as at every exit after the guard.
-            If y1b > vRoomNo(0, 0) Then gs.Dispose() : ve = False : Exit Sub
+            ' inPicMouseMove is cleared before leaving, as at every exit after the guard.
+            If y1b > vRoomNo(0, 0) Then gs.Dispose() : inPicMouseMove = False : Exit Sub
 
             ' Several rows can belong to one room. vRoomNo(1, row) gives the room, and vRoomNo(2,
             ' row) gives which entry of the cell's IntNKJH_AR this row shows.
@@ -453,7 +453,7 @@ Partial Public Class frmTenav2
             End If
         End If
         gs.Dispose()
-        ve = False
+        inPicMouseMove = False
 
     End Sub
 

@@ -5,7 +5,7 @@ Imports IdeaAI2026.Define2
 Partial Public Class frmTenav3
     Inherits System.Windows.Forms.Form
 
-    Private vt As Boolean
+    Private inPicDoubleClick As Boolean
     Private Const gkiKugiri As Integer = 100 ' LsnID = 曜日 * gkiKugiri + 時限
     ''' <summary>
     ''' Opens, refreshes or closes the class, room, teacher and lesson windows for the
@@ -21,10 +21,10 @@ Partial Public Class frmTenav3
         idx = eventSender.Tag
 
         ' Every runtime error below jumps to ERR_Renamed, which always resumes inside this method,
-        ' so vt still gets cleared at the end.
+        ' so inPicDoubleClick still gets cleared at the end.
         On Error GoTo ERR_Renamed     '2023/04/02
 
-        ' Leaves before vt is set, so the guard is never left on from this exit.
+        ' Leaves before inPicDoubleClick is set, so the guard is never left on from this exit.
         If Define.gintDAME > 0 Then
             'ウインドウが少ない場合
             Exit Sub
@@ -37,10 +37,10 @@ Partial Public Class frmTenav3
         ' sets it to anything but 1.
         s = 1
 
-        ' Blocks a second run while one is in progress. vt is cleared only near the end, so any
+        ' Blocks a second run while one is in progress. inPicDoubleClick is cleared only near the end, so any
         ' new Exit Sub after this line would make every later double-click return here.
-        If vt = True Then Exit Sub
-        vt = True
+        If inPicDoubleClick = True Then Exit Sub
+        inPicDoubleClick = True
 
         Dim i, k As Integer
 
@@ -686,9 +686,9 @@ FORSUKIP:
 
 
         ' Reached on every path after the guard, including after trapped errors.
-        vt = False
+        inPicDoubleClick = False
 
-        ' Runs after vt is cleared, so a double-click dispatched here is handled normally rather
+        ' Runs after inPicDoubleClick is cleared, so a double-click dispatched here is handled normally rather
         ' than ignored.
         System.Windows.Forms.Application.DoEvents() '確かに必要のよう
         Exit Sub

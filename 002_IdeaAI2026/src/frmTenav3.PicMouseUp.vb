@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 Partial Public Class frmTenav3
     Inherits System.Windows.Forms.Form
-    Private vv As Boolean
+    Private inPicMouseUp As Boolean
 #Region "Pic1_MouseUp"
     Private Sub Pic1_MouseUp(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Pic1.MouseUp
         ' MouseButtons.Left is &H100000, Right &H200000 and Middle &H400000, so the integer
@@ -43,7 +43,7 @@ Partial Public Class frmTenav3
 
         '右クリック時、ポップアップメニュー表示
         If Button = 2 Then
-            ' The menu opens at the click point. It is shown even while gintDAME or vv block
+            ' The menu opens at the click point. It is shown even while gintDAME or inPicMouseUp block
             ' drops, since those checks belong to the drop branch only.
             mdi2020.Instance.PopITIRANK.Show(eventSender, CInt(xPos), CInt(yPos))
             Call sTeTCRTClear(TeDDS)
@@ -57,18 +57,18 @@ Partial Public Class frmTenav3
                                                         TeDDD.sRR = 0 AndAlso TeDDD.sTC = 0) Then
                 Exit Sub
             End If
-            ' While gintDAME is positive, drops are ignored and vv is left untouched.
+            ' While gintDAME is positive, drops are ignored and inPicMouseUp is left untouched.
             If gintDAME > 0 Then
                 Exit Sub
             End If
-            ' A drop that arrives while vv is True returns without changing any state.
-            If vv = True Then
+            ' A drop that arrives while inPicMouseUp is True returns without changing any state.
+            If inPicMouseUp = True Then
                 Exit Sub
             End If
-            ' vv blocks any further drop until this one has finished. It is set only after the
+            ' inPicMouseUp blocks any further drop until this one has finished. It is set only after the
             ' silent exits above. Every exit below resets it to False, and a new exit path has to
             ' do the same, or every later drop is ignored.
-            vv = True
+            inPicMouseUp = True
 
 
             ' MouseUp keeps reporting coordinates after the pointer leaves Pic1, so X can be
@@ -109,7 +109,7 @@ Partial Public Class frmTenav3
                 '移動先の固定
                 TeDDD.sTT = 0
                 Call sTeTCRTClear(TeDDS)
-                vv = False
+                inPicMouseUp = False
                 Exit Sub
             End If
 
@@ -143,7 +143,7 @@ Partial Public Class frmTenav3
                         If TeDDD.sTT < 1 Or TeDDD.sTT > gintTeach Then
                             TeDDD.sTT = 0
                             Call sTeTCRTClear(TeDDS)
-                            vv = False
+                            inPicMouseUp = False
                             Exit Sub
                         End If
                         '入れ替え先の固定
@@ -213,7 +213,7 @@ Partial Public Class frmTenav3
 
                         If TeDDD.sLL < 1 Or TeDDD.sLL > gintLesson Then
                             Call sTeTCRTClear(TeDDD)
-                            vv = False
+                            inPicMouseUp = False
                             Exit Sub
                         End If
                         '入れ替え先の固定
@@ -269,7 +269,7 @@ Partial Public Class frmTenav3
                         Dim ggFlg1 As Integer = 1
                         If TeDDD.sRR < 1 Or TeDDD.sRR > gintRoom Then
                             Call sTeTCRTClear(TeDDD)
-                            vv = False
+                            inPicMouseUp = False
                             Exit Sub
                         End If
                         '入れ替え先の固定
@@ -322,7 +322,7 @@ Partial Public Class frmTenav3
                         TeDDD.sCC = TempD
                         If TeDDD.sCC < 1 Or TeDDD.sCC > gintClass Then
                             Call sTeTCRTClear(TeDDD)
-                            vv = False
+                            inPicMouseUp = False
                             Exit Sub
                         End If
                         '入れ替え先の固定
@@ -381,7 +381,7 @@ Partial Public Class frmTenav3
                         '移動先の固定
                         TeDDD.sTT = 0
                         Call sTeTCRTClear(TeDDS)
-                        vv = False
+                        inPicMouseUp = False
                         Exit Sub
                     End If
                 End If
@@ -393,7 +393,7 @@ Partial Public Class frmTenav3
                         '移動先の固定
                         TeDDD.sCC = 0
                         Call sTeTCRTClear(TeDDS)
-                        vv = False
+                        inPicMouseUp = False
                         Exit Sub
                     End If
                 End If
@@ -405,7 +405,7 @@ Partial Public Class frmTenav3
                         '移動先の固定
                         TeDDD.sCC = 0
                         Call sTeTCRTClear(TeDDS)
-                        vv = False
+                        inPicMouseUp = False
                         Exit Sub
                     End If
                 End If
@@ -436,7 +436,7 @@ Partial Public Class frmTenav3
                     TeDDS.sJJ = TeDDD.sJJ And TeDDS.sjNUM = TeDDD.sjNUM And TeDDS.sKnum = TeDDD.sKnum) Then
                     Call sTeTCRTClear(TeDDS)
                     Call sfrmPaintALL()
-                    vv = False
+                    inPicMouseUp = False
                     Exit Sub
                 End If
                 ' The source may be dropped onto a row with its own teacher, class, room or
@@ -527,7 +527,7 @@ Partial Public Class frmTenav3
                             "ＡＩ手直し", System.Windows.Forms.MessageBoxButtons.YesNo) = System.Windows.Forms.DialogResult.No Then
                             Call sTeTCRTClear(TeDDS)
                             Call sTeTCRTClear(TeDDD)
-                            vv = False
+                            inPicMouseUp = False
                             Call frmTenav3_Paint(Me)
                             Exit Sub
                         End If
@@ -681,7 +681,7 @@ Partial Public Class frmTenav3
                                             Call sTeTCRTClear(TeDDD)
                                             Call sJSSETALL(False)
                                             Call sfrmPaintALL()
-                                            vv = False
+                                            inPicMouseUp = False
                                             Exit Sub
                                         End If
 
@@ -752,7 +752,7 @@ Partial Public Class frmTenav3
                                 Call sTeTCRTClear(TeDDD)
                                 Call sJSSETALL(False)
                                 Call sfrmPaintALL()
-                                vv = False
+                                inPicMouseUp = False
                                 Exit Sub
                             End If
 
@@ -867,7 +867,7 @@ Partial Public Class frmTenav3
                                             Call sTeTCRTClear(TeDDD)
                                             Call sJSSETALL(False)
                                             Call sfrmPaintALL()
-                                            vv = False
+                                            inPicMouseUp = False
                                             Exit Sub
                                         End If
 
@@ -919,7 +919,7 @@ Partial Public Class frmTenav3
                                 Call sTeTCRTClear(TeDDD)
                                 Call sJSSETALL(False)
                                 Call sfrmPaintALL()
-                                vv = False
+                                inPicMouseUp = False
                                 Exit Sub
                             End If
 
@@ -1032,7 +1032,7 @@ Partial Public Class frmTenav3
                                             Call sTeTCRTClear(TeDDD)
                                             Call sJSSETALL(False)
                                             Call sfrmPaintALL()
-                                            vv = False
+                                            inPicMouseUp = False
                                             Exit Sub
                                         End If
 
@@ -1082,7 +1082,7 @@ Partial Public Class frmTenav3
                                 Call sTeTCRTClear(TeDDD)
                                 Call sJSSETALL(False)
                                 Call sfrmPaintALL()
-                                vv = False
+                                inPicMouseUp = False
                                 Exit Sub
                             End If
 
@@ -1202,7 +1202,7 @@ Partial Public Class frmTenav3
                                             Call sTeTCRTClear(TeDDD)
                                             Call sJSSETALL(False)
                                             Call sfrmPaintALL()
-                                            vv = False
+                                            inPicMouseUp = False
                                             Exit Sub
                                         End If
 
@@ -1254,7 +1254,7 @@ Partial Public Class frmTenav3
                                 Call sTeTCRTClear(TeDDD)
                                 Call sJSSETALL(False)
                                 Call sfrmPaintALL()
-                                vv = False
+                                inPicMouseUp = False
                                 Exit Sub
                             End If
 
@@ -1275,10 +1275,10 @@ Partial Public Class frmTenav3
                 Call sTeTCRTClear(TeDDS)
                 Call sfrmPaintALL()
                 Call frmTenav3_Paint(Me)
-                vv = False
+                inPicMouseUp = False
             Else
                 ' For a drop outside the table rows, only the source selection is cleared.
-                vv = False
+                inPicMouseUp = False
                 Call sTeTCRTClear(TeDDS)
                 Call frmTenav3_Paint(Me)
             End If

@@ -15,7 +15,7 @@ Partial Public Class frmTenav3
 
 #Region "ExcelIndexSheet実装メンバー"
 #End Region
-    Private vs As Boolean
+    Private inResize As Boolean
 
     Private Sub frmTenav3_Resize(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Resize
 
@@ -53,10 +53,10 @@ Partial Public Class frmTenav3
         End If
 #End Region
 
-        ' Changing the scroll bars and redrawing can raise Resize again, and vs blocks that nested
+        ' Changing the scroll bars and redrawing can raise Resize again, and inResize blocks that nested
         ' call.
-        If vs = True Or Me.Enabled = False Or Me.Visible = False Then Exit Sub
-        vs = True 'Sizeの変更中は「イベント進行」にする
+        If inResize = True Or Me.Enabled = False Or Me.Visible = False Then Exit Sub
+        inResize = True 'Sizeの変更中は「イベント進行」にする
         Vbar.Enabled = False
         Hbar.Enabled = False
 
@@ -71,7 +71,7 @@ Partial Public Class frmTenav3
             If iLcnt = 0 Then
                 Vbar.Enabled = True
                 Hbar.Enabled = True
-                vs = False
+                inResize = False
                 Exit Sub
             End If
 
@@ -198,7 +198,7 @@ Partial Public Class frmTenav3
         If XMAX = Narabi Then
             iYOKOFLG = 1
         End If
-        vs = False 'Sizeの変更完了後は「イベント完了」にする
+        inResize = False 'Sizeの変更完了後は「イベント完了」にする
     End Sub
 
 

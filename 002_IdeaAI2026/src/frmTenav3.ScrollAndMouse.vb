@@ -4,7 +4,7 @@ Imports VB = Microsoft.VisualBasic
 Partial Public Class frmTenav3
     Inherits System.Windows.Forms.Form
 
-    Private vw As Boolean
+    Private inPic3DblClick As Boolean
 
     ''' <summary>
     ''' Keeps iCTN(1..8) as a most-recent-first list and needs iCTN sized to at least 9. A zero j is
@@ -42,10 +42,10 @@ Partial Public Class frmTenav3
         If gintNOKORI = 0 Then Exit Sub
         ' NOKORI(0).intNum holds the count, so the remaining lessons are at indexes 1 to intNum.
         If curOptLesxN + Nstart < 1 Or curOptLesxN + Nstart > NOKORI(0).intNum Then Exit Sub
-        ' vw blocks a second run while DoEvents and Show can raise events again. It is cleared
+        ' inPic3DblClick blocks a second run while DoEvents and Show can raise events again. It is cleared
         ' only at the end.
-        If vw = True Then Exit Sub
-        vw = True
+        If inPic3DblClick = True Then Exit Sub
+        inPic3DblClick = True
 
         Dim iC As Integer
         Dim o As Object
@@ -171,7 +171,7 @@ Partial Public Class frmTenav3
                 End If
             End If
         Next o
-        vw = False
+        inPic3DblClick = False
         System.Windows.Forms.Application.DoEvents()
     End Sub
 

@@ -221,15 +221,15 @@ Partial Public Class mdi2020
         Catch ex As Exception
         End Try
     End Sub
-    Private xf As Boolean
-    Private xg As Boolean
-    Private xh As Boolean
+    Private inMenuOpen As Boolean
+    Private inMenuSave As Boolean
+    Private inMenuSaveAs As Boolean
     Public Sub menuOpen_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles menuOpen.Click
         If MainMenu1.Enabled = False Then Exit Sub
-        ' xf is a re-entry guard. Every exit after this point must reset it, or Open stays
+        ' inMenuOpen is a re-entry guard. Every exit after this point must reset it, or Open stays
         ' blocked.
-        If xf Then Exit Sub
-        xf = True
+        If inMenuOpen Then Exit Sub
+        inMenuOpen = True
         Dim DestFileName As String
         Dim ret As Integer
         ' The undo history is cleared with gintItteFLG at 0, and the caller's value is restored
@@ -249,7 +249,7 @@ Partial Public Class mdi2020
         ret = subUNLoadAll()
         DestFileName = fstrGetPathName(3, "")
         If DestFileName = "" Then
-            xf = False
+            inMenuOpen = False
             Exit Sub
         End If
         gstrDataFileName = gstrGetFile
@@ -269,7 +269,7 @@ Partial Public Class mdi2020
                 Me.Text = "ミライのＡＩ時間割 2026 Pro 体験版　" & "(エラー)"
                 ' On a failed load the mode flag is reset and the menus are rebuilt before
                 ' leaving.
-                xf = False
+                inMenuOpen = False
                 gintModeFLG = 0
                 Call subMenuSET()
                 Exit Sub
@@ -293,7 +293,7 @@ Partial Public Class mdi2020
             Else
                 ' A damaged file ends as a failed .ide load does.
                 Me.Text = "ミライのＡＩ時間割 2026 Pro 体験版　" & "(エラー)"
-                xf = False
+                inMenuOpen = False
                 gintModeFLG = 0
                 Call subMenuSET()
                 Exit Sub
@@ -308,7 +308,7 @@ Partial Public Class mdi2020
             menuSaveAs_Click(menuSaveAs, New System.EventArgs())
         End If
         Call SetREPandTena()
-        xf = False
+        inMenuOpen = False
         RegSort(0)
     End Sub
     Public Sub menuOption_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles menuOption.Click
@@ -363,20 +363,20 @@ Partial Public Class mdi2020
         Else : Exit Sub
         End If
         If MainMenu1.Enabled = False Then Exit Sub
-        ' xg guards against re-entry. Each exit path below resets it.
-        If xg Then Exit Sub
-        xg = True
+        ' inMenuSave guards against re-entry. Each exit path below resets it.
+        If inMenuSave Then Exit Sub
+        inMenuSave = True
         If gintClass = 0 And gintRoom = 0 And gintLesson = 0 And gintTeach = 0 _
         Then
             MessageBox.Show(Instance, "保存すべきデータがありません。クラス、教室、科目、先生などの設定を行ってください。", "保存すべきデータがありません", MessageBoxButtons.OK, MessageBoxIcon.Hand)
-            xg = False
+            inMenuSave = False
             Exit Sub
         End If
 
         ' A file that has never been saved goes through Save As instead.
         If gstrDataFileName = "" Then
             menuSaveAs_Click(menuSaveAs, New System.EventArgs())
-            xg = False
+            inMenuSave = False
             Exit Sub
         End If
 
@@ -411,14 +411,14 @@ Partial Public Class mdi2020
             fmLOG.Instance.Text1.Text &= Msg
         End If
 
-        xg = False
+        inMenuSave = False
     End Sub
     Public Sub menuSaveAs_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles menuSaveAs.Click
-        ' xh guards against re-entry. Every exit resets it, and the cancel exits also clear
+        ' inMenuSaveAs guards against re-entry. Every exit resets it, and the cancel exits also clear
         ' gintCHUDAN.
         If MainMenu1.Enabled = False Then Exit Sub
-        If xh Then Exit Sub
-        xh = True
+        If inMenuSaveAs Then Exit Sub
+        inMenuSaveAs = True
         Dim p As String
         Dim dName As String
         Dim DestFileName As String
@@ -428,7 +428,7 @@ Partial Public Class mdi2020
         If gintClass = 0 And gintRoom = 0 And gintLesson = 0 And gintTeach = 0 _
         Then
             MessageBox.Show(Instance, "保存すべきデータがありません。クラス、教室、科目、先生などの設定を行ってください。", "保存すべきデータがありません", MessageBoxButtons.OK, MessageBoxIcon.Hand)
-            xh = False
+            inMenuSaveAs = False
             gintCHUDAN = 0
             Exit Sub
         End If
@@ -436,7 +436,7 @@ Partial Public Class mdi2020
         ' cancelled.
         DestFileName = fstrGetPathName(-2, gstrDataPathName & gstrDataFileName)
         If DestFileName = "" Then
-            xh = False
+            inMenuSaveAs = False
             gintCHUDAN = 0
             Exit Sub
         End If
@@ -468,7 +468,7 @@ Partial Public Class mdi2020
             Call fmLOG.Instance.Show()
             fmLOG.Instance.Text1.Text &= Msg
         End If
-        xh = False
+        inMenuSaveAs = False
     End Sub
     Public Sub menuSaveAuto_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles menuSaveAuto.Click
         ' The sign stores on or off. Turning off negates the interval so it is kept, for example

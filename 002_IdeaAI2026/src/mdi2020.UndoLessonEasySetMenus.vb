@@ -11,7 +11,7 @@ Partial Public Class mdi2020
     ''' Set while menuJugyoJisuJ shows its dialog, so a second click is ignored. It is cleared on
     ''' both exits.
     ''' </summary>
-    Private xe As Boolean
+    Private inMenuJugyoJisuJ As Boolean
 #End Region
 
     ''' <summary>
@@ -370,11 +370,11 @@ Partial Public Class mdi2020
     End Sub
     Public Sub menuJugyoJisuJ_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles menuJugyoJisuJ.Click
         ' メニュー：「授業」「時数一覧　&J」　
-        If xe Then Exit Sub
-        xe = True
+        If inMenuJugyoJisuJ Then Exit Sub
+        inMenuJugyoJisuJ = True
         If gintJyugyo = 0 Then
             MessageBox.Show(Instance, "登録されている授業がありません", "授業未登録", MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
-            xe = False
+            inMenuJugyoJisuJ = False
             Exit Sub
         End If
         ' In a single-line If, every statement after Then depends on the condition. So gstrSJNAME
@@ -386,7 +386,7 @@ Partial Public Class mdi2020
 
         Call MainAndSub.sJSSETALL(True)
         Call MainAndSub.sfrmPaintALL() '表示()
-        xe = False
+        inMenuJugyoJisuJ = False
     End Sub
     Public Sub menuJugyoJisuS_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles menuJugyoJisuS.Click
         ' メニュー：「選択授業」「時数一覧　&S」
