@@ -120,7 +120,7 @@ Partial Public Class frmTenall2
 
     ''' <summary>
     ''' Pic1_MouseMove が別スレッドから呼ぶ。コントロールに触るので MouseMoveWorker.Run は UI スレッドで動かす。
-    ''' Run は最後に mouseMoveBusy を戻す。
+    ''' Run は最後に inPicMouseMove を戻す。
     ''' </summary>
     Private Sub ThreadPicMouseMove(ByVal e As System.Windows.Forms.MouseEventArgs)
         Dim w As New MouseMoveWorker
@@ -128,12 +128,12 @@ Partial Public Class frmTenall2
         w.OwnerForm = Me
         Try
             If Me.IsDisposed OrElse Not Me.IsHandleCreated Then
-                mouseMoveBusy = False
+                inPicMouseMove = False
                 Exit Sub
             End If
             Me.Invoke(New MethodInvoker(AddressOf w.Run))
         Catch ex As Exception
-            mouseMoveBusy = False
+            inPicMouseMove = False
         End Try
     End Sub
 

@@ -319,13 +319,13 @@ Partial Public Class frmTenall2
                             System.Windows.Forms.Cursor.Current = Define.PictIcnDrg
                         End If
 
-                        ' Refresh, DoEvents and clearing mouseMoveBusy all happen before Exit Sub,
+                        ' Refresh, DoEvents and clearing inPicMouseMove all happen before Exit Sub,
                         ' because the tooltip code below is skipped during a drag.
                         OwnerForm.Pic1.Refresh()
 
                         System.Windows.Forms.Application.DoEvents()
 
-                        OwnerForm.mouseMoveBusy = False
+                        OwnerForm.inPicMouseMove = False
                     Finally
                         If g3 IsNot Nothing Then g3.Dispose()
                     End Try
@@ -431,10 +431,10 @@ Partial Public Class frmTenall2
                         OwnerForm.ToolTip1.SetToolTip(OwnerForm.Pic1, "")
                     End If
                 Else
-                    ' A row beyond the room count ends the handler, and mouseMoveBusy is cleared first as
+                    ' A row beyond the room count ends the handler, and inPicMouseMove is cleared first as
                     ' on the other exit paths.
                     If tt > OwnerForm.vRoomNo(0, 0) Then
-                        OwnerForm.mouseMoveBusy = False : Exit Sub
+                        OwnerForm.inPicMouseMove = False : Exit Sub
                     End If
                     ' vRoomNo(2, tt) is the position in IntNKJH_AR for this row, so several
                     ' rows of one room read different entries.
@@ -513,7 +513,7 @@ Partial Public Class frmTenall2
                     End If
                 End If
             End If
-            OwnerForm.mouseMoveBusy = False
+            OwnerForm.inPicMouseMove = False
         End Sub
     End Class
 End Class

@@ -33,30 +33,30 @@ Partial Public Class frmTenall2
     End Sub
     ' Picbox Mouse Event Handles
 
-    Private mouseMoveBusy As Boolean
+    Private inPicMouseMove As Boolean
     Private Sub Pic1_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Pic1.MouseMove
-        If mouseMoveBusy = True Then Exit Sub
+        If inPicMouseMove = True Then Exit Sub
         If TimerP = True OrElse Pic1.Image Is Nothing Then
-            mouseMoveBusy = False
+            inPicMouseMove = False
             Exit Sub
         End If
         If MThread IsNot Nothing Then
             ' Only the Running state blocks here; a thread that is sleeping or waiting counts as
             ' not running, so a new one may start beside it.
             If MThread.ThreadState = System.Threading.ThreadState.Running Then
-                mouseMoveBusy = False
+                inPicMouseMove = False
                 Exit Sub
             End If
         End If
         Try
-            mouseMoveBusy = True
+            inPicMouseMove = True
             If Me.IsHandleCreated Then MThread = New System.Threading.Thread(Sub() ThreadPicMouseMove(eventArgs))
             If MThread IsNot Nothing Then
                 MThread.Priority = System.Threading.ThreadPriority.AboveNormal
                 MThread.Start()
             End If
         Catch ex As ObjectDisposedException
-            mouseMoveBusy = False
+            inPicMouseMove = False
             Exit Sub
         Catch
         End Try
