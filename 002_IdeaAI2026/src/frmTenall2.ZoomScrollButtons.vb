@@ -343,7 +343,7 @@ Partial Public Class frmTenall2
         ' default handler.
         If (Control.ModifierKeys And Keys.Control) = Keys.Control AndAlso (Control.ModifierKeys And Keys.Alt) = Keys.Alt Then
             MyBase.WndProc(m)
-        ElseIf Define.GintTiltWheel > 0 AndAlso m.Msg = &H20E AndAlso m.HWnd = Handle AndAlso (Hbar.Visible OrElse Hbar2.Visible) Then
+        ElseIf Define.GintTiltWheel > 0 AndAlso m.Msg = WM_MOUSEHWHEEL AndAlso m.HWnd = Handle AndAlso (Hbar.Visible OrElse Hbar2.Visible) Then
             MyBase.WndProc(m)
 
             ' The cursor position picks the bar: over Pic3 or Hbar2 it moves Hbar2, anywhere else

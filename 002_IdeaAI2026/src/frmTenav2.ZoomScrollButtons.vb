@@ -30,7 +30,7 @@ Partial Public Class frmTenav2
         If Not ((ModifierKeys And Keys.Control) = Keys.Control AndAlso (ModifierKeys And Keys.Alt) = Keys.Alt) Then
             '横方向マウスホイールに対応する
             If gintTiltWheel > 0 AndAlso _
-                m.Msg = &H20E AndAlso _
+                m.Msg = WM_MOUSEHWHEEL AndAlso _
                 m.HWnd = Me.Handle AndAlso (Hbar.Visible OrElse Hbar.Visible) Then
 
                 ' The base handler runs first. Exit Sub then keeps it from running a second time

@@ -487,9 +487,9 @@ Partial Public Class frmTenav3
 
         ' Holding both Ctrl and Alt skips tilt handling.
         If (Control.ModifierKeys And Keys.Control) <> Keys.Control OrElse Not ((Control.ModifierKeys And Keys.Alt) = Keys.Alt) Then
-            ' &H20E is WM_MOUSEHWHEEL, handled here only when tilt support is on and the message
+            ' WM_MOUSEHWHEEL is handled here only when tilt support is on and the message
             ' is aimed at this form.
-            If Define.GintTiltWheel > 0 AndAlso m.Msg = &H20E AndAlso m.HWnd = Me.Handle AndAlso
+            If Define.GintTiltWheel > 0 AndAlso m.Msg = WM_MOUSEHWHEEL AndAlso m.HWnd = Me.Handle AndAlso
                              (Hbar.Visible = True OrElse Hbar.Visible = True) Then
                 MyBase.WndProc(m)
 

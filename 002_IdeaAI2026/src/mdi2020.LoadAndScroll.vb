@@ -18,9 +18,9 @@ Partial Public Class mdi2020
 	'=== マウス　ホイール ================================================= */
 	Protected Overrides Sub WndProc(ByRef m As Message)
 
-		' 526 is WM_MOUSEHWHEEL. It is handled here only when tilt is enabled, the message targets
+		' WM_MOUSEHWHEEL is handled here only when tilt is enabled, the message targets
 		' this frame, the MDI client has been found and the pointer is not over a child.
-		If (GintTiltWheel > 0 AndAlso m.Msg = 526 AndAlso m.HWnd = MyBase.Handle AndAlso Not ClientofMDI Is Nothing AndAlso Not IsInMdiChild = True) Then
+		If (GintTiltWheel > 0 AndAlso m.Msg = WM_MOUSEHWHEEL AndAlso m.HWnd = MyBase.Handle AndAlso Not ClientofMDI Is Nothing AndAlso Not IsInMdiChild = True) Then
 			' Default processing runs first; the extra scroll is added only with Ctrl+Alt held.
 			MyBase.WndProc(m)
 
