@@ -93,7 +93,7 @@ Partial Public Class mdi2020
         Call komaCHK.sAllFlgSET2(10)
         Call MainAndSub.sfrmPaintALL()
     End Sub
-    Public Sub menuMake_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles menuMake.DropDownOpening
+    Public Sub menuMake_DropDownOpening(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles menuMake.DropDownOpening
         ' Each selection array is grown to the current count plus one. Preserve keeps the
         ' selections already made.
         ReDim Preserve gintSELClass(gintClass + 1)
@@ -513,7 +513,7 @@ Partial Public Class mdi2020
         SaveSetting("ideaAI2026T", "OPTION", "SAVEAUTO", gintSaveAuto)
 
     End Sub
-    Public Sub menuSettei_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles menuSettei.DropDownOpening
+    Public Sub menuSettei_DropDownOpening(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles menuSettei.DropDownOpening
         menuJyugyo.Enabled = True
         menuSjyugyo.Enabled = True
         menuJSJs.Enabled = True
