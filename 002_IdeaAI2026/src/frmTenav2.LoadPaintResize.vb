@@ -1,7 +1,7 @@
 Partial Public Class frmTenav2
     Inherits System.Windows.Forms.Form
 
-    Private Sub frmTenav2_Load(eventSender As System.Object, eventArgs As System.EventArgs) Handles MyBase.Shown
+    Private Sub frmTenav2_Shown(eventSender As System.Object, eventArgs As System.EventArgs) Handles MyBase.Shown
         If SFin Then Exit Sub ' Mono raises Shown again when Visible is set True below; Windows raises it once
         Option1 = New System.Windows.Forms.RadioButton() {_Option1_0, _Option1_1, _Option1_2}
         Option2 = New System.Windows.Forms.RadioButton() {Nothing, _Option2_1, _Option2_2, _Option2_3, _Option2_4}

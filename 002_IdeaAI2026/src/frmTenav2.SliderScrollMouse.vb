@@ -63,7 +63,7 @@ Partial Public Class frmTenav2
         Next 
     End Sub
 	
-    Private Sub Slider1_Change(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Slider1.ValueChanged
+    Private Sub Slider1_ValueChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Slider1.ValueChanged
         If (Not Me.Enabled) Then Exit Sub
         ' The slider is inverted. With Minimum 1, Maximum 20 and Value 5, YMAX is 16.
         YMAX = Slider1.Maximum - Slider1.Value + Slider1.Minimum
