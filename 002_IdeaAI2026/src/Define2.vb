@@ -1379,9 +1379,9 @@ Module Define2
                     Do While arrpoint < arrAFTER.Length
                         Dim kick As Integer = arrAFTER(arrpoint)
                         If Not JOPT_NoCountOrnot.ContainsKey(intNKJH(wkjnum).intJnum) Then
-                            JOPT_NoCountOrnot.TryAdd(intNKJH(wkjnum).intJnum, CType(Lesson(kick).intNOCount, Integer))
+                            JOPT_NoCountOrnot.TryAdd(intNKJH(wkjnum).intJnum, Lesson(kick).intNOCount)
                         Else
-                            JOPT_NoCountOrnot(intNKJH(wkjnum).intJnum) *= CType(Lesson(kick).intNOCount, Integer)
+                            JOPT_NoCountOrnot(intNKJH(wkjnum).intJnum) *= Lesson(kick).intNOCount
                         End If
                         arrpoint += 1
                     Loop
@@ -1579,9 +1579,9 @@ OrElse Room(CRLT(0).intR).intRNoGakunenTime > 0))
                 ' Every row uses the same lesson, so any zero in intNOCount makes the product
                 ' 0.
                 If JOPT_NoCountOrnot.ContainsKey(intNKJH(jn).intJnum) Then
-                    JOPT_NoCountOrnot(intNKJH(jn).intJnum) *= CType(Lesson(CRLT(0).intL).intNOCount, Integer)
+                    JOPT_NoCountOrnot(intNKJH(jn).intJnum) *= Lesson(CRLT(0).intL).intNOCount
                 Else
-                    JOPT_NoCountOrnot.TryAdd(intNKJH(jn).intJnum, CType(Lesson(CRLT(0).intL).intNOCount, Integer))
+                    JOPT_NoCountOrnot.TryAdd(intNKJH(jn).intJnum, Lesson(CRLT(0).intL).intNOCount)
                 End If
             Next jn
 
