@@ -370,9 +370,9 @@ TRINO03S:
 
                     strArray2 = strArray(intHiru).Split(","c)
                     Class_Renamed(OS2).intNum = OS2
-                    Class_Renamed(OS2).strName = CStr(strArray2(1))
-                    Class_Renamed(OS2).strName1 = CStr(strArray2(2))
-                    Class_Renamed(OS2).strName2 = CStr(strArray2(3))
+                    Class_Renamed(OS2).strName = strArray2(1)
+                    Class_Renamed(OS2).strName1 = strArray2(2)
+                    Class_Renamed(OS2).strName2 = strArray2(3)
                     strGIKOU = strArray2(4)
                     ' A sixth field holds the school number directly. Older files only have the
                     ' flag in field 4, which is converted.
@@ -388,16 +388,16 @@ TRINO03S:
                     strArray2 = strArray(intHiru).Split(","c)
                     Class_Renamed(OS2).intRoom = CInt(strArray2(0))
                     Class_Renamed(OS2).intLEN = CInt(strArray2(1))
-                    Class_Renamed(OS2).strZoku1 = CStr(strArray2(2))
-                    Class_Renamed(OS2).strZoku2 = CStr(strArray2(3))
-                    Class_Renamed(OS2).strZoku3 = CStr(strArray2(4))
+                    Class_Renamed(OS2).strZoku1 = strArray2(2)
+                    Class_Renamed(OS2).strZoku2 = strArray2(3)
+                    Class_Renamed(OS2).strZoku3 = strArray2(4)
                     intHiru = intHiru + 1
                     strArray2 = strArray(intHiru).Split(","c)
                     Class_Renamed(OS2).iLock = CInt(strArray2(0))  'strArray2(0) = "許可"
 
                     Class_Renamed(OS2).strZoku4 = ""
 
-                    YY = fstriNMExpand(CStr(strArray2(1)))
+                    YY = fstriNMExpand(strArray2(1))
 
                     ' Each record gets its own copy of the base option table, so later edits to
                     ' one record do not change gintKihon or other records.
@@ -461,9 +461,9 @@ TRINO03S:
                     strArray2 = strArray(intHiru).Split(","c)
                     Room(OS2).intRoom = CInt(strArray2(0))
                     Room(OS2).intLEN = CInt(strArray2(1))
-                    Room(OS2).strZoku1 = CStr(strArray2(2))
-                    Room(OS2).strZoku2 = CStr(strArray2(3))
-                    Room(OS2).strZoku3 = CStr(strArray2(4))
+                    Room(OS2).strZoku1 = strArray2(2)
+                    Room(OS2).strZoku2 = strArray2(3)
+                    Room(OS2).strZoku3 = strArray2(4)
                     intHiru = intHiru + 1
 
                     strArray2 = strArray(intHiru).Split(","c)
@@ -471,7 +471,7 @@ TRINO03S:
                     Room(OS2).strZoku4 = ""
                     Room(OS2).iOPT.iNM = CType(gintKihon.iNM.Clone(), Integer(,))
 
-                    YY = fstriNMExpand(CStr(strArray2(1)))
+                    YY = fstriNMExpand(strArray2(1))
                     ilColorJunCONV(YY, Room(OS2).lngColor, Room(OS2).intPRTJun)
 
                     intHiru = intHiru + 1
@@ -553,9 +553,9 @@ TRINO03S:
                     strArray2 = strArray(intHiru).Split(","c)
                     Lesson(OS2).intRoom = CInt(strArray2(0))
                     Lesson(OS2).intLEN = CInt(strArray2(1))
-                    Lesson(OS2).strZoku1 = CStr(strArray2(2))
-                    Lesson(OS2).strZoku2 = CStr(strArray2(3))
-                    Lesson(OS2).strZoku3 = CStr(strArray2(4))
+                    Lesson(OS2).strZoku1 = strArray2(2)
+                    Lesson(OS2).strZoku2 = strArray2(3)
+                    Lesson(OS2).strZoku3 = strArray2(4)
                     intHiru = intHiru + 1
 
                     strArray2 = strArray(intHiru).Split(","c)
@@ -573,7 +573,7 @@ TRINO03S:
 
                     Lesson(OS2).iOPT.iNM = CType(gintKihon.iNM.Clone(), Integer(,))
 
-                    YY = fstriNMExpand(CStr(strArray2(1)))
+                    YY = fstriNMExpand(strArray2(1))
                     ilColorJunCONV(YY, Lesson(OS2).lngColor, Lesson(OS2).intPRTJun)
 
                     Lesson(OS2).intNOCount = YY.iNM(0, 8)  '　2014/08/31
@@ -667,7 +667,7 @@ TRINO03S:
                         Teach(OS2).intSchool = CInt(strArray2(5)) '追加 2016.10.4
                     Else
                         If strArray2(4) IsNot Nothing Then
-                            Teach(OS2).intSchool = GakkoFLG_to_Int(CStr(strArray2(4)))
+                            Teach(OS2).intSchool = GakkoFLG_to_Int(strArray2(4))
                         End If
                     End If
                     intHiru = intHiru + 1
@@ -675,11 +675,11 @@ TRINO03S:
                     strArray2 = Split(strArray(intHiru), ",")
                     Teach(OS2).intRoom = CInt(strArray2(0))
                     Teach(OS2).intLEN = CInt(strArray2(1))
-                    Teach(OS2).strZoku1 = CStr(strArray2(2))
-                    Teach(OS2).strZoku2 = CStr(strArray2(3))
-                    Teach(OS2).strZoku3 = CStr(strArray2(4))
-                    Teach(OS2).strZoku4 = CStr(strArray2(5))
-                    Teach(OS2).strZoku5 = CStr(strArray2(6))
+                    Teach(OS2).strZoku1 = strArray2(2)
+                    Teach(OS2).strZoku2 = strArray2(3)
+                    Teach(OS2).strZoku3 = strArray2(4)
+                    Teach(OS2).strZoku4 = strArray2(5)
+                    Teach(OS2).strZoku5 = strArray2(6)
                     str = strArray2(7)
 
                     Teach(OS2).opt1JKN = 0
@@ -688,7 +688,7 @@ TRINO03S:
                     Teach(OS2).opt1JKN = CInt(strArray2(7))
                     Teach(OS2).optONAJ = CInt(strArray2(8))
                     Teach(OS2).optNJKN = CInt(strArray2(9))
-                    Teach(OS2).strZoku6 = CStr(strArray2(10))
+                    Teach(OS2).strZoku6 = strArray2(10)
 
                     intHiru = intHiru + 1
 
@@ -700,7 +700,7 @@ TRINO03S:
 
                     Teach(OS2).iLock = CInt(strArray2(3))   'strArray2(3) = "許可"
 
-                    YY = fstriNMExpand(CStr(strArray2(4)))
+                    YY = fstriNMExpand(strArray2(4))
 
 
                     Teach(OS2).iOPT.iNM = CType(gintKihon.iNM.Clone(), Integer(,))
@@ -803,7 +803,7 @@ TRINO03S:
                     Sentaku(OS2).iLock = CInt(strArray2(0))   'strArray2(0) = "許可"
 
                     Sentaku(OS2).iOPT = CType(gintKihon.iNM.Clone(), Integer(,))
-                    YY = fstriNMExpand(CStr(strArray2(1)))
+                    YY = fstriNMExpand(strArray2(1))
 
                     intHiru = intHiru + 1
 
@@ -839,7 +839,7 @@ TRINO03S:
                         ' The flag string is padded to 33 characters, with null characters turned
                         ' into spaces. A longer string is cut to 33 by the ReDim below. For
                         ' example, "ab" becomes "ab" followed by 31 spaces.
-                        Sentaku(OS2).CRLT(OS7).jFlg = CStr(strArray2(0)).PadRight(33).Replace(vbNullChar, " ").ToCharArray()
+                        Sentaku(OS2).CRLT(OS7).jFlg = strArray2(0).PadRight(33).Replace(vbNullChar, " ").ToCharArray()
 
                         If Sentaku(OS2).CRLT(OS7).jFlg Is Nothing Then
                             ReDim Sentaku(OS2).CRLT(OS7).jFlg(32)
@@ -875,10 +875,10 @@ TRINO03S:
                             ' Exactly three fields give the three names. Any other line is used
                             ' whole for all three, trimmed and cut by fstrCRcut.
                             If Not strArray2 Is Nothing AndAlso strArray2.Length = 3 Then
-                                Sentaku(OS2).JName(OS7) = CStr(strArray2(0))
-                                Sentaku(OS2).JName1(OS7) = CStr(strArray2(1))
+                                Sentaku(OS2).JName(OS7) = strArray2(0)
+                                Sentaku(OS2).JName1(OS7) = strArray2(1)
                                 If Trim(Sentaku(OS2).JName1(OS7)) = "" Then Sentaku(OS2).JName1(OS7) = Sentaku(OS2).JName(OS7)   '2021.10.16
-                                Sentaku(OS2).JName2(OS7) = CStr(strArray2(2))
+                                Sentaku(OS2).JName2(OS7) = strArray2(2)
                                 If Trim(Sentaku(OS2).JName2(OS7)) = "" Then Sentaku(OS2).JName2(OS7) = Sentaku(OS2).JName(OS7)   '2021.10.16
                             Else
                                 strjFLG2 = New Text.StringBuilder(strArray(intHiru))
@@ -1017,7 +1017,7 @@ TRINO03S:
 
                     ' Same padding rule as the joint-lesson flags: 33 characters, with nulls as
                     ' spaces.
-                    JUGYO(OS2).CRLT(0).jFlg = CStr(strArray2(4)).PadRight(33).Replace(vbNullChar, " ").ToCharArray()
+                    JUGYO(OS2).CRLT(0).jFlg = strArray2(4).PadRight(33).Replace(vbNullChar, " ").ToCharArray()
                     If Not JUGYO(OS2).CRLT(0).jFlg.Length = 33 Then
                         ReDim Preserve JUGYO(OS2).CRLT(0).jFlg(32)
                     End If
