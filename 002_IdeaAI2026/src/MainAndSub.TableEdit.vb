@@ -119,7 +119,6 @@ Partial Module MainAndSub
         mdi2020.Instance.popCPASTE.Enabled = True
         popClass = Class_Renamed(popCINDEX).Clones()
         popInClass = InClass2020(popCINDEX).Clones()
-        popInClass = InClass2020(popCINDEX).Clones()
         mdi2020.Instance.popCCUT.Enabled = True
         mdi2020.Instance.popCINS.Text = "挿入"
         ' cutCFLG=2 marks a copied class held for pasting; DELClass resets it to 0.
@@ -144,7 +143,6 @@ Partial Module MainAndSub
             For i = popCINDEX + 1 To gintClass
                 sItteC(i - 1)
                 Class_Renamed(i - 1) = Class_Renamed(i).Clones()
-                InClass2020(i - 1) = InClass2020(i).Clones()
                 InClass2020(i - 1) = InClass2020(i).Clones()
             Next i
             sItteC(gintClass) : gintClass = gintClass - 1
