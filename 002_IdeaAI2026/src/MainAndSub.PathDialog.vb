@@ -653,7 +653,7 @@ Partial Module MainAndSub
                             fstrGetPathName = ""
                         End If
 
-                    Case -10
+                    Case fstrPathFlg.FTEA
                         'CmnDialog.DialogTitleプロパティ
                         mdi2020.Instance.CmnDialogOpen.Title = "出力先の先生順テキストデータファイル名を指定"
                         mdi2020.Instance.CmnDialogSave.Title = "出力先の先生順テキストデータファイル名を指定"
