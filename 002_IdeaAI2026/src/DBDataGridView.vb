@@ -15,9 +15,9 @@ Public Class DBDataGridView
         End If
 
         If Define.GintTiltWheel > 0 Then
-            ' &H20E is WM_MOUSEHWHEEL, the horizontal tilt-wheel message. It is handled only when
+            ' WM_MOUSEHWHEEL is the horizontal tilt-wheel message. It is handled only when
             ' Define.GintTiltWheel is positive and the message targets this grid's own handle.
-            If m.Msg = &H20E Then
+            If m.Msg = Define2.WM_MOUSEHWHEEL Then
                 If m.HWnd <> Me.Handle Then
                 Else
                     If HorizontalScrollBar.Visible Then
