@@ -1,7 +1,5 @@
-Imports Microsoft.Office.Interop
 Imports IdeaAI2026.MainAndSub
 Imports io = System.IO
-Imports Microsoft.Office.Interop.Excel
 Imports System.Security.Cryptography
 Imports Microsoft.Win32
 

@@ -2,7 +2,6 @@ Option Strict Off
 Option Explicit On
 
 Imports Microsoft.Win32
-Imports IdeaAI2026T.OpenHUD
 
 Partial Module MainAndSub
 

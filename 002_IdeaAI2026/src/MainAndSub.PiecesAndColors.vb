@@ -3,7 +3,6 @@ Imports System.Runtime.InteropServices
 
 Imports System.Management
 
-Imports System.Windows.Media.Media3D
 
 
 

@@ -1,13 +1,5 @@
 Imports VB = Microsoft.VisualBasic
-Imports stdole
-Imports IWshRuntimeLibrary
-Imports IdeaAI2026.Teacher
-Imports IdeaAI2026.Subject
-Imports IdeaAI2026.cshData
-Imports IdeaAI2026.cshSdata
 Imports IdeaAI2026.prin
-Imports IdeaAI2026.Room
-Imports IdeaAI2026.IdeaAI2026Data
 
 
 Partial Module fileinout

@@ -12,7 +12,6 @@ Imports System.Reflection
 Imports System.Runtime.Serialization.Formatters
 Imports System.Runtime.Serialization.Formatters.Binary
 Imports System.Runtime.CompilerServices
-Imports CLASS_COMMAND
 
 
 Partial Module prin
