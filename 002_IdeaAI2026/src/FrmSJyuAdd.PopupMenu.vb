@@ -9,7 +9,6 @@ Partial Public Class FrmSJyuAdd
 
     Private Sub grdSJyu_Deleted() Handles grdSJyu.Deleted  ' add 20200109
         Dim i As Integer
-        '追加 #0079
         For i = 1 To grdSJyu.RowCount - 1
             ' After a delete, column 0 is cleared on every row below row 0, and row 0 is kept.
             grdSJyu.Item(0, i).Value = ""
@@ -151,7 +150,6 @@ Partial Public Class FrmSJyuAdd
     End Sub
 
     Private Sub Command12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command12.Click
-        '追加 #0157
         If Me.WindowState = 2 Then
             ' A WindowState of 2 (Maximized) is set back to 0 (Normal) before sizing.
             Me.WindowState = 0
@@ -210,7 +208,6 @@ Partial Public Class FrmSJyuAdd
 
         popupDEF1.popSJNAME = wkSENTAKU.JName(popSaddINDEX)    'Popupメニュー改善宣言　1/6/2021
 
-        '#258 add
         PopSJaddCUT.Enabled = True
         popupDEF1.cutSFLG = 1
 
@@ -239,7 +236,6 @@ Partial Public Class FrmSJyuAdd
 
         popupDEF1.popSJNAME = wkSENTAKU.JName(popSaddINDEX)    'Popupメニュー改善宣言　1/6/2021
 
-        '#258 add
         popupDEF1.cutSFLG = 1
 
         ' The rows must be copied to the shared clipboard before RemoveRange drops them from
