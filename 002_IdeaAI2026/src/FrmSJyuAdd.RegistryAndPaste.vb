@@ -344,7 +344,7 @@ Partial Public Class FrmSJyuAdd
         If TxtintG.Visible Then TxtintG_Leave(TxtintG, New System.EventArgs())
         Me.ResumeLayout(True)
     End Sub
-    Private Sub CheckBox1_CheckedChanged(sender As Object, e As EventArgs) Handles ChkGroup.CheckedChanged
+    Private Sub ChkGroup_CheckedChanged(sender As Object, e As EventArgs) Handles ChkGroup.CheckedChanged
         JyuGroup.Visible = ChkGroup.Checked
         ' Column visibility always follows the box, but data and isEdited change only once sFin is
         ' True, so loading does not mark the form edited.

@@ -661,7 +661,7 @@ Partial Public Class frmClassJS
     ''' <summary>
     ''' Bound to Shown rather than Load, so this setup runs after the window is first displayed.
     ''' </summary>
-    Private Sub frmClassJS_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Shown
+    Private Sub frmClassJS_Shown(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Shown
 
         FandS.MouseUpComplete(Me, AddressOf XButton_Click)
         gintUpdateFlg = 1
@@ -1058,7 +1058,7 @@ Partial Public Class frmClassJS
         End If
     End Sub
 
-    Private Sub frmClassJS_Load_1(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmClassJS_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
     End Sub
 

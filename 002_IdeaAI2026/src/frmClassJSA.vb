@@ -219,7 +219,7 @@ nextjs1:
         frmClassJSA_Paint(Me)
     End Sub
 
-    Private Sub frmClassJSA_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Shown
+    Private Sub frmClassJSA_Shown(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Shown
         ' Runs on Shown. sFin must be set before the size changes below so frmClassJSA_Resize fits
         ' the grid to them.
         sFin = True

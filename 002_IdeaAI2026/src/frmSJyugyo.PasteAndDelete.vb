@@ -316,7 +316,7 @@ Partial Public Class frmSJyugyo
         End If
     End Sub
 
-    Private Sub CheckBox1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChkGroup.CheckedChanged
+    Private Sub ChkGroup_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChkGroup.CheckedChanged
         JyuGroup.Visible = ChkGroup.Checked
         ' Column visibility always follows the box. The data and the step count change only once
         ' sFin is set and the value really differs.

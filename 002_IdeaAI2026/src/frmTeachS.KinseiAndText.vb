@@ -465,7 +465,7 @@ Partial Public Class frmTeachS
 
     End Sub
 
-    Private Sub CheckSchool_CheckStateChanged(sender As Object, e As System.EventArgs) Handles CheckSchoolRen.CheckStateChanged
+    Private Sub CheckSchoolRen_CheckStateChanged(sender As Object, e As System.EventArgs) Handles CheckSchoolRen.CheckStateChanged
         If sFin = False Then Exit Sub
         If CheckSchoolRen.Enabled = False Then Exit Sub
         Try

@@ -502,7 +502,7 @@ Public Class Part7_LessonsTests
     Public Sub Part7_ClassHoursTable_ShowsEachClassTotalAndItsLessonHours()
         Make()
         MESfrmClassJSA = 1
-        Dim f As frmClassJSA = NewChild(Of frmClassJSA)()
+        Dim f As frmClassJSA = NewChild(Of frmClassJSA)(load:="frmClassJSA_Shown")
         Assert.Equal("C1", CStr(f.grdJyu.Item(0, 1).Value))
         Assert.Equal("L4", CStr(f.grdJyu.Item(5, 0).Value))
         Assert.Equal("11", CStr(f.grdJyu.Item(1, 1).Value))               ' 3+3+2+3
@@ -537,7 +537,7 @@ Public Class Part7_LessonsTests
         Make()
         Dim sj = ElectivesWindow(), jg = LessonsGrid()                    ' a double-click on a row shows its elective or lesson there
         gintCNO = 3 : MESfrmClassJS = 1
-        Dim f As frmClassJS = NewChild(Of frmClassJS)()
+        Dim f As frmClassJS = NewChild(Of frmClassJS)(load:="frmClassJS_Shown")
         Dim row = Function(col6 As String, col7 As String) Enumerable.Range(1, f.grdJyu.RowCount - 1).First(
                       Function(i) CStr(f.grdJyu.Item(6, i).Value) = col6 AndAlso CStr(f.grdJyu.Item(7, i).Value) = col7)
         f.grdJyu_DblClick(4, row("2", "1"))                               ' 教室 of S1-2 (R4)
