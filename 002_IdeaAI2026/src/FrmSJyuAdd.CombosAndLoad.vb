@@ -73,7 +73,7 @@ Partial Public Class FrmSJyuAdd
                     ' the ComboN list.
                     j = Val(StrConv(ComboN.Text, vbNarrow, 1041))
                     If j <= 0 Then j = 0
-                    If j > 32 Then j = 32
+                    If j > Limit_of_TANISU Then j = Limit_of_TANISU
                     X = j
                 Else
                     X = ComboN.SelectedIndex
@@ -225,7 +225,7 @@ Partial Public Class FrmSJyuAdd
             If ComboN.SelectedIndex = -1 And ComboN.Text <> "" Then
                 j = Val(StrConv(ComboN.Text, vbNarrow, 1041))
                 If j <= 0 Then j = 0
-                If j > 32 Then j = 32
+                If j > Limit_of_TANISU Then j = Limit_of_TANISU
                 S = j
             Else
                 S = ComboN.SelectedIndex

@@ -348,7 +348,7 @@ Partial Public Class frmClassJS
                     ' no digits gives 0, which becomes 1.
                     N = Val(StrConv(ComboN.Text, VbStrConv.Narrow, 1041))
                     If N <= 0 Then N = 1
-                    If N > 32 Then N = 32
+                    If N > Limit_of_TANISU Then N = Limit_of_TANISU
                     Num = N
                 Else
                     If ComboN.SelectedIndex >= 0 Then

@@ -43,7 +43,7 @@ Public Class frmJTeachSEL
             l.CheckOnClick = True : l.IntegralHeight = False
         Next
         LabelTani.SetBounds(10, 406, 90, 24) : LabelTani.Text = "時数（週）"
-        NumTani.SetBounds(100, 404, 60, 24) : NumTani.Minimum = 1 : NumTani.Maximum = 32
+        NumTani.SetBounds(100, 404, 60, 24) : NumTani.Minimum = 1 : NumTani.Maximum = Limit_of_TANISU
         ButtonNext.SetBounds(380, 402, 100, 28) : ButtonNext.Text = "次へ"
         ButtonCancel.SetBounds(485, 402, 100, 28) : ButtonCancel.Text = "キャンセル"
         ButtonCancel.DialogResult = DialogResult.Cancel
@@ -57,7 +57,7 @@ Public Class frmJTeachSEL
         For i As Integer = 1 To gintTeach : ListTeach.Items.Add(Trim(Teach(i).strName)) : Next
         For i As Integer = 1 To gintLesson : ListLesson.Items.Add(Trim(Lesson(i).strName)) : Next
         For i As Integer = 1 To gintRoom : ListRoom.Items.Add(Trim(Room(i).strName)) : Next
-        NumTani.Value = Math.Max(1, Math.Min(32, If(gintJTANI > 0, gintJTANI, 3)))
+        NumTani.Value = Math.Max(1, Math.Min(Limit_of_TANISU, If(gintJTANI > 0, gintJTANI, 3)))
     End Sub
 
     ''' <summary>チェックした順を覚える（一覧の行 k は番号 k + 1）。</summary>
@@ -184,12 +184,12 @@ Public Class frmJTLessonSEL
         LabelDescription.Text = "時数を変える科目にチェックをつけ、時数を指定して［次へ］をクリックしてください"
         ButtonOK.Text = "次へ"
         LabelTani.SetBounds(250, 130, 100, 20) : LabelTani.Text = "時数（週）"
-        NumTani.SetBounds(250, 152, 60, 24) : NumTani.Minimum = 1 : NumTani.Maximum = 32
+        NumTani.SetBounds(250, 152, 60, 24) : NumTani.Minimum = 1 : NumTani.Maximum = Limit_of_TANISU
         Me.Controls.AddRange(New Control() {LabelTani, NumTani})
     End Sub
     Private Sub Me_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         FillList(gintLesson, Function(i) Trim(Lesson(i).strName), Function(i) False)
-        NumTani.Value = Math.Max(1, Math.Min(32, If(gintJTANI > 0, gintJTANI, 3)))
+        NumTani.Value = Math.Max(1, Math.Min(Limit_of_TANISU, If(gintJTANI > 0, gintJTANI, 3)))
     End Sub
     Protected Overrides Function Commit() As Boolean
         Dim p = PickedNos()

@@ -140,7 +140,7 @@ Partial Public Class frmJyugyo
                 ' The count is clamped to 0..32, which matches the 32 split columns. Typing 40
                 ' stores 32.
                 If ii <= 0 Then ii = 0
-                If ii > 32 Then ii = 32
+                If ii > Limit_of_TANISU Then ii = Limit_of_TANISU
                 iNo2 = ii
                 ComboN.SelectedIndex = iNo2
             Else

@@ -294,7 +294,7 @@ Partial Public Class frmSJyugyo
                     ' because every slot loop runs to 32.
                     numx = Val(StrConv(ComboN.Text, VbStrConv.Narrow, 1041))
                     If numx <= 0 Then numx = 0
-                    If numx > 32 Then numx = 32
+                    If numx > Limit_of_TANISU Then numx = Limit_of_TANISU
                     K = numx
                 Else
                     K = ComboN.SelectedIndex
@@ -447,7 +447,7 @@ Partial Public Class frmSJyugyo
                 Dim numx As Integer
                 numx = Val(StrConv(ComboN.Text, VbStrConv.Narrow, 1041))
                 If numx <= 0 Then numx = 0
-                If numx > 32 Then numx = 32
+                If numx > Limit_of_TANISU Then numx = Limit_of_TANISU
                 K = numx
             Else
                 K = ComboN.SelectedIndex

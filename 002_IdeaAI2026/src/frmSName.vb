@@ -39,7 +39,7 @@ Public Class frmSName
         Next
         Dim lt As New Label With {.Text = "時数"}
         lt.SetBounds(10, 114, 70, 22)
-        NumTani.SetBounds(85, 110, 60, 24) : NumTani.Minimum = 1 : NumTani.Maximum = 32
+        NumTani.SetBounds(85, 110, 60, 24) : NumTani.Minimum = 1 : NumTani.Maximum = Limit_of_TANISU
         ButtonOK.SetBounds(110, 152, 100, 28) : ButtonOK.Text = "OK"
         ButtonCancel.SetBounds(215, 152, 100, 28) : ButtonCancel.Text = "キャンセル"
         ButtonCancel.DialogResult = DialogResult.Cancel
@@ -51,7 +51,7 @@ Public Class frmSName
         txtName(0).Text = gstrSNAME
         txtName(1).Text = gstrSNAME1
         txtName(2).Text = gstrSNAME2
-        NumTani.Value = Math.Max(1, Math.Min(32, If(gintSTANI > 0, gintSTANI, 1)))
+        NumTani.Value = Math.Max(1, Math.Min(Limit_of_TANISU, If(gintSTANI > 0, gintSTANI, 1)))
     End Sub
 
     Private Sub ButtonOK_Click(sender As Object, e As EventArgs) Handles ButtonOK.Click

@@ -28,7 +28,7 @@ Public Class frmSetteiWZ3
         Dim ln As New Label With {.Text = "行事の名前"} : ln.SetBounds(250, 130, 100, 20)
         TextName.SetBounds(250, 152, 100, 24)
         Dim lt As New Label With {.Text = "時間数"} : lt.SetBounds(250, 184, 100, 20)
-        NumTani.SetBounds(250, 206, 60, 24) : NumTani.Minimum = 1 : NumTani.Maximum = 32
+        NumTani.SetBounds(250, 206, 60, 24) : NumTani.Minimum = 1 : NumTani.Maximum = Limit_of_TANISU
         CheckTannin.SetBounds(250, 240, 105, 40) : CheckTannin.Text = "担任の先生も入れる" : CheckTannin.Checked = True
         Me.Controls.AddRange(New Control() {ln, TextName, lt, NumTani, CheckTannin})
     End Sub
