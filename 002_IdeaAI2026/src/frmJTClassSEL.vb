@@ -531,7 +531,7 @@ Partial Public Class frmJTClassSEL
                                 ' JUGYO(0) template.
                                 For jj = 1 To 32
                                     If jj <= gintJTANI Then
-                                        Mid(Define.JUGYO(work3).CRLT(0).jFlg, jj, 1) = CStr("○")
+                                        Mid(Define.JUGYO(work3).CRLT(0).jFlg, jj, 1) = "○"
                                         Define.JUGYO(work3).intNKJH(jj).intJnum = jj
                                         Define.JUGYO(work3).intNKJH(jj).intKnum = jj
                                         Define.JUGYO(work3).intNKJH(jj).intHOPT = 10
