@@ -3,7 +3,7 @@ Option Explicit On
 
 ''' <summary>
 ''' 一覧から選ぶダイアログの共通部分。説明の行、一覧（複数選択はチェック、単一選択はリスト）、
-''' [OK]・[キャンセル]。項目の番号は Items の Tag（1 から）で持つ。
+''' [OK]・[キャンセル]。項目の番号は ItemNo（1 から）で持つ。
 ''' </summary>
 Public Class frmPickBase
     Inherits System.Windows.Forms.Form
