@@ -1,6 +1,4 @@
 Imports IdeaAI2026.MainAndSub
-Imports IdeaAI2026.DefinePartSENTAKU
-Imports IdeaAI2026.DefinePartLESSON
 
 
 Partial Public Class frmSJyugyo

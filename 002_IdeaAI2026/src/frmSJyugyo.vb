@@ -1,7 +1,6 @@
 Option Strict Off
 Option Explicit On
 Imports IdeaAI2026.Define2
-Imports IdeaAI2026.frmMainSA
 Partial Public Class frmSJyugyo
     Inherits System.Windows.Forms.Form
 
