@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 
 Partial Module TENAOSINEXT
-    ''' <summary>振替の制限を使わない（すべて移せる）。FrmRemoveFromThisDH と MainAndSub.4 の設定読込が書く。</summary>
+    ''' <summary>振替の制限を使わない（すべて移せる）。FrmRemoveFromThisDH と subInitTBL の設定読込が書く。</summary>
     Friend F_Bol_LimitAll As Boolean
     ''' <summary>1 = 同じコマには戻さない、2 = 同じ日にも置かない。</summary>
     Friend F_Int_LimitDHType As Integer
