@@ -11,7 +11,7 @@ Imports IdeaAI2026.Define2
 ''' designer builds it, without that constructor.
 ''' </summary>
 <Collection("IdeaAI2026 UI")>
-Public Class Part8_SetteiMenuTests
+Public Class SetteiMenuTests
 
     ''' <summary>What a right click on the control does to its popup (Mono's Show(control, point) leaves SourceControl unset).</summary>
     Private Shared Sub RightClick(ByVal menu As ContextMenuStrip, ByVal c As Control)
@@ -317,7 +317,7 @@ Public Class Part8_SetteiMenuTests
 
     <Fact>
     Public Sub Part8_Meeting_InTheShownMainWindow_TheHoursAskedForReachTheMeeting()
-        Part7_LessonsTests.OpenedTimetable()
+        LessonsTests.OpenedTimetable()
         Using New Answerer(own:=Sub(fm)
                                     Dim n = CType(fm, frmSName)
                                     n.txtName(0).Text = "職員会議" : n.NumTani.Value = 2

@@ -14,7 +14,7 @@ Imports IdeaAI2026
 ''' the licence check: they create mdi2020.Instance and fill a small timetable in memory.
 ''' </summary>
 <Collection("IdeaAI2026 UI")>
-Public Class Part5_PrintOutputTests
+Public Class PrintOutputTests
     Implements IDisposable
 
     ''' <summary>Puts the print switches back so the next test starts as the program does.</summary>

@@ -11,7 +11,7 @@ Imports IdeaAI2026.Define2
 ''' 4 subjects, one elective, one fixed piece, one teacher-forbidden slot and one closed slot).
 ''' </summary>
 <Collection("IdeaAI2026 global state")>
-Public Class Part3_AIEngineTests
+Public Class AIEngineTests
 
     Private Shared ReadOnly lockObj As New Object()
     Private Shared created As Boolean

@@ -13,7 +13,7 @@ Imports IdeaAI2026.Define2
 ''' licence check).
 ''' </summary>
 <Collection("IdeaAI2026 UI")>
-Public Class Part9_OptionsAdjustHelpTests
+Public Class OptionsAdjustHelpTests
 
     ''' <summary>The small timetable, created by the AI as the creation menu does.</summary>
     Private Shared Sub Created()

@@ -11,7 +11,7 @@ Imports IdeaAI2026.Define2
 ''' main window, put in place as the menu's Instance, and opened through the menu handler.
 ''' </summary>
 <Collection("IdeaAI2026 UI")>
-Public Class Part6_MastersTests
+Public Class MastersTests
 
     ''' <summary>
     ''' Opens a master list window through its menu handler: the form is put in place as Instance, the

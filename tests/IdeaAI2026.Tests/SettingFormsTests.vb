@@ -7,7 +7,7 @@ Option Explicit On
 ''' memory and drives the forms as mdi2020's menus open them.
 ''' </summary>
 <Collection("IdeaAI2026 UI")>
-Public Class Part4_SettingFormsTests
+Public Class SettingFormsTests
 
     ''' <summary>5 days x 6 periods, 2 classes (grade 1), rooms, lessons, teachers; lesson 1 placed on day 1 period 2.</summary>
     Private Shared Sub MakeTimetable(Optional hopt As Integer = 10)

@@ -11,7 +11,7 @@ Imports IdeaAI2026.Define
 ''' issue-19, -34 and -43 tests, which open the timetable in the shown main window (OpenedTimetable).
 ''' </summary>
 <Collection("IdeaAI2026 UI")>
-Public Class Part7_LessonsTests
+Public Class LessonsTests
     Implements IDisposable
 
     ''' <summary>

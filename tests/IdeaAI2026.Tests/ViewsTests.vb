@@ -7,7 +7,7 @@ Imports IdeaAI2026.AIgogo
 ' Everything runs behind the licence check: the tests create mdi2020.Instance and call its menu
 ' handlers, as Sub Main would after fiRegCheck.
 <Collection("IdeaAI2026 UI")>
-Public Class Part2_ViewsTests
+Public Class ViewsTests
 
     Private Shared Sub SmallData()
         gintTeach = 3 : gintClass = 2 : gintRoom = 1 : gintLesson = 1 : gintSJyugyo = 0 : gintJyugyo = 0
