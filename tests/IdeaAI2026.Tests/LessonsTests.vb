@@ -118,7 +118,7 @@ Public Class LessonsTests
     ' ---------------- issue 4: joined events ----------------
 
     <Fact>
-    Public Sub Part7_RoomDetail_Command2_SwitchesToRepairModeAndStoresIt()
+    Public Sub RoomDetail_Command2_SwitchesToRepairModeAndStoresIt()
         Make()
         gintRNO = 2 : MESfrmRoomS = 1                                     ' 1: the guide (frmAutoReport) was shown already
         Dim f As frmRoomS = NewChild(Of frmRoomS)()
@@ -132,7 +132,7 @@ Public Class LessonsTests
     End Sub
 
     <Fact>
-    Public Sub Part7_ListView_Pic2DoubleClick_OpensTheShownClass()
+    Public Sub ListView_Pic2DoubleClick_OpensTheShownClass()
         Make()
         CloseClassWindows()
         Dim f As frmTenall2 = Bare(Of frmTenall2)()
@@ -144,7 +144,7 @@ Public Class LessonsTests
     End Sub
 
     <Fact>
-    Public Sub Part7_SubList_Pic1DoubleClickOnTheHeaderColumn_OpensThatRowsClass()
+    Public Sub SubList_Pic1DoubleClickOnTheHeaderColumn_OpensThatRowsClass()
         Make()
         CloseClassWindows()
         Dim f As frmTenav2 = Bare(Of frmTenav2)()
@@ -162,7 +162,7 @@ Public Class LessonsTests
     End Sub
 
     <Fact>
-    Public Sub Part7_DeleteRemainingPieces_KeepsThePlacedPiece_UndoGivesTheRestBack()
+    Public Sub DeleteRemainingPieces_KeepsThePlacedPiece_UndoGivesTheRestBack()
         Make()
         Dim m As mdi2020 = mdi2020.Instance
         Using New Driver(DialogResult.Yes)
@@ -178,7 +178,7 @@ Public Class LessonsTests
     End Sub
 
     <Fact>
-    Public Sub Part7_DeleteAll_NormalOnly_ElectivesOnly_EachUndoable()
+    Public Sub DeleteAll_NormalOnly_ElectivesOnly_EachUndoable()
         Make()
         Dim m As mdi2020 = mdi2020.Instance
         Using New Driver(DialogResult.Yes)
@@ -199,7 +199,7 @@ Public Class LessonsTests
     End Sub
 
     <Fact>
-    Public Sub Part7_DeleteByGrade_RemovesTheGradesLessonsAndElectives()
+    Public Sub DeleteByGrade_RemovesTheGradesLessonsAndElectives()
         Make()
         Dim f As frmJSNenDSEL = frmJSNenDSEL.Instance
         f.Show()
@@ -259,7 +259,7 @@ Public Class LessonsTests
     End Sub
 
     <Fact>
-    Public Sub Part7_DeleteByDayAndPeriod_RemovesThePieceOnTheMarkedSlot()
+    Public Sub DeleteByDayAndPeriod_RemovesThePieceOnTheMarkedSlot()
         Make()
         Dim f As frmJDHDel = frmJDHDel.Instance
         f.Show()
@@ -283,7 +283,7 @@ Public Class LessonsTests
     ' ---------------- issue 7: changing pieces ----------------
 
     <Fact>
-    Public Sub Part7_AllTeachersUnset_ClearsEveryTeacherField_AndUnplacesThePieces()
+    Public Sub AllTeachersUnset_ClearsEveryTeacherField_AndUnplacesThePieces()
         Make()
         Using New Driver(DialogResult.OK)
             mdi2020.Instance.menuJugyoTTDel_Click(Nothing, EventArgs.Empty)
@@ -299,7 +299,7 @@ Public Class LessonsTests
     End Sub
 
     <Fact>
-    Public Sub Part7_HoursOfASubject_ForTheCheckedClass_ChangesOnlyThatLesson()
+    Public Sub HoursOfASubject_ForTheCheckedClass_ChangesOnlyThatLesson()
         Make()
         Dim f As frmJTLessonSEL = frmJTLessonSEL.Instance
         f.Show()
@@ -322,7 +322,7 @@ Public Class LessonsTests
     End Sub
 
     <Fact>
-    Public Sub Part7_HoursOfAnElective_TheCheckedOneGetsTheEnteredCount()
+    Public Sub HoursOfAnElective_TheCheckedOneGetsTheEnteredCount()
         Make()
         Dim f As frmSTChoice = frmSTChoice.Instance
         Using New Driver(DialogResult.OK, Driver.Input("4"))
@@ -357,7 +357,7 @@ Public Class LessonsTests
     End Function
 
     <Fact>
-    Public Sub Part7_LessonsPopup_InsertCopyPasteDeleteCutAndInsertCut()
+    Public Sub LessonsPopup_InsertCopyPasteDeleteCutAndInsertCut()
         Make()
         Dim m As mdi2020 = mdi2020.Instance
         Dim f As frmJyugyo = LessonsGrid()
@@ -386,7 +386,7 @@ Public Class LessonsTests
     End Sub
 
     <Fact>
-    Public Sub Part7_LessonsPopup_PasteCanBeUndone()
+    Public Sub LessonsPopup_PasteCanBeUndone()
         Make()
         Dim m As mdi2020 = mdi2020.Instance
         Dim f As frmJyugyo = LessonsGrid()
@@ -401,7 +401,7 @@ Public Class LessonsTests
     End Sub
 
     <Fact>
-    Public Sub Part7_LessonsPopup_OpenDetail_OpensTheClassOfTheRow()
+    Public Sub LessonsPopup_OpenDetail_OpensTheClassOfTheRow()
         Make()
         CloseClassWindows()
         Dim f As frmJyugyo = LessonsGrid()
@@ -413,7 +413,7 @@ Public Class LessonsTests
     End Sub
 
     <Fact>
-    Public Sub Part7_LessonsGrid_UnsetCheck_ShowsTheFirstUnsetRow_ElseSaysNone()
+    Public Sub LessonsGrid_UnsetCheck_ShowsTheFirstUnsetRow_ElseSaysNone()
         Make()
         Dim f As frmJyugyo = LessonsGrid()
         f.Height = 150                                                    ' a few rows on screen, so the grid can scroll
@@ -435,7 +435,7 @@ Public Class LessonsTests
     End Sub
 
     <Fact>
-    Public Sub Part7_LessonIdTable_AddWriteClearAndReadBack()
+    Public Sub LessonIdTable_AddWriteClearAndReadBack()
         Make()
         prin.GBolTextFile = False                                         ' no file dialog: the program's scratch file
         Dim file As String = IO.Path.GetTempFileName()                    ' a scratch file of its own, as the program makes one
@@ -480,7 +480,7 @@ Public Class LessonsTests
 
     ''' <summary>The letter count of an elective's ID: a negative count gives the range message (no cast error).</summary>
     <Fact>
-    Public Sub Part7_LessonIdLetters_ANegativeCountGivesTheRangeMessage()
+    Public Sub LessonIdLetters_ANegativeCountGivesTheRangeMessage()
         Make()
         giJIDJS = 1 : MESfrmJID = 1
         Dim f As frmJID = frmJID.Instance
@@ -499,7 +499,7 @@ Public Class LessonsTests
     ' ---------------- issue 7: checks ----------------
 
     <Fact>
-    Public Sub Part7_ClassHoursTable_ShowsEachClassTotalAndItsLessonHours()
+    Public Sub ClassHoursTable_ShowsEachClassTotalAndItsLessonHours()
         Make()
         MESfrmClassJSA = 1
         Dim f As frmClassJSA = NewChild(Of frmClassJSA)(load:="frmClassJSA_Shown")
@@ -513,7 +513,7 @@ Public Class LessonsTests
     End Sub
 
     <Fact>
-    Public Sub Part7_CheckWindows_OneTilePerClassRoomSubjectAndTeacher()
+    Public Sub CheckWindows_OneTilePerClassRoomSubjectAndTeacher()
         Make()
         MESfrmClassJA = 1 : MESfrmRoomJA = 1 : MESfrmLessonJA = 1 : MESfrmTeachJA = 1
         Dim c = NewChild(Of frmClassJA)(), r = NewChild(Of frmRoomJA)(), l = NewChild(Of frmLessonJA)(), t = NewChild(Of frmTeachJA)()
@@ -533,7 +533,7 @@ Public Class LessonsTests
     ''' another lesson's, left untouched, keeps the 0 hours.
     ''' </summary>
     <Fact>
-    Public Sub Part7_ClassLessonsDetail_EscAndAnUntouchedEditorKeepTheRowsValues()
+    Public Sub ClassLessonsDetail_EscAndAnUntouchedEditorKeepTheRowsValues()
         Make()
         Dim sj = ElectivesWindow(), jg = LessonsGrid()                    ' a double-click on a row shows its elective or lesson there
         gintCNO = 3 : MESfrmClassJS = 1
@@ -575,7 +575,7 @@ Public Class LessonsTests
     End Function
 
     <Fact>
-    Public Sub Part7_NormalToElective_TheCheckedLessonsBecomeOneElective()
+    Public Sub NormalToElective_TheCheckedLessonsBecomeOneElective()
         Make()
         Using New Driver(DialogResult.OK, Pick(Of frmJyuSen)(Sub(d)
                                                                  For Each cb In d.chkSenPrn3.Skip(1) : cb.CheckState = CheckState.Unchecked : Next   ' (the dialog keeps the last checks)
@@ -602,7 +602,7 @@ Public Class LessonsTests
     End Sub
 
     <Fact>
-    Public Sub Part7_ElectiveToNormal_EachRowBecomesALesson()
+    Public Sub ElectiveToNormal_EachRowBecomesALesson()
         Make()
         Using New Driver(DialogResult.OK, SenCheck(1))
             Invoke(mdi2020.Instance, "MenuJSJconvertStoJ_Click", Nothing, EventArgs.Empty)
@@ -617,7 +617,7 @@ Public Class LessonsTests
     End Sub
 
     <Fact>
-    Public Sub Part7_BlankElectives_TheEnteredNumberIsAdded()
+    Public Sub BlankElectives_TheEnteredNumberIsAdded()
         Make()
         Using New Driver(DialogResult.OK, Driver.Input("2"))
             Invoke(mdi2020.Instance, "menuJSJaddSJ_Click", Nothing, EventArgs.Empty)
@@ -661,7 +661,7 @@ Public Class LessonsTests
     End Function
 
     <Fact>
-    Public Sub Part7_MergeElectives_TheCheckedOneJoinsTheChosenOne()
+    Public Sub MergeElectives_TheCheckedOneJoinsTheChosenOne()
         Make()
         AddSecondElective()
         MergeS2IntoS1()
@@ -675,7 +675,7 @@ Public Class LessonsTests
     End Sub
 
     <Fact>
-    Public Sub Part7_MergeElectives_MoreThan50RowsIsRefused()
+    Public Sub MergeElectives_MoreThan50RowsIsRefused()
         Make()
         AddSecondElective()
         Sentaku(2).intCRLTMAX = 49                                        ' 2 + 49 rows
@@ -687,7 +687,7 @@ Public Class LessonsTests
     ' ---------------- issue 7: electives window (frmSJyugyo with popup6) ----------------
 
     <Fact>
-    Public Sub Part7_ElectivesPopup_CopyInsertAndDeleteRows()
+    Public Sub ElectivesPopup_CopyInsertAndDeleteRows()
         Make()
         Dim m As mdi2020 = mdi2020.Instance
         Dim f As frmSJyugyo = ElectivesWindow()
@@ -727,7 +727,7 @@ Public Class LessonsTests
     End Sub
 
     <Fact>
-    Public Sub Part7_ElectivesOverview_CopyInsertDelete_AndDoubleClickOpensTheElective()
+    Public Sub ElectivesOverview_CopyInsertDelete_AndDoubleClickOpensTheElective()
         Make()
         Dim m As mdi2020 = mdi2020.Instance
         Dim sj As frmSJyugyo = ElectivesWindow()
@@ -752,7 +752,7 @@ Public Class LessonsTests
     End Sub
 
     <Fact>
-    Public Sub Part7_ElectiveTableInput_PastedRowsAreAddedAsANewElective()
+    Public Sub ElectiveTableInput_PastedRowsAreAddedAsANewElective()
         Make()
         Dim f As FrmSJyuAdd = FrmSJyuAdd.Instance
         f.Show()
@@ -783,7 +783,7 @@ Public Class LessonsTests
     End Sub
 
     <Fact>
-    Public Sub Part7_ClassInParallel_TheChosenLessonBecomesAnElectiveWithTheTargetClass()
+    Public Sub ClassInParallel_TheChosenLessonBecomesAnElectiveWithTheTargetClass()
         Make()
         Dim steps As New List(Of Func(Of Form, Boolean)) From {
             Function(fm)
@@ -825,7 +825,7 @@ Public Class LessonsTests
     End Sub
 
     <Fact>
-    Public Sub Part7_SingleRowEdit_ChangesTheTeacherOfTheRightClickedLessonRow()
+    Public Sub SingleRowEdit_ChangesTheTeacherOfTheRightClickedLessonRow()
         Make()
         Dim f As frmJyugyo = LessonsGrid()
         RightClickRows(f, 6, 6, 2)                                        ' row 6: C2 L2 T2
@@ -846,7 +846,7 @@ Public Class LessonsTests
     ' ---------------- issue 19: electives window on empty settings, lesson grid paste and copy, wizard paste ----------------
 
     <Fact>
-    Public Sub Part7_ElectivesMenu_OnANewMachinesSettings_OpensTheWholeWindowEachTime()
+    Public Sub ElectivesMenu_OnANewMachinesSettings_OpensTheWholeWindowEachTime()
         Dim kept As New KeptSettings("SSIZE", "COLW00")
         Try
             OpenedTimetable()
@@ -881,7 +881,7 @@ Public Class LessonsTests
     End Sub
 
     <Fact>
-    Public Sub Part7_LessonsGrid_CtrlV_EveryPastedCellLands_GridAndLessonAgree()
+    Public Sub LessonsGrid_CtrlV_EveryPastedCellLands_GridAndLessonAgree()
         Dim f As frmJyugyo = LessonsGridShown()
         Dim g As DBDataGridView = f.grdJyu
         SelectCells(g, 2, 4, 5)                                            ' row 2: C1 L2 R1 T2; class and room
@@ -899,7 +899,7 @@ Public Class LessonsTests
     End Sub
 
     <Fact>
-    Public Sub Part7_LessonsPopup_CellCopyAndPasteOfTwoRows_BothRowsLand()
+    Public Sub LessonsPopup_CellCopyAndPasteOfTwoRows_BothRowsLand()
         Dim f As frmJyugyo = LessonsGridShown()
         Dim m As mdi2020 = mdi2020.Instance
         Dim g As DBDataGridView = f.grdJyu
@@ -951,7 +951,7 @@ Public Class LessonsTests
 
     ''' <summary>A real click on a lesson cell, then real Down and Right keys: the current cell moves and the teacher caption follows (the program once ended here).</summary>
     <Fact>
-    Public Sub Part7_LessonsGrid_RealArrowKeys_MoveTheCurrentCell()
+    Public Sub LessonsGrid_RealArrowKeys_MoveTheCurrentCell()
         Dim f As frmJyugyo = LessonsGridShown()
         Dim g As DBDataGridView = f.grdJyu
         f.Location = Drawing.Point.Empty                                   ' its rows inside the main window's area
@@ -964,7 +964,7 @@ Public Class LessonsTests
 
     ''' <summary>設定と表示 > 選択・合同・展開・TT授業の表入力設定 (FrmSJyuAdd) with two real clicks: the current cell follows, and the program goes on.</summary>
     <Fact>
-    Public Sub Part7_ElectiveTableInput_RealClicksMoveTheCurrentCell()
+    Public Sub ElectiveTableInput_RealClicksMoveTheCurrentCell()
         OpenedTimetable()
         mdi2020.Instance.menuSJyuAdd.PerformClick()
         Dim f As FrmSJyuAdd = FrmSJyuAdd.Instance
@@ -982,7 +982,7 @@ Public Class LessonsTests
     ''' teacher; shift+Down and shift+Right extend the selection.
     ''' </summary>
     <Fact>
-    Public Sub Part7_LessonsGrid_RealClickEnterAndShiftArrows()
+    Public Sub LessonsGrid_RealClickEnterAndShiftArrows()
         Dim f As frmJyugyo = LessonsGridShown()
         Dim g As DBDataGridView = f.grdJyu
         f.Location = Drawing.Point.Empty
@@ -1006,7 +1006,7 @@ Public Class LessonsTests
     ''' that a teacher chosen with the keys opens stands on that row at 未設定, and a click that leaves the teacher list opens none.
     ''' </summary>
     <Fact>
-    Public Sub Part7_LessonAndElectiveGrids_RealEnterEditsNothing_TheSubjectListStaysOnItsRow()
+    Public Sub LessonAndElectiveGrids_RealEnterEditsNothing_TheSubjectListStaysOnItsRow()
         Dim f As frmJyugyo = LessonsGridShown()
         f.Location = Drawing.Point.Empty
         Xdo(MouseToCell(f.grdJyu, 2, 5) & " click 1 key Delete")               ' row 5: no teacher
@@ -1052,7 +1052,7 @@ Public Class LessonsTests
 
     ''' <summary>The lessons' and the electives' popup cell copy and paste, each right-click made while another window was active.</summary>
     <Fact>
-    Public Sub Part7_LessonsAndElectivesPopup_CellCopyPasteAfterAnotherWindowWasActive()
+    Public Sub LessonsAndElectivesPopup_CellCopyPasteAfterAnotherWindowWasActive()
         Dim f As frmJyugyo = LessonsGridShown()
         Dim m As mdi2020 = mdi2020.Instance
         CopyTeacherAfterAnotherWindow(f.grdJyu, m.PopupJyugyo, 2, m.POPJCelCOPY, 9, m.POPJCelPASTE)
@@ -1068,7 +1068,7 @@ Public Class LessonsTests
     End Sub
 
     <Fact>
-    Public Sub Part7_LessonWizard_AfterCopy_PasteAndInsertCopiedRowAreOfferedAndWork()
+    Public Sub LessonWizard_AfterCopy_PasteAndInsertCopiedRowAreOfferedAndWork()
         OpenedTimetable()
         Dim m As mdi2020 = mdi2020.Instance
         Dim offered As Boolean, rows As New List(Of String)

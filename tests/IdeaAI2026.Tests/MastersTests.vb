@@ -36,7 +36,7 @@ Public Class MastersTests
     End Sub
 
     <Fact>
-    Public Sub Part6_RoomPopup_InsertThenCutAndInsertMovesARoomWithItsLessons()
+    Public Sub RoomPopup_InsertThenCutAndInsertMovesARoomWithItsLessons()
         TestTimetable.Make()
         Dim m = mdi2020.Instance
         Dim f = OpenList(Of frmRoomA)(Sub() m.menuRoom_Click(Nothing, EventArgs.Empty))
@@ -63,7 +63,7 @@ Public Class MastersTests
     End Sub
 
     <Fact>
-    Public Sub Part6_SubjectPopup_DeleteThenCutAndInsertMovesTheLessonsWithTheirSubjects()
+    Public Sub SubjectPopup_DeleteThenCutAndInsertMovesTheLessonsWithTheirSubjects()
         TestTimetable.Make()
         Dim m = mdi2020.Instance
         Dim f = OpenList(Of frmLessonA)(Sub() m.menuLesson_Click(Nothing, EventArgs.Empty))
@@ -86,7 +86,7 @@ Public Class MastersTests
     End Sub
 
     <Fact>
-    Public Sub Part6_TeacherPopup_CutThenInsertMovesATeacherWithItsLessons()
+    Public Sub TeacherPopup_CutThenInsertMovesATeacherWithItsLessons()
         TestTimetable.Make()
         Dim m = mdi2020.Instance
         Dim f = OpenList(Of frmTeachA)(Sub() m.menuTeach_Click(Nothing, EventArgs.Empty))
@@ -119,7 +119,7 @@ Public Class MastersTests
     End Function
 
     <Fact>
-    Public Sub Part6_TeacherDetails_OpenWindowsFollowTheirTeachersWhenThePopupChangesTheList()
+    Public Sub TeacherDetails_OpenWindowsFollowTheirTeachersWhenThePopupChangesTheList()
         TestTimetable.Make()
         Dim m = mdi2020.Instance
         Dim f = OpenList(Of frmTeachA)(Sub() m.menuTeach_Click(Nothing, EventArgs.Empty))
@@ -153,7 +153,7 @@ Public Class MastersTests
     End Function
 
     <Fact>
-    Public Sub Part6_TeacherBulkOptions_DailyLimitIsSetForTheCheckedTeachersAndTheFormOpensAgain()
+    Public Sub TeacherBulkOptions_DailyLimitIsSetForTheCheckedTeachersAndTheFormOpensAgain()
         TestTimetable.Make()
         Teach(2).optMAX = -5
         Dim seen = BulkTeacherOption(Sub(s) s._selOpt_3.Checked = True,       ' 一日の授業時間制限
@@ -187,7 +187,7 @@ Public Class MastersTests
 
     ''' <summary>The subjects' bulk options window (frmLessonOPTSet, option 0): a tick made before a font size change is set too.</summary>
     <Fact>
-    Public Sub Part6_LessonBulkOptions_ATickMadeBeforeAFontChangeIsSet()
+    Public Sub LessonBulkOptions_ATickMadeBeforeAFontChangeIsSet()
         TestTimetable.Make()
         Lesson(1).intNOCount = 0
         gintLesOptsel = 0 : MESfrmLessonOPTSet = 1                          ' the guide was shown already
@@ -219,7 +219,7 @@ Public Class MastersTests
 
     ''' <summary>貼り付け with nothing copied (the paste items as the program starts) changes nothing in the four lists (issue 50); after コピー it pastes a copy.</summary>
     <Fact>
-    Public Sub Part6_ListPopups_CopyThenPastePastesACopyAndTheLessonsStayWithTheirOwn()
+    Public Sub ListPopups_CopyThenPastePastesACopyAndTheLessonsStayWithTheirOwn()
         Dim m = MainShown()
         TestTimetable.Make()
         Using start As New mdi2020()                                       ' earlier tests have copied: back to the start
@@ -251,7 +251,7 @@ Public Class MastersTests
     End Sub
 
     <Fact>
-    Public Sub Part6_ListPopups_CopyThenInsertAfterTheSourceMakesANewItemAndTheLessonsStayWithTheSource()
+    Public Sub ListPopups_CopyThenInsertAfterTheSourceMakesANewItemAndTheLessonsStayWithTheSource()
         Dim m = MainShown()
         TestTimetable.Make()
         Dim lists = {(CType(ShownList(Of frmClassA)(m.menuClass), Form), m.PopupClass, m.popCCOPY, m.popCINS),
@@ -274,7 +274,7 @@ Public Class MastersTests
 
     ''' <summary>A cut of the last item that コピー or 削除 lets go ends as a delete: its lessons go to 0, none to another item.</summary>
     <Fact>
-    Public Sub Part6_ListPopups_CopyOrDeleteWhileTheLastItemIsCutLetsTheCutGoAndTheLessonsStayWithTheirOwn()
+    Public Sub ListPopups_CopyOrDeleteWhileTheLastItemIsCutLetsTheCutGoAndTheLessonsStayWithTheirOwn()
         Dim m = MainShown()
         TestTimetable.Make()
         Dim lists = {(CType(ShownList(Of frmClassA)(m.menuClass), Form), m.PopupClass, m.popCCUT, m.popCCOPY, m.popCINS, m.popCDEL, 3),
@@ -301,7 +301,7 @@ Public Class MastersTests
 
     ''' <summary>削除 of tile 1, or 切り取り of tile 2 + 貼り付け on tile 1, in the class and room lists: the links to the last class and room stay, those to the removed item go to 0.</summary>
     <Fact>
-    Public Sub Part6_ListPopups_DeleteOrPasteOnTheFirstKeepsTheLinksToTheLastClassAndRoom()
+    Public Sub ListPopups_DeleteOrPasteOnTheFirstKeepsTheLinksToTheLastClassAndRoom()
         Dim m = MainShown()
         For Each cut In {False, True}
             TestTimetable.Make()
@@ -323,7 +323,7 @@ Public Class MastersTests
     End Sub
 
     <Fact>
-    Public Sub Part6_ClassDetails_ASecondWindowAndPopupEditsWorkWhileAClassWindowIsOpen()
+    Public Sub ClassDetails_ASecondWindowAndPopupEditsWorkWhileAClassWindowIsOpen()
         Dim m = MainShown()
         TestTimetable.Make()
         Dim f = ShownList(Of frmClassA)(m.menuClass)
@@ -342,7 +342,7 @@ Public Class MastersTests
 
     ''' <summary>検索 in the teacher and subject lists opens a details window for each teacher or subject whose name holds the text (issue 59).</summary>
     <Fact>
-    Public Sub Part6_NameSearch_OpensADetailsWindowForEachMatch()
+    Public Sub NameSearch_OpensADetailsWindowForEachMatch()
         Dim m = MainShown()
         TestTimetable.Make()
         MESfrmTeachS = 1 : MESfrmLessonS = 1                               ' the guides were shown already
@@ -361,7 +361,7 @@ Public Class MastersTests
     End Sub
 
     <Fact>
-    Public Sub Part6_InfoView_TheMenuClosesAndOpensTheOneInformationWindow()
+    Public Sub InfoView_TheMenuClosesAndOpensTheOneInformationWindow()
         Dim m = MainShown()
         TestTimetable.Make()
         Dim shown = Function() Application.OpenForms.OfType(Of frmAutoReport)().Where(Function(x) x.Visible).ToArray()

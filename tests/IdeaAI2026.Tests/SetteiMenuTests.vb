@@ -34,7 +34,7 @@ Public Class SetteiMenuTests
     ' ---------------------------------------------------------------- 基本設定
 
     <Fact>
-    Public Sub Part8_YearRollover_MovesClassesRoomsAndTeachersUpAGrade()
+    Public Sub YearRollover_MovesClassesRoomsAndTeachersUpAGrade()
         TestTimetable.Make()
         Class_Renamed(1).strZoku1 = gstrNEN(1) : Class_Renamed(2).strZoku1 = gstrNEN(1) : Class_Renamed(3).strZoku1 = gstrNEN(2)
         Class_Renamed(1).strName = "1-1" : Class_Renamed(2).strName = "1-2" : Class_Renamed(3).strName = "2-1"
@@ -61,7 +61,7 @@ Public Class SetteiMenuTests
     End Sub
 
     <Fact>
-    Public Sub Part8_RenameTimetable_StoresTheNewName()
+    Public Sub RenameTimetable_StoresTheNewName()
         TestTimetable.Make()
         AutoReportWithoutMain()
         gstrJName = "old"
@@ -79,7 +79,7 @@ Public Class SetteiMenuTests
     ' ---------------------------------------------------------------- 簡単設定
 
     <Fact>
-    Public Sub Part8_QuickNames_FromTextFiles_ReplacesClassesRoomsSubjectsAndTeachers()
+    Public Sub QuickNames_FromTextFiles_ReplacesClassesRoomsSubjectsAndTeachers()
         TestTimetable.Make()
         AutoReportWithoutMain()
         Dim d = TempDir()
@@ -106,7 +106,7 @@ Public Class SetteiMenuTests
     End Sub
 
     <Fact>
-    Public Sub Part8_QuickNames_MissingTextFile_GetsTheFileMessage()
+    Public Sub QuickNames_MissingTextFile_GetsTheFileMessage()
         TestTimetable.Make()
         Dim before = gintTeach
         Using a As New Answerer()
@@ -117,7 +117,7 @@ Public Class SetteiMenuTests
     End Sub
 
     <Fact>
-    Public Sub Part8_QuickNames_MissingClassFile_StaysOnTheClassPage()
+    Public Sub QuickNames_MissingClassFile_StaysOnTheClassPage()
         TestTimetable.Make()
         AutoReportWithoutMain()
         Dim f As frmSetteiWZ
@@ -135,7 +135,7 @@ Public Class SetteiMenuTests
     End Sub
 
     <Fact>
-    Public Sub Part8_QuickNamesFromExcelExport_ReadsTheCheckedFiles()
+    Public Sub QuickNamesFromExcelExport_ReadsTheCheckedFiles()
         TestTimetable.Make()
         AutoReportWithoutMain()
         Dim d = TempDir()
@@ -176,7 +176,7 @@ Public Class SetteiMenuTests
     End Function
 
     <Fact>
-    Public Sub Part8_QuickNamesFromTimetable_CancelAtTheCloseQuestionKeepsTheWindowShown()
+    Public Sub QuickNamesFromTimetable_CancelAtTheCloseQuestionKeepsTheWindowShown()
         TestTimetable.Make()
         AutoReportWithoutMain()
         Dim f As New frmSetteiWZ1b
@@ -190,7 +190,7 @@ Public Class SetteiMenuTests
     End Sub
 
     <Fact>
-    Public Sub Part8_QuickNamesFromTimetable_TakesClassesAndTeachersFromTheFile()
+    Public Sub QuickNamesFromTimetable_TakesClassesAndTeachersFromTheFile()
         TestTimetable.Make()
         Dim fn = IO.Path.Combine(TempDir(), "src.idex")
         Class_Renamed(2).strName = "2組" : Teach(4).strName = "先生四"
@@ -203,7 +203,7 @@ Public Class SetteiMenuTests
     End Sub
 
     <Fact>
-    Public Sub Part8_QuickNamesFromTimetable_NotATimetableFile_GetsTheMessage()
+    Public Sub QuickNamesFromTimetable_NotATimetableFile_GetsTheMessage()
         TestTimetable.Make()
         Dim fn = WriteFile(TempDir(), "bad.ide", "1,2,3", "abc")
         Dim seen = NamesFromTimetable(fn)
@@ -219,7 +219,7 @@ Public Class SetteiMenuTests
     End Function
 
     <Fact>
-    Public Sub Part8_DirectInput_GridEditsAndNewRowsAreApplied()
+    Public Sub DirectInput_GridEditsAndNewRowsAreApplied()
         TestTimetable.Make()
         Room(4).intNoGakunenRenzoku = 1 : Room(4).intRNoGakunenTime = 2    ' the last room's settings
         Using a As New Answerer()
@@ -239,7 +239,7 @@ Public Class SetteiMenuTests
     End Sub
 
     <Fact>
-    Public Sub Part8_DirectInput_PopupCopyThenPasteIntoAnotherCell()
+    Public Sub DirectInput_PopupCopyThenPasteIntoAnotherCell()
         TestTimetable.Make()
         Using a As New Answerer()
             Dim f = OpenTsuika()
@@ -260,7 +260,7 @@ Public Class SetteiMenuTests
     End Sub
 
     <Fact>
-    Public Sub Part8_DirectInput_TeachersAddedThenReplacedFromAFile()
+    Public Sub DirectInput_TeachersAddedThenReplacedFromAFile()
         TestTimetable.Make()
         Dim tf = WriteFile(TempDir(), "teach.csv", "山田,山田,山", "佐藤,佐藤,佐")
         Using a As New Answerer()
@@ -279,7 +279,7 @@ Public Class SetteiMenuTests
     End Sub
 
     <Fact>
-    Public Sub Part8_DirectInput_InTheShownMainWindow_CloseClosesItWithoutAnError()
+    Public Sub DirectInput_InTheShownMainWindow_CloseClosesItWithoutAnError()
         Dim m = MainShown()
         TestTimetable.Make()
         Using a As New Answerer()
@@ -294,7 +294,7 @@ Public Class SetteiMenuTests
     End Sub
 
     <Fact>
-    Public Sub Part8_Meeting_MakesAnElectiveNamedAfterItsNumberAndOpensItsName()
+    Public Sub Meeting_MakesAnElectiveNamedAfterItsNumberAndOpensItsName()
         TestTimetable.Make()
         AutoReportWithoutMain()
         SaveSetting("ideaAI2026T", "SSIZE", "COLW00", "150")              ' (Mono refuses the default hidden width 0; .NET raises it to the minimum)
@@ -316,7 +316,7 @@ Public Class SetteiMenuTests
     End Sub
 
     <Fact>
-    Public Sub Part8_Meeting_InTheShownMainWindow_TheHoursAskedForReachTheMeeting()
+    Public Sub Meeting_InTheShownMainWindow_TheHoursAskedForReachTheMeeting()
         LessonsTests.OpenedTimetable()
         Using New Answerer(own:=Sub(fm)
                                     Dim n = CType(fm, frmSName)
@@ -332,7 +332,7 @@ Public Class SetteiMenuTests
     End Sub
 
     <Fact>
-    Public Sub Part8_DaysOff_MorningOffMakesAClassRoomSubjectAndLessonForTheTeacher()
+    Public Sub DaysOff_MorningOffMakesAClassRoomSubjectAndLessonForTheTeacher()
         TestTimetable.Make()
         Dim f = NewChild(Of frmJyuSpecial)()
         Dim lessons = gintJyugyo, classes = gintClass, subjects = gintLesson
@@ -354,7 +354,7 @@ Public Class SetteiMenuTests
     ' ---------------------------------------------------------------- 検索と置換
 
     <Fact>
-    Public Sub Part8_FindAndReplace_MatchesAnotherWidthOfTheTextAndReplacesIt()
+    Public Sub FindAndReplace_MatchesAnotherWidthOfTheTextAndReplacesIt()
         ' Ctrl+H's find opens the master window of each hit (frmShows, whose windows show the main window),
         ' so this runs the form's match and replace routines on the hit it would stop at.
         TestTimetable.Make()
@@ -385,7 +385,7 @@ Public Class SetteiMenuTests
     End Function
 
     <Fact>
-    Public Sub Part8_ClassPopup_InsertDeleteAndCutThenInsertMovesAClass()
+    Public Sub ClassPopup_InsertDeleteAndCutThenInsertMovesAClass()
         TestTimetable.Make()
         Dim f = ClassList()
         Dim m = mdi2020.Instance
@@ -415,7 +415,7 @@ Public Class SetteiMenuTests
     End Sub
 
     <Fact>
-    Public Sub Part8_MasterNamesImport_AddsTeachersFromATextFile()
+    Public Sub MasterNamesImport_AddsTeachersFromATextFile()
         TestTimetable.Make()
         AutoReportWithoutMain()
         Dim tf = WriteFile(TempDir(), "teach.csv", "山田,山田,山", "佐藤,佐藤,佐")
@@ -430,7 +430,7 @@ Public Class SetteiMenuTests
     End Sub
 
     <Fact>
-    Public Sub Part8_BasicSettings_FewerPeriodsKeepsTheDataAndUnplacesTheLostPeriod()
+    Public Sub BasicSettings_FewerPeriodsKeepsTheDataAndUnplacesTheLostPeriod()
         TestTimetable.Make()
         AutoReportWithoutMain()
         JUGYO(2).intDnum(1) = 2 : JUGYO(2).intHnum(1) = 6                  ' a piece in period 6
@@ -455,7 +455,7 @@ Public Class SetteiMenuTests
     End Sub
 
     <Fact>
-    Public Sub Part8_QuickLessons_WithLessonsRegistered_DeleteChoiceClearsThemThenOpensTheWizard()
+    Public Sub QuickLessons_WithLessonsRegistered_DeleteChoiceClearsThemThenOpensTheWizard()
         TestTimetable.Make()
         Using a As New Answerer(own:=Sub(fm) fm.Close())                    ' the lesson wizard (frmSetteiWZ2) opens: close it
             Dim f As New frmSetteiWZ2a                                      ' menuKantanJ's choice when lessons exist
@@ -470,7 +470,7 @@ Public Class SetteiMenuTests
     End Sub
 
     <Fact>
-    Public Sub Part8_ExamTimetable_BasicSettingsInExamModeEmptyTheLessonsAndKeepTheSource()
+    Public Sub ExamTimetable_BasicSettingsInExamModeEmptyTheLessonsAndKeepTheSource()
         TestTimetable.Make()
         AutoReportWithoutMain()
         Dim tv = NewChild(Of frmTestV)(show:=False, instance:=True)        ' the exam window shows the main window when it loads
@@ -488,7 +488,7 @@ Public Class SetteiMenuTests
     End Sub
 
     <Fact>
-    Public Sub Part8_ClassBulkDelete_RemovesTheCheckedClasses()
+    Public Sub ClassBulkDelete_RemovesTheCheckedClasses()
         TestTimetable.Make()
         Dim list = ClassList()
         Dim f As New FrmCRLT_DEL With {.INT_DEL_CRLT_KIND = 1}             ' frmClassA's まとめて削除
@@ -505,7 +505,7 @@ Public Class SetteiMenuTests
     ' ---------------------------------------------------------------- タイル
 
     <Fact>
-    Public Sub Part8_TileLayout_LockUnlockAndHeaderFlagsOnEveryTile()
+    Public Sub TileLayout_LockUnlockAndHeaderFlagsOnEveryTile()
         TestTimetable.Make()
         Class_Renamed(1).iLock = 1 : Teach(2).iLock = 0
         Dim m = mdi2020.Instance

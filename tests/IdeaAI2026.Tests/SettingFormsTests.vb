@@ -55,7 +55,7 @@ Public Class SettingFormsTests
     End Sub
 
     <Fact>
-    Public Sub Part4_LessonDetail_AllForbid_CopyToNextLesson_AndClear()
+    Public Sub LessonDetail_AllForbid_CopyToNextLesson_AndClear()
         MakeTimetable()
         gintLNO = 1 : MESfrmLessonS = 1
         Dim f As frmLessonS = NewChild(Of frmLessonS)()
@@ -73,7 +73,7 @@ Public Class SettingFormsTests
     End Sub
 
     <Fact>
-    Public Sub Part4_LessonDetail_AllForbid_LeavesAFixedLessonsPeriodOpen()
+    Public Sub LessonDetail_AllForbid_LeavesAFixedLessonsPeriodOpen()
         MakeTimetable(20)                                                 ' 20 = confirmed (fixed) piece
         gintLNO = 1 : MESfrmLessonS = 1
         Dim f As frmLessonS = NewChild(Of frmLessonS)()
@@ -84,7 +84,7 @@ Public Class SettingFormsTests
     End Sub
 
     <Fact>
-    Public Sub Part4_TeacherDetail_DayLimitBoxStoresTheLimit_AndNextShowsNextTeacher()
+    Public Sub TeacherDetail_DayLimitBoxStoresTheLimit_AndNextShowsNextTeacher()
         MakeTimetable()
         Teach(1).optMAX = 3
         gintTNO = 1 : MESfrmTeachS = 1
@@ -105,7 +105,7 @@ Public Class SettingFormsTests
     End Sub
 
     <Fact>
-    Public Sub Part4_DayOptions_AClearedLimitCellIsLeftAndAcceptStoresTheRest()
+    Public Sub DayOptions_AClearedLimitCellIsLeftAndAcceptStoresTheRest()
         MakeTimetable()
         CLOPT_DAYS_ONOFF = New CL_OPT_DAYS_ONOFF
         Dim f As New FrmOPTDAYS
@@ -122,7 +122,7 @@ Public Class SettingFormsTests
     End Sub
 
     <Fact>
-    Public Sub Part4_NewTimetable_DayNamesEditAndBandCheck()
+    Public Sub NewTimetable_DayNamesEditAndBandCheck()
         MakeTimetable()
         sinkiMODE = 0 : gintOBIFLG = -4
         Dim f As frmsinki = NewSinki()
@@ -142,7 +142,7 @@ Public Class SettingFormsTests
     End Sub
 
     <Fact>
-    Public Sub Part4_ClassSortByName_ThenRenumberMovesTheLessonsClass()
+    Public Sub ClassSortByName_ThenRenumberMovesTheLessonsClass()
         MakeTimetable()
         Class_Renamed(1).strName = "B組" : Class_Renamed(2).strName = "A組"
         Dim f As frmCSort = frmCSort.Instance
@@ -155,7 +155,7 @@ Public Class SettingFormsTests
     End Sub
 
     <Fact>
-    Public Sub Part4_QuickLessonSetup_MakesLessonsAndAJointLesson()
+    Public Sub QuickLessonSetup_MakesLessonsAndAJointLesson()
         MakeTimetable()
         Dim f As frmSetteiWZ2 = frmSetteiWZ2.Instance
         f.Show()
@@ -171,7 +171,7 @@ Public Class SettingFormsTests
     End Sub
 
     <Fact>
-    Public Sub Part4_QuickLessonSetup_RowWithoutTeacher_IsRefused()
+    Public Sub QuickLessonSetup_RowWithoutTeacher_IsRefused()
         MakeTimetable()
         Dim f As frmSetteiWZ2 = frmSetteiWZ2.Instance
         f.Show()
@@ -186,7 +186,7 @@ Public Class SettingFormsTests
     End Sub
 
     <Fact>
-    Public Sub Part4_ElectiveChoice_DecideMarksTheCheckedElectives()
+    Public Sub ElectiveChoice_DecideMarksTheCheckedElectives()
         MakeTimetable()
         gintSJyugyo = 2 : ReDim Sentaku(3)
         For i = 0 To 3 : Sentaku(i) = New TblAllJYUGYO(True) : Next
@@ -202,7 +202,7 @@ Public Class SettingFormsTests
     End Sub
 
     <Fact>
-    Public Sub Part4_LessonsGrid_PastedTeacherNameChangesTheLessonsTeacher()
+    Public Sub LessonsGrid_PastedTeacherNameChangesTheLessonsTeacher()
         MakeTimetable()
         MESfrmJyugyo = 1
         Dim f As frmJyugyo = NewChild(Of frmJyugyo)()
@@ -214,7 +214,7 @@ Public Class SettingFormsTests
         f.Close()
     End Sub
     <Fact>
-    Public Sub Part4_EventQuickSetup_MakesAnEventElectiveForTheCheckedClasses()
+    Public Sub EventQuickSetup_MakesAnEventElectiveForTheCheckedClasses()
         MakeTimetable()
         Teach(1).intRoom = 2                                              ' 先生1 is the homeroom teacher of 2A
         Dim f As New frmSetteiWZ3
@@ -232,7 +232,7 @@ Public Class SettingFormsTests
     End Sub
 
     <Fact>
-    Public Sub Part4_ElectiveBulkDelete_PacksTheRestAndKeepsTheirOldNumbers()
+    Public Sub ElectiveBulkDelete_PacksTheRestAndKeepsTheirOldNumbers()
         MakeTimetable()
         gintSJyugyo = 3 : ReDim Sentaku(4)
         For i = 0 To 4 : Sentaku(i) = New TblAllJYUGYO(True) : Sentaku(i).intNum = i : Sentaku(i).strName = "S" & i : Next
@@ -248,7 +248,7 @@ Public Class SettingFormsTests
         Assert.Equal(2, Sentaku(2).intNum)
     End Sub
     <Fact>
-    Public Sub Part4_Options_BackupFolderProbeTestsTheNewlyChosenFolder()
+    Public Sub Options_BackupFolderProbeTestsTheNewlyChosenFolder()
         Dim good As String = IO.Path.Combine(IO.Path.GetTempPath(), "Part4ok")
         IO.Directory.CreateDirectory(good)
         SaveSetting("ideaAI2026T", "OPTION", "SAVEPATH", IO.Path.Combine(good, "bk.ide"))
@@ -269,7 +269,7 @@ Public Class SettingFormsTests
     ''' closes it without asking 「時間割作成を実行しますか」 and starts no run.
     ''' </summary>
     <Fact>
-    Public Sub Part4_CreationSettings_CancelAsksNothingAndStartsNoRun()
+    Public Sub CreationSettings_CancelAsksNothingAndStartsNoRun()
         Dim m = MainShown()
         MakeTimetable()
         m.menuView.Checked = False : gintSEIGEN = 30 : gintSINTYOK = 0
