@@ -6,7 +6,7 @@ Imports IdeaAI2026.Define
 Imports IdeaAI2026.Define2
 
 ''' <summary>
-''' Part 3: the AI engine (placement) and the editing dialogs. A small timetable is built in the
+''' The AI engine (placement) and the editing dialogs. A small timetable is built in the
 ''' program's own tables the way the file loader leaves them (3 classes, 4 teachers, 4 rooms,
 ''' 4 subjects, one elective, one fixed piece, one teacher-forbidden slot and one closed slot).
 ''' </summary>
@@ -387,7 +387,7 @@ Public Class AIEngineTests
     End Sub
 
     ''' <summary>
-    ''' Issue 21: in the shown main window, 結合処理 with a file of another type is refused with a message; 結合処理 and
+    ''' In the shown main window, 結合処理 with a file of another type is refused with a message; 結合処理 and
     ''' 連結処理 with a good .idex then still merge and join it, and a join past 12 days leaves the title as it was.
     ''' </summary>
     <Fact>
@@ -570,7 +570,7 @@ Public Class AIEngineTests
     End Sub
 
     ''' <summary>
-    ''' Issue 44: ＡＩ一覧表示で、置かれた駒を本物のマウス（xdotool）で同じコマの別の先生の行へ（次にクラスの一覧で別のクラスの行へ）
+    ''' ＡＩ一覧表示で、置かれた駒を本物のマウス（xdotool）で同じコマの別の先生の行へ（次にクラスの一覧で別のクラスの行へ）
     ''' ドラッグして「はい」と答えると、授業の先生（クラス）が変わり、はずれた駒がそのまま残り駒の帯に出て、帯の先頭を取り上げるたびに1駒入る
     ''' </summary>
     <Fact>
@@ -735,7 +735,7 @@ Public Class AIEngineTests
     End Sub
 
     ''' <summary>
-    ''' Issue 39: in the shown main window, 作成（最初から） with more pieces of teacher T4 than open periods (T4 kept off
+    ''' In the shown main window, 作成（最初から） with more pieces of teacher T4 than open periods (T4 kept off
     ''' 火-金) ends by itself at its 5-second limit with the time-up message, T4's extra pieces left off and no clash.
     ''' </summary>
     <Fact>

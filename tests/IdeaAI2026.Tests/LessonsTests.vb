@@ -5,10 +5,10 @@ Imports System.Reflection
 Imports IdeaAI2026.Define
 
 ''' <summary>
-''' Helper 7: the joined events of frmRoomS, frmTenall2 and frmTenav2, and the lesson jobs of the
+''' The joined events of frmRoomS, frmTenall2 and frmTenav2, and the lesson jobs of the
 ''' 授業 menus (lessons grid, electives, checks, deleting, changing pieces, special operations).
 ''' Everything runs behind the licence check on TestTimetable.Make(), without showing mdi2020, except the
-''' issue-19, -34 and -43 tests, which open the timetable in the shown main window (OpenedTimetable).
+''' tests at the end of the class (paste and copy, real keys and clicks), which open the timetable in the shown main window (OpenedTimetable).
 ''' </summary>
 <Collection("IdeaAI2026 UI")>
 Public Class LessonsTests
@@ -115,7 +115,7 @@ Public Class LessonsTests
         Next
     End Sub
 
-    ' ---------------- issue 4: joined events ----------------
+    ' ---------------- joined events ----------------
 
     <Fact>
     Public Sub RoomDetail_Command2_SwitchesToRepairModeAndStoresIt()
@@ -155,7 +155,7 @@ Public Class LessonsTests
         CloseClassWindows()
     End Sub
 
-    ' ---------------- issue 7: deleting lessons (each takes its undo snapshot first) ----------------
+    ' ---------------- deleting lessons (each takes its undo snapshot first) ----------------
 
     Private Shared Sub Undo()
         mdi2020.Instance.menuItteModosi_Click(Nothing, EventArgs.Empty)
@@ -280,7 +280,7 @@ Public Class LessonsTests
         f.Close()
     End Sub
 
-    ' ---------------- issue 7: changing pieces ----------------
+    ' ---------------- changing pieces ----------------
 
     <Fact>
     Public Sub AllTeachersUnset_ClearsEveryTeacherField_AndUnplacesThePieces()
@@ -336,7 +336,7 @@ Public Class LessonsTests
         Assert.Equal(2, Sentaku(1).numMAX)
     End Sub
 
-    ' ---------------- issue 7: lessons grid (frmJyugyo, popup5, unset check, lesson-ID table) ----------------
+    ' ---------------- lessons grid (frmJyugyo, popup5, unset check, lesson-ID table) ----------------
 
     ''' <summary>frmJyugyo as mdi2020's menu opens it (frmJyugyo.Instance), built without showing the main window.</summary>
     Private Shared Function LessonsGrid() As frmJyugyo
@@ -496,7 +496,7 @@ Public Class LessonsTests
         End Try
     End Sub
 
-    ' ---------------- issue 7: checks ----------------
+    ' ---------------- checks ----------------
 
     <Fact>
     Public Sub ClassHoursTable_ShowsEachClassTotalAndItsLessonHours()
@@ -528,7 +528,7 @@ Public Class LessonsTests
     End Sub
 
     ''' <summary>
-    ''' The class's lesson details (frmClassJS, as frmClassJA's double-click opens it) for C3 (issue 59): Esc in the room
+    ''' The class's lesson details (frmClassJS, as frmClassJA's double-click opens it) for C3: Esc in the room
     ''' editor of the elective row S1-2 keeps its room, and the hours editor opened on a lesson of 0 hours after
     ''' another lesson's, left untouched, keeps the 0 hours.
     ''' </summary>
@@ -555,7 +555,7 @@ Public Class LessonsTests
         f.Close() : jg.Close() : sj.Close()
     End Sub
 
-    ' ---------------- issue 7: special operations ----------------
+    ' ---------------- special operations ----------------
 
     Private Shared Function Pick(Of T As Form)(ByVal act As Action(Of T)) As Func(Of Form, Boolean)
         Return Function(fm)
@@ -684,7 +684,7 @@ Public Class LessonsTests
         Assert.Equal(2, Sentaku(1).intCRLTMAX)
     End Sub
 
-    ' ---------------- issue 7: electives window (frmSJyugyo with popup6) ----------------
+    ' ---------------- electives window (frmSJyugyo with popup6) ----------------
 
     <Fact>
     Public Sub ElectivesPopup_CopyInsertAndDeleteRows()
@@ -843,7 +843,7 @@ Public Class LessonsTests
         f.Close()
     End Sub
 
-    ' ---------------- issue 19: electives window on empty settings, lesson grid paste and copy, wizard paste ----------------
+    ' ---------------- electives window on empty settings, lesson grid paste and copy, wizard paste ----------------
 
     <Fact>
     Public Sub ElectivesMenu_OnANewMachinesSettings_OpensTheWholeWindowEachTime()
@@ -922,7 +922,7 @@ Public Class LessonsTests
         f.Close()
     End Sub
 
-    ' ---------------- issue 34: real keys and clicks (xdotool) on the lesson and elective grids ----------------
+    ' ---------------- real keys and clicks (xdotool) on the lesson and elective grids ----------------
 
     ''' <summary>Runs xdotool with these arguments on the tests' display, the forms' events handled for a moment before (the screen shows what the code set) and after.</summary>
     Private Shared Sub Xdo(ByVal args As String)
@@ -978,7 +978,7 @@ Public Class LessonsTests
     End Sub
 
     ''' <summary>
-    ''' Issue 43, with real input: a click shows the row's teacher; Enter, Escape, Down and Enter move the current cell and change no
+    ''' With real input: a click shows the row's teacher; Enter, Escape, Down and Enter move the current cell and change no
     ''' teacher; shift+Down and shift+Right extend the selection.
     ''' </summary>
     <Fact>
@@ -1002,7 +1002,7 @@ Public Class LessonsTests
     End Sub
 
     ''' <summary>
-    ''' Issue 49, with real input: Enter in the lessons grid and in FrmSJyuAdd's grid edits no row and adds no lesson; the subject list
+    ''' With real input: Enter in the lessons grid and in FrmSJyuAdd's grid edits no row and adds no lesson; the subject list
     ''' that a teacher chosen with the keys opens stands on that row at 未設定, and a click that leaves the teacher list opens none.
     ''' </summary>
     <Fact>

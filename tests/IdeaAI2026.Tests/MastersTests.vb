@@ -5,7 +5,7 @@ Imports IdeaAI2026.Define
 Imports IdeaAI2026.Define2
 
 ''' <summary>
-''' Part 6: the master windows of rooms, subjects and teachers (menuRoom, menuLesson, menuTeach) with
+''' The master windows of rooms, subjects and teachers (menuRoom, menuLesson, menuTeach) with
 ''' their popups and the teachers' bulk option forms, on TestTimetable.Make(), behind the licence check.
 ''' The list windows are built as their designers build them, without the constructor that shows the
 ''' main window, put in place as the menu's Instance, and opened through the menu handler.
@@ -217,7 +217,7 @@ Public Class MastersTests
         Return CType(GetType(T).GetProperty("Instance").GetValue(Nothing), T)
     End Function
 
-    ''' <summary>貼り付け with nothing copied (the paste items as the program starts) changes nothing in the four lists (issue 50); after コピー it pastes a copy.</summary>
+    ''' <summary>貼り付け with nothing copied (the paste items as the program starts) changes nothing in the four lists; after コピー it pastes a copy.</summary>
     <Fact>
     Public Sub ListPopups_CopyThenPastePastesACopyAndTheLessonsStayWithTheirOwn()
         Dim m = MainShown()
@@ -340,7 +340,7 @@ Public Class MastersTests
         f.Close() : m.Hide()
     End Sub
 
-    ''' <summary>検索 in the teacher and subject lists opens a details window for each teacher or subject whose name holds the text (issue 59).</summary>
+    ''' <summary>検索 in the teacher and subject lists opens a details window for each teacher or subject whose name holds the text.</summary>
     <Fact>
     Public Sub NameSearch_OpensADetailsWindowForEachMatch()
         Dim m = MainShown()

@@ -7,7 +7,7 @@ Imports IdeaAI2026.Define
 Imports IdeaAI2026.Define2
 
 ''' <summary>
-''' Helper 9: options stored for the next start, undo modes, removing and fixing pieces,
+''' Options stored for the next start, undo modes, removing and fixing pieces,
 ''' the AI list popups' routines and the Help menu. Each test starts from TestTimetable.Make()
 ''' and runs the handler the menu runs (mdi2020 itself is not shown: that runs Sub Main and its
 ''' licence check).
@@ -61,7 +61,7 @@ Public Class OptionsAdjustHelpTests
         Return seen.ToString()
     End Function
 
-    ' ---------------------------------------------------------------- issue 8: options
+    ' ---------------------------------------------------------------- options
 
     ''' <summary>
     ''' With an option set (profile) chosen, the start reads the profile's section after the general one:
@@ -116,7 +116,7 @@ Public Class OptionsAdjustHelpTests
         End Try
     End Sub
 
-    ' ---------------------------------------------------------------- issue 8: undo modes
+    ' ---------------------------------------------------------------- undo modes
 
     ''' <summary>
     ''' Undo menu: undo to the first step gives back the created timetable, redo to the last gives all
@@ -177,7 +177,7 @@ Public Class OptionsAdjustHelpTests
         End Try
     End Sub
 
-    ' ---------------------------------------------------------------- issue 9: removing and fixing
+    ' ---------------------------------------------------------------- removing and fixing
 
     ''' <summary>Fix all, release single pieces only, release all: regular pieces 10/20, electives 30/40.</summary>
     <Fact>
@@ -282,7 +282,7 @@ Public Class OptionsAdjustHelpTests
         Assert.Equal(before - 9, PlacedCount())
     End Sub
 
-    ' ---------------------------------------------------------------- issue 9: the AI list popups
+    ' ---------------------------------------------------------------- the AI list popups
 
     ''' <summary>popup9 on a placed piece: fixed / normal, then remove it.</summary>
     <Fact>
@@ -486,7 +486,7 @@ Public Class OptionsAdjustHelpTests
         v.Close() : f.Close()
     End Sub
 
-    ' ---------------------------------------------------------------- issue 11: help
+    ' ---------------------------------------------------------------- help
 
     ''' <summary>
     ''' Help with no guide in the program's folder shows the code's own message; the version shows the

@@ -7,7 +7,7 @@ Imports Xunit
 Imports IdeaAI2026
 
 ''' <summary>
-''' Part 5, print and output (issue 10): text/CSV output through PrnSet1 and prin's file branch,
+''' Print and output: text/CSV output through PrnSet1 and prin's file branch,
 ''' HTML output through PrnSet2's caption and CDLinsatu, the
 ''' settings export/import (.idptset), printing to the CUPS-PDF printer, the image output (prnPICS), PrnFrm1's
 ''' teacher order file, PrnSet's preview, the information window and the exam view. The tests start behind
@@ -63,7 +63,7 @@ Public Class PrintOutputTests
 
     ''' <summary>
     ''' クラス名・教室名・科目名・先生名出力 (32 to 35) read back by the name import (subClassGet, subRoomGet,
-    ''' subKamGet, subTeachGet): each colour and field comes back where it was (issue 59).
+    ''' subKamGet, subTeachGet): each colour and field comes back where it was.
     ''' </summary>
     <Fact>
     Public Sub TextOutput_NamesReadBack_KeepTheirColoursAndFields()
@@ -151,7 +151,7 @@ Public Class PrintOutputTests
         Assert.Contains("J1", txt)
     End Sub
 
-    ''' <summary>A write that fails (a full disk) shows its own message and leaves no file number open (issue 61).</summary>
+    ''' <summary>A write that fails (a full disk) shows its own message and leaves no file number open.</summary>
     <Fact>
     Public Sub TextOutput_WriteError_ShowsItsMessageAndLetsGoOfTheFile()
         MakeTimetable()
@@ -303,7 +303,7 @@ Public Class PrintOutputTests
         Assert.True(Directory.GetFiles(pdfDir, "*.pdf").Length > before, "no PDF came out of CUPS")
     End Sub
 
-    ''' <summary>クラスと先生の一覧 (13, all rows) for teachers alone after one with the classes (issue 61): no class row is left over from the first.</summary>
+    ''' <summary>クラスと先生の一覧 (13, all rows) for teachers alone after one with the classes: no class row is left over from the first.</summary>
     <Fact>
     Public Sub Print_ClassTeacherList_TeachersOnlyAfterClasses()
         MakeTimetable()
@@ -476,7 +476,7 @@ Public Class PrintOutputTests
         f.Hide()
     End Sub
 
-    ''' <summary>印刷設定 opens in a new start with each choice PrnSet offers saved last time (issues 30, 37): a drawn preview, no error.</summary>
+    ''' <summary>印刷設定 opens in a new start with each choice PrnSet offers saved last time: a drawn preview, no error.</summary>
     <Theory>
     <InlineData(1)> <InlineData(2)> <InlineData(3)> <InlineData(4)> <InlineData(5)> <InlineData(6)> <InlineData(7)> <InlineData(8)>
     <InlineData(10)> <InlineData(11)> <InlineData(12)> <InlineData(13)> <InlineData(54)> <InlineData(55)> <InlineData(56)>
@@ -500,7 +500,7 @@ Public Class PrintOutputTests
         End Try
     End Sub
 
-    ''' <summary>クラスと先生一覧 printed down the page (13, 縦, saved last time): each block of days starts a page of its own, not drawn over the first (issue 61).</summary>
+    ''' <summary>クラスと先生一覧 printed down the page (13, 縦, saved last time): each block of days starts a page of its own, not drawn over the first.</summary>
     <Fact>
     Public Sub Preview_PrnSet_ClassTeacherListDownThePage_OnePagePerDayBlock()
         Dim m = MainShown()
@@ -520,7 +520,7 @@ Public Class PrintOutputTests
     End Sub
 
     ''' <summary>
-    ''' The print path a user takes (issue 20): 印刷設定 ＆ プレビュー ＆ 印刷, クラス時間割, 対象の選択とプレビュー＆印刷,
+    ''' The print path a user takes: 印刷設定 ＆ プレビュー ＆ 印刷, クラス時間割, 対象の選択とプレビュー＆印刷,
     ''' all classes and 印刷 in PrnFrm2; the preview counts the 3 class pages and 次頁 turns to the next; its 印刷 and OK
     ''' in the print dialog send the pages through CUPS to the PDF printer.
     ''' </summary>
@@ -591,11 +591,11 @@ Public Class PrintOutputTests
     End Function
 
     ''' <summary>
-    ''' 授業振替分(クラス) (55) after another choice's preview in the same run (issue 45): 印刷設定 opens on クラス時間割
+    ''' 授業振替分(クラス) (55) after another choice's preview in the same run: 印刷設定 opens on クラス時間割
     ''' and draws its preview; then 55, 全選択 (PrnFrm2 enables only C1: its fixed piece is not in the state recorded
     ''' at opening) and 印刷 give one page, C1's, with no empty class page before it, on screen and from CUPS; also
-    ''' when C1's saved order lies above the class count (issue 51), and when C2, changed too, keeps saved order 1
-    ''' but is left unticked while C1 alone is ticked (issue 54).
+    ''' when C1's saved order lies above the class count, and when C2, changed too, keeps saved order 1
+    ''' but is left unticked while C1 alone is ticked.
     ''' </summary>
     <Theory, InlineData(0, 0), InlineData(4, 0), InlineData(4, 1)>
     Public Sub PrintPath_PrnSet_ChangedClassesAfterAnotherPreview(savedOrder As Integer, c2Order As Integer)
@@ -627,7 +627,7 @@ Public Class PrintOutputTests
         End Try
     End Sub
 
-    ''' <summary>クラス一覧 over all periods (8 with 全期間, saved last time) through CUPS: every class row starts at the first day, so C2's and C3's pieces on 月1 print (issue 61).</summary>
+    ''' <summary>クラス一覧 over all periods (8 with 全期間, saved last time) through CUPS: every class row starts at the first day, so C2's and C3's pieces on 月1 print.</summary>
     <Fact>
     Public Sub PrintPath_PrnSet_AllPeriodsClassList_EachRowFromTheFirstDay()
         Dim m = MainShown()

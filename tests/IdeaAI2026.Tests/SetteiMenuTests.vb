@@ -5,7 +5,7 @@ Imports IdeaAI2026.Define
 Imports IdeaAI2026.Define2
 
 ''' <summary>
-''' Part 8: the 設定と表示 menu (quick setups, basic settings, find and replace, masters, tile layout)
+''' The 設定と表示 menu (quick setups, basic settings, find and replace, masters, tile layout)
 ''' on TestTimetable.Make(), behind the licence check. The main window is not shown (except in the
 ''' InTheShownMainWindow tests): frmAutoReport (whose constructor shows it) is put in place as its
 ''' designer builds it, without that constructor.

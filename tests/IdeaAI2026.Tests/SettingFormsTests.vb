@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 
 ''' <summary>
-''' Part 4: setting forms (details of lessons/teachers, new timetable, sort, quick lesson setup,
+''' Setting forms (details of lessons/teachers, new timetable, sort, quick lesson setup,
 ''' elective choice, lessons grid). Behind the licence check: each test builds a timetable in
 ''' memory and drives the forms as mdi2020's menus open them.
 ''' </summary>
@@ -92,7 +92,7 @@ Public Class SettingFormsTests
         f.TextDAY.Text = "４"
         Invoke(f, "TextDAYs_Leave", f.TextDAY, EventArgs.Empty)
         Assert.Equal(4, Teach(1).optMAX)
-        Using w As New Answerer()                                        ' the periods-in-a-row box: typing a new number asks nothing until it is left (issue 59)
+        Using w As New Answerer()                                        ' the periods-in-a-row box: typing a new number asks nothing until it is left
             f.Text1JKN.Text = ""
             f.Text1JKN.Text = "3"
             Invoke(f, "Text1JKN_Leave", f.Text1JKN, EventArgs.Empty)
@@ -265,7 +265,7 @@ Public Class SettingFormsTests
     End Sub
 
     ''' <summary>
-    ''' Issue 39: in the shown main window, a real click on キャンセル in 作成（最初から）'s settings dialog (frmCName)
+    ''' In the shown main window, a real click on キャンセル in 作成（最初から）'s settings dialog (frmCName)
     ''' closes it without asking 「時間割作成を実行しますか」 and starts no run.
     ''' </summary>
     <Fact>

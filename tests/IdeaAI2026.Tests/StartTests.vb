@@ -1,7 +1,7 @@
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' The start (issue 2): the main window and its menus, built as My.Application builds its main form.
+''' The start: the main window and its menus, built as My.Application builds its main form.
 ''' </summary>
 Public Class StartTests
 

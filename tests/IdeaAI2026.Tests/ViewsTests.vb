@@ -3,7 +3,7 @@ Imports IdeaAI2026
 Imports IdeaAI2026.Define
 Imports IdeaAI2026.AIgogo
 
-' Part 2: main window and views (mdi2020 menus, AI list cells, remaining pieces, colours, mark help).
+' Main window and views (mdi2020 menus, AI list cells, remaining pieces, colours, mark help).
 ' Everything runs behind the licence check: the tests create mdi2020.Instance and call its menu
 ' handlers, as Sub Main would after fiRegCheck.
 <Collection("IdeaAI2026 UI")>
@@ -247,7 +247,7 @@ Public Class ViewsTests
     End Sub
 
     ''' <summary>
-    ''' 関連情報表示（frmTenav3）：科目の行の駒を別の科目の行へドラッグして「変更しますか」に「はい」と答えると、その授業の科目が変わり教室はそのまま（issue 59）
+    ''' 関連情報表示（frmTenav3）：科目の行の駒を別の科目の行へドラッグして「変更しますか」に「はい」と答えると、その授業の科目が変わり教室はそのまま
     ''' </summary>
     <Fact>
     Public Sub RelatedList_DragAPieceOntoAnotherSubjectRow_ChangesTheSubject()
@@ -300,7 +300,7 @@ Public Class ViewsTests
     End Sub
 
     ''' <summary>A whole row copied by its header keeps its fields in their columns; pasted lines longer than the first,
-    ''' near the grid's right edge, are cut at its last column in each paste mode (issue 57).</summary>
+    ''' near the grid's right edge, are cut at its last column in each paste mode.</summary>
     <Fact>
     Public Sub Grid_RowCopyAndLongerPastedLines_LandInTheirColumns()
         Using f As New Form, g As New DBDataGridView
@@ -325,7 +325,7 @@ Public Class ViewsTests
         gintUpdateFlg = upd
     End Sub
 
-    ''' <summary>Splitting a block of two periods off a lesson numbers the blocks after it down by one (issue 57).</summary>
+    ''' <summary>Splitting a block of two periods off a lesson numbers the blocks after it down by one.</summary>
     <Fact>
     Public Sub SplitBlock_OfTwoPeriods_RenumbersTheLaterBlocksByOne()
         SmallData()

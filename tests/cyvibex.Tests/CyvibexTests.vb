@@ -662,7 +662,7 @@ Public Class CyvibexTests
     End Sub
 
     ''' <summary>
-    ''' クラス別 (2) and 先生別 (12) printouts keep one text size on every row (issue 30): 1組 has 国語 and 数学 with 先生1,
+    ''' クラス別 (2) and 先生別 (12) printouts keep one text size on every row: 1組 has 国語 and 数学 with 先生1,
     ''' and both lesson names stand as tall in the PDF (pdftotext -bbox).
     ''' </summary>
     <Fact>
@@ -691,7 +691,7 @@ Public Class CyvibexTests
     End Function
 
     ''' <summary>
-    ''' Minutes mode with the divisor 70 set in 印刷設定 (issue 46): the teacher printout heads its minutes column 授業実績分間,
+    ''' Minutes mode with the divisor 70 set in 印刷設定: the teacher printout heads its minutes column 授業実績分間,
     ''' and the ratio headings of the class printout and of the class and teacher files show that divisor (分間/70min),
     ''' also after a new start, which reads the hours divisor (35) until a picker reads the mode.
     ''' </summary>
@@ -908,7 +908,7 @@ Public Class CyvibexTests
     End Sub
 
     ''' <summary>
-    ''' Times changed in the day dialog count as the periods' lengths (issue 38): with the default base times (period 1 8:30-9:20) taken
+    ''' Times changed in the day dialog count as the periods' lengths: with the default base times (period 1 8:30-9:20) taken
     ''' in by 時間割の取込, 1組's period-1 end pasted as 9:25 on 4/14 and cleared ("abc") on 4/21 give 55 minutes in the
     ''' class and teacher summaries, and the teacher summary says 分間.
     ''' </summary>
