@@ -282,9 +282,9 @@ Public Class AIEngineTests
             Array.Clear(ketugou.BunGDay, 0, ketugou.BunGDay.Length)
             ketugou.BunMDay(4) = 1 : ketugou.BunMDay(5) = 2 : ketugou.BunMDay(0) = 2
             ketugou.BunGDay(1) = 1 : ketugou.BunGDay(2) = 2 : ketugou.BunGDay(3) = 3 : ketugou.BunGDay(0) = 3
-            Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "part3_split.idex")
+            Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "aiengine_split.idex")
             ketugou.sbunGM(ketugou.BunMDay, 0)
-            AutoCloseDialogs(Sub() Assert.Equal(1, ketugou.funBunIdeFile(IO.Path.Combine(IO.Path.GetTempPath(), "part3_no_dir", "x.idex")))) ' 保存先のフォルダがない
+            AutoCloseDialogs(Sub() Assert.Equal(1, ketugou.funBunIdeFile(IO.Path.Combine(IO.Path.GetTempPath(), "aiengine_no_dir", "x.idex")))) ' 保存先のフォルダがない
             Assert.Equal(0, ketugou.funBunIdeFile(path))
             ketugou.sbunGM(ketugou.BunGDay, 1)
             ketugou.sbunMGcopy()
@@ -318,7 +318,7 @@ Public Class AIEngineTests
     Public Sub Join_AppendsTheDaysOfTheSecondTimetable()
         SyncLock lockObj
             CreateOnce()
-            Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "part3_join.idex")
+            Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "aiengine_join.idex")
             Assert.Equal(0, FileInOut2.funPutIdexFile(path))
             Dim placed As Integer = PlacedCount()
             ketugou.gintOPTMC = 1 : ketugou.gintOPTMR = 1 : ketugou.gintOPTML = 1 : ketugou.gintOPTMT = 1
@@ -367,7 +367,7 @@ Public Class AIEngineTests
     Public Sub Merge_SameTimetableAddsNothingTwice()
         SyncLock lockObj
             CreateOnce()
-            Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "part3_merge.idex")
+            Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "aiengine_merge.idex")
             Assert.Equal(0, FileInOut2.funPutIdexFile(path))
             Dim placed As Integer = PlacedCount()
             ketugou.gintOPTMC = 1 : ketugou.gintOPTMR = 1 : ketugou.gintOPTML = 1 : ketugou.gintOPTMT = 1
@@ -394,7 +394,7 @@ Public Class AIEngineTests
     Public Sub MergeAndJoin_WorkAfterAWrongFile()
         SyncLock lockObj
             Dim m = MainShown()
-            Dim good = IO.Path.Combine(IO.Path.GetTempPath(), "part3_good.idex"), wrong = IO.Path.Combine(IO.Path.GetTempPath(), "part3_wrong.txt")
+            Dim good = IO.Path.Combine(IO.Path.GetTempPath(), "aiengine_good.idex"), wrong = IO.Path.Combine(IO.Path.GetTempPath(), "aiengine_wrong.txt")
             TestTimetable.Make()
             Assert.Equal(0, FileInOut2.funPutIdexFile(good))
             IO.File.WriteAllText(wrong, "x")
@@ -405,12 +405,12 @@ Public Class AIEngineTests
             Assert.StartsWith("この形式のデータは結合処理できません。", Answered(Sub() m.menuketuM.PerformClick(), wrong))
             Dim title = m.Text
             Answered(Sub() m.menuketuM.PerformClick(), good)
-            Assert.Equal(title & " + part3_good.idex", m.Text)
+            Assert.Equal(title & " + aiengine_good.idex", m.Text)
             Answered(Sub() m.menuketuJ.PerformClick(), good)
-            Assert.Equal(title & " + part3_good.idex ＋ part3_good.idex", m.Text)
+            Assert.Equal(title & " + aiengine_good.idex ＋ aiengine_good.idex", m.Text)
             Assert.Equal(10, gintDay)
             Assert.Equal("連結する時間割の日数の合計が１２日をこえるため連結処理できません。;", Answered(Sub() m.menuketuJ.PerformClick(), good))
-            Assert.Equal(title & " + part3_good.idex ＋ part3_good.idex", m.Text)
+            Assert.Equal(title & " + aiengine_good.idex ＋ aiengine_good.idex", m.Text)
             Assert.Equal(10, gintDay)
             created = False
         End SyncLock

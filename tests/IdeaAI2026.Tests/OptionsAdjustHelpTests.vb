@@ -497,7 +497,7 @@ Public Class OptionsAdjustHelpTests
     Public Sub Help_GuideVersionUpdateAndSupportPage()
         Dim m = mdi2020.Instance
         Dim keepPath = gstrAplPath
-        Dim dir = IO.Path.Combine(IO.Path.GetTempPath(), "part9_noguide")
+        Dim dir = IO.Path.Combine(IO.Path.GetTempPath(), "help_noguide")
         IO.Directory.CreateDirectory(dir)
         Try
             gstrAplPath = dir & IO.Path.DirectorySeparatorChar

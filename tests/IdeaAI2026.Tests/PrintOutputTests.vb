@@ -238,28 +238,28 @@ Public Class PrintOutputTests
     <Fact>
     Public Sub SettingsExport_ReadsTheSettingsThePrintCodeUses()
         ' The comment text is saved under the name subGetReg reads; the export must find it.
-        SaveSetting("ideaAI2026T", "Print", "CMTTEXT", "part5-export")
+        SaveSetting("ideaAI2026T", "Print", "CMTTEXT", "print-export")
         Dim exported = prin.GetStringRegPrin()
-        Assert.Contains("Print,CMTTEXT,part5-export", exported)
+        Assert.Contains("Print,CMTTEXT,print-export", exported)
     End Sub
 
     <Fact>
     Public Sub SettingsImport_IsWhatThePrintCodeThenReads()
         MakeTimetable()
         Dim reg = MainAndSub.gstrPrtReg
-        File.WriteAllText(ScratchFile(), "Print" & reg & ",CMTTEXT,part5-import" & vbCrLf, Sjis)
+        File.WriteAllText(ScratchFile(), "Print" & reg & ",CMTTEXT,print-import" & vbCrLf, Sjis)
         Using New BoxCloser()
             prin.GetRegFromString_PrintCSVOUT()
         End Using
         prin.subGetReg(0)
-        Assert.Equal("part5-import", prin.gstrCMT)
+        Assert.Equal("print-import", prin.gstrCMT)
         ' The import lets go of its file: exporting to it again writes the settings there.
-        SaveSetting("ideaAI2026T", "Print" & reg, "CMTTEXT", "part5-reexport")
+        SaveSetting("ideaAI2026T", "Print" & reg, "CMTTEXT", "print-reexport")
         Using ex = PrnSetExport.Instance, b As New BoxCloser()
             ex.CheckB_Print.Checked = True
             Invoke(ex, "ButtonExport_Click", ex, EventArgs.Empty)
         End Using
-        Assert.Contains("Print" & reg & ",CMTTEXT,part5-reexport", File.ReadAllText(ScratchFile(), Sjis))
+        Assert.Contains("Print" & reg & ",CMTTEXT,print-reexport", File.ReadAllText(ScratchFile(), Sjis))
     End Sub
 
     <Fact>
@@ -268,7 +268,7 @@ Public Class PrintOutputTests
         Dim reg = "Print" & MainAndSub.gstrPrtReg
         Dim keep = {GetSetting("ideaAI2026T", reg, "DevName", Nothing), GetSetting("ideaAI2026T", reg, "Orientation", Nothing)}
         ' saved with a printer that has since been removed, landscape
-        SaveSetting("ideaAI2026T", reg, "DevName", "part5-removed") : SaveSetting("ideaAI2026T", reg, "Orientation", "True")
+        SaveSetting("ideaAI2026T", reg, "DevName", "print-removed") : SaveSetting("ideaAI2026T", reg, "Orientation", "True")
         Dim page = mdi2020.Instance.pdPrinter.DefaultPageSettings
         Try
             prin.gstrRDevName = "" : page.Landscape = False
@@ -659,10 +659,10 @@ Public Class PrintOutputTests
     <Fact>
     Public Sub InfoWindow_frmAutoReport_WritesTheTimetableState()
         MakeTimetable()
-        Define.gstrDataPathName = "/tmp/" : Define.gstrDataFileName = "part5.idex" : Define.gstrJName = "P5"
+        Define.gstrDataPathName = "/tmp/" : Define.gstrDataFileName = "print.idex" : Define.gstrJName = "P5"
         Dim f = NewChild(Of frmAutoReport)()
         f.frmAutoReport_Paint(f)
-        Assert.Equal("ファイル名：/tmp/part5.idex", f._Label1_0.Text)
+        Assert.Equal("ファイル名：/tmp/print.idex", f._Label1_0.Text)
         Assert.Equal("　時間割名：P5", f._Label1_1.Text)
         Assert.Equal("クラス設定：　3 クラス", f._Label2_1.Text)
         Assert.Equal("　先生設定：　4 人", f._Label2_4.Text)

@@ -20,7 +20,7 @@ Public Class SetteiMenuTests
     End Sub
 
     Private Shared Function TempDir() As String
-        Dim d = IO.Path.Combine(IO.Path.GetTempPath(), "part8_" & Guid.NewGuid().ToString("N"))
+        Dim d = IO.Path.Combine(IO.Path.GetTempPath(), "settei_" & Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(d)
         Return d
     End Function

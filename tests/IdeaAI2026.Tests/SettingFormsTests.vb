@@ -249,7 +249,7 @@ Public Class SettingFormsTests
     End Sub
     <Fact>
     Public Sub Options_BackupFolderProbeTestsTheNewlyChosenFolder()
-        Dim good As String = IO.Path.Combine(IO.Path.GetTempPath(), "Part4ok")
+        Dim good As String = IO.Path.Combine(IO.Path.GetTempPath(), "BackupFolderOk")
         IO.Directory.CreateDirectory(good)
         SaveSetting("ideaAI2026T", "OPTION", "SAVEPATH", IO.Path.Combine(good, "bk.ide"))
         Dim f As frmOption = NewChild(Of frmOption)(show:=False)
