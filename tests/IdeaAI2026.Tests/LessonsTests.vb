@@ -1070,6 +1070,7 @@ Public Class LessonsTests
     <Fact>
     Public Sub LessonWizard_AfterCopy_PasteAndInsertCopiedRowAreOfferedAndWork()
         OpenedTimetable()
+        JKantan.IntKantanMAX = 0                                           ' no wizard rows kept from an earlier test's run of the wizard
         Dim m As mdi2020 = mdi2020.Instance
         Dim offered As Boolean, rows As New List(Of String)
         Using New Driver(DialogResult.OK, Pick(Of frmSetteiWZ2)(Sub(d)

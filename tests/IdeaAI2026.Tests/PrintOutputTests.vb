@@ -505,6 +505,7 @@ Public Class PrintOutputTests
     Public Sub Preview_PrnSet_ClassTeacherListDownThePage_OnePagePerDayBlock()
         Dim m = MainShown()
         MakeTimetable()
+        If Not PrnSet.Instance.Visible Then PrnSet.Instance.Dispose()     ' one an earlier test left hidden: the menu opens a new one that reads the saved choice
         Define.gintModeFLG = 2 : MainAndSub.subMenuSET()
         Define.MESfmdcPrinSettei = 1                                 ' the guide was shown already
         Dim reg = "Print" & MainAndSub.gstrPrtReg, kept As New KeptSettings(reg, "Tateflg")
