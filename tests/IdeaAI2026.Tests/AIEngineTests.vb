@@ -489,7 +489,7 @@ Public Class AIEngineTests
         Dim m = MainShown()
         TestTimetable.Make() : TestTimetable.Create()
         gintDAME = 0 : created = False
-        SaveSetting("ideaAI2026T", "OPTION", "SAVEPATH", IO.Path.Combine(IO.Path.GetTempPath(), "part3_backup.ide"))   ' a backup folder that exists: the job backs up first
+        SaveSetting("ideaAI2026T", "OPTION", "SAVEPATH", IO.Path.Combine(IO.Path.GetTempPath(), "aiengine_backup.ide"))   ' a backup folder that exists: the job backs up first
         Teach(2).optMAX = 3
         MainAndSub.sJSSETALL(True)
         Dim a1, a2 As Integer
