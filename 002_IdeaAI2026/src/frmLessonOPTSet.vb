@@ -151,9 +151,8 @@ Partial Public Class frmLessonOPTSet
                         closetype = 2
                         Me.Close()
                     Case System.Windows.Forms.DialogResult.Cancel, System.Windows.Forms.DialogResult.No
-                        ' Clearing DialogResult keeps this button from closing the form, and the
-                        ' display phase value keeps the title-bar prompt.
-                        Me.DialogResult = System.Windows.Forms.DialogResult.None
+                        ' Load takes the designer's DialogResult Cancel off this button, so the
+                        ' form stays open, and the display phase value keeps the title-bar prompt.
                         closetype = 9
                 End Select
 
