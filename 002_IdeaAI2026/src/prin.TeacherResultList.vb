@@ -525,12 +525,10 @@ Partial Module prin
 
                             ' Rebuilds PFont with only the bold and italic settings, so the style
                             ' used for this cell does not carry into the next one.
-                            Using oldFont As Font = PFont
-                                PFont = New Font(PFont.FontFamily, PFont.SizeInPoints, _
-                                           CType(IIf(gstrRFontBold, FontStyle.Bold, 0) Or _
-                                           IIf(gstrRFontItalic, FontStyle.Italic, 0), FontStyle) _
-                                           )
-                            End Using
+                            SetPFont(New Font(PFont.FontFamily, PFont.SizeInPoints, _
+                                       CType(IIf(gstrRFontBold, FontStyle.Bold, 0) Or _
+                                       IIf(gstrRFontItalic, FontStyle.Italic, 0), FontStyle) _
+                                       ))
 
                             '斜線の印刷(ごちゃごちゃしない)
 

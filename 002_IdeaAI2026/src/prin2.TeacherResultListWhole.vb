@@ -350,9 +350,7 @@ Partial Module prin2
                             ' The style is rebuilt from the bold and italic settings, bit 1 for
                             ' bold and bit 2 for italic as in FontStyle, so the style FontBI set
                             ' for this cell does not carry over.
-                            Dim oldPFont As Font = prin.PFont
-                            prin.PFont = New Font(prin.PFont.FontFamily, prin.PFont.SizeInPoints, CType(Math.Abs(1 And CInt(gstrRFontBold)) Or Math.Abs(2 And CInt(gstrRFontItalic)), FontStyle)) '斜体
-                            oldPFont.Dispose()
+                            prin.SetPFont(New Font(prin.PFont.FontFamily, prin.PFont.SizeInPoints, CType(Math.Abs(1 And CInt(gstrRFontBold)) Or Math.Abs(2 And CInt(gstrRFontItalic)), FontStyle))) '斜体
 
                             If gintPrintNaname = 0 Then
                                 ' The diagonal is drawn when iNM is 0 or above 89. It is offset
