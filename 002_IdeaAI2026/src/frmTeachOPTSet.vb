@@ -270,7 +270,7 @@ Partial Public Class frmTeachOPTSet
                 For Ritem = CShort((PageNow - 1) * PagePer + 1) To CShort(PageNow * PagePer)
                     If Ritem > gintTeach Then Exit For
                     chkSenPrn1(Ritem).Visible = True
-                    txtSenPrin(Ritem).Visible = (gintTeaOptsel = 3 OrElse gintTeaOptsel = 4 OrElse gintTeaOptsel = 5 OrElse gintTeaOptsel = 6 OrElse gintTeaOptsel = 8 OrElse gintTeaOptsel = 10)
+                    txtSenPrin(Ritem).Visible = fOptWithNumber()
                 Next Ritem
         End Select
     End Sub
@@ -338,6 +338,10 @@ Partial Public Class frmTeachOPTSet
         closetype = 9
         iSAVFLG = 0
     End Sub
+    ''' <summary>True for the options that take a number in a box beside each teacher's checkbox.</summary>
+    Private Function fOptWithNumber() As Boolean
+        Return gintTeaOptsel = 3 OrElse gintTeaOptsel = 4 OrElse gintTeaOptsel = 5 OrElse gintTeaOptsel = 6 OrElse gintTeaOptsel = 8 OrElse gintTeaOptsel = 10
+    End Function
     Private Sub frmTeachOPTSetchkbox(ByVal firsttime As Boolean)
         Dim SenCNT As Short
         For SenCNT = 1 To CShort(gintTeach)
@@ -376,7 +380,7 @@ Partial Public Class frmTeachOPTSet
                     chkSenPrn1(SenCNT).Font = NFontSize(chkSenPrn1(SenCNT).Font, chkSenPrn1(SenCNT).Font.SizeInPoints - 1.5)
                 End If
             End If
-            If gintTeaOptsel = 3 OrElse gintTeaOptsel = 4 OrElse gintTeaOptsel = 5 OrElse gintTeaOptsel = 6 OrElse gintTeaOptsel = 8 OrElse gintTeaOptsel = 10 Then
+            If fOptWithNumber() Then
                 txtSenPrin(SenCNT).Top = 1 / 15 * ((((SenCNT - 1) Mod PagePer) Mod LowPer) * 280 / GSngSysFntHRatio / LowPer * 20 + 1300 / GSngSysFntHRatio)
                 txtSenPrin(SenCNT).Visible = True
                 ' The width scales by (10 + ratio) / 20, which is 0.85 at ratio 7 and 1.15 at 13.
