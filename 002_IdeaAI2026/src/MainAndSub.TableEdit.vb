@@ -168,9 +168,11 @@ Partial Module MainAndSub
         Dim SentakuList = New List(Of TblAllJYUGYO)(Sentaku)
         For i = 1 To gintSJyugyo
             Dim idx As Integer = SentakuList.IndexOf(Sentaku(i))
+            ' The rows are taken out of a copy, so Sentaku(i) stays as it was for the undo record.
             ' A result of -2 leaves the entry as is, -1 clears it, 0 records undo and removes it,
-            ' and a positive result records undo and keeps it.
-            Dim jr = SentakuList(i).RemoveCRLT(CRLT)
+            ' and a positive result records undo and keeps the copy.
+            Dim jS As TblAllJYUGYO = Sentaku(i)
+            Dim jr = jS.RemoveCRLT(CRLT)
             If jr = -2 Then Continue For
             If (jr = -1) Then
                 Sentaku(i).Initialize()
@@ -180,6 +182,7 @@ Partial Module MainAndSub
                 gintSJyugyo = gintSJyugyo - 1
             ElseIf (jr > 0) Then
                 Call sItteS(i)
+                SentakuList(idx) = jS
             End If
         Next i
         Sentaku = SentakuList.ToArray()

@@ -298,6 +298,23 @@ Public Class LessonsTests
         Assert.Equal(2, Sentaku(1).CRLT(2).intT)
     End Sub
 
+    ''' <summary>Taking class C3 out of three electives: S1 (C3 only) goes, S2 keeps its C2 row, S3 (C1, C2) stays as it was.</summary>
+    <Fact>
+    Public Sub SentakuEditAt_TakesTheClassOutOfEveryElective()
+        Make()
+        gintSJyugyo = 3 : ReDim Preserve Sentaku(gintSJyugyo + 1) : Sentaku(4).Initialize()
+        Sentaku(2) = Sentaku(1).Clones : Sentaku(2).strName = "S2" : Sentaku(2).CRLT(2).intC = 2
+        Sentaku(3) = Sentaku(1).Clones : Sentaku(3).strName = "S3" : Sentaku(3).CRLT(1).intC = 1 : Sentaku(3).CRLT(2).intC = 2
+        Dim c As New tblCRLT(True) : c.intC = 3
+        MainAndSub.SentakuEditAt(c)
+        Assert.Equal(2, gintSJyugyo)
+        Assert.Equal("S2", Sentaku(1).strName)
+        Assert.Equal(1, Sentaku(1).intCRLTMAX)
+        Assert.Equal(2, Sentaku(1).CRLT(1).intC)
+        Assert.Equal("S3", Sentaku(2).strName)
+        Assert.Equal(2, Sentaku(2).intCRLTMAX)
+    End Sub
+
     <Fact>
     Public Sub HoursOfASubject_ForTheCheckedClass_ChangesOnlyThatLesson()
         Make()
