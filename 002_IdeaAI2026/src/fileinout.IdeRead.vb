@@ -264,15 +264,16 @@ Partial Module fileinout
                 Define.Class_Renamed(intCAL).strName1 = CStr(read_Dataary(2))
                 Define.Class_Renamed(intCAL).strName2 = CStr(read_Dataary(3))
                 If read_Dataary(4) IsNot Nothing Then
-                    ' Field 4 is a positional flag string: the character expected at position n
-                    ' selects school type n. Anything unmatched becomes 6.
+                    ' Field 4 is a positional flag string: the mark expected at position n (for
+                    ' type 4 the two characters 高専) selects school type n. Anything unmatched
+                    ' becomes 6.
                     If Mid(CStr(read_Dataary(4)), 1, 1) = "小" Then
                         Define.Class_Renamed(intCAL).intSchool = 1
                     ElseIf Mid(CStr(read_Dataary(4)), 2, 1) = "中" Then
                         Define.Class_Renamed(intCAL).intSchool = 2
                     ElseIf Mid(CStr(read_Dataary(4)), 3, 1) = "高" Then
                         Define.Class_Renamed(intCAL).intSchool = 3
-                    ElseIf Mid(CStr(read_Dataary(4)), 4, 1) = "高専" Then
+                    ElseIf Mid(CStr(read_Dataary(4)), 4, 2) = "高専" Then
                         Define.Class_Renamed(intCAL).intSchool = 4
                     ElseIf Mid(CStr(read_Dataary(4)), 5, 1) = "大" Then
                         Define.Class_Renamed(intCAL).intSchool = 5
