@@ -422,10 +422,14 @@ PUtIdexError:
                 Case Else
                     MessageBox.Show(mdi2020.Instance, "保存の作業中にエラーが起きました。エラー原因を取り除いて、保存をやり直してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     gstrDESTPATH = Define.gstrDataFileName
-                    If swFile IsNot Nothing Then
-                        swFile.Close()
-                    End If
             End Select
+            ' Every error that ends the save here closes the file. The text still waiting in the
+            ' writer may fail again as it is closed (a full disk), and that error is passed over.
+            On Error GoTo -1
+            On Error Resume Next
+            If swFile IsNot Nothing Then
+                swFile.Close()
+            End If
 
             xp = False
         End If
