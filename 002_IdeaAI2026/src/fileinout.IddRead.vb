@@ -640,7 +640,7 @@ Partial Module fileinout
                         If L2 < 11 Then
                             InRoom2020(RIN2).DDHH(D1)(H1).IntNumZero = L2
                         Else
-                            InRoom2020(RIN2).DDHH(D1)(H1).IntNumZero = 0
+                            InRoom2020(RIN2).DDHH(D1)(H1).IntNumZero = 10
                             L2 = 10
                         End If
                         InRoom2020(RIN2).DDHH(D1)(H1).IntNKJH_AR(L2).intNum = CInt(D0)
@@ -652,7 +652,7 @@ Partial Module fileinout
                         If L3 < 11 Then
                             InLesson2020(LIN1).DDHH(D1)(H1).IntNumZero = L3
                         Else
-                            InLesson2020(LIN1).DDHH(D1)(H1).IntNumZero = 0
+                            InLesson2020(LIN1).DDHH(D1)(H1).IntNumZero = 10
                             L3 = 10
                         End If
                         InLesson2020(LIN1).DDHH(D1)(H1).IntNKJH_AR(L3).intNum = CInt(D0)
