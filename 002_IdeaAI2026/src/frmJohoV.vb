@@ -295,9 +295,11 @@ Partial Public Class frmJohoV
                                     Me.Picture2_Paint(Picture2(numV))
                                 End If
                             End If
+                        ' Kind 3 (subject) fills Picture4, sized by gintLesson, and kind 4 (teacher)
+                        ' fills Picture3, sized by gintTeach.
                         Case 3
                             If ix >= CurPoint And ix < CurPoint + Pcount Then
-                                If numV <= gintTeach Then
+                                If numV <= gintLesson Then
 
                                     If Picture4(numV) Is Nothing Then
                                         Picture4(numV) = New PictureBox
@@ -318,7 +320,7 @@ Partial Public Class frmJohoV
                             End If
                         Case 4
                             If ix >= CurPoint And ix < CurPoint + Pcount Then
-                                If numV <= gintLesson Then
+                                If numV <= gintTeach Then
 
                                     If Picture3(numV) Is Nothing Then
                                         Picture3(numV) = New PictureBox

@@ -174,6 +174,27 @@ Public Class ViewsTests
         f.Close()
     End Sub
 
+    ''' <summary>
+    ''' 関連情報表示（frmJohoV）：先生・科目・クラス・教室が1枚ずつタイルになる。先生が科目より多くても、最後の先生のタイルが出る
+    ''' </summary>
+    <Fact>
+    Public Sub RelatedInfoView_ATileForEachRelatedItem()
+        TestTimetable.Make()
+        gintLesson = 2                                                    ' 4 teachers, 2 subjects
+        Dim kinds = {4, 3, 1, 2}                                          ' 先生, 科目, クラス, 教室 as pop1Kanren lists them
+        Dim nums = {4, 2, 1, 1}
+        TENAOSI.TenatblVI = New TENAOSI.TenaTBL(5) {}
+        For s As Integer = 1 To 4
+            TENAOSI.TenatblVI(s).crltVkind = kinds(s - 1) : TENAOSI.TenatblVI(s).crltNumV = nums(s - 1)
+        Next
+        TENAOSI.TenatblVICnt = 4
+        Dim f = NewChild(Of frmJohoV)()
+        f.frmJohoV_Paint(f)
+        Dim tiles = {f.Picture3(4), f.Picture4(2), f.Picture1(1), f.Picture2(1)}
+        Assert.All(tiles, Sub(p) Assert.True(p IsNot Nothing AndAlso f.Controls.Contains(p)))
+        f.Close()
+    End Sub
+
     Private Shared Sub RightClick(ByVal c As Control, ByVal x As Integer, ByVal y As Integer)
         Dim e As New MouseEventArgs(MouseButtons.Right, 1, x, y, 0)
         Invoke(c, "OnMouseDown", e) : Invoke(c, "OnMouseUp", e)
