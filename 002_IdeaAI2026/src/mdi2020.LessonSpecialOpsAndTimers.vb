@@ -212,7 +212,9 @@ Private Sub MenuJSJclassInherit_Click(sender As Object, e As EventArgs) Handles 
             sfrmPaintALL()
 
         Catch ex As Exception
-
+            ' The step recorded by sItteJ/sItteS above is undone, so no lesson is left half moved.
+            sItteModosi(True)
+            MessageBox.Show(Instance, ex.Message, "エラー")
         End Try
     End Sub
     Private Sub menuTryUpdate_Click(sender As Object, e As EventArgs) Handles menuTryUpdate.Click

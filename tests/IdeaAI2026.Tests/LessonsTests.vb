@@ -842,6 +842,41 @@ Public Class LessonsTests
     End Sub
 
     <Fact>
+    Public Sub ClassInParallel_OnAMadeTimetable_LosesNoLesson()
+        Make()
+        TestTimetable.Create()                                            ' the lessons are placed
+        Dim steps As New List(Of Func(Of Form, Boolean)) From {
+            Function(fm)
+                Dim d = TryCast(fm, FrmClassSelect)
+                If d Is Nothing OrElse d.ControlType <> 0 Then Return False
+                d.RadioSenPrn(2).Checked = True                           ' target class C2
+                d._comSenPrn3_0.PerformClick()
+                Return True
+            End Function,
+            Function(fm)
+                Dim d = TryCast(fm, FrmClassSelect)
+                If d Is Nothing OrElse d.ControlType <> 1 Then Return False
+                d.checkSenPrn(1).CheckState = CheckState.Checked          ' runs in parallel with C1
+                d._comSenPrn3_0.PerformClick()
+                Return True
+            End Function,
+            Pick(Of frmJyuSen)(Sub(d)
+                                   For Each cb In d.chkSenPrn3.Skip(1) : cb.CheckState = CheckState.Unchecked : Next
+                                   For l As Integer = 1 To 4 : d.chkSenPrn3(l).CheckState = CheckState.Checked : Next   ' all four lessons of C1
+                                   d._comSenPrn3_0.PerformClick()
+                               End Sub),
+            SenCheck()                                                    ' no elective
+        }
+        Dim boxes As Integer
+        Using d As New Driver(DialogResult.OK, steps.ToArray())
+            Invoke(mdi2020.Instance, "MenuJSJclassInherit_Click", Nothing, EventArgs.Empty)
+            boxes = d.Boxes
+        End Using
+        Assert.Equal(12, gintJyugyo + gintSJyugyo - 1)                    ' each lesson taken out is one new elective
+        Assert.True(gintSJyugyo = 5 OrElse boxes = 1)                     ' done, or the failure is told
+    End Sub
+
+    <Fact>
     Public Sub SingleRowEdit_ChangesTheTeacherOfTheRightClickedLessonRow()
         Make()
         Dim f As frmJyugyo = LessonsGrid()
