@@ -338,7 +338,7 @@ Partial Public Class frmTenav2
                 Me.Width = 5120 / 15 / GSngSysFntHRatio
             End If
             iLcnt = CInt(_Check1_0.CheckState) + CInt(_Check1_1.CheckState) + CInt(_Check1_2.CheckState) + CInt(_Check1_3.CheckState)
-            If iLcnt = 0 Then Exit Sub
+            If iLcnt = 0 Then GoTo ResizeEnd
             If _Option1_0.Checked = True Then
                 Slider1.Maximum = gintTeach + 1
                 If YMAX > gintTeach Then YMAX = gintTeach
@@ -435,6 +435,7 @@ Partial Public Class frmTenav2
 
         End If
 
+ResizeEnd:
         Vbar.Enabled = True
         Hbar.Enabled = True
         ' If the vertical window would run past the last row, scroll back so the last page is
