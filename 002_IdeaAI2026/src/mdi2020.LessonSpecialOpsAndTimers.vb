@@ -518,7 +518,7 @@ Private Sub MenuJSJclassInherit_Click(sender As Object, e As EventArgs) Handles 
 
                     Dim aryMugenWork As New List(Of TblAllJYUGYO)
                     For tn1 As Integer = 1 To gintSJyugyo '全選択授業データの中から選択されているものを探す
-                        If gintPrnOptSen(tn1).FLG = 1 Then
+                        If gintPrnOptSen(tn1).FLG = 1 AndAlso tn1 <> gintSNO Then
                             TenkaiNum += 1
                             ConLine += Sentaku(tn1).intCRLTMAX
                             Dim work_arr As TblAllJYUGYO = Sentaku(tn1).Clones
@@ -544,9 +544,9 @@ Private Sub MenuJSJclassInherit_Click(sender As Object, e As EventArgs) Handles 
                             PwkSENTAKU(gintSJyugyo + 1) = New TblAllJYUGYO(True)                  '新規作成 ＣＶＮＡＭＥも入っている
                             PwkSENTAKU(0) = New TblAllJYUGYO(True)
                             For tn0 As Integer = 1 To gintSJyugyo
-                                ' Chosen electives are dropped and the rest close up in order, so
-                                ' numbers after a dropped one shift down.
-                                If gintPrnOptSen(tn0).FLG = 1 Then Continue For
+                                ' Chosen electives other than the target are dropped and the rest
+                                ' close up in order, so numbers after a dropped one shift down.
+                                If gintPrnOptSen(tn0).FLG = 1 AndAlso tn0 <> gintSNO Then Continue For
                                 ConSenNo += 1
                                 If tn0 = gintSNO Then                   '指定された「選択授業」を自分にマージ
                                     Call komaCHK.sOutS(tn0, 0)

@@ -692,6 +692,23 @@ Public Class LessonsTests
     End Sub
 
     <Fact>
+    Public Sub MergeElectives_TheChosenOneTickedToo_IsKept()
+        Make()
+        AddSecondElective()
+        ElectivesWindow()
+        Using New Driver(DialogResult.OK,
+                         Pick(Of frmSSelect)(Sub(x)
+                                                 x.ListPick.SetItemChecked(0, True)   ' into S1
+                                                 x.ButtonOK.PerformClick()
+                                             End Sub),
+                         SenCheck(1, 2))                                  ' S1 ticked as well as S2
+            Invoke(mdi2020.Instance, "MenuJSJmergeSS_Click", Nothing, EventArgs.Empty)
+        End Using
+        Assert.Equal(1, gintSJyugyo)
+        Assert.Equal(4, Sentaku(1).intCRLTMAX)
+    End Sub
+
+    <Fact>
     Public Sub MergeElectives_MoreThan50RowsIsRefused()
         Make()
         AddSecondElective()
