@@ -202,6 +202,7 @@ Private Sub MenuJSJclassInherit_Click(sender As Object, e As EventArgs) Handles 
                 Sentaku(gintSJyugyo).intDnum = TblAllJYUGYOWork.intDnum.Clone()
                 Sentaku(gintSJyugyo).intHnum = TblAllJYUGYOWork.intHnum.Clone()
                 Sentaku(gintSJyugyo).ConvertFromJyugyo({TblAllJYUGYOWork, TblJYUGYOWork}, 1)
+                Sentaku(gintSJyugyo).S_PrepareForAI(gintSJyugyo)
                 Call sJSSETALL(True)
                 Call TENAOSI.sSchange(gintSJyugyo, 2, 0, Sentaku(gintSJyugyo).CRLT(1).intR, 1) 'Rを書き変え時数の反映処理 
             Next

@@ -890,7 +890,8 @@ Public Class LessonsTests
             boxes = d.Boxes
         End Using
         Assert.Equal(12, gintJyugyo + gintSJyugyo - 1)                    ' each lesson taken out is one new elective
-        Assert.True(gintSJyugyo = 5 OrElse boxes = 1)                     ' done, or the failure is told
+        Assert.Equal(5, gintSJyugyo)                                      ' all four are electives now
+        Assert.Equal(0, boxes)                                            ' and no error was shown
     End Sub
 
     <Fact>
