@@ -5,8 +5,8 @@ Partial Module ketugou
     ''' Merges the file into the loaded tables in this order: classes, rooms, subjects,
     ''' teachers, Sentaku records, then JUGYO records. Each step is logged to fmLOG. Rooms must
     ''' come before subjects because subject room numbers are translated through MRoom. Returns
-    ''' 1 when a load is already running, 55 when a folder, I/O or access error is not retried, and 0 in
-    ''' every other case.
+    ''' 1 when a load is already running, 55 when a folder, I/O or access error is not retried, the
+    ''' VB error number when the contents cannot be merged, and 0 in every other case.
     ''' </summary>
     Public Function funMergeIdeFile(FileName As String) As Short
         '------------------------------------------------------------
@@ -157,8 +157,8 @@ Partial Module ketugou
         e = 0
         subInitTBLM()
         ' Any exception from here on, including the Err.Raise label checks, jumps to goee0.
-        ' The busy flag is cleared and 0 is returned with no message. Entries already appended
-        ' to the global tables before the failure stay in them.
+        ' The busy flag is cleared, a message is shown and the VB error number is returned.
+        ' Entries already appended to the global tables before the failure stay in them.
         Try
             fmLOG.Instance.Show()
             fmLOG.Instance.Text1.Text = "結合処理：" & vbCrLf & FileName & "を結合処理します" & vbCrLf
@@ -1302,6 +1302,9 @@ Partial Module ketugou
             GC.Collect()
         Catch ex As Exception
             fmLOG.Instance.ResumeLayout(True)
+            e = CShort(Err.Number)
+            MessageBox.Show(mdi2020.Instance, "読み込み中にエラーが起きました。データを正しく読み込めませんでした。",
+                "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             GoTo goee0
         End Try
         ' On success iu is already cleared, so goee0 is skipped.

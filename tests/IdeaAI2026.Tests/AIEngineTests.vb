@@ -387,6 +387,29 @@ Public Class AIEngineTests
     End Sub
 
     ''' <summary>
+    ''' .ide の結合（funMergeIdeFile）：そろったファイルは 0 を返し、途中で切れたファイルは知らせて 0 以外を返す
+    ''' </summary>
+    <Fact>
+    Public Sub MergeIde_TruncatedFileIsReportedAsAFailure()
+        SyncLock lockObj
+            TestTimetable.Make()
+            Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "aiengine_merge.ide"), r As Short = -1
+            Dim days(14) As Short : days(0) = CShort(gintDay)
+            For d As Short = 1 To CShort(gintDay) : days(d) = d : Next
+            ketugou.sbunGM(days, 1S)
+            Assert.Equal(0, ketugou.funBunIdeFile(path))
+            Assert.Equal("", AutoCloseDialogs(Sub() r = ketugou.funMergeIdeFile(path)))
+            Assert.Equal(0, r)
+            Dim enc = Text.Encoding.GetEncoding("shift_jis")
+            Dim lines = IO.File.ReadAllText(path, enc).Split({vbCrLf}, StringSplitOptions.None)
+            IO.File.WriteAllText(path, String.Join(vbCrLf, lines.Take(100)), enc)   ' cut in the middle of its JUGYO rows
+            Assert.Equal("エラー;", AutoCloseDialogs(Sub() r = ketugou.funMergeIdeFile(path)))
+            Assert.NotEqual(0, r)
+            created = False
+        End SyncLock
+    End Sub
+
+    ''' <summary>
     ''' In the shown main window, 結合処理 with a file of another type is refused with a message; 結合処理 and
     ''' 連結処理 with a good .idex then still merge and join it, and a join past 12 days leaves the title as it was.
     ''' </summary>
