@@ -330,7 +330,7 @@ Partial Module prin2
                                 PrintXY.Y = PrintXY.Y + (kaishiSNG.Height + PrintBSSize.Height)
                                 subPrnStar(GR, strStar)
                                 If intSen = 1 And gintSenflg = 1 Then
-                                    subSenPRN(PPEV, (gintzahyoY + 2), lan, 3, sFlg, 2, CInt(i))
+                                    subSenPRN(PPEV, (gintzahyoY + 2), lan, 4, sFlg, 2, CInt(i))
                                 Else
                                     If intSen = 1 Then
                                         '選択授業のループ

@@ -301,7 +301,7 @@ Partial Friend Module prin2
                                     Call subPrnStar(graph, bolMAJ)
 
                                     If SYPT1 = 1 And gintSenflg = 1 Then
-                                        Call subSenPRN(PPEV, gintzahyoY + 2, MAJ, 3,
+                                        Call subSenPRN(PPEV, gintzahyoY + 2, MAJ, 4,
                                         kind, 2, PRN)
                                     ElseIf SYPT1 = 1 Then
                                         For MAXPT = 1 To Sentaku(MAJ).intCRLTMAX

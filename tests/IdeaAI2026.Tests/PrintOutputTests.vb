@@ -323,6 +323,29 @@ Public Class PrintOutputTests
         End Using
     End Sub
 
+    ''' <summary>科目一覧 (12), across and down the page, with the room line alone and electives printed by their entries: the elective's cell names its rooms, not its class.</summary>
+    <Fact>
+    Public Sub Print_SubjectList_ElectiveRoomLineShowsRooms()
+        MakeTimetable()
+        Define.Sentaku(1).intDnum(1) = 2 : Define.Sentaku(1).intHnum(1) = 1   ' the elective (class C3, rooms R3 and R4) on Tuesday 1
+        MainAndSub.sJSSETALL(True)
+        prin.gintLPflg = {1, 0, 0, 0, 1}
+        prin.gintSenflg = 1 : prin.gintSenMeiflg = 0 : prin.gintSenClsflg = 0
+        mdi2020.Instance.pdPrinter.PrinterSettings.PrinterName = "PDF"
+        prin.GBolPrinter = True : prin.gintFileflg = 0 : prin.gintPrnBANGO = 12 : prin.gintPRNALLFLG = 0
+        prin.gintViewPage = 1 : prin.gintPrintRange = Drawing.Printing.PrintRange.AllPages
+        Using New BoxCloser()   ' 印刷が終了しました
+            For Each tate In {0, 1}
+                prin.gintTateFlg = tate : prin.gstrTitles = "教室行" & tate
+                Dim before = If(Directory.Exists(PdfDir()), Directory.GetFiles(PdfDir(), "*.pdf"), {})
+                prin.sINSATU(0)
+                Dim txt = PrintedText(before, prin.gstrTitles).Replace(" ", "")
+                Assert.Contains("R4", txt)
+                Assert.DoesNotContain("C3", txt)
+            Next
+        End Using
+    End Sub
+
     <Fact>
     Public Sub HtmlOutput_TeacherTimetable_QuotesAnchors()
         MakeTimetable()
