@@ -439,6 +439,25 @@ Public Class PrintOutputTests
         PrnSet1.Instance.Close()
     End Sub
 
+    ''' <summary>PrnFrm2: an order typed as 0 or as letters puts the class first and the orders stay 1..n.</summary>
+    <Fact>
+    Public Sub ClassOrder_PrnFrm2_ZeroOrLettersPutTheClassFirst()
+        MakeTimetable()
+        For i = 1 To Define.gintClass : Define.Class_Renamed(i).intPRTJun = 0 : Next
+        Define.MESfmdcPrnFrm2 = 1
+        prin.gintPrnBANGO = 2 : prin.gstrComCapName = "Ｏ Ｋ"
+        Dim f = NewChild(Of PrnFrm2)(load:="fmdcPrnFrm2_Load")
+        Dim ranks = Function() Enumerable.Range(1, 3).Select(Function(i) f.txtSenPrin(i).Text).ToArray()
+        For Each i In {1, 2, 3} : f.chkSenPrn2(i).CheckState = CheckState.Checked : Next
+        For Each typed In {"0", "x"}
+            f.txtSenPrin(3).Text = typed
+            Invoke(f, "txtSenPrin_Leave", f.txtSenPrin(3), EventArgs.Empty)
+            Assert.Equal("1", f.txtSenPrin(3).Text)
+        Next
+        Assert.Equal({"2", "3", "1"}, ranks())
+        f.Dispose()
+    End Sub
+
     ''' <summary>PrnFrm1: a rank typed as 0 puts the teacher first and the ranks stay 1..n; a file that is no teacher order is refused and let go of, so the order can be saved to it.</summary>
     <Fact>
     Public Sub TeacherOrder_PrnFrm1_ZeroRankAndRefusedFile()
