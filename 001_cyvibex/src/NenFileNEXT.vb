@@ -256,8 +256,9 @@ Module NenFileNEXT
         Dim idxs As Object()
 
         ' Every double quote in the file is removed before parsing, so quotes never survive a
-        ' round trip. Fields are then split on commas, so a comma inside a memo or event text
-        ' shifts the calendar fields that follow it.
+        ' round trip. Fields are then split on commas; the calendar's memo and event text, which
+        ' may hold commas, are taken from the lines as written (hikakuquoted).
+        Dim hikakuquoted As String() = strContents.Split(New String() {"" + vbCrLf}, StringSplitOptions.None)
         strContents = Replace(strContents, """", "")
 
         ' Lines are split on CRLF only, which is the line ending StreamWriter.WriteLine produces
@@ -436,8 +437,11 @@ Module NenFileNEXT
             Nenkan(intLoopIdx).intNiti = CShort(idxs(2))
             Nenkan(intLoopIdx)._weekday = CShort(idxs(3))
             Nenkan(intLoopIdx).intDayindex = CShort(idxs(4))
-            Nenkan(intLoopIdx).strMemo = CStr(idxs(5))
-            Nenkan(intLoopIdx).strGyoji = CStr(idxs(6))
+            ' The memo and the event are the line's last two fields, each written in quotes: they
+            ' part at the last quote-comma-quote, so commas inside them stay in the text.
+            strTmp1 = hikakuquoted(i1)
+            Nenkan(intLoopIdx).strMemo = Replace(Mid(strTmp1, InStr(strTmp1, """"), InStrRev(strTmp1, """,""") - InStr(strTmp1, """")), """", "")
+            Nenkan(intLoopIdx).strGyoji = Replace(Mid(strTmp1, InStrRev(strTmp1, """,""") + 3), """", "")
 
             If Nenkan(intLoopIdx).intNenGetu > 0 Then
                 ActualRecords(intLoopIdx).atDate = CDate(gstrNENGETU(Nenkan(intLoopIdx).intNenGetu) + "/" + Trim$(Str$(Nenkan(intLoopIdx).intNiti)))

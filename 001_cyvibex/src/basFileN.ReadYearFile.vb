@@ -49,7 +49,9 @@ Partial Module basFileN
         hh.Close()
         Dim i As Integer = 0
         ' All quotes are removed and fields are split on plain commas, so a name containing a
-        ' comma shifts every later field.
+        ' comma shifts every later field. The calendar's memo and event text are taken from the
+        ' lines as written (varQ), so commas in them stay.
+        Dim varQ() As String = line.Split(New String() {vbCrLf}, StringSplitOptions.None)
         line = Replace(line, """", "")
         ' Splits on CRLF only. A file with LF-only line endings becomes one line and fails at the
         ' next index, which goes to L1.
@@ -151,8 +153,11 @@ Partial Module basFileN
             Nenkan(ss).intNiti = varL(2)
             Nenkan(ss)._weekday = varL(3)
             Nenkan(ss).intDayindex = varL(4)
-            Nenkan(ss).strMemo = varL(5)
-            Nenkan(ss).strGyoji = varL(6)
+            ' The memo and the event are the line's last two fields, each written in quotes: they
+            ' part at the last quote-comma-quote.
+            m = varQ(i)
+            Nenkan(ss).strMemo = Replace(Mid(m, InStr(m, """"), InStrRev(m, """,""") - InStr(m, """")), """", "")
+            Nenkan(ss).strGyoji = Replace(Mid(m, InStrRev(m, """,""") + 3), """", "")
             If Nenkan(ss).intNenGetu > 0 Then
                 ' Days with month index 0 get no date.
                 ActualRecords(ss).atDate = gstrNENGETU(CInt(Nenkan(ss).intNenGetu)) & "/" & Trim(Str(Nenkan(ss).intNiti))

@@ -127,6 +127,9 @@ Public Class CyvibexTests
         Assert.Equal(CShort(1), Cy.basFileN.Nenkan(1)._weekday)
         ' a holiday in the summer, set through the bulk holiday dialog's code
         Cy.frmKikan3.SetHolidays(New Date(2025, 7, 22), New Date(2025, 7, 23), "夏休み")
+        ' a day whose memo holds a comma keeps its memo and its event
+        Dim h2 As Short = Cy.frmKikan3.DayIndex(New Date(2025, 5, 2))
+        Cy.basFileN.Nenkan(h2).strMemo = "遠足,雨天は授業" : Cy.basFileN.Nenkan(h2).strGyoji = "遠足"
         Dim fn As String = Path.Combine(Dir, "nenkan2025.idjx")
         Dim d1 As Short = Cy.frmKikan3.DayIndex(New Date(2025, 4, 7))
         Cy.basFileN.ActualRecords(d1).JikanFile = TimetableFile ' a recorded day keeps the name of its timetable
@@ -150,6 +153,8 @@ Public Class CyvibexTests
         Dim hi As Short = Cy.frmKikan3.DayIndex(New Date(2025, 7, 22))
         Assert.Equal("夏休み", Trim(New String(Cy.basFileN.Nenkan(hi).strMemo)))
         Assert.Equal(CShort(9), Cy.basFileN.Nenkan(hi).intJigen(0))
+        Assert.Equal("遠足,雨天は授業", Trim(New String(Cy.basFileN.Nenkan(h2).strMemo)))
+        Assert.Equal("遠足", Trim(New String(Cy.basFileN.Nenkan(h2).strGyoji)))
         Assert.Equal(TimetableFile, Cy.basFileN.ActualRecords(d1).JikanFile)
         Assert.Contains("nenkan2025.idjx", f.Text)
     End Sub
@@ -228,6 +233,8 @@ Public Class CyvibexTests
         NewYear("2024")
         Dim f = StartProgram()
         Cy.frmKikan3.SetHolidays(New Date(2024, 8, 1), New Date(2024, 8, 1), "学校閉庁日")
+        Dim h2 As Short = Cy.frmKikan3.DayIndex(New Date(2024, 5, 2))
+        Cy.basFileN.Nenkan(h2).strMemo = "遠足,雨天は授業" : Cy.basFileN.Nenkan(h2).strGyoji = "遠足"
         Dim d1 As Short = Cy.frmKikan3.DayIndex(New Date(2024, 4, 8))
         Cy.basFileN.ActualRecords(d1).JikanFile = TimetableFile
         Dim idj As String = Path.Combine(Dir, "nenkan2024.idj")
@@ -248,6 +255,8 @@ Public Class CyvibexTests
             WithDialog(Sub() Cy.basFileN.subGetNewNFile(), Function(fm) False)
             Assert.Equal(CShort(2024), Cy.basFileN.gintNENDO)
             Assert.Equal("学校閉庁日", Trim(New String(Cy.basFileN.Nenkan(hi).strMemo)))
+            Assert.Equal("遠足,雨天は授業", Trim(New String(Cy.basFileN.Nenkan(h2).strMemo)))
+            Assert.Equal("遠足", Trim(New String(Cy.basFileN.Nenkan(h2).strGyoji)))
             Assert.Equal("1組", Trim(Cy.basFileN.strCname(1)))
             Assert.Equal(TimetableFile, Cy.basFileN.ActualRecords(d1).JikanFile)
         Next
