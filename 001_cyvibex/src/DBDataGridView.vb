@@ -264,20 +264,33 @@ KAISI:
     Public Function DataOBJConfirm(ByRef DOBJ As DataObject) As Boolean
         Me.SuspendLayout()
         Dim Text As String = DOBJ.GetText
-        ' LF is removed first so that splitting leaves one entry per line.
-        Dim strSpreadClip() As String = Text.Replace(vbLf, "").Split(vbCrLf)
+        ' CR is removed first so that splitting on LF leaves one entry per line (Mono ends rows
+        ' with LF only).
+        Dim strSpreadClip() As String = Text.Replace(vbCr, "").Split(vbLf)
         Dim DbByteArry As String()() = Array.ConvertAll(strSpreadClip, Function(WWSTR As String) WWSTR.Split(vbTab))
         Dim detectOrderChange As Boolean
 
-        ' These become the smallest column and row among the selected cells, the top-left corner
-        ' that offset [0][0] of the copied text matches.
+        ' These become the smallest and largest column and row among the selected cells, the
+        ' corners of the copied text. Windows leaves hidden columns and rows out of the text (Mono
+        ' keeps them, empty), and a row-header field or a column-header row may come first, so a
+        ' cell is found by counting the columns and rows that the text holds, after the headers.
         Dim FirstCellC As Int32 = SelectedCells(0).ColumnIndex
         Dim FirstCellR As Int32 = SelectedCells(0).RowIndex
+        Dim LastCellC As Int32 = FirstCellC
+        Dim LastCellR As Int32 = FirstCellR
 
         For Each curcell As DataGridViewCell In SelectedCells
             If curcell.ColumnIndex < FirstCellC Then FirstCellC = curcell.ColumnIndex
             If curcell.RowIndex < FirstCellR Then FirstCellR = curcell.RowIndex
+            If curcell.ColumnIndex > LastCellC Then LastCellC = curcell.ColumnIndex
+            If curcell.RowIndex > LastCellR Then LastCellR = curcell.RowIndex
         Next
+        Dim AllC As Boolean = DbByteArry(0).Length >= LastCellC - FirstCellC + 1
+        Dim AllR As Boolean = DbByteArry.Length >= LastCellR - FirstCellR + 1
+        Dim TextC As Func(Of Integer, Integer) = Function(ci As Integer) Enumerable.Range(FirstCellC, ci - FirstCellC).Count(Function(c) AllC OrElse Columns(c).Visible)
+        Dim TextR As Func(Of Integer, Integer) = Function(ri As Integer) Enumerable.Range(FirstCellR, ri - FirstCellR).Count(Function(r) AllR OrElse Rows(r).Visible)
+        Dim HDC As Integer = DbByteArry(0).Length - TextC(LastCellC + 1)
+        Dim HDR As Integer = DbByteArry.Length - TextR(LastCellR + 1)
 
         For Each curcell As DataGridViewCell In SelectedCells
             ' A checkbox cell is written as its column header text when checked (a Boolean True,
@@ -286,11 +299,11 @@ KAISI:
             ' checked.
             If TypeOf curcell Is DataGridViewCheckBoxCell Then
                 If TypeOf curcell.Value Is Boolean AndAlso curcell.Value = True Then
-                    DbByteArry(curcell.RowIndex - FirstCellR)(curcell.ColumnIndex - FirstCellC) = Columns(curcell.ColumnIndex).HeaderText
+                    DbByteArry(HDR + TextR(curcell.RowIndex))(HDC + TextC(curcell.ColumnIndex)) = Columns(curcell.ColumnIndex).HeaderText
                 ElseIf TypeOf curcell.Value Is String AndAlso curcell.Value = Columns(curcell.ColumnIndex).HeaderText Then
-                    DbByteArry(curcell.RowIndex - FirstCellR)(curcell.ColumnIndex - FirstCellC) = Columns(curcell.ColumnIndex).HeaderText
+                    DbByteArry(HDR + TextR(curcell.RowIndex))(HDC + TextC(curcell.ColumnIndex)) = Columns(curcell.ColumnIndex).HeaderText
                 Else
-                    DbByteArry(curcell.RowIndex - FirstCellR)(curcell.ColumnIndex - FirstCellC) = ""
+                    DbByteArry(HDR + TextR(curcell.RowIndex))(HDC + TextC(curcell.ColumnIndex)) = ""
                 End If
             End If
         Next

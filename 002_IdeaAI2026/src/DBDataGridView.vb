@@ -1087,11 +1087,14 @@ JJJ:
         Dim WORKSTR() As String = GTXT.Replace(vbCr, "").Split(vbLf)
         Dim WORKX()() As String = Array.ConvertAll(WORKSTR, Function(WWSTR As String) WWSTR.Split(vbTab))
 
-        ' The origin is the top-left of the selection. Each selected cell maps into WORKX by its
-        ' offset from it, so the base text's rows and fields have to line up with the selection;
-        ' a leading row-header field, when the base adds one, is stepped over.
+        ' The origin is the top-left of the selection and ECC, ECR the bottom-right. Windows
+        ' leaves hidden columns and rows out of the base text (Mono keeps them, empty), and a
+        ' row-header field or a column-header row may come first, so each selected cell maps into
+        ' WORKX by counting the columns and rows that the text holds, after those headers.
         Dim SCC As Integer = SelectedCells(0).ColumnIndex
         Dim SCR As Integer = SelectedCells(0).RowIndex
+        Dim ECC As Integer = SCC
+        Dim ECR As Integer = SCR
 
         For Each CEL As DataGridViewCell In SelectedCells
             If CEL.ColumnIndex < SCC Then
@@ -1100,20 +1103,27 @@ JJJ:
             If CEL.RowIndex < SCR Then
                 SCR = CEL.RowIndex
             End If
+            If CEL.ColumnIndex > ECC Then ECC = CEL.ColumnIndex
+            If CEL.RowIndex > ECR Then ECR = CEL.RowIndex
         Next
 
-        Dim HDC As Integer = If(WORKX(0).Length > Columns.GetColumnCount(DataGridViewElementStates.Visible), 1, 0)
+        Dim ALLC As Boolean = WORKX(0).Length >= ECC - SCC + 1
+        Dim ALLR As Boolean = WORKX.Length >= ECR - SCR + 1
+        Dim TXC As Func(Of Integer, Integer) = Function(CI As Integer) Enumerable.Range(SCC, CI - SCC).Count(Function(C) ALLC OrElse Columns(C).Visible)
+        Dim TXR As Func(Of Integer, Integer) = Function(RI As Integer) Enumerable.Range(SCR, RI - SCR).Count(Function(R) ALLR OrElse Rows(R).Visible)
+        Dim HDC As Integer = WORKX(0).Length - TXC(ECC + 1)
+        Dim HDR As Integer = WORKX.Length - TXR(ECR + 1)
 
         For Each CEL As DataGridViewCell In SelectedCells
             If TypeOf CEL Is DataGridViewCheckBoxCell Then
                 If TypeOf CEL.Value Is Boolean AndAlso CEL.Value = True Then
-                    WORKX(CEL.RowIndex - SCR)(CEL.ColumnIndex - SCC + HDC) = Columns(CEL.ColumnIndex).HeaderText
+                    WORKX(HDR + TXR(CEL.RowIndex))(HDC + TXC(CEL.ColumnIndex)) = Columns(CEL.ColumnIndex).HeaderText
                 Else
                     ' A string value equal to the header also counts as checked.
                     If TypeOf CEL.Value Is String AndAlso CEL.Value = Columns(CEL.ColumnIndex).HeaderText Then
-                        WORKX(CEL.RowIndex - SCR)(CEL.ColumnIndex - SCC + HDC) = Columns(CEL.ColumnIndex).HeaderText
+                        WORKX(HDR + TXR(CEL.RowIndex))(HDC + TXC(CEL.ColumnIndex)) = Columns(CEL.ColumnIndex).HeaderText
                     Else
-                        WORKX(CEL.RowIndex - SCR)(CEL.ColumnIndex - SCC + HDC) = ""
+                        WORKX(HDR + TXR(CEL.RowIndex))(HDC + TXC(CEL.ColumnIndex)) = ""
                     End If
                 End If
                 Continue For

@@ -260,6 +260,25 @@ Public Class SetteiMenuTests
     End Sub
 
     <Fact>
+    Public Sub DirectInput_RoomsCopiedWholeKeepTheirCheckBoxesInPlace()
+        TestTimetable.Make()
+        Using a As New Answerer()
+            Dim f = OpenTsuika()
+            SetInstance(f)
+            Dim m = mdi2020.Instance
+            f.setTabs.SelectedIndex = 1 : Application.DoEvents()
+            Dim g = f.DGVroom                                              ' its column 属性2 is hidden
+            g.Rows(0).Cells(9).Value = False : g.Rows(0).Cells(10).Value = "1" : g.Rows(0).Cells(11).Value = True
+            g.SelectAll()
+            RightClick(m.PopDGV, g)
+            Invoke(m, "CopyToClipB_Click", m.CopyToClipB, EventArgs.Empty)
+            Dim row0 = Clipboard.GetText().Split({vbCrLf}, StringSplitOptions.None)(0).Split(vbTab)
+            Assert.Equal({"", "1", g.Columns(11).HeaderText}, row0.Skip(row0.Length - 3))
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DirectInput_TeachersAddedThenReplacedFromAFile()
         TestTimetable.Make()
         Dim tf = WriteFile(TempDir(), "teach.csv", "山田,山田,山", "佐藤,佐藤,佐")

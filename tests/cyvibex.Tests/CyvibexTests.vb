@@ -896,8 +896,14 @@ Public Class CyvibexTests
         Assert.True(col0Hidden)
         ' the day dialog's time grid: an end time pasted on its last row (2組) is shown and stored
         Dim shown As Object = Nothing
-        Dim hi = PasteInDay(f, New Date(2025, 4, 7), Function(d) d.DGV_Times, 1, 4, "9:50", after:=Sub(g) shown = g(1, 4).Value)
+        Dim copied As String = Nothing
+        Dim hi = PasteInDay(f, New Date(2025, 4, 7), Function(d) d.DGV_Times, 1, 4, "9:50", after:=Sub(g)
+                                                                                                       shown = g(1, 4).Value
+                                                                                                       g(1, 3).Selected = True ' copies two rows
+                                                                                                       copied = g.GetClipboardContent().GetText()
+                                                                                                   End Sub)
         Assert.Equal("09:50", shown)
+        Assert.Equal("09:50", copied.Split({vbCrLf}, StringSplitOptions.None)(1)) ' row 3, then row 4
         Assert.Equal(New TimeSpan(9, 50, 0), Cy.basFileN.ActualRecords(hi).CL(2).DateJigenFromTo(1).DateTo.TimeOfDay)
         ' an end time set with the time picker alone (1組, period 1 of 4/8) is saved by OK
         f.ToolStripMenuItem15.PerformClick() ' 授業実績入力
