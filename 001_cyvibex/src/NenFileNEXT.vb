@@ -256,8 +256,9 @@ Module NenFileNEXT
         Dim idxs As Object()
 
         ' Every double quote in the file is removed before parsing, so quotes never survive a
-        ' round trip. Fields are then split on commas; the calendar's memo and event text, which
-        ' may hold commas, are taken from the lines as written (hikakuquoted).
+        ' round trip. Fields are then split on commas; the timetable path and the comment in the
+        ' first line and the calendar's memo and event text, which may hold commas, are taken
+        ' from the lines as written (hikakuquoted).
         Dim hikakuquoted As String() = strContents.Split(New String() {"" + vbCrLf}, StringSplitOptions.None)
         strContents = Replace(strContents, """", "")
 
@@ -268,12 +269,15 @@ Module NenFileNEXT
         'リソースを出来るだけ開放する
         GC.Collect()
 
-        idxs = hikakunenkan(i1).Split(New Char() {","c})
+        ' The timetable path and the comment, the first two quoted fields, each end at a
+        ' quote-comma-quote, so commas inside them stay; the other fields are split on commas.
+        Dim hikakuhead As String() = Split(hikakuquoted(i1), """,""", 3)
+        idxs = Replace(Left(hikakuhead(0), InStr(hikakuhead(0), """") - 1) & ",," & hikakuhead(2), """", "").Split(New Char() {","c})
 
         gintNENDO = CShort(idxs(0))
-        gstrJikanFile = idxs(1)
+        gstrJikanFile = Mid(hikakuhead(0), InStr(hikakuhead(0), """")).Replace("""", "")
 
-        gstrNComent = idxs(2)
+        gstrNComent = hikakuhead(1).Replace("""", "")
         PeriodStart = idxs(3)
         PeriodEnd = idxs(4)
         strOBIflg = idxs(5)

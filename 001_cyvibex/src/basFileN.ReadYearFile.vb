@@ -49,8 +49,9 @@ Partial Module basFileN
         hh.Close()
         Dim i As Integer = 0
         ' All quotes are removed and fields are split on plain commas, so a name containing a
-        ' comma shifts every later field. The calendar's memo and event text are taken from the
-        ' lines as written (varQ), so commas in them stay.
+        ' comma shifts every later field. The timetable path and the comment in the first line and
+        ' the calendar's memo and event text are taken from the lines as written (varQ), so commas
+        ' in them stay.
         Dim varQ() As String = line.Split(New String() {vbCrLf}, StringSplitOptions.None)
         line = Replace(line, """", "")
         ' Splits on CRLF only. A file with LF-only line endings becomes one line and fails at the
@@ -60,10 +61,13 @@ Partial Module basFileN
         GC.Collect()
 
 
-        varL = varH(i).Split(","c)
+        ' The timetable path and the comment, the first two quoted fields, each end at a
+        ' quote-comma-quote, so commas inside them stay; the other fields are split on commas.
+        Dim varP() As String = Split(varQ(i), """,""", 3)
+        varL = Replace(Left(varP(0), InStr(varP(0), """") - 1) & ",," & varP(2), """", "").Split(","c)
         gintNENDO = varL(0)
-        gstrJikanFile = varL(1)
-        gstrNComent = varL(2)
+        gstrJikanFile = Mid(varP(0), InStr(varP(0), """")).Replace("""", "")
+        gstrNComent = varP(1).Replace("""", "")
         PeriodStart = varL(3)
         PeriodEnd = varL(4)
         strOBIflg = varL(5)

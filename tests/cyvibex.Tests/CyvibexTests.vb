@@ -130,6 +130,7 @@ Public Class CyvibexTests
         ' a day whose memo holds a comma keeps its memo and its event
         Dim h2 As Short = Cy.frmKikan3.DayIndex(New Date(2025, 5, 2))
         Cy.basFileN.Nenkan(h2).strMemo = "遠足,雨天は授業" : Cy.basFileN.Nenkan(h2).strGyoji = "遠足"
+        Cy.basFileN.gstrNComent = "2025年度, 1学期" ' the year's comment holds a comma too
         Dim fn As String = Path.Combine(Dir, "nenkan2025.idjx")
         Dim d1 As Short = Cy.frmKikan3.DayIndex(New Date(2025, 4, 7))
         Cy.basFileN.ActualRecords(d1).JikanFile = TimetableFile ' a recorded day keeps the name of its timetable
@@ -139,7 +140,7 @@ Public Class CyvibexTests
         Assert.True(File.Exists(fn))
         Assert.StartsWith("2025,", File.ReadAllLines(fn, Text.Encoding.GetEncoding("shift_jis"))(0))
         ' forget the year, then open the file again from the recent list (the saved file is entry 1)
-        Cy.basFileN.gintNENDO = 0
+        Cy.basFileN.gintNENDO = 0 : Cy.basFileN.gstrNComent = ""
         ReDim Cy.basFileN.Nenkan(366)
         Cy.basFileN.ActualRecords(d1).JikanFile = ""
         Dim t = CloseDialogs()
@@ -150,6 +151,8 @@ Public Class CyvibexTests
         End Try
         Assert.Equal(CShort(2025), Cy.basFileN.gintNENDO)
         Assert.Equal(fn, Cy.basFileN.gstrNDestName)
+        Assert.Equal("2025年度, 1学期", Cy.basFileN.gstrNComent)
+        Assert.Equal(TimetableFile, Cy.basFileN.gstrJikanFile)
         Dim hi As Short = Cy.frmKikan3.DayIndex(New Date(2025, 7, 22))
         Assert.Equal("夏休み", Trim(New String(Cy.basFileN.Nenkan(hi).strMemo)))
         Assert.Equal(CShort(9), Cy.basFileN.Nenkan(hi).intJigen(0))
@@ -235,6 +238,7 @@ Public Class CyvibexTests
         Cy.frmKikan3.SetHolidays(New Date(2024, 8, 1), New Date(2024, 8, 1), "学校閉庁日")
         Dim h2 As Short = Cy.frmKikan3.DayIndex(New Date(2024, 5, 2))
         Cy.basFileN.Nenkan(h2).strMemo = "遠足,雨天は授業" : Cy.basFileN.Nenkan(h2).strGyoji = "遠足"
+        Cy.basFileN.gstrNComent = "2024年度, 1学期"
         Dim d1 As Short = Cy.frmKikan3.DayIndex(New Date(2024, 4, 8))
         Cy.basFileN.ActualRecords(d1).JikanFile = TimetableFile
         Dim idj As String = Path.Combine(Dir, "nenkan2024.idj")
@@ -247,13 +251,15 @@ Public Class CyvibexTests
         Next
         Dim hi As Short = Cy.frmKikan3.DayIndex(New Date(2024, 8, 1))
         For Each fn In {idj, idn}
-            Cy.basFileN.gintNENDO = 0
+            Cy.basFileN.gintNENDO = 0 : Cy.basFileN.gstrNComent = ""
             ReDim Cy.basFileN.Nenkan(366)
             Cy.basFileN.ActualRecords(d1).JikanFile = ""
             Cy.basFileN.gstrNDestName = fn
             Cy.fileout.gstrDESTPATH = fn
             WithDialog(Sub() Cy.basFileN.subGetNewNFile(), Function(fm) False)
             Assert.Equal(CShort(2024), Cy.basFileN.gintNENDO)
+            Assert.Equal("2024年度, 1学期", Cy.basFileN.gstrNComent)
+            Assert.Equal(TimetableFile, Cy.basFileN.gstrJikanFile)
             Assert.Equal("学校閉庁日", Trim(New String(Cy.basFileN.Nenkan(hi).strMemo)))
             Assert.Equal("遠足,雨天は授業", Trim(New String(Cy.basFileN.Nenkan(h2).strMemo)))
             Assert.Equal("遠足", Trim(New String(Cy.basFileN.Nenkan(h2).strGyoji)))
