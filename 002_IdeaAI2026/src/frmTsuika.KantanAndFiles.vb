@@ -290,7 +290,8 @@ Partial Public Class frmTsuika
     ''' <summary>
     ''' Ctrl+Backspace without Shift replays CellValueChanged on column 1 of the row of every
     ''' selected cell, so a row with three selected cells is handled three times.
-    ''' Ctrl+Shift+Backspace reaches the Exit Sub and does nothing.
+    ''' Ctrl+Shift+Backspace drops the restriction settings of those rows, as ButtonR_KinOnly_Click
+    ''' does. Every other key does nothing here.
     ''' </summary>
     Private Sub DGVteach_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles DGVteach.PreviewKeyDown, DGVclass.PreviewKeyDown, DGVroom.PreviewKeyDown, DGVLesson.PreviewKeyDown
 
@@ -318,12 +319,14 @@ Partial Public Class frmTsuika
                             DGVteach_CellValueChanged(sender, New DataGridViewCellEventArgs(1, dgvc.RowIndex))
                         Next
                 End Select
+                Exit Sub
             End If
+        Else
             Exit Sub
         End If
 
-        ' Every key other than Ctrl+Backspace reaches this block, which resets the selected rows
-        ' the same way ButtonR_KinOnly_Click does.
+        ' Only Ctrl+Shift+Backspace reaches this block, which resets the selected rows the same
+        ' way ButtonR_KinOnly_Click does.
         Select Case sender.Name
             Case "DGVclass"
                 If DGVclass.SelectedCells Is Nothing OrElse DGVclass.SelectedCells Is Nothing Then Exit Sub

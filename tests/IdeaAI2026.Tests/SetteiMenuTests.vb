@@ -312,6 +312,38 @@ Public Class SetteiMenuTests
         m.Hide()
     End Sub
 
+    ''' <summary>Real keys (xdotool) with args, handled by a message loop like the program's (under Mono, Application.DoEvents raises no PreviewKeyDown).</summary>
+    Private Shared Sub RealKeys(ByVal args As String)
+        Dim ctx As New ApplicationContext
+        Dim p = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("xdotool", args) With {.UseShellExecute = False})
+        Dim t As New Timer With {.Interval = 300}
+        AddHandler t.Tick, Sub() If p.HasExited Then t.Stop() : ctx.ExitThread()
+        t.Start()
+        Application.Run(ctx)
+        t.Dispose()
+    End Sub
+
+    ''' <summary>Real keys on the class grid: arrows and Tab keep the rows' restriction settings; Ctrl+Shift+Backspace drops them from the selected row, as 選択行から禁制設定情報削除 does.</summary>
+    <Fact>
+    Public Sub DirectInput_InTheShownMainWindow_ArrowKeysKeepTheRowsSettings()
+        Dim m = MainShown()
+        TestTimetable.Make()
+        Using a As New Answerer()
+            m.menuKantanDE.PerformClick()                                  ' 直接入力して設定
+            Dim f = frmTsuika.Instance
+            Application.DoEvents()
+            f.Location = Drawing.Point.Empty : m.Activate()
+            Dim g = f.DGVclass, full = g.Rows(0).DefaultCellStyle.BackColor
+            RealKeys(LessonsTests.MouseToCell(g, 2, 0) & " click 1 key Down Tab Up")
+            Assert.Equal(New Drawing.Point(3, 0), g.CurrentCellAddress)
+            Assert.Equal({full, full}, {g.Rows(0).DefaultCellStyle.BackColor, g.Rows(1).DefaultCellStyle.BackColor})
+            RealKeys("key ctrl+shift+BackSpace")
+            Assert.NotEqual(full, g.Rows(0).DefaultCellStyle.BackColor) : Assert.Equal(full, g.Rows(1).DefaultCellStyle.BackColor)
+            f.ComClose.PerformClick() : Assert.True(f.IsDisposed)              ' 閉じる (its question answered)
+        End Using
+        m.Hide()
+    End Sub
+
     <Fact>
     Public Sub Meeting_MakesAnElectiveNamedAfterItsNumberAndOpensItsName()
         TestTimetable.Make()
