@@ -40,11 +40,12 @@ Partial Public Class FrmSJyuAdd
                 ' The lesson count is capped at 50. SelectionChanged only repaints for rows below
                 ' 51.
                 If JNO > 50 Then JNO = 50
+                Dim TempMAX As Integer = wkSENTAKU.intCRLTMAX
                 wkSENTAKU.intCRLTMAX = JNO
-                ' Every lesson row is rewritten, not just the new ones. Slots up to numMAX become
-                ' "○" and the rest become full-width spaces. For example, numMAX 5 gives five "○"
-                ' followed by 27 spaces.
-                For i = 1 To wkSENTAKU.intCRLTMAX
+                ' Only the new lesson rows are written; the rows above keep their slots. Slots up
+                ' to numMAX become "○" and the rest become full-width spaces. For example, numMAX
+                ' 5 gives five "○" followed by 27 spaces.
+                For i = TempMAX + 1 To wkSENTAKU.intCRLTMAX
                     For j = 1 To 32
                         If j <= wkSENTAKU.numMAX Then
                             Mid(wkSENTAKU.CRLT(i).jFlg, j, 1) = "○"

@@ -1047,6 +1047,23 @@ Public Class LessonsTests
         f.Close()
     End Sub
 
+    ''' <summary>FrmSJyuAdd with real double-clicks on the slot cells of two new rows: adding the second row keeps the first row's slot choice.</summary>
+    <Fact>
+    Public Sub ElectiveTableInput_RealDoubleClicksOnNewRows_KeepTheRowsAboveSlots()
+        OpenedTimetable()
+        mdi2020.Instance.menuSJyuAdd.PerformClick()
+        Dim f As FrmSJyuAdd = FrmSJyuAdd.Instance
+        Dim g As DBDataGridView = f.grdSJyu
+        f.Location = Drawing.Point.Empty
+        f.ComboN.SelectedIndex = 2                                         ' two hours
+        Dim slots = Function(r As Integer) New String(CType(GetF(f, "wkSENTAKU"), Define2.TblAllJYUGYO).CRLT(r).jFlg, 0, 2)
+        Xdo(MouseToCell(g, 8, 1) & " click --repeat 2 --delay 80 1")       ' row 1 added, its hour 1 taken off
+        Assert.Equal("　○", slots(1))
+        Xdo(MouseToCell(g, 9, 2) & " click --repeat 2 --delay 80 1")       ' row 2 added, its hour 2 taken off
+        Assert.Equal("　○ ○　", slots(1) & " " & slots(2))
+        Answered(Sub() f.Close(), reply:=DialogResult.OK)                 ' (its edits dropped)
+    End Sub
+
     ''' <summary>
     ''' With real input: a click shows the row's teacher; Enter, Escape, Down and Enter move the current cell and change no
     ''' teacher; shift+Down and shift+Right extend the selection.
