@@ -52,8 +52,8 @@ Partial Public Class frmSJyugyo
                 Exit Sub
             End If
             ' Clicking below the last lesson extends the lesson count to that row, capped at 50,
-            ' and resets every row's marks: slots 1 to numMAX become "○" and later slots a
-            ' full-width space.
+            ' and marks the new rows (the rows above keep theirs): slots 1 to numMAX become "○"
+            ' and later slots a full-width space.
             If JNO > Sentaku(SNo).intCRLTMAX Then
                 '授業の数空枠以降の場合は空枠は１つにする。
                 TesuCNT = TesuCNT + 1 : ItteCount = ItteCount + 1
@@ -62,8 +62,9 @@ Partial Public Class frmSJyugyo
                 If (JNO > 50) Then
                     JNO = 50
                 End If
+                Dim TempMAX As Integer = Sentaku(SNo).intCRLTMAX
                 Sentaku(SNo).intCRLTMAX = JNO
-                For i = 1 To Sentaku(SNo).intCRLTMAX
+                For i = TempMAX + 1 To Sentaku(SNo).intCRLTMAX
                     For j = 1 To 32
                         If j > Sentaku(SNo).numMAX Then
                             Mid(Sentaku(SNo).CRLT(i).jFlg, j, 1) = "　"

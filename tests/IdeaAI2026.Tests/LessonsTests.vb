@@ -733,6 +733,10 @@ Public Class LessonsTests
         Assert.Equal("　○", New String(Sentaku(1).CRLT(2).jFlg, 0, 2))     ' row 2 keeps its marks
         Assert.Equal("○○", New String(Sentaku(1).CRLT(3).jFlg, 0, 2))
         Undo()
+        Invoke(f, "grdSJyu_DblClick", 6, 3)                               ' a double-click on the row below the last
+        Assert.Equal(3, Sentaku(1).intCRLTMAX)
+        Assert.Equal("　○ ○○", New String(Sentaku(1).CRLT(2).jFlg, 0, 2) & " " & New String(Sentaku(1).CRLT(3).jFlg, 0, 2))   ' row 2 keeps its marks
+        Undo()
         Dim rightClick = Sub(row As Integer)
                              f.grdSJyu.ClearSelection() : f.grdSJyu.Item(2, row).Selected = True
                              Invoke(f, "grdSJyu_CellMouseUp", f.grdSJyu, New DataGridViewCellMouseEventArgs(2, row, 3, 3, New MouseEventArgs(MouseButtons.Right, 1, 3, 3, 0)))
