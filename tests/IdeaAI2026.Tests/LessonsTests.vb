@@ -1019,7 +1019,7 @@ Public Class LessonsTests
     End Function
 
     ''' <summary>xdotool's move of the mouse into cell (c, r) of grid g.</summary>
-    Friend Shared Function MouseToCell(ByVal g As DataGridView, ByVal c As Integer, ByVal r As Integer) As String
+    Private Shared Function MouseToCell(ByVal g As DataGridView, ByVal c As Integer, ByVal r As Integer) As String
         Return MouseTo(g, g.GetCellDisplayRectangle(c, r, False).Location + New Drawing.Size(5, 5))
     End Function
 

@@ -332,9 +332,9 @@ Public Class SetteiMenuTests
             m.menuKantanDE.PerformClick()                                  ' 直接入力して設定
             Dim f = frmTsuika.Instance
             Application.DoEvents()
-            f.Location = Drawing.Point.Empty : m.Activate()
             Dim g = f.DGVclass, full = g.Rows(0).DefaultCellStyle.BackColor
-            RealKeys(LessonsTests.MouseToCell(g, 2, 0) & " click 1 key Down Tab Up")
+            m.Activate() : g.Focus() : g.CurrentCell = g(2, 0)                ' C1's 略称1
+            RealKeys("key Down Tab Up")
             Assert.Equal(New Drawing.Point(3, 0), g.CurrentCellAddress)
             Assert.Equal({full, full}, {g.Rows(0).DefaultCellStyle.BackColor, g.Rows(1).DefaultCellStyle.BackColor})
             RealKeys("key ctrl+shift+BackSpace")
