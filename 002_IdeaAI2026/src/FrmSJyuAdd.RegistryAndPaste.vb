@@ -166,12 +166,12 @@ Partial Public Class FrmSJyuAdd
         For Each download As DataGridViewCell In grdSJyu.SelectedCells
             Dim coli As Integer = download.ColumnIndex
             JNO = download.RowIndex
-            ' Pasting below the last entry extends intCRLTMAX to that row. Each row from the old
-            ' maximum to the new one gets ○ in slots 1 to numMAX.
+            ' Pasting below the last entry extends intCRLTMAX to that row. Each row after the old
+            ' maximum up to the new one gets ○ in slots 1 to numMAX.
             If JNO > wkSENTAKU.intCRLTMAX Then
                 Dim iCRLTMAXpre As Integer = wkSENTAKU.intCRLTMAX
                 wkSENTAKU.intCRLTMAX = JNO
-                For i As Integer = iCRLTMAXpre To wkSENTAKU.intCRLTMAX
+                For i As Integer = iCRLTMAXpre + 1 To wkSENTAKU.intCRLTMAX
                     For num = 1 To wkSENTAKU.numMAX
                         Mid(wkSENTAKU.CRLT(i).jFlg, num, 1) = "○"
                     Next

@@ -1051,7 +1051,7 @@ Public Class LessonsTests
         f.Close()
     End Sub
 
-    ''' <summary>FrmSJyuAdd with real double-clicks on the slot cells of two new rows: adding the second row keeps the first row's slot choice.</summary>
+    ''' <summary>FrmSJyuAdd with real double-clicks on the slot cells of two new rows: adding the second row keeps the first row's slot choice, and a paste that adds a third row keeps the second's.</summary>
     <Fact>
     Public Sub ElectiveTableInput_RealDoubleClicksOnNewRows_KeepTheRowsAboveSlots()
         OpenedTimetable()
@@ -1065,6 +1065,9 @@ Public Class LessonsTests
         Assert.Equal("　○", slots(1))
         Xdo(MouseToCell(g, 9, 2) & " click --repeat 2 --delay 80 1")       ' row 2 added, its hour 2 taken off
         Assert.Equal("　○ ○　", slots(1) & " " & slots(2))
+        g.CurrentCell = g(1, 3) : g(1, 3).Value = "P"                     ' a name pasted on row 3 adds it
+        Invoke(f, "grdSJyu_Pasted")
+        Assert.Equal("　○ ○　 ○○", slots(1) & " " & slots(2) & " " & slots(3))
         Answered(Sub() f.Close(), reply:=DialogResult.OK)                 ' (its edits dropped)
     End Sub
 
